@@ -1,0 +1,772 @@
+Imports Telerik.WinControls.UI
+Imports Telerik.WinControls
+Imports System.Xml.Serialization
+Imports System.ServiceModel
+
+Partial Public Class RfPanel2
+    Inherits Telerik.WinControls.UI.RadForm
+
+
+    ''' <summary>
+    ''' Lays out every control on the window from the stored resize settings, looked up by control
+    ''' name. Vertical values (Top, Height) are computed from Me.Height, horizontal values (Left,
+    ''' Width) from Me.Width, and font sizes from both. Me.Height and Me.Width are the outer bounds
+    ''' of the window, title bar and borders included, not the client area. The settings are
+    ''' therefore relative to the full window size, and a change in border style changes the result.
+    ''' The last argument of each call is the control's value as it stands now. After the first pass
+    ''' that is what the previous pass assigned, not the designer value. An exception from any call
+    ''' stops the method part-way. Controls above that point then keep their new bounds while those
+    ''' below keep their old ones. A control added to the form is not scaled until a block for it is
+    ''' added here.
+    ''' </summary>
+    Private Sub prs_resizeSettings()
+
+        ' The lookup key is the control's Name string, so renaming a control in the designer
+        ' changes which stored entry is read. The stored settings must follow the Name property,
+        ' since the key comes from it. Top and Left are relative to the control's parent. A
+        ' control inside a panel is placed from that panel's corner, even though its value is
+        ' computed from the whole window's size. Each call reads only the property it assigns, so
+        ' the four lines of a block could be reordered without changing any input.
+        rpPanels.Top = pr_resizeSettings.GetTop(rpPanels.Name, Me.Height, rpPanels.Top)
+        rpPanels.Left = pr_resizeSettings.GetLeft(rpPanels.Name, Me.Width, rpPanels.Left)
+        rpPanels.Height = pr_resizeSettings.GetHeight(rpPanels.Name, Me.Height, rpPanels.Height)
+        rpPanels.Width = pr_resizeSettings.GetWidth(rpPanels.Name, Me.Width, rpPanels.Width)
+
+        ' rlDeviceColor gets bounds but no font line, so its text stays at the size it already has
+        ' while the label itself grows or shrinks.
+        rlDeviceColor.Top = pr_resizeSettings.GetTop(rlDeviceColor.Name, Me.Height, rlDeviceColor.Top)
+        rlDeviceColor.Left = pr_resizeSettings.GetLeft(rlDeviceColor.Name, Me.Width, rlDeviceColor.Left)
+        rlDeviceColor.Height = pr_resizeSettings.GetHeight(rlDeviceColor.Name, Me.Height, rlDeviceColor.Height)
+        rlDeviceColor.Width = pr_resizeSettings.GetWidth(rlDeviceColor.Name, Me.Width, rlDeviceColor.Width)
+
+        ' From rbControlPanel through rbOFF, the buttons get position and size only, with no font
+        ' line. Their captions keep their current point size at every window size. Font lines like
+        ' the ones used further down would need to be added to scale them.
+        rbControlPanel.Top = pr_resizeSettings.GetTop(rbControlPanel.Name, Me.Height, rbControlPanel.Top)
+        rbControlPanel.Left = pr_resizeSettings.GetLeft(rbControlPanel.Name, Me.Width, rbControlPanel.Left)
+        rbControlPanel.Height = pr_resizeSettings.GetHeight(rbControlPanel.Name, Me.Height, rbControlPanel.Height)
+        rbControlPanel.Width = pr_resizeSettings.GetWidth(rbControlPanel.Name, Me.Width, rbControlPanel.Width)
+
+        rbGraphicPanel.Top = pr_resizeSettings.GetTop(rbGraphicPanel.Name, Me.Height, rbGraphicPanel.Top)
+        rbGraphicPanel.Left = pr_resizeSettings.GetLeft(rbGraphicPanel.Name, Me.Width, rbGraphicPanel.Left)
+        rbGraphicPanel.Height = pr_resizeSettings.GetHeight(rbGraphicPanel.Name, Me.Height, rbGraphicPanel.Height)
+        rbGraphicPanel.Width = pr_resizeSettings.GetWidth(rbGraphicPanel.Name, Me.Width, rbGraphicPanel.Width)
+
+        rbParametersPanel.Top = pr_resizeSettings.GetTop(rbParametersPanel.Name, Me.Height, rbParametersPanel.Top)
+        rbParametersPanel.Left = pr_resizeSettings.GetLeft(rbParametersPanel.Name, Me.Width, rbParametersPanel.Left)
+        rbParametersPanel.Height = pr_resizeSettings.GetHeight(rbParametersPanel.Name, Me.Height, rbParametersPanel.Height)
+        rbParametersPanel.Width = pr_resizeSettings.GetWidth(rbParametersPanel.Name, Me.Width, rbParametersPanel.Width)
+
+        rbSettingsPanel.Top = pr_resizeSettings.GetTop(rbSettingsPanel.Name, Me.Height, rbSettingsPanel.Top)
+        rbSettingsPanel.Left = pr_resizeSettings.GetLeft(rbSettingsPanel.Name, Me.Width, rbSettingsPanel.Left)
+        rbSettingsPanel.Height = pr_resizeSettings.GetHeight(rbSettingsPanel.Name, Me.Height, rbSettingsPanel.Height)
+        rbSettingsPanel.Width = pr_resizeSettings.GetWidth(rbSettingsPanel.Name, Me.Width, rbSettingsPanel.Width)
+
+        rbStandBy.Top = pr_resizeSettings.GetTop(rbStandBy.Name, Me.Height, rbStandBy.Top)
+        rbStandBy.Left = pr_resizeSettings.GetLeft(rbStandBy.Name, Me.Width, rbStandBy.Left)
+        rbStandBy.Height = pr_resizeSettings.GetHeight(rbStandBy.Name, Me.Height, rbStandBy.Height)
+        rbStandBy.Width = pr_resizeSettings.GetWidth(rbStandBy.Name, Me.Width, rbStandBy.Width)
+
+        rbDefrost.Top = pr_resizeSettings.GetTop(rbDefrost.Name, Me.Height, rbDefrost.Top)
+        rbDefrost.Left = pr_resizeSettings.GetLeft(rbDefrost.Name, Me.Width, rbDefrost.Left)
+        rbDefrost.Height = pr_resizeSettings.GetHeight(rbDefrost.Name, Me.Height, rbDefrost.Height)
+        rbDefrost.Width = pr_resizeSettings.GetWidth(rbDefrost.Name, Me.Width, rbDefrost.Width)
+
+        rbOFF.Top = pr_resizeSettings.GetTop(rbOFF.Name, Me.Height, rbOFF.Top)
+        rbOFF.Left = pr_resizeSettings.GetLeft(rbOFF.Name, Me.Width, rbOFF.Left)
+        rbOFF.Height = pr_resizeSettings.GetHeight(rbOFF.Name, Me.Height, rbOFF.Height)
+        rbOFF.Width = pr_resizeSettings.GetWidth(rbOFF.Name, Me.Width, rbOFF.Width)
+
+        ' rbStartStopClean is the first control in the method whose font is rescaled. From here
+        ' on, a block with a fifth line re-creates the font, and a block with four lines leaves it
+        ' alone.
+        rbStartStopClean.Top = pr_resizeSettings.GetTop(rbStartStopClean.Name, Me.Height, rbStartStopClean.Top)
+        rbStartStopClean.Left = pr_resizeSettings.GetLeft(rbStartStopClean.Name, Me.Width, rbStartStopClean.Left)
+        rbStartStopClean.Height = pr_resizeSettings.GetHeight(rbStartStopClean.Name, Me.Height, rbStartStopClean.Height)
+        rbStartStopClean.Width = pr_resizeSettings.GetWidth(rbStartStopClean.Name, Me.Width, rbStartStopClean.Width)
+        ' The three-argument Font constructor measures size in points, which is why SizeInPoints
+        ' is passed rather than Size. A font first defined in another unit is converted to points
+        ' on the first pass and stays in points after that. Family and style are copied over, so
+        ' only the size changes. If GetFontSize returns zero, a negative number or a value Font
+        ' cannot take, the constructor throws ArgumentException. Every control after this one is
+        ' then left unscaled for this pass. The font is assigned after the bounds, so a control
+        ' with AutoSize on can recompute its size from the new font, overriding the Height and
+        ' Width just set.
+        rbStartStopClean.Font = New Drawing.Font(rbStartStopClean.Font.FontFamily, pr_resizeSettings.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints), rbStartStopClean.Font.Style)
+
+        ' Where a control sits inside another control that is resized later in this method, Anchor
+        ' or Dock settings on it can move or stretch it again when its parent's bounds change. The
+        ' values assigned here would then not be its final ones. The order of the blocks matters
+        ' only through such parent and child links, because every computed value comes from the
+        ' window size and not from the parent's.
+        rpSample.Top = pr_resizeSettings.GetTop(rpSample.Name, Me.Height, rpSample.Top)
+        rpSample.Left = pr_resizeSettings.GetLeft(rpSample.Name, Me.Width, rpSample.Left)
+        rpSample.Height = pr_resizeSettings.GetHeight(rpSample.Name, Me.Height, rpSample.Height)
+        rpSample.Width = pr_resizeSettings.GetWidth(rpSample.Name, Me.Width, rpSample.Width)
+        rpSample.Font = New Drawing.Font(rpSample.Font.FontFamily, pr_resizeSettings.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints), rpSample.Font.Style)
+
+        ' pbSample, rbScaleUp and rbScaleDown below get bounds only; none of the three has a font
+        ' line.
+        pbSample.Top = pr_resizeSettings.GetTop(pbSample.Name, Me.Height, pbSample.Top)
+        pbSample.Left = pr_resizeSettings.GetLeft(pbSample.Name, Me.Width, pbSample.Left)
+        pbSample.Height = pr_resizeSettings.GetHeight(pbSample.Name, Me.Height, pbSample.Height)
+        pbSample.Width = pr_resizeSettings.GetWidth(pbSample.Name, Me.Width, pbSample.Width)
+
+        rbScaleUp.Top = pr_resizeSettings.GetTop(rbScaleUp.Name, Me.Height, rbScaleUp.Top)
+        rbScaleUp.Left = pr_resizeSettings.GetLeft(rbScaleUp.Name, Me.Width, rbScaleUp.Left)
+        rbScaleUp.Height = pr_resizeSettings.GetHeight(rbScaleUp.Name, Me.Height, rbScaleUp.Height)
+        rbScaleUp.Width = pr_resizeSettings.GetWidth(rbScaleUp.Name, Me.Width, rbScaleUp.Width)
+
+        rbScaleDown.Top = pr_resizeSettings.GetTop(rbScaleDown.Name, Me.Height, rbScaleDown.Top)
+        rbScaleDown.Left = pr_resizeSettings.GetLeft(rbScaleDown.Name, Me.Width, rbScaleDown.Left)
+        rbScaleDown.Height = pr_resizeSettings.GetHeight(rbScaleDown.Name, Me.Height, rbScaleDown.Height)
+        rbScaleDown.Width = pr_resizeSettings.GetWidth(rbScaleDown.Name, Me.Width, rbScaleDown.Width)
+
+        rlSampleConductivity.Top = pr_resizeSettings.GetTop(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Top)
+        rlSampleConductivity.Left = pr_resizeSettings.GetLeft(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Left)
+        rlSampleConductivity.Height = pr_resizeSettings.GetHeight(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Height)
+        rlSampleConductivity.Width = pr_resizeSettings.GetWidth(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Width)
+        rlSampleConductivity.Font = New Drawing.Font(rlSampleConductivity.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints), rlSampleConductivity.Font.Style)
+
+        rlSampleConductivityL.Top = pr_resizeSettings.GetTop(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Top)
+        rlSampleConductivityL.Left = pr_resizeSettings.GetLeft(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Left)
+        rlSampleConductivityL.Height = pr_resizeSettings.GetHeight(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Height)
+        rlSampleConductivityL.Width = pr_resizeSettings.GetWidth(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Width)
+        rlSampleConductivityL.Font = New Drawing.Font(rlSampleConductivityL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints), rlSampleConductivityL.Font.Style)
+
+        rlSampleConductivityL1.Top = pr_resizeSettings.GetTop(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Top)
+        rlSampleConductivityL1.Left = pr_resizeSettings.GetLeft(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Left)
+        rlSampleConductivityL1.Height = pr_resizeSettings.GetHeight(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Height)
+        rlSampleConductivityL1.Width = pr_resizeSettings.GetWidth(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Width)
+        rlSampleConductivityL1.Font = New Drawing.Font(rlSampleConductivityL1.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints), rlSampleConductivityL1.Font.Style)
+
+        rlSampleConductivityL2.Top = pr_resizeSettings.GetTop(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Top)
+        rlSampleConductivityL2.Left = pr_resizeSettings.GetLeft(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Left)
+        rlSampleConductivityL2.Height = pr_resizeSettings.GetHeight(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Height)
+        rlSampleConductivityL2.Width = pr_resizeSettings.GetWidth(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Width)
+        rlSampleConductivityL2.Font = New Drawing.Font(rlSampleConductivityL2.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints), rlSampleConductivityL2.Font.Style)
+
+        rlSampleTemperature.Top = pr_resizeSettings.GetTop(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Top)
+        rlSampleTemperature.Left = pr_resizeSettings.GetLeft(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Left)
+        rlSampleTemperature.Height = pr_resizeSettings.GetHeight(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Height)
+        rlSampleTemperature.Width = pr_resizeSettings.GetWidth(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Width)
+        rlSampleTemperature.Font = New Drawing.Font(rlSampleTemperature.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints), rlSampleTemperature.Font.Style)
+
+        rlSampleTemperatureL.Top = pr_resizeSettings.GetTop(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Top)
+        rlSampleTemperatureL.Left = pr_resizeSettings.GetLeft(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Left)
+        rlSampleTemperatureL.Height = pr_resizeSettings.GetHeight(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Height)
+        rlSampleTemperatureL.Width = pr_resizeSettings.GetWidth(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Width)
+        rlSampleTemperatureL.Font = New Drawing.Font(rlSampleTemperatureL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints), rlSampleTemperatureL.Font.Style)
+
+        ' The check boxes from here on carry fonts, so their captions scale with the window,
+        ' unlike the buttons without a font line.
+        rcbISTCDissolution.Top = pr_resizeSettings.GetTop(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Top)
+        rcbISTCDissolution.Left = pr_resizeSettings.GetLeft(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Left)
+        rcbISTCDissolution.Height = pr_resizeSettings.GetHeight(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Height)
+        rcbISTCDissolution.Width = pr_resizeSettings.GetWidth(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Width)
+        rcbISTCDissolution.Font = New Drawing.Font(rcbISTCDissolution.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints), rcbISTCDissolution.Font.Style)
+
+        rcbStabilabSimulation.Top = pr_resizeSettings.GetTop(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Top)
+        rcbStabilabSimulation.Left = pr_resizeSettings.GetLeft(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Left)
+        rcbStabilabSimulation.Height = pr_resizeSettings.GetHeight(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Height)
+        rcbStabilabSimulation.Width = pr_resizeSettings.GetWidth(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Width)
+        rcbStabilabSimulation.Font = New Drawing.Font(rcbStabilabSimulation.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints), rcbStabilabSimulation.Font.Style)
+
+        labAdminUser.Top = pr_resizeSettings.GetTop(labAdminUser.Name, Me.Height, labAdminUser.Top)
+        labAdminUser.Left = pr_resizeSettings.GetLeft(labAdminUser.Name, Me.Width, labAdminUser.Left)
+        labAdminUser.Height = pr_resizeSettings.GetHeight(labAdminUser.Name, Me.Height, labAdminUser.Height)
+        labAdminUser.Width = pr_resizeSettings.GetWidth(labAdminUser.Name, Me.Width, labAdminUser.Width)
+        labAdminUser.Font = New Drawing.Font(labAdminUser.Font.FontFamily, pr_resizeSettings.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints), labAdminUser.Font.Style)
+
+        ' The comparison is an exact string match, case-sensitive under the default Option Compare
+        ' Binary. Only "Bath" and "iBATH" select the prefixed keys below. Any other value, Nothing
+        ' included, falls through to the plain keys in the Else branch. pr_deviceModel is read on
+        ' every pass, so if the model changes at run time, the next resize switches key sets with
+        ' no other step.
+        If pr_deviceModel = "Bath" OrElse pr_deviceModel = "iBATH" Then
+
+            ' Every key in this branch is "BATH" prepended to the control's Name, so "BATH" &
+            ' "rpBath" gives "BATHrpBath". Bath models therefore read a separate set of stored
+            ' entries for the same controls. The prefix is always uppercase, whichever of the two
+            ' model strings matched. Both branches handle the same nine controls with the same
+            ' properties, and fonts are set on rpBath, rlBathTemperature and rlBathUdm only. A
+            ' control added to one branch must also be added to the other, or it is scaled for one
+            ' group of models and left at its last bounds for the rest.
+            rpBath.Top = pr_resizeSettings.GetTop("BATH" & rpBath.Name, Me.Height, rpBath.Top)
+            rpBath.Left = pr_resizeSettings.GetLeft("BATH" & rpBath.Name, Me.Width, rpBath.Left)
+            rpBath.Height = pr_resizeSettings.GetHeight("BATH" & rpBath.Name, Me.Height, rpBath.Height)
+            rpBath.Width = pr_resizeSettings.GetWidth("BATH" & rpBath.Name, Me.Width, rpBath.Width)
+            rpBath.Font = New Drawing.Font(rpBath.Font.FontFamily, pr_resizeSettings.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+
+            ' The On and Off pictures of each pair are all resized on every pass, whichever one is
+            ' showing. Each of the six picture boxes reads its own entry, so the members of a pair
+            ' can be placed independently.
+            pbLevelOn.Top = pr_resizeSettings.GetTop("BATH" & pbLevelOn.Name, Me.Height, pbLevelOn.Top)
+            pbLevelOn.Left = pr_resizeSettings.GetLeft("BATH" & pbLevelOn.Name, Me.Width, pbLevelOn.Left)
+            pbLevelOn.Height = pr_resizeSettings.GetHeight("BATH" & pbLevelOn.Name, Me.Height, pbLevelOn.Height)
+            pbLevelOn.Width = pr_resizeSettings.GetWidth("BATH" & pbLevelOn.Name, Me.Width, pbLevelOn.Width)
+
+            pbLevelOff.Top = pr_resizeSettings.GetTop("BATH" & pbLevelOff.Name, Me.Height, pbLevelOff.Top)
+            pbLevelOff.Left = pr_resizeSettings.GetLeft("BATH" & pbLevelOff.Name, Me.Width, pbLevelOff.Left)
+            pbLevelOff.Height = pr_resizeSettings.GetHeight("BATH" & pbLevelOff.Name, Me.Height, pbLevelOff.Height)
+            pbLevelOff.Width = pr_resizeSettings.GetWidth("BATH" & pbLevelOff.Name, Me.Width, pbLevelOff.Width)
+
+            pbHeaterOn.Top = pr_resizeSettings.GetTop("BATH" & pbHeaterOn.Name, Me.Height, pbHeaterOn.Top)
+            pbHeaterOn.Left = pr_resizeSettings.GetLeft("BATH" & pbHeaterOn.Name, Me.Width, pbHeaterOn.Left)
+            pbHeaterOn.Height = pr_resizeSettings.GetHeight("BATH" & pbHeaterOn.Name, Me.Height, pbHeaterOn.Height)
+            pbHeaterOn.Width = pr_resizeSettings.GetWidth("BATH" & pbHeaterOn.Name, Me.Width, pbHeaterOn.Width)
+
+            pbHeaterOff.Top = pr_resizeSettings.GetTop("BATH" & pbHeaterOff.Name, Me.Height, pbHeaterOff.Top)
+            pbHeaterOff.Left = pr_resizeSettings.GetLeft("BATH" & pbHeaterOff.Name, Me.Width, pbHeaterOff.Left)
+            pbHeaterOff.Height = pr_resizeSettings.GetHeight("BATH" & pbHeaterOff.Name, Me.Height, pbHeaterOff.Height)
+            pbHeaterOff.Width = pr_resizeSettings.GetWidth("BATH" & pbHeaterOff.Name, Me.Width, pbHeaterOff.Width)
+
+            pbCoolerOn.Top = pr_resizeSettings.GetTop("BATH" & pbCoolerOn.Name, Me.Height, pbCoolerOn.Top)
+            pbCoolerOn.Left = pr_resizeSettings.GetLeft("BATH" & pbCoolerOn.Name, Me.Width, pbCoolerOn.Left)
+            pbCoolerOn.Height = pr_resizeSettings.GetHeight("BATH" & pbCoolerOn.Name, Me.Height, pbCoolerOn.Height)
+            pbCoolerOn.Width = pr_resizeSettings.GetWidth("BATH" & pbCoolerOn.Name, Me.Width, pbCoolerOn.Width)
+
+            pbCoolerOff.Top = pr_resizeSettings.GetTop("BATH" & pbCoolerOff.Name, Me.Height, pbCoolerOff.Top)
+            pbCoolerOff.Left = pr_resizeSettings.GetLeft("BATH" & pbCoolerOff.Name, Me.Width, pbCoolerOff.Left)
+            pbCoolerOff.Height = pr_resizeSettings.GetHeight("BATH" & pbCoolerOff.Name, Me.Height, pbCoolerOff.Height)
+            pbCoolerOff.Width = pr_resizeSettings.GetWidth("BATH" & pbCoolerOff.Name, Me.Width, pbCoolerOff.Width)
+
+            rlBathTemperature.Top = pr_resizeSettings.GetTop("BATH" & rlBathTemperature.Name, Me.Height, rlBathTemperature.Top)
+            rlBathTemperature.Left = pr_resizeSettings.GetLeft("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
+            rlBathTemperature.Height = pr_resizeSettings.GetHeight("BATH" & rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
+            rlBathTemperature.Width = pr_resizeSettings.GetWidth("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
+            rlBathTemperature.Font = New Drawing.Font(rlBathTemperature.Font.FontFamily, pr_resizeSettings.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+
+            rlBathUdm.Top = pr_resizeSettings.GetTop("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Top)
+            rlBathUdm.Left = pr_resizeSettings.GetLeft("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Left)
+            rlBathUdm.Height = pr_resizeSettings.GetHeight("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Height)
+            rlBathUdm.Width = pr_resizeSettings.GetWidth("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Width)
+            rlBathUdm.Font = New Drawing.Font(rlBathUdm.Font.FontFamily, pr_resizeSettings.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+
+        Else
+
+            ' Non-bath models use the plain control names, the same keys as the rest of the
+            ' window. The bath group is resized here as well, so it is laid out for every model;
+            ' only the key differs between the branches.
+            rpBath.Top = pr_resizeSettings.GetTop(rpBath.Name, Me.Height, rpBath.Top)
+            rpBath.Left = pr_resizeSettings.GetLeft(rpBath.Name, Me.Width, rpBath.Left)
+            rpBath.Height = pr_resizeSettings.GetHeight(rpBath.Name, Me.Height, rpBath.Height)
+            rpBath.Width = pr_resizeSettings.GetWidth(rpBath.Name, Me.Width, rpBath.Width)
+            rpBath.Font = New Drawing.Font(rpBath.Font.FontFamily, pr_resizeSettings.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+
+            pbLevelOn.Top = pr_resizeSettings.GetTop(pbLevelOn.Name, Me.Height, pbLevelOn.Top)
+            pbLevelOn.Left = pr_resizeSettings.GetLeft(pbLevelOn.Name, Me.Width, pbLevelOn.Left)
+            pbLevelOn.Height = pr_resizeSettings.GetHeight(pbLevelOn.Name, Me.Height, pbLevelOn.Height)
+            pbLevelOn.Width = pr_resizeSettings.GetWidth(pbLevelOn.Name, Me.Width, pbLevelOn.Width)
+
+            pbLevelOff.Top = pr_resizeSettings.GetTop(pbLevelOff.Name, Me.Height, pbLevelOff.Top)
+            pbLevelOff.Left = pr_resizeSettings.GetLeft(pbLevelOff.Name, Me.Width, pbLevelOff.Left)
+            pbLevelOff.Height = pr_resizeSettings.GetHeight(pbLevelOff.Name, Me.Height, pbLevelOff.Height)
+            pbLevelOff.Width = pr_resizeSettings.GetWidth(pbLevelOff.Name, Me.Width, pbLevelOff.Width)
+
+            pbHeaterOn.Top = pr_resizeSettings.GetTop(pbHeaterOn.Name, Me.Height, pbHeaterOn.Top)
+            pbHeaterOn.Left = pr_resizeSettings.GetLeft(pbHeaterOn.Name, Me.Width, pbHeaterOn.Left)
+            pbHeaterOn.Height = pr_resizeSettings.GetHeight(pbHeaterOn.Name, Me.Height, pbHeaterOn.Height)
+            pbHeaterOn.Width = pr_resizeSettings.GetWidth(pbHeaterOn.Name, Me.Width, pbHeaterOn.Width)
+
+            pbHeaterOff.Top = pr_resizeSettings.GetTop(pbHeaterOff.Name, Me.Height, pbHeaterOff.Top)
+            pbHeaterOff.Left = pr_resizeSettings.GetLeft(pbHeaterOff.Name, Me.Width, pbHeaterOff.Left)
+            pbHeaterOff.Height = pr_resizeSettings.GetHeight(pbHeaterOff.Name, Me.Height, pbHeaterOff.Height)
+            pbHeaterOff.Width = pr_resizeSettings.GetWidth(pbHeaterOff.Name, Me.Width, pbHeaterOff.Width)
+
+            pbCoolerOn.Top = pr_resizeSettings.GetTop(pbCoolerOn.Name, Me.Height, pbCoolerOn.Top)
+            pbCoolerOn.Left = pr_resizeSettings.GetLeft(pbCoolerOn.Name, Me.Width, pbCoolerOn.Left)
+            pbCoolerOn.Height = pr_resizeSettings.GetHeight(pbCoolerOn.Name, Me.Height, pbCoolerOn.Height)
+            pbCoolerOn.Width = pr_resizeSettings.GetWidth(pbCoolerOn.Name, Me.Width, pbCoolerOn.Width)
+
+            pbCoolerOff.Top = pr_resizeSettings.GetTop(pbCoolerOff.Name, Me.Height, pbCoolerOff.Top)
+            pbCoolerOff.Left = pr_resizeSettings.GetLeft(pbCoolerOff.Name, Me.Width, pbCoolerOff.Left)
+            pbCoolerOff.Height = pr_resizeSettings.GetHeight(pbCoolerOff.Name, Me.Height, pbCoolerOff.Height)
+            pbCoolerOff.Width = pr_resizeSettings.GetWidth(pbCoolerOff.Name, Me.Width, pbCoolerOff.Width)
+
+            rlBathTemperature.Top = pr_resizeSettings.GetTop(rlBathTemperature.Name, Me.Height, rlBathTemperature.Top)
+            rlBathTemperature.Left = pr_resizeSettings.GetLeft(rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
+            rlBathTemperature.Height = pr_resizeSettings.GetHeight(rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
+            rlBathTemperature.Width = pr_resizeSettings.GetWidth(rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
+            rlBathTemperature.Font = New Drawing.Font(rlBathTemperature.Font.FontFamily, pr_resizeSettings.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+
+            rlBathUdm.Top = pr_resizeSettings.GetTop(rlBathUdm.Name, Me.Height, rlBathUdm.Top)
+            rlBathUdm.Left = pr_resizeSettings.GetLeft(rlBathUdm.Name, Me.Width, rlBathUdm.Left)
+            rlBathUdm.Height = pr_resizeSettings.GetHeight(rlBathUdm.Name, Me.Height, rlBathUdm.Height)
+            rlBathUdm.Width = pr_resizeSettings.GetWidth(rlBathUdm.Name, Me.Width, rlBathUdm.Width)
+            rlBathUdm.Font = New Drawing.Font(rlBathUdm.Font.FontFamily, pr_resizeSettings.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+
+        End If
+
+        ' After the model branch, every remaining control uses its plain Name as the key, whatever
+        ' the device model.
+        rpBattery.Top = pr_resizeSettings.GetTop(rpBattery.Name, Me.Height, rpBattery.Top)
+        rpBattery.Left = pr_resizeSettings.GetLeft(rpBattery.Name, Me.Width, rpBattery.Left)
+        rpBattery.Height = pr_resizeSettings.GetHeight(rpBattery.Name, Me.Height, rpBattery.Height)
+        rpBattery.Width = pr_resizeSettings.GetWidth(rpBattery.Name, Me.Width, rpBattery.Width)
+        rpBattery.Font = New Drawing.Font(rpBattery.Font.FontFamily, pr_resizeSettings.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints), rpBattery.Font.Style)
+
+        rlBattery.Top = pr_resizeSettings.GetTop(rlBattery.Name, Me.Height, rlBattery.Top)
+        rlBattery.Left = pr_resizeSettings.GetLeft(rlBattery.Name, Me.Width, rlBattery.Left)
+        rlBattery.Height = pr_resizeSettings.GetHeight(rlBattery.Name, Me.Height, rlBattery.Height)
+        rlBattery.Width = pr_resizeSettings.GetWidth(rlBattery.Name, Me.Width, rlBattery.Width)
+        rlBattery.Font = New Drawing.Font(rlBattery.Font.FontFamily, pr_resizeSettings.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints), rlBattery.Font.Style)
+
+        ' ubBattery gets bounds only, unlike the battery panel and labels around it, which also
+        ' get fonts.
+        ubBattery.Top = pr_resizeSettings.GetTop(ubBattery.Name, Me.Height, ubBattery.Top)
+        ubBattery.Left = pr_resizeSettings.GetLeft(ubBattery.Name, Me.Width, ubBattery.Left)
+        ubBattery.Height = pr_resizeSettings.GetHeight(ubBattery.Name, Me.Height, ubBattery.Height)
+        ubBattery.Width = pr_resizeSettings.GetWidth(ubBattery.Name, Me.Width, ubBattery.Width)
+
+        rlVolt.Top = pr_resizeSettings.GetTop(rlVolt.Name, Me.Height, rlVolt.Top)
+        rlVolt.Left = pr_resizeSettings.GetLeft(rlVolt.Name, Me.Width, rlVolt.Left)
+        rlVolt.Height = pr_resizeSettings.GetHeight(rlVolt.Name, Me.Height, rlVolt.Height)
+        rlVolt.Width = pr_resizeSettings.GetWidth(rlVolt.Name, Me.Width, rlVolt.Width)
+        rlVolt.Font = New Drawing.Font(rlVolt.Font.FontFamily, pr_resizeSettings.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints), rlVolt.Font.Style)
+
+        ' pbBluetooth gets bounds only; a picture box has no text to rescale.
+        pbBluetooth.Top = pr_resizeSettings.GetTop(pbBluetooth.Name, Me.Height, pbBluetooth.Top)
+        pbBluetooth.Left = pr_resizeSettings.GetLeft(pbBluetooth.Name, Me.Width, pbBluetooth.Left)
+        pbBluetooth.Height = pr_resizeSettings.GetHeight(pbBluetooth.Name, Me.Height, pbBluetooth.Height)
+        pbBluetooth.Width = pr_resizeSettings.GetWidth(pbBluetooth.Name, Me.Width, pbBluetooth.Width)
+
+        rpProbe.Top = pr_resizeSettings.GetTop(rpProbe.Name, Me.Height, rpProbe.Top)
+        rpProbe.Left = pr_resizeSettings.GetLeft(rpProbe.Name, Me.Width, rpProbe.Left)
+        rpProbe.Height = pr_resizeSettings.GetHeight(rpProbe.Name, Me.Height, rpProbe.Height)
+        rpProbe.Width = pr_resizeSettings.GetWidth(rpProbe.Name, Me.Width, rpProbe.Width)
+        rpProbe.Font = New Drawing.Font(rpProbe.Font.FontFamily, pr_resizeSettings.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints), rpProbe.Font.Style)
+
+        ' rbCalibrate gets bounds only, so its caption keeps its current size while
+        ' rlCalibrationMsg below is re-fonted.
+        rbCalibrate.Top = pr_resizeSettings.GetTop(rbCalibrate.Name, Me.Height, rbCalibrate.Top)
+        rbCalibrate.Left = pr_resizeSettings.GetLeft(rbCalibrate.Name, Me.Width, rbCalibrate.Left)
+        rbCalibrate.Height = pr_resizeSettings.GetHeight(rbCalibrate.Name, Me.Height, rbCalibrate.Height)
+        rbCalibrate.Width = pr_resizeSettings.GetWidth(rbCalibrate.Name, Me.Width, rbCalibrate.Width)
+
+        rlCalibrationMsg.Top = pr_resizeSettings.GetTop(rlCalibrationMsg.Name, Me.Height, rlCalibrationMsg.Top)
+        rlCalibrationMsg.Left = pr_resizeSettings.GetLeft(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Left)
+        rlCalibrationMsg.Height = pr_resizeSettings.GetHeight(rlCalibrationMsg.Name, Me.Height, rlCalibrationMsg.Height)
+        rlCalibrationMsg.Width = pr_resizeSettings.GetWidth(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Width)
+        rlCalibrationMsg.Font = New Drawing.Font(rlCalibrationMsg.Font.FontFamily, pr_resizeSettings.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints), rlCalibrationMsg.Font.Style)
+
+        rpbProbeLife.Top = pr_resizeSettings.GetTop(rpbProbeLife.Name, Me.Height, rpbProbeLife.Top)
+        rpbProbeLife.Left = pr_resizeSettings.GetLeft(rpbProbeLife.Name, Me.Width, rpbProbeLife.Left)
+        rpbProbeLife.Height = pr_resizeSettings.GetHeight(rpbProbeLife.Name, Me.Height, rpbProbeLife.Height)
+        rpbProbeLife.Width = pr_resizeSettings.GetWidth(rpbProbeLife.Name, Me.Width, rpbProbeLife.Width)
+        rpbProbeLife.Font = New Drawing.Font(rpbProbeLife.Font.FontFamily, pr_resizeSettings.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints), rpbProbeLife.Font.Style)
+
+        rlProbeLife.Top = pr_resizeSettings.GetTop(rlProbeLife.Name, Me.Height, rlProbeLife.Top)
+        rlProbeLife.Left = pr_resizeSettings.GetLeft(rlProbeLife.Name, Me.Width, rlProbeLife.Left)
+        rlProbeLife.Height = pr_resizeSettings.GetHeight(rlProbeLife.Name, Me.Height, rlProbeLife.Height)
+        rlProbeLife.Width = pr_resizeSettings.GetWidth(rlProbeLife.Name, Me.Width, rlProbeLife.Width)
+        rlProbeLife.Font = New Drawing.Font(rlProbeLife.Font.FontFamily, pr_resizeSettings.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints), rlProbeLife.Font.Style)
+
+        rpStatus.Top = pr_resizeSettings.GetTop(rpStatus.Name, Me.Height, rpStatus.Top)
+        rpStatus.Left = pr_resizeSettings.GetLeft(rpStatus.Name, Me.Width, rpStatus.Left)
+        rpStatus.Height = pr_resizeSettings.GetHeight(rpStatus.Name, Me.Height, rpStatus.Height)
+        rpStatus.Width = pr_resizeSettings.GetWidth(rpStatus.Name, Me.Width, rpStatus.Width)
+        rpStatus.Font = New Drawing.Font(rpStatus.Font.FontFamily, pr_resizeSettings.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints), rpStatus.Font.Style)
+
+        rlDeviceStatus.Top = pr_resizeSettings.GetTop(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Top)
+        rlDeviceStatus.Left = pr_resizeSettings.GetLeft(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Left)
+        rlDeviceStatus.Height = pr_resizeSettings.GetHeight(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Height)
+        rlDeviceStatus.Width = pr_resizeSettings.GetWidth(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Width)
+        rlDeviceStatus.Font = New Drawing.Font(rlDeviceStatus.Font.FontFamily, pr_resizeSettings.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints), rlDeviceStatus.Font.Style)
+
+        rlDeviceStatusL.Top = pr_resizeSettings.GetTop(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Top)
+        rlDeviceStatusL.Left = pr_resizeSettings.GetLeft(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Left)
+        rlDeviceStatusL.Height = pr_resizeSettings.GetHeight(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Height)
+        rlDeviceStatusL.Width = pr_resizeSettings.GetWidth(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Width)
+        rlDeviceStatusL.Font = New Drawing.Font(rlDeviceStatusL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints), rlDeviceStatusL.Font.Style)
+
+        rlCommandStatus.Top = pr_resizeSettings.GetTop(rlCommandStatus.Name, Me.Height, rlCommandStatus.Top)
+        rlCommandStatus.Left = pr_resizeSettings.GetLeft(rlCommandStatus.Name, Me.Width, rlCommandStatus.Left)
+        rlCommandStatus.Height = pr_resizeSettings.GetHeight(rlCommandStatus.Name, Me.Height, rlCommandStatus.Height)
+        rlCommandStatus.Width = pr_resizeSettings.GetWidth(rlCommandStatus.Name, Me.Width, rlCommandStatus.Width)
+        rlCommandStatus.Font = New Drawing.Font(rlCommandStatus.Font.FontFamily, pr_resizeSettings.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints), rlCommandStatus.Font.Style)
+
+        rlCommandStatusL.Top = pr_resizeSettings.GetTop(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Top)
+        rlCommandStatusL.Left = pr_resizeSettings.GetLeft(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Left)
+        rlCommandStatusL.Height = pr_resizeSettings.GetHeight(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Height)
+        rlCommandStatusL.Width = pr_resizeSettings.GetWidth(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Width)
+        rlCommandStatusL.Font = New Drawing.Font(rlCommandStatusL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints), rlCommandStatusL.Font.Style)
+
+        rlPrecipitationL.Top = pr_resizeSettings.GetTop(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Top)
+        rlPrecipitationL.Left = pr_resizeSettings.GetLeft(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Left)
+        rlPrecipitationL.Height = pr_resizeSettings.GetHeight(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Height)
+        rlPrecipitationL.Width = pr_resizeSettings.GetWidth(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Width)
+        rlPrecipitationL.Font = New Drawing.Font(rlPrecipitationL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints), rlPrecipitationL.Font.Style)
+
+        rlPrecipitation.Top = pr_resizeSettings.GetTop(rlPrecipitation.Name, Me.Height, rlPrecipitation.Top)
+        rlPrecipitation.Left = pr_resizeSettings.GetLeft(rlPrecipitation.Name, Me.Width, rlPrecipitation.Left)
+        rlPrecipitation.Height = pr_resizeSettings.GetHeight(rlPrecipitation.Name, Me.Height, rlPrecipitation.Height)
+        rlPrecipitation.Width = pr_resizeSettings.GetWidth(rlPrecipitation.Name, Me.Width, rlPrecipitation.Width)
+        rlPrecipitation.Font = New Drawing.Font(rlPrecipitation.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints), rlPrecipitation.Font.Style)
+
+        rlPrecipitation4L.Top = pr_resizeSettings.GetTop(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Top)
+        rlPrecipitation4L.Left = pr_resizeSettings.GetLeft(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Left)
+        rlPrecipitation4L.Height = pr_resizeSettings.GetHeight(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Height)
+        rlPrecipitation4L.Width = pr_resizeSettings.GetWidth(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Width)
+        rlPrecipitation4L.Font = New Drawing.Font(rlPrecipitation4L.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints), rlPrecipitation4L.Font.Style)
+
+        rlPrecipitation4.Top = pr_resizeSettings.GetTop(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Top)
+        rlPrecipitation4.Left = pr_resizeSettings.GetLeft(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Left)
+        rlPrecipitation4.Height = pr_resizeSettings.GetHeight(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Height)
+        rlPrecipitation4.Width = pr_resizeSettings.GetWidth(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Width)
+        rlPrecipitation4.Font = New Drawing.Font(rlPrecipitation4.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints), rlPrecipitation4.Font.Style)
+
+        rlPrecipitation24.Top = pr_resizeSettings.GetTop(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Top)
+        rlPrecipitation24.Left = pr_resizeSettings.GetLeft(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Left)
+        rlPrecipitation24.Height = pr_resizeSettings.GetHeight(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Height)
+        rlPrecipitation24.Width = pr_resizeSettings.GetWidth(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Width)
+        rlPrecipitation24.Font = New Drawing.Font(rlPrecipitation24.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints), rlPrecipitation24.Font.Style)
+
+        rlPrecipitation24L.Top = pr_resizeSettings.GetTop(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Top)
+        rlPrecipitation24L.Left = pr_resizeSettings.GetLeft(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Left)
+        rlPrecipitation24L.Height = pr_resizeSettings.GetHeight(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Height)
+        rlPrecipitation24L.Width = pr_resizeSettings.GetWidth(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Width)
+        rlPrecipitation24L.Font = New Drawing.Font(rlPrecipitation24L.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints), rlPrecipitation24L.Font.Style)
+
+        rlPrecipitationINFL.Top = pr_resizeSettings.GetTop(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Top)
+        rlPrecipitationINFL.Left = pr_resizeSettings.GetLeft(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Left)
+        rlPrecipitationINFL.Height = pr_resizeSettings.GetHeight(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Height)
+        rlPrecipitationINFL.Width = pr_resizeSettings.GetWidth(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Width)
+        rlPrecipitationINFL.Font = New Drawing.Font(rlPrecipitationINFL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints), rlPrecipitationINFL.Font.Style)
+
+        rlPrecipitationINF.Top = pr_resizeSettings.GetTop(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Top)
+        rlPrecipitationINF.Left = pr_resizeSettings.GetLeft(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Left)
+        rlPrecipitationINF.Height = pr_resizeSettings.GetHeight(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Height)
+        rlPrecipitationINF.Width = pr_resizeSettings.GetWidth(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Width)
+        rlPrecipitationINF.Font = New Drawing.Font(rlPrecipitationINF.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints), rlPrecipitationINF.Font.Style)
+
+        rlStatusStep.Top = pr_resizeSettings.GetTop(rlStatusStep.Name, Me.Height, rlStatusStep.Top)
+        rlStatusStep.Left = pr_resizeSettings.GetLeft(rlStatusStep.Name, Me.Width, rlStatusStep.Left)
+        rlStatusStep.Height = pr_resizeSettings.GetHeight(rlStatusStep.Name, Me.Height, rlStatusStep.Height)
+        rlStatusStep.Width = pr_resizeSettings.GetWidth(rlStatusStep.Name, Me.Width, rlStatusStep.Width)
+        rlStatusStep.Font = New Drawing.Font(rlStatusStep.Font.FontFamily, pr_resizeSettings.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints), rlStatusStep.Font.Style)
+
+        ' dagGraphic gets bounds only, while dhcGraphic below also gets a font. A font change for
+        ' dagGraphic would need its own line.
+        dagGraphic.Top = pr_resizeSettings.GetTop(dagGraphic.Name, Me.Height, dagGraphic.Top)
+        dagGraphic.Left = pr_resizeSettings.GetLeft(dagGraphic.Name, Me.Width, dagGraphic.Left)
+        dagGraphic.Height = pr_resizeSettings.GetHeight(dagGraphic.Name, Me.Height, dagGraphic.Height)
+        dagGraphic.Width = pr_resizeSettings.GetWidth(dagGraphic.Name, Me.Width, dagGraphic.Width)
+
+        dhcGraphic.Top = pr_resizeSettings.GetTop(dhcGraphic.Name, Me.Height, dhcGraphic.Top)
+        dhcGraphic.Left = pr_resizeSettings.GetLeft(dhcGraphic.Name, Me.Width, dhcGraphic.Left)
+        dhcGraphic.Height = pr_resizeSettings.GetHeight(dhcGraphic.Name, Me.Height, dhcGraphic.Height)
+        dhcGraphic.Width = pr_resizeSettings.GetWidth(dhcGraphic.Name, Me.Width, dhcGraphic.Width)
+        dhcGraphic.Font = New Drawing.Font(dhcGraphic.Font.FontFamily, pr_resizeSettings.GetFontSize(dhcGraphic.Name, Me.Width, Me.Height, dhcGraphic.Font.SizeInPoints), dhcGraphic.Font.Style)
+
+        rpStatusBar.Top = pr_resizeSettings.GetTop(rpStatusBar.Name, Me.Height, rpStatusBar.Top)
+        rpStatusBar.Left = pr_resizeSettings.GetLeft(rpStatusBar.Name, Me.Width, rpStatusBar.Left)
+        rpStatusBar.Height = pr_resizeSettings.GetHeight(rpStatusBar.Name, Me.Height, rpStatusBar.Height)
+        rpStatusBar.Width = pr_resizeSettings.GetWidth(rpStatusBar.Name, Me.Width, rpStatusBar.Width)
+        rpStatusBar.Font = New Drawing.Font(rpStatusBar.Font.FontFamily, pr_resizeSettings.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints), rpStatusBar.Font.Style)
+
+        ' utlCommunication gets bounds only.
+        utlCommunication.Top = pr_resizeSettings.GetTop(utlCommunication.Name, Me.Height, utlCommunication.Top)
+        utlCommunication.Left = pr_resizeSettings.GetLeft(utlCommunication.Name, Me.Width, utlCommunication.Left)
+        utlCommunication.Height = pr_resizeSettings.GetHeight(utlCommunication.Name, Me.Height, utlCommunication.Height)
+        utlCommunication.Width = pr_resizeSettings.GetWidth(utlCommunication.Name, Me.Width, utlCommunication.Width)
+
+        rlTimeWaited.Top = pr_resizeSettings.GetTop(rlTimeWaited.Name, Me.Height, rlTimeWaited.Top)
+        rlTimeWaited.Left = pr_resizeSettings.GetLeft(rlTimeWaited.Name, Me.Width, rlTimeWaited.Left)
+        rlTimeWaited.Height = pr_resizeSettings.GetHeight(rlTimeWaited.Name, Me.Height, rlTimeWaited.Height)
+        rlTimeWaited.Width = pr_resizeSettings.GetWidth(rlTimeWaited.Name, Me.Width, rlTimeWaited.Width)
+        rlTimeWaited.Font = New Drawing.Font(rlTimeWaited.Font.FontFamily, pr_resizeSettings.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints), rlTimeWaited.Font.Style)
+
+        rpbProgress.Top = pr_resizeSettings.GetTop(rpbProgress.Name, Me.Height, rpbProgress.Top)
+        rpbProgress.Left = pr_resizeSettings.GetLeft(rpbProgress.Name, Me.Width, rpbProgress.Left)
+        rpbProgress.Height = pr_resizeSettings.GetHeight(rpbProgress.Name, Me.Height, rpbProgress.Height)
+        rpbProgress.Width = pr_resizeSettings.GetWidth(rpbProgress.Name, Me.Width, rpbProgress.Width)
+        rpbProgress.Font = New Drawing.Font(rpbProgress.Font.FontFamily, pr_resizeSettings.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints), rpbProgress.Font.Style)
+
+        ' rbGraphicSet, rbNotes and rbReport get bounds only, so their captions do not scale with
+        ' the window.
+        rbGraphicSet.Top = pr_resizeSettings.GetTop(rbGraphicSet.Name, Me.Height, rbGraphicSet.Top)
+        rbGraphicSet.Left = pr_resizeSettings.GetLeft(rbGraphicSet.Name, Me.Width, rbGraphicSet.Left)
+        rbGraphicSet.Height = pr_resizeSettings.GetHeight(rbGraphicSet.Name, Me.Height, rbGraphicSet.Height)
+        rbGraphicSet.Width = pr_resizeSettings.GetWidth(rbGraphicSet.Name, Me.Width, rbGraphicSet.Width)
+
+        rbNotes.Top = pr_resizeSettings.GetTop(rbNotes.Name, Me.Height, rbNotes.Top)
+        rbNotes.Left = pr_resizeSettings.GetLeft(rbNotes.Name, Me.Width, rbNotes.Left)
+        rbNotes.Height = pr_resizeSettings.GetHeight(rbNotes.Name, Me.Height, rbNotes.Height)
+        rbNotes.Width = pr_resizeSettings.GetWidth(rbNotes.Name, Me.Width, rbNotes.Width)
+
+        rbReport.Top = pr_resizeSettings.GetTop(rbReport.Name, Me.Height, rbReport.Top)
+        rbReport.Left = pr_resizeSettings.GetLeft(rbReport.Name, Me.Width, rbReport.Left)
+        rbReport.Height = pr_resizeSettings.GetHeight(rbReport.Name, Me.Height, rbReport.Height)
+        rbReport.Width = pr_resizeSettings.GetWidth(rbReport.Name, Me.Width, rbReport.Width)
+
+        rpParameters.Top = pr_resizeSettings.GetTop(rpParameters.Name, Me.Height, rpParameters.Top)
+        rpParameters.Left = pr_resizeSettings.GetLeft(rpParameters.Name, Me.Width, rpParameters.Left)
+        rpParameters.Height = pr_resizeSettings.GetHeight(rpParameters.Name, Me.Height, rpParameters.Height)
+        rpParameters.Width = pr_resizeSettings.GetWidth(rpParameters.Name, Me.Width, rpParameters.Width)
+        rpParameters.Font = New Drawing.Font(rpParameters.Font.FontFamily, pr_resizeSettings.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints), rpParameters.Font.Style)
+
+        ' The list views are re-fonted along with their bounds. A larger font with a fixed row
+        ' layout can show fewer rows in the same height.
+        lvParameters.Top = pr_resizeSettings.GetTop(lvParameters.Name, Me.Height, lvParameters.Top)
+        lvParameters.Left = pr_resizeSettings.GetLeft(lvParameters.Name, Me.Width, lvParameters.Left)
+        lvParameters.Height = pr_resizeSettings.GetHeight(lvParameters.Name, Me.Height, lvParameters.Height)
+        lvParameters.Width = pr_resizeSettings.GetWidth(lvParameters.Name, Me.Width, lvParameters.Width)
+        lvParameters.Font = New Drawing.Font(lvParameters.Font.FontFamily, pr_resizeSettings.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints), lvParameters.Font.Style)
+
+        rlParameters.Top = pr_resizeSettings.GetTop(rlParameters.Name, Me.Height, rlParameters.Top)
+        rlParameters.Left = pr_resizeSettings.GetLeft(rlParameters.Name, Me.Width, rlParameters.Left)
+        rlParameters.Height = pr_resizeSettings.GetHeight(rlParameters.Name, Me.Height, rlParameters.Height)
+        rlParameters.Width = pr_resizeSettings.GetWidth(rlParameters.Name, Me.Width, rlParameters.Width)
+        rlParameters.Font = New Drawing.Font(rlParameters.Font.FontFamily, pr_resizeSettings.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints), rlParameters.Font.Style)
+
+        lvReadOnlyPars.Top = pr_resizeSettings.GetTop(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Top)
+        lvReadOnlyPars.Left = pr_resizeSettings.GetLeft(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Left)
+        lvReadOnlyPars.Height = pr_resizeSettings.GetHeight(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Height)
+        lvReadOnlyPars.Width = pr_resizeSettings.GetWidth(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Width)
+        lvReadOnlyPars.Font = New Drawing.Font(lvReadOnlyPars.Font.FontFamily, pr_resizeSettings.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints), lvReadOnlyPars.Font.Style)
+
+        rcbBekerClosed.Top = pr_resizeSettings.GetTop(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Top)
+        rcbBekerClosed.Left = pr_resizeSettings.GetLeft(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Left)
+        rcbBekerClosed.Height = pr_resizeSettings.GetHeight(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Height)
+        rcbBekerClosed.Width = pr_resizeSettings.GetWidth(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Width)
+        rcbBekerClosed.Font = New Drawing.Font(rcbBekerClosed.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints), rcbBekerClosed.Font.Style)
+
+        rcbFreezerON.Top = pr_resizeSettings.GetTop(rcbFreezerON.Name, Me.Height, rcbFreezerON.Top)
+        rcbFreezerON.Left = pr_resizeSettings.GetLeft(rcbFreezerON.Name, Me.Width, rcbFreezerON.Left)
+        rcbFreezerON.Height = pr_resizeSettings.GetHeight(rcbFreezerON.Name, Me.Height, rcbFreezerON.Height)
+        rcbFreezerON.Width = pr_resizeSettings.GetWidth(rcbFreezerON.Name, Me.Width, rcbFreezerON.Width)
+        rcbFreezerON.Font = New Drawing.Font(rcbFreezerON.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints), rcbFreezerON.Font.Style)
+
+        rcbAcceptFC.Top = pr_resizeSettings.GetTop(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Top)
+        rcbAcceptFC.Left = pr_resizeSettings.GetLeft(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Left)
+        rcbAcceptFC.Height = pr_resizeSettings.GetHeight(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Height)
+        rcbAcceptFC.Width = pr_resizeSettings.GetWidth(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Width)
+        rcbAcceptFC.Font = New Drawing.Font(rcbAcceptFC.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints), rcbAcceptFC.Font.Style)
+
+        rcbAutomaticOutON.Top = pr_resizeSettings.GetTop(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Top)
+        rcbAutomaticOutON.Left = pr_resizeSettings.GetLeft(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Left)
+        rcbAutomaticOutON.Height = pr_resizeSettings.GetHeight(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Height)
+        rcbAutomaticOutON.Width = pr_resizeSettings.GetWidth(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Width)
+        rcbAutomaticOutON.Font = New Drawing.Font(rcbAutomaticOutON.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints), rcbAutomaticOutON.Font.Style)
+
+        rcbMCLFC.Top = pr_resizeSettings.GetTop(rcbMCLFC.Name, Me.Height, rcbMCLFC.Top)
+        rcbMCLFC.Left = pr_resizeSettings.GetLeft(rcbMCLFC.Name, Me.Width, rcbMCLFC.Left)
+        rcbMCLFC.Height = pr_resizeSettings.GetHeight(rcbMCLFC.Name, Me.Height, rcbMCLFC.Height)
+        rcbMCLFC.Width = pr_resizeSettings.GetWidth(rcbMCLFC.Name, Me.Width, rcbMCLFC.Width)
+        rcbMCLFC.Font = New Drawing.Font(rcbMCLFC.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints), rcbMCLFC.Font.Style)
+
+        rcbMCLAutoScale.Top = pr_resizeSettings.GetTop(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Top)
+        rcbMCLAutoScale.Left = pr_resizeSettings.GetLeft(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Left)
+        rcbMCLAutoScale.Height = pr_resizeSettings.GetHeight(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Height)
+        rcbMCLAutoScale.Width = pr_resizeSettings.GetWidth(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Width)
+        rcbMCLAutoScale.Font = New Drawing.Font(rcbMCLAutoScale.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints), rcbMCLAutoScale.Font.Style)
+
+        rcbExportON.Top = pr_resizeSettings.GetTop(rcbExportON.Name, Me.Height, rcbExportON.Top)
+        rcbExportON.Left = pr_resizeSettings.GetLeft(rcbExportON.Name, Me.Width, rcbExportON.Left)
+        rcbExportON.Height = pr_resizeSettings.GetHeight(rcbExportON.Name, Me.Height, rcbExportON.Height)
+        rcbExportON.Width = pr_resizeSettings.GetWidth(rcbExportON.Name, Me.Width, rcbExportON.Width)
+        rcbExportON.Font = New Drawing.Font(rcbExportON.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints), rcbExportON.Font.Style)
+
+        rcbCSVON.Top = pr_resizeSettings.GetTop(rcbCSVON.Name, Me.Height, rcbCSVON.Top)
+        rcbCSVON.Left = pr_resizeSettings.GetLeft(rcbCSVON.Name, Me.Width, rcbCSVON.Left)
+        rcbCSVON.Height = pr_resizeSettings.GetHeight(rcbCSVON.Name, Me.Height, rcbCSVON.Height)
+        rcbCSVON.Width = pr_resizeSettings.GetWidth(rcbCSVON.Name, Me.Width, rcbCSVON.Width)
+        rcbCSVON.Font = New Drawing.Font(rcbCSVON.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints), rcbCSVON.Font.Style)
+
+        rpSaturationMode.Top = pr_resizeSettings.GetTop(rpSaturationMode.Name, Me.Height, rpSaturationMode.Top)
+        rpSaturationMode.Left = pr_resizeSettings.GetLeft(rpSaturationMode.Name, Me.Width, rpSaturationMode.Left)
+        rpSaturationMode.Height = pr_resizeSettings.GetHeight(rpSaturationMode.Name, Me.Height, rpSaturationMode.Height)
+        rpSaturationMode.Width = pr_resizeSettings.GetWidth(rpSaturationMode.Name, Me.Width, rpSaturationMode.Width)
+        rpSaturationMode.Font = New Drawing.Font(rpSaturationMode.Font.FontFamily, pr_resizeSettings.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints), rpSaturationMode.Font.Style)
+
+        cbSatMode.Top = pr_resizeSettings.GetTop(cbSatMode.Name, Me.Height, cbSatMode.Top)
+        cbSatMode.Left = pr_resizeSettings.GetLeft(cbSatMode.Name, Me.Width, cbSatMode.Left)
+        cbSatMode.Height = pr_resizeSettings.GetHeight(cbSatMode.Name, Me.Height, cbSatMode.Height)
+        cbSatMode.Width = pr_resizeSettings.GetWidth(cbSatMode.Name, Me.Width, cbSatMode.Width)
+        cbSatMode.Font = New Drawing.Font(cbSatMode.Font.FontFamily, pr_resizeSettings.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints), cbSatMode.Font.Style)
+
+        rpReports.Top = pr_resizeSettings.GetTop(rpReports.Name, Me.Height, rpReports.Top)
+        rpReports.Left = pr_resizeSettings.GetLeft(rpReports.Name, Me.Width, rpReports.Left)
+        rpReports.Height = pr_resizeSettings.GetHeight(rpReports.Name, Me.Height, rpReports.Height)
+        rpReports.Width = pr_resizeSettings.GetWidth(rpReports.Name, Me.Width, rpReports.Width)
+        rpReports.Font = New Drawing.Font(rpReports.Font.FontFamily, pr_resizeSettings.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints), rpReports.Font.Style)
+
+        rrbCellsHistory.Top = pr_resizeSettings.GetTop(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Top)
+        rrbCellsHistory.Left = pr_resizeSettings.GetLeft(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Left)
+        rrbCellsHistory.Height = pr_resizeSettings.GetHeight(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Height)
+        rrbCellsHistory.Width = pr_resizeSettings.GetWidth(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Width)
+        rrbCellsHistory.Font = New Drawing.Font(rrbCellsHistory.Font.FontFamily, pr_resizeSettings.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints), rrbCellsHistory.Font.Style)
+
+        rrbCalibrations.Top = pr_resizeSettings.GetTop(rrbCalibrations.Name, Me.Height, rrbCalibrations.Top)
+        rrbCalibrations.Left = pr_resizeSettings.GetLeft(rrbCalibrations.Name, Me.Width, rrbCalibrations.Left)
+        rrbCalibrations.Height = pr_resizeSettings.GetHeight(rrbCalibrations.Name, Me.Height, rrbCalibrations.Height)
+        rrbCalibrations.Width = pr_resizeSettings.GetWidth(rrbCalibrations.Name, Me.Width, rrbCalibrations.Width)
+        rrbCalibrations.Font = New Drawing.Font(rrbCalibrations.Font.FontFamily, pr_resizeSettings.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints), rrbCalibrations.Font.Style)
+
+        rbReadAnalysis.Top = pr_resizeSettings.GetTop(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Top)
+        rbReadAnalysis.Left = pr_resizeSettings.GetLeft(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Left)
+        rbReadAnalysis.Height = pr_resizeSettings.GetHeight(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Height)
+        rbReadAnalysis.Width = pr_resizeSettings.GetWidth(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Width)
+        rbReadAnalysis.Font = New Drawing.Font(rbReadAnalysis.Font.FontFamily, pr_resizeSettings.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints), rbReadAnalysis.Font.Style)
+
+        rbUpgrade.Top = pr_resizeSettings.GetTop(rbUpgrade.Name, Me.Height, rbUpgrade.Top)
+        rbUpgrade.Left = pr_resizeSettings.GetLeft(rbUpgrade.Name, Me.Width, rbUpgrade.Left)
+        rbUpgrade.Height = pr_resizeSettings.GetHeight(rbUpgrade.Name, Me.Height, rbUpgrade.Height)
+        rbUpgrade.Width = pr_resizeSettings.GetWidth(rbUpgrade.Name, Me.Width, rbUpgrade.Width)
+        rbUpgrade.Font = New Drawing.Font(rbUpgrade.Font.FontFamily, pr_resizeSettings.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints), rbUpgrade.Font.Style)
+
+        ' rbReportSelect, rbPasswd and rbChangeRepPar get bounds only, unlike the re-fonted
+        ' buttons just above them in the same reports group.
+        rbReportSelect.Top = pr_resizeSettings.GetTop(rbReportSelect.Name, Me.Height, rbReportSelect.Top)
+        rbReportSelect.Left = pr_resizeSettings.GetLeft(rbReportSelect.Name, Me.Width, rbReportSelect.Left)
+        rbReportSelect.Height = pr_resizeSettings.GetHeight(rbReportSelect.Name, Me.Height, rbReportSelect.Height)
+        rbReportSelect.Width = pr_resizeSettings.GetWidth(rbReportSelect.Name, Me.Width, rbReportSelect.Width)
+
+        rbPasswd.Top = pr_resizeSettings.GetTop(rbPasswd.Name, Me.Height, rbPasswd.Top)
+        rbPasswd.Left = pr_resizeSettings.GetLeft(rbPasswd.Name, Me.Width, rbPasswd.Left)
+        rbPasswd.Height = pr_resizeSettings.GetHeight(rbPasswd.Name, Me.Height, rbPasswd.Height)
+        rbPasswd.Width = pr_resizeSettings.GetWidth(rbPasswd.Name, Me.Width, rbPasswd.Width)
+
+        rbChangeRepPar.Top = pr_resizeSettings.GetTop(rbChangeRepPar.Name, Me.Height, rbChangeRepPar.Top)
+        rbChangeRepPar.Left = pr_resizeSettings.GetLeft(rbChangeRepPar.Name, Me.Width, rbChangeRepPar.Left)
+        rbChangeRepPar.Height = pr_resizeSettings.GetHeight(rbChangeRepPar.Name, Me.Height, rbChangeRepPar.Height)
+        rbChangeRepPar.Width = pr_resizeSettings.GetWidth(rbChangeRepPar.Name, Me.Width, rbChangeRepPar.Width)
+
+        rpSettings.Top = pr_resizeSettings.GetTop(rpSettings.Name, Me.Height, rpSettings.Top)
+        rpSettings.Left = pr_resizeSettings.GetLeft(rpSettings.Name, Me.Width, rpSettings.Left)
+        rpSettings.Height = pr_resizeSettings.GetHeight(rpSettings.Name, Me.Height, rpSettings.Height)
+        rpSettings.Width = pr_resizeSettings.GetWidth(rpSettings.Name, Me.Width, rpSettings.Width)
+        rpSettings.Font = New Drawing.Font(rpSettings.Font.FontFamily, pr_resizeSettings.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints), rpSettings.Font.Style)
+
+        lvConfiguration.Top = pr_resizeSettings.GetTop(lvConfiguration.Name, Me.Height, lvConfiguration.Top)
+        lvConfiguration.Left = pr_resizeSettings.GetLeft(lvConfiguration.Name, Me.Width, lvConfiguration.Left)
+        lvConfiguration.Height = pr_resizeSettings.GetHeight(lvConfiguration.Name, Me.Height, lvConfiguration.Height)
+        lvConfiguration.Width = pr_resizeSettings.GetWidth(lvConfiguration.Name, Me.Width, lvConfiguration.Width)
+        lvConfiguration.Font = New Drawing.Font(lvConfiguration.Font.FontFamily, pr_resizeSettings.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints), lvConfiguration.Font.Style)
+
+        rlConfiguration.Top = pr_resizeSettings.GetTop(rlConfiguration.Name, Me.Height, rlConfiguration.Top)
+        rlConfiguration.Left = pr_resizeSettings.GetLeft(rlConfiguration.Name, Me.Width, rlConfiguration.Left)
+        rlConfiguration.Height = pr_resizeSettings.GetHeight(rlConfiguration.Name, Me.Height, rlConfiguration.Height)
+        rlConfiguration.Width = pr_resizeSettings.GetWidth(rlConfiguration.Name, Me.Width, rlConfiguration.Width)
+        rlConfiguration.Font = New Drawing.Font(rlConfiguration.Font.FontFamily, pr_resizeSettings.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints), rlConfiguration.Font.Style)
+
+        rcbDispenser.Top = pr_resizeSettings.GetTop(rcbDispenser.Name, Me.Height, rcbDispenser.Top)
+        rcbDispenser.Left = pr_resizeSettings.GetLeft(rcbDispenser.Name, Me.Width, rcbDispenser.Left)
+        rcbDispenser.Height = pr_resizeSettings.GetHeight(rcbDispenser.Name, Me.Height, rcbDispenser.Height)
+        rcbDispenser.Width = pr_resizeSettings.GetWidth(rcbDispenser.Name, Me.Width, rcbDispenser.Width)
+        rcbDispenser.Font = New Drawing.Font(rcbDispenser.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints), rcbDispenser.Font.Style)
+
+        rcbDosatore2.Top = pr_resizeSettings.GetTop(rcbDosatore2.Name, Me.Height, rcbDosatore2.Top)
+        rcbDosatore2.Left = pr_resizeSettings.GetLeft(rcbDosatore2.Name, Me.Width, rcbDosatore2.Left)
+        rcbDosatore2.Height = pr_resizeSettings.GetHeight(rcbDosatore2.Name, Me.Height, rcbDosatore2.Height)
+        rcbDosatore2.Width = pr_resizeSettings.GetWidth(rcbDosatore2.Name, Me.Width, rcbDosatore2.Width)
+        rcbDosatore2.Font = New Drawing.Font(rcbDosatore2.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints), rcbDosatore2.Font.Style)
+
+        rbTemperatureCalibration.Top = pr_resizeSettings.GetTop(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Top)
+        rbTemperatureCalibration.Left = pr_resizeSettings.GetLeft(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Left)
+        rbTemperatureCalibration.Height = pr_resizeSettings.GetHeight(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Height)
+        rbTemperatureCalibration.Width = pr_resizeSettings.GetWidth(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Width)
+        rbTemperatureCalibration.Font = New Drawing.Font(rbTemperatureCalibration.Font.FontFamily, pr_resizeSettings.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints), rbTemperatureCalibration.Font.Style)
+
+        rbCounterReset.Top = pr_resizeSettings.GetTop(rbCounterReset.Name, Me.Height, rbCounterReset.Top)
+        rbCounterReset.Left = pr_resizeSettings.GetLeft(rbCounterReset.Name, Me.Width, rbCounterReset.Left)
+        rbCounterReset.Height = pr_resizeSettings.GetHeight(rbCounterReset.Name, Me.Height, rbCounterReset.Height)
+        rbCounterReset.Width = pr_resizeSettings.GetWidth(rbCounterReset.Name, Me.Width, rbCounterReset.Width)
+        rbCounterReset.Font = New Drawing.Font(rbCounterReset.Font.FontFamily, pr_resizeSettings.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints), rbCounterReset.Font.Style)
+
+        labAbilitazioni.Top = pr_resizeSettings.GetTop(labAbilitazioni.Name, Me.Height, labAbilitazioni.Top)
+        labAbilitazioni.Left = pr_resizeSettings.GetLeft(labAbilitazioni.Name, Me.Width, labAbilitazioni.Left)
+        labAbilitazioni.Height = pr_resizeSettings.GetHeight(labAbilitazioni.Name, Me.Height, labAbilitazioni.Height)
+        labAbilitazioni.Width = pr_resizeSettings.GetWidth(labAbilitazioni.Name, Me.Width, labAbilitazioni.Width)
+        labAbilitazioni.Font = New Drawing.Font(labAbilitazioni.Font.FontFamily, pr_resizeSettings.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints), labAbilitazioni.Font.Style)
+
+        rbTemperatureCertification.Top = pr_resizeSettings.GetTop(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Top)
+        rbTemperatureCertification.Left = pr_resizeSettings.GetLeft(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Left)
+        rbTemperatureCertification.Height = pr_resizeSettings.GetHeight(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Height)
+        rbTemperatureCertification.Width = pr_resizeSettings.GetWidth(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Width)
+        rbTemperatureCertification.Font = New Drawing.Font(rbTemperatureCertification.Font.FontFamily, pr_resizeSettings.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints), rbTemperatureCertification.Font.Style)
+
+        rbImportTempCertification.Top = pr_resizeSettings.GetTop(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Top)
+        rbImportTempCertification.Left = pr_resizeSettings.GetLeft(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Left)
+        rbImportTempCertification.Height = pr_resizeSettings.GetHeight(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Height)
+        rbImportTempCertification.Width = pr_resizeSettings.GetWidth(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Width)
+        rbImportTempCertification.Font = New Drawing.Font(rbImportTempCertification.Font.FontFamily, pr_resizeSettings.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints), rbImportTempCertification.Font.Style)
+
+        rbCheckService.Top = pr_resizeSettings.GetTop(rbCheckService.Name, Me.Height, rbCheckService.Top)
+        rbCheckService.Left = pr_resizeSettings.GetLeft(rbCheckService.Name, Me.Width, rbCheckService.Left)
+        rbCheckService.Height = pr_resizeSettings.GetHeight(rbCheckService.Name, Me.Height, rbCheckService.Height)
+        rbCheckService.Width = pr_resizeSettings.GetWidth(rbCheckService.Name, Me.Width, rbCheckService.Width)
+        rbCheckService.Font = New Drawing.Font(rbCheckService.Font.FontFamily, pr_resizeSettings.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints), rbCheckService.Font.Style)
+
+        rbUpdateTempCertificate.Top = pr_resizeSettings.GetTop(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Top)
+        rbUpdateTempCertificate.Left = pr_resizeSettings.GetLeft(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Left)
+        rbUpdateTempCertificate.Height = pr_resizeSettings.GetHeight(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Height)
+        rbUpdateTempCertificate.Width = pr_resizeSettings.GetWidth(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Width)
+        rbUpdateTempCertificate.Font = New Drawing.Font(rbUpdateTempCertificate.Font.FontFamily, pr_resizeSettings.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints), rbUpdateTempCertificate.Font.Style)
+
+        rbDefault.Top = pr_resizeSettings.GetTop(rbDefault.Name, Me.Height, rbDefault.Top)
+        rbDefault.Left = pr_resizeSettings.GetLeft(rbDefault.Name, Me.Width, rbDefault.Left)
+        rbDefault.Height = pr_resizeSettings.GetHeight(rbDefault.Name, Me.Height, rbDefault.Height)
+        rbDefault.Width = pr_resizeSettings.GetWidth(rbDefault.Name, Me.Width, rbDefault.Width)
+        rbDefault.Font = New Drawing.Font(rbDefault.Font.FontFamily, pr_resizeSettings.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints), rbDefault.Font.Style)
+
+        ' rbPasswdC gets bounds only, unlike the settings buttons before it, which are all
+        ' re-fonted.
+        rbPasswdC.Top = pr_resizeSettings.GetTop(rbPasswdC.Name, Me.Height, rbPasswdC.Top)
+        rbPasswdC.Left = pr_resizeSettings.GetLeft(rbPasswdC.Name, Me.Width, rbPasswdC.Left)
+        rbPasswdC.Height = pr_resizeSettings.GetHeight(rbPasswdC.Name, Me.Height, rbPasswdC.Height)
+        rbPasswdC.Width = pr_resizeSettings.GetWidth(rbPasswdC.Name, Me.Width, rbPasswdC.Width)
+
+        ' From here to the end, the daq pop-ups get Height and Width only. Neither Top, Left nor
+        ' Font is assigned, so their position is not recomputed here and their text keeps its
+        ' current size when the window changes. Height still follows Me.Height and Width still
+        ' follows Me.Width, the same split as for the controls above. A pop-up that needs scaled
+        ' text or a scaled position needs Top, Left or Font lines added in the pattern used above.
+        daqAlertClean.Height = pr_resizeSettings.GetHeight(daqAlertClean.Name, Me.Height, daqAlertClean.Height)
+        daqAlertClean.Width = pr_resizeSettings.GetWidth(daqAlertClean.Name, Me.Width, daqAlertClean.Width)
+
+        daqAlertContinueAnalysis.Height = pr_resizeSettings.GetHeight(daqAlertContinueAnalysis.Name, Me.Height, daqAlertContinueAnalysis.Height)
+        daqAlertContinueAnalysis.Width = pr_resizeSettings.GetWidth(daqAlertContinueAnalysis.Name, Me.Width, daqAlertContinueAnalysis.Width)
+
+        daqAlertCorrectionFactor.Height = pr_resizeSettings.GetHeight(daqAlertCorrectionFactor.Name, Me.Height, daqAlertCorrectionFactor.Height)
+        daqAlertCorrectionFactor.Width = pr_resizeSettings.GetWidth(daqAlertCorrectionFactor.Name, Me.Width, daqAlertCorrectionFactor.Width)
+
+        daqAlertEndAnalysis.Height = pr_resizeSettings.GetHeight(daqAlertEndAnalysis.Name, Me.Height, daqAlertEndAnalysis.Height)
+        daqAlertEndAnalysis.Width = pr_resizeSettings.GetWidth(daqAlertEndAnalysis.Name, Me.Width, daqAlertEndAnalysis.Width)
+
+        daqAlertMessage.Height = pr_resizeSettings.GetHeight(daqAlertMessage.Name, Me.Height, daqAlertMessage.Height)
+        daqAlertMessage.Width = pr_resizeSettings.GetWidth(daqAlertMessage.Name, Me.Width, daqAlertMessage.Width)
+
+        daqErrorMessage.Height = pr_resizeSettings.GetHeight(daqErrorMessage.Name, Me.Height, daqErrorMessage.Height)
+        daqErrorMessage.Width = pr_resizeSettings.GetWidth(daqErrorMessage.Name, Me.Width, daqErrorMessage.Width)
+
+        daqPopUpExport.Height = pr_resizeSettings.GetHeight(daqPopUpExport.Name, Me.Height, daqPopUpExport.Height)
+        daqPopUpExport.Width = pr_resizeSettings.GetWidth(daqPopUpExport.Name, Me.Width, daqPopUpExport.Width)
+
+        daqPopUpProbeCalibration.Height = pr_resizeSettings.GetHeight(daqPopUpProbeCalibration.Name, Me.Height, daqPopUpProbeCalibration.Height)
+        daqPopUpProbeCalibration.Width = pr_resizeSettings.GetWidth(daqPopUpProbeCalibration.Name, Me.Width, daqPopUpProbeCalibration.Width)
+
+        daqPopUpSelectProject.Height = pr_resizeSettings.GetHeight(daqPopUpSelectProject.Name, Me.Height, daqPopUpSelectProject.Height)
+        daqPopUpSelectProject.Width = pr_resizeSettings.GetWidth(daqPopUpSelectProject.Name, Me.Width, daqPopUpSelectProject.Width)
+
+        daqPopUpTemperatureCalibration.Height = pr_resizeSettings.GetHeight(daqPopUpTemperatureCalibration.Name, Me.Height, daqPopUpTemperatureCalibration.Height)
+        daqPopUpTemperatureCalibration.Width = pr_resizeSettings.GetWidth(daqPopUpTemperatureCalibration.Name, Me.Width, daqPopUpTemperatureCalibration.Width)
+
+        daqPopUpSetGraphic.Height = pr_resizeSettings.GetHeight(daqPopUpSetGraphic.Name, Me.Height, daqPopUpSetGraphic.Height)
+        daqPopUpSetGraphic.Width = pr_resizeSettings.GetWidth(daqPopUpSetGraphic.Name, Me.Width, daqPopUpSetGraphic.Width)
+
+        daqPopUpSetNote.Height = pr_resizeSettings.GetHeight(daqPopUpSetNote.Name, Me.Height, daqPopUpSetNote.Height)
+        daqPopUpSetNote.Width = pr_resizeSettings.GetWidth(daqPopUpSetNote.Name, Me.Width, daqPopUpSetNote.Width)
+
+        daqPopUpStartAnalysis.Height = pr_resizeSettings.GetHeight(daqPopUpStartAnalysis.Name, Me.Height, daqPopUpStartAnalysis.Height)
+        daqPopUpStartAnalysis.Width = pr_resizeSettings.GetWidth(daqPopUpStartAnalysis.Name, Me.Width, daqPopUpStartAnalysis.Width)
+
+        daqPopUpPassword.Height = pr_resizeSettings.GetHeight(daqPopUpPassword.Name, Me.Height, daqPopUpPassword.Height)
+        daqPopUpPassword.Width = pr_resizeSettings.GetWidth(daqPopUpPassword.Name, Me.Width, daqPopUpPassword.Width)
+
+        daqPopUpValue.Height = pr_resizeSettings.GetHeight(daqPopUpValue.Name, Me.Height, daqPopUpValue.Height)
+        daqPopUpValue.Width = pr_resizeSettings.GetWidth(daqPopUpValue.Name, Me.Width, daqPopUpValue.Width)
+    End Sub
+
+End Class

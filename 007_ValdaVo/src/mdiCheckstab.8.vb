@@ -1,0 +1,57 @@
+Imports ValdaVo.DA.DAQ.Monitor
+Imports ValdaVo.DA.DAQ.Monitor.ClassDAQMonitor
+Imports DA.Devices.Interfaces
+Imports makShareFunctions
+Imports System.Threading
+
+Partial Public Class mdiCheckstab
+    Inherits System.Windows.Forms.Form
+
+    '   Delegato  *************************************************************
+    Delegate Function AddDeviceDelegate(pIP As String, pName As String, pMAC As String, pTop As Decimal, pLeft As Decimal) As Boolean
+    '   *****************************************************************************************************
+    '   *****************************************************************************************************
+    '   Variabili     ************************************************************
+    '   *****************************************************************************************************
+    Private pr_broadcastMutex As New Threading.Mutex
+    Private pr_devicetestdef As New Hashtable 'Definizione del Test
+    Private pr_runningDevices As New Hashtable
+    Private pr_runningDevicesData As New Hashtable
+    Private pr_devicesHistoryList As New Collections.SortedList
+    '   *****************************************************************************************************
+
+    '   Services      *************************************************************
+    '   *****************************************************************************************************
+
+    '   *****************************************************************************************************
+
+    Public Sub New()
+        Try
+            InitializeComponent()
+        Catch ex As Exception
+            MsgBox("Main window creating error !", MsgBoxStyle.Critical)
+            End
+        End Try
+        Try
+            System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Ssl3 Or System.Net.SecurityProtocolType.Tls Or CType(768, System.Net.SecurityProtocolType) Or CType(3072, System.Net.SecurityProtocolType) Or CType(12288, System.Net.SecurityProtocolType)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    Private Structure EmailToSend
+        Dim SourcePanel As Object
+        Dim Subject As String
+        Dim Body As String
+        Dim AttachFiles As String()
+        Dim FromEmail As String
+        Dim FromDisplay As String
+        Dim ToEmail As String
+        Dim ToDisplay As String
+        Dim SmtpServer As String
+        Dim SmtpLogin As String
+        Dim SmtpPwd As String
+        Dim SmtpPort As String
+        Dim SmtpSSL As Boolean
+        Dim Notify As Boolean
+    End Structure
+End Class

@@ -1,0 +1,76 @@
+Imports Telerik.Reporting
+Imports Telerik.Reporting.Drawing
+
+Partial Public Class repAnalysis
+    Inherits Telerik.Reporting.Report
+    Friend WithEvents PageHeaderSection1 As Telerik.Reporting.PageHeaderSection
+    Friend WithEvents DetailSection1 As Telerik.Reporting.DetailSection
+    Friend WithEvents PageFooterSection1 As Telerik.Reporting.PageFooterSection
+    Friend WithEvents pbLogo As Telerik.Reporting.PictureBox
+    Friend WithEvents pageInfoTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents currentTimeTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents AnalysisTypeDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents NoteCaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents EndMeasureDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents StartMeasureDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents EndMeasureCaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents StartMeasureCaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents SaveTimeDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents Panel1 As Telerik.Reporting.Panel
+    Friend WithEvents TextBox1 As Telerik.Reporting.TextBox
+    Friend WithEvents PrecipitationCaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents SaturationTemperatureCaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents PrecipitationDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents SaturationTemperatureDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents Shape2 As Telerik.Reporting.Shape
+    Friend WithEvents TextBox7 As Telerik.Reporting.TextBox
+    Friend WithEvents pro_descrizioneCaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents ana_codiceCampioneDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents analisiCaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents srSamples As Telerik.Reporting.SubReport
+    Friend WithEvents RepAnalysisSamples1 As DA.Reports.repAnalysisSamples
+    Friend WithEvents Group1 As Telerik.Reporting.Group
+    Friend WithEvents GroupFooterSection1 As Telerik.Reporting.GroupFooterSection
+    Friend WithEvents GroupHeaderSection1 As Telerik.Reporting.GroupHeaderSection
+    Friend WithEvents srGraphic As Telerik.Reporting.SubReport
+    Friend WithEvents ReportHeaderSection1 As Telerik.Reporting.ReportHeaderSection
+    Friend WithEvents Precipitation4DataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents Precipitation4CaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents Precipitation24DataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents Precipitation24CaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents PrecipitationINFDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents PrecipitationINFCaptionTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents TextBox2 As Telerik.Reporting.TextBox
+    Friend WithEvents TextBox3 As Telerik.Reporting.TextBox
+    Friend WithEvents TextBox4 As Telerik.Reporting.TextBox
+    Friend WithEvents TextBox5 As Telerik.Reporting.TextBox
+    Friend WithEvents RepAnalysisGraphic1 As DA.Reports.repAnalysisGraphic
+    Friend WithEvents TextBox6 As Telerik.Reporting.TextBox
+    Friend WithEvents TextBox8 As Telerik.Reporting.TextBox
+    Friend WithEvents txtSampleTime As Telerik.Reporting.TextBox
+    Friend WithEvents TextBox10 As Telerik.Reporting.TextBox
+    Friend WithEvents TextBox9 As Telerik.Reporting.TextBox
+    Friend WithEvents txtMaxTime As Telerik.Reporting.TextBox
+    Friend WithEvents txtDevice As Telerik.Reporting.TextBox
+    Friend WithEvents Precipitation4PDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents udmPMCL As Telerik.Reporting.TextBox
+    Friend WithEvents udmMCL As Telerik.Reporting.TextBox
+    Friend WithEvents Precipitation24PDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents PrecipitationINFPDataTextBox As Telerik.Reporting.TextBox
+    Friend WithEvents txtSW As Telerik.Reporting.TextBox
+    Friend WithEvents txtIPTResult As Telerik.Reporting.TextBox
+    Friend WithEvents txtCoefficienti As Telerik.Reporting.TextBox
+    Friend WithEvents txtResult As Telerik.Reporting.TextBox
+    Friend WithEvents txtMCOTemp As Telerik.Reporting.TextBox
+    Friend WithEvents MCOTempCaption As Telerik.Reporting.TextBox
+    Friend WithEvents txtAST As Telerik.Reporting.TextBox
+    Friend WithEvents txtASTCaption As Telerik.Reporting.TextBox
+    Friend WithEvents txtTotalTimeCaption As Telerik.Reporting.TextBox
+    Friend WithEvents txtTotalTime As Telerik.Reporting.TextBox
+    Friend WithEvents txtAnalysisTime As Telerik.Reporting.TextBox
+    Friend WithEvents txtAnalysisTimeCaption As Telerik.Reporting.TextBox
+    Friend WithEvents txtStartBatteryCaption As Telerik.Reporting.TextBox
+    Friend WithEvents txtStartBattery As Telerik.Reporting.TextBox
+    Friend WithEvents txtEndBattery As Telerik.Reporting.TextBox
+    Friend WithEvents txtEndBatteryCaption As Telerik.Reporting.TextBox
+End Class

@@ -1,0 +1,4 @@
+Partial Class rfProjects2
+    Inherits Telerik.WinControls.UI.RadForm
+
+End Class

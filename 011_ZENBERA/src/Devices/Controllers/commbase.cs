@@ -1,0 +1,165 @@
+using System;
+using System.Text;
+using System.Net;
+using System.Net.Sockets;
+using System.Net.NetworkInformation;
+
+using ZENBERA.Devices.Interfaces;
+using ZENBERA.Data;
+
+// simple BROADCAST comm
+
+namespace ZENBERA.Devices.Controllers {
+    // /**
+    //  * `BroadcastMsg` class
+    //  * manage a broadcast message received from a remote station
+    //  */
+    public class BroadcastMsg {
+        
+        public string MsgReceived;
+        public string RemoteIP;
+
+        /// <summary>
+        /// Either argument may be null; both are stored as given.
+        /// </summary>
+        public BroadcastMsg(string pMsg, string pRemoteIP) {
+            MsgReceived = pMsg;
+            RemoteIP = pRemoteIP;
+        }
+
+        // empty constructor
+        public BroadcastMsg() {
+            MsgReceived = null;
+            RemoteIP = null;
+        }
+        
+    } //BroadcastMsg
+
+    // /**
+    //  * `BroadcastComm` class
+    //  */
+    public class BroadcastComm : BaseComm {
+        
+
+        // Broadcast parameters
+        protected int pr_port;
+        /// <summary>
+        /// Destination address for every send; the default is the limited broadcast address.
+        /// </summary>
+        protected string pr_red;
+        // if not null listen only brodcast message from a specific remote station
+        protected IPAddress pr_remoteAddress;
+        protected UdpClient pr_client;
+        protected RingBuffer pr_received;
+        
+
+        protected override void prs_close() {
+            if (pr_client !=null)
+              pr_client.Close();
+        }
+        
+        protected override void prs_threadInit() {
+        }
+        
+        /// <summary>
+        /// Returns null when no message is queued, as RingBuffer.Read does when empty or on lock
+        /// timeout.
+        /// </summary>
+        protected override object prf_read() {
+            return pr_received.Read();
+        }
+
+        /// <summary>
+        /// Only these three parameters are reported as supported; any other value returns false.
+        /// </summary>
+        protected override bool prf_isParameter(ICommParameter pParameter) {
+            switch(pParameter) {
+            case ICommParameter.PAR_PORT:
+            case ICommParameter.PAR_RXTOUT:
+            case ICommParameter.PAR_RESETERRORS:
+                return true;
+            default:
+                return false;
+            }
+        }
+        
+        protected override void prs_copy(IDataComm pStdDataComm) {
+        }
+        
+        protected override IDataComm prf_newDataComm() {
+            return null;
+        }
+
+        /// <summary>
+        /// Returns null on success, otherwise an error text that BaseComm.Write passes to
+        /// commError. A new socket is made for each call and is closed on every path after it is
+        /// created.
+        /// </summary>
+        protected override string prf_write(object pTxCommand) {
+            UdpClient udpc = null;
+            byte[] SendBytes = null;
+            addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "start");
+
+            try {
+                if (pr_remoteAddress==null) {
+                    udpc = new UdpClient();
+                } else {
+                    // Binds the sending socket locally to pr_remoteAddress on pr_port.
+                    udpc = new UdpClient(new IPEndPoint(pr_remoteAddress.Address, pr_port));
+                }
+            } catch (SocketException e) {
+                return e.Message;
+            } catch (Exception e)  {
+                return e.Message;
+            }
+            addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "socket created");
+            int sent = 0;
+            try  {
+                // Required before sending to a broadcast address.
+                udpc.EnableBroadcast = true;
+                addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "socket broadcast");
+                // A non-string command throws here, and the catch returns its message; characters
+                // outside ASCII are sent as '?'.
+                SendBytes = Encoding.ASCII.GetBytes((string)pTxCommand);
+                addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "msg encoded");
+                sent = udpc.Send(SendBytes, SendBytes.Length, pr_red, pr_port);
+                addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "msg sent");
+            } catch (Exception e) {
+                udpc.Close();
+                string str = e.Message;
+                addTrace(ICommTrace.TRC_ERROR_LEVEL_2, "prf_write", "sending error");
+                return str;
+            }
+            udpc.Close();
+            string l;
+            // A short send counts as a failure and returns text such as "Write: 3 sent on 5".
+            if (sent != SendBytes.Length)
+            {
+                addTrace(ICommTrace.TRC_ERROR_LEVEL_2, "prf_write", "not sent: "+SendBytes);
+                l = "Write: "+sent+" sent on "+SendBytes.Length;
+            }
+            else
+            {
+                l = null;
+                addTrace(ICommTrace.TRC_WRITE_LEVEL_6, "prf_write", "sent: "+SendBytes);
+            }
+            addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "end");
+            return l;
+        }
+        
+        protected override IComm prf_newComm() {
+            return new BroadcastComm();
+        }
+
+
+        public BroadcastComm() {
+            pr_client = null;
+            // A ring of 20 slots, which holds at most 19 queued messages.
+            pr_received = new RingBuffer(20);
+            
+            pr_port = 51024;
+            pr_red = "255.255.255.255";
+            pr_remoteAddress = null;
+        }
+    } //BroadcastComm
+} //ZENBERA.Devices.Controllers
