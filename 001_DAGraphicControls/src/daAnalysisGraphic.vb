@@ -20,6 +20,7 @@ Public Class daAnalysisGraphic
         Saturation
         Differential
         Calcium
+        Curve = Saturation
     End Enum
     ''' <summary>
     ''' Saturation analyses are the only kind that fit the Saturation and Differential layouts.
@@ -35,6 +36,13 @@ Public Class daAnalysisGraphic
         Calcium
         FastSaturation
         DIT
+        SAT = Saturation
+        MCO = Minicontact
+        MCL = Minicontact
+        MCLFORECAST = MCOForecast
+        FST = FastSaturation
+        MCC = Calcium
+        IST = ISTC
     End Enum
 #End Region
 
@@ -466,7 +474,7 @@ Public Class daAnalysisGraphic
                 pr_ISTC4 = value
                 If boolChangeMode Then
                     Me.crtGraphic.Series.Clear()
-                    prs_display(CInt(value))
+                    prs_display(pr_graphicMode)
                     For iCount1 = 0 To Me.pr_analysisCount - 1
                         prs_addAnalysisSeries(pr_analysisID(iCount1), pr_analysisTitle(iCount1), pr_analysisType(iCount1), pr_analysisSamples(iCount1))
                     Next
@@ -700,7 +708,9 @@ Public Class daAnalysisGraphic
         End Select
 
         ' The series is built first; the slot at pr_analysisCount is filled only afterwards, and
-        ' the count then grows by one.
+        ' the count then grows by one. The first analysis replaces the placeholder series, so
+        ' series and analysis indexes match.
+        If pr_analysisCount = 0 Then Me.crtGraphic.Series.Clear()
         prs_addAnalysisSeries(pAnalysisID, pAnalysisTitle, pAnalysisType, pAnalysisSamples)
 
         pr_analysisTitle(pr_analysisCount) = pAnalysisTitle

@@ -72,7 +72,7 @@ Partial Public Class ucDAQGrafico
 
             ' Only the header width is recorded, with no font size. Its other dimensions are
             ' left to its docking.
-            pr_resize.AddControlDefaults(rpHeader.Name, Nothing, rpHeader.Width)
+            pr_resize.AddControlDefaults(rpHeader.Name, Nothing, rpHeader.Width, 0, -1, -1)
 
             pr_resize.AddControlDefaults(rddlSampleType.Name, rddlSampleType.Font.Size,
                                          rddlSampleType.Width, rddlSampleType.Height,
@@ -232,8 +232,8 @@ Partial Public Class ucDAQGrafico
         ' comparison is against the initial 5 and 5.
         Dim currNumStepsX As Int16 = pr_numStepsX
         Dim currNumStepsY As Int16 = pr_numStepsY
-        pr_numStepsX = getNumStepsX(ugGraphic.Width)
-        pr_numStepsY = getNumStepsY(ugGraphic.Height)
+        pr_numStepsX = daDAQGraphics.getNumStepsX(ugGraphic.Width)
+        pr_numStepsY = daDAQGraphics.getNumStepsY(ugGraphic.Height)
         If (currNumStepsX <> pr_numStepsX) OrElse (currNumStepsY <> pr_numStepsY) Then
             RaiseEvent OnResizeRefresh()
         End If

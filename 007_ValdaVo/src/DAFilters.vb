@@ -8,6 +8,13 @@ Imports System.Runtime.Serialization
 Imports System.ComponentModel
 
 ''' <summary>
+''' A filter item of a daFilterSet: a nested set or a single filter.
+''' </summary>
+Public Interface IDAFilter
+	Property IsFilterEditor() As Boolean
+End Interface
+
+''' <summary>
 ''' This is a serializable mirror of CompositeFilterDescriptor. Filters can hold nested sets and
 ''' single filters.
 ''' </summary>

@@ -38,7 +38,7 @@ Public Class RfNewPanel
         Catch ex As Exception
             Return False
         End Try
-        pr_broadcast.trace = DA.Devices.Interfaces.ICommTrace.trace
+        pr_broadcast.trace = DA.Devices.Interfaces.ICommTrace.TRC_NORMAL_LEVEL_0
         Return True
     End Function
     Protected Sub prs_broadcastOpen()
@@ -139,21 +139,21 @@ Public Class RfNewPanel
     End Sub
     Private Sub pr_broadcast_onCommTrace(ByVal pTrace As DA.Devices.Interfaces.ICommTrace, ByVal pSource As String, ByVal pMsg As String) Handles pr_broadcast.onCommTrace
         Select Case pTrace
-            Case DA.Devices.Interfaces.ICommTrace.trace
+            Case DA.Devices.Interfaces.ICommTrace.TRC_NORMAL_LEVEL_0
                 WriteLog("broadcast comm", "trace - " & pSource, pMsg)
-            Case DA.Devices.Interfaces.ICommTrace.log
+            Case DA.Devices.Interfaces.ICommTrace.TRC_LOG_LEVEL_1
                 WriteLog("broadcast comm", "log trace - " & pSource, pMsg)
-            Case DA.Devices.Interfaces.ICommTrace.errore
+            Case DA.Devices.Interfaces.ICommTrace.TRC_ERROR_LEVEL_2
                 WriteLog("broadcast comm", "error trace - " & pSource, pMsg)
-            Case DA.Devices.Interfaces.ICommTrace.evento
+            Case DA.Devices.Interfaces.ICommTrace.TRC_EVENT_LEVEL_3
                 WriteLog("broadcast comm", "event trace - " & pSource, pMsg)
-            Case DA.Devices.Interfaces.ICommTrace.view
+            Case DA.Devices.Interfaces.ICommTrace.TRC_VIEW_LEVEL_4
                 WriteLog("broadcast comm", "view trace - " & pSource, pMsg)
-            Case DA.Devices.Interfaces.ICommTrace.read
+            Case DA.Devices.Interfaces.ICommTrace.TRC_READ_LEVEL_5
                 WriteLog("broadcast comm", "read trace - " & pSource, pMsg)
-            Case DA.Devices.Interfaces.ICommTrace.write
+            Case DA.Devices.Interfaces.ICommTrace.TRC_WRITE_LEVEL_6
                 WriteLog("broadcast comm", "write trace - " & pSource, pMsg)
-            Case DA.Devices.Interfaces.ICommTrace.debug
+            Case DA.Devices.Interfaces.ICommTrace.TRC_DEBUG_LEVEL_7
                 WriteLog("broadcast comm", "debug trace - " & pSource, pMsg)
             Case Else
         End Select
@@ -209,12 +209,12 @@ Public Class RfNewPanel
         Get
             If rcbTraces.Checked = True Then
                 If File.Exists(System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Application.ExecutablePath), "debug.txt")) Then
-                    Return DA.Devices.Interfaces.ICommTrace.read
+                    Return DA.Devices.Interfaces.ICommTrace.TRC_READ_LEVEL_5
                 Else
-                    Return DA.Devices.Interfaces.ICommTrace.view
+                    Return DA.Devices.Interfaces.ICommTrace.TRC_VIEW_LEVEL_4
                 End If
             Else
-                Return DA.Devices.Interfaces.ICommTrace.log
+                Return DA.Devices.Interfaces.ICommTrace.TRC_LOG_LEVEL_1
             End If
 
 

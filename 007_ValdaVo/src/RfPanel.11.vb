@@ -45,7 +45,7 @@ Partial Public Class RfPanel
         pr_savedPDFToISOKey = False
         Try
 
-            cCertExportFile = CertificationExport(pr_dataTempCalUpdate(0), pr_adminUser.Password, pr_endTempCalFile)
+            cCertExportFile = mdiCheckstab.CertificationExport(pr_dataTempCalUpdate(0), pr_adminUser.Password, pr_endTempCalFile)
         Catch ex As Exception
 
             ' Ends the flow here. None of the copies or database writes below take place.

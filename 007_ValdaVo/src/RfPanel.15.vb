@@ -206,7 +206,7 @@ Partial Public Class RfPanel
         Dim vStr_pwd As String
         Dim vBln_ret As Boolean
         vStr_dbStab = SharedFunctions.GetDBPath()
-        vStr_pwd = ShareFunctions.Code(pPwd, "1234")
+        vStr_pwd = SharedFunctions.Code(pPwd, "1234")
         vBln_ret = pr_dbFunc.OpenDB(vStr_dbStab, "", "", "", "")
         If vBln_ret Then
             pr_dbFunc.SetPwd(vStr_pwd)
@@ -247,13 +247,13 @@ Partial Public Class RfPanel
         labAdminUser.Text = ""
         labAbilitazioni.Text = ""
 
-        vStr_pwd = ShareFunctions.Code("1234", "1234")
+        vStr_pwd = SharedFunctions.Code("1234", "1234")
         vBln_ret = pr_dbFunc.OpenDB(vStr_dbStab, "", "", "", "")
         If vBln_ret Then
             vStr_pwd = pr_dbFunc.GetPwd()
             ' When the database cannot be opened or holds no password, the comparison uses the
             ' built-in value encoded with the same key.
-            If vStr_pwd = "" Then vStr_pwd = ShareFunctions.Code("1234", "1234")
+            If vStr_pwd = "" Then vStr_pwd = SharedFunctions.Code("1234", "1234")
             pr_dbFunc.CloseDB()
         End If
 
@@ -262,7 +262,7 @@ Partial Public Class RfPanel
 
         ' The user password leaves service access closed, because pr_pwdCPass is set False at the
         ' end of this branch.
-        If ShareFunctions.Code(pr_password, "1234") = vStr_pwd And Not pService Then
+        If SharedFunctions.Code(pr_password, "1234") = vStr_pwd And Not pService Then
             prs_sendControlCommand(CStr(vObj_model), "LOCKWD", 3, 0)
 
             rbReportSelect.Enabled = True

@@ -144,7 +144,7 @@ Partial Public Class RfPanel
                     Else
                         prs_resizeNormal()
                     End If
-                Case PanelType.GraficoPanel
+                Case PanelType.GraphicPanel
                     ' A window restored from maximized to 500 pixels wide or less goes back to the
                     ' control panel layout. Any other size just rescales the current layout.
                     If WindowState = FormWindowState.Normal AndAlso Me.Width <= 500 AndAlso pr_lastWindowsState = FormWindowState.Maximized Then

@@ -210,18 +210,18 @@ Partial Public Class RfPanel
 
                 ' This encoded default is used when the database cannot be opened or stores an
                 ' empty password.
-                Dim pwd As String = MarkCom.ShareFunctions.Code("1234", "1234")
+                Dim pwd As String = SharedFunctions.Code("1234", "1234")
 
                 If pr_dbFunc.OpenDB(dbPath, "", "", "", "") Then
                     pwd = pr_dbFunc.GetPwd()
-                    If pwd = "" Then pwd = MarkCom.ShareFunctions.Code("1234", "1234")
+                    If pwd = "" Then pwd = SharedFunctions.Code("1234", "1234")
                     pr_dbFunc.CloseDB()
                 End If
 
                 If pAction = "newsampletype" Then
                     ' The typed password is encoded with the same key and compared with the stored
                     ' encoded value.
-                    If MarkCom.ShareFunctions.Code(pr_password, "1234") = pwd Then
+                    If SharedFunctions.Code(pr_password, "1234") = pwd Then
                         daqPopUpValue.Type = "T"
                         daqPopUpValue.Action = "newsampletype"
                         daqPopUpValue.Title = "SAMPLE TYPE"
@@ -245,7 +245,7 @@ Partial Public Class RfPanel
                         prs_showDialog(daqAlertMessage)
                     End If
                 ElseIf pAction = "editsampletype" Then
-                    If MarkCom.ShareFunctions.Code(pr_password, "1234") = pwd Then
+                    If SharedFunctions.Code(pr_password, "1234") = pwd Then
                         prs_editSampleType(daqPopUpStartAnalysis.AnalysisType, False)
                     Else
                         daqAlertMessage.AlertEnabled = True
@@ -258,7 +258,7 @@ Partial Public Class RfPanel
                 Else
                     ' The generic password unlocks the user options with LOCKWD 3 and hides the
                     ' service tools; an admin login uses LOCKWD 4 and shows them.
-                    If MarkCom.ShareFunctions.Code(pr_password, "1234") = pwd Then
+                    If SharedFunctions.Code(pr_password, "1234") = pwd Then
                         ' password generica abilitata
                         prs_sendControlCommand(model, "LOCKWD", 3, 0)
                         rbReportSelect.Enabled = True

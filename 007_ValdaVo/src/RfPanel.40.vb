@@ -374,7 +374,6 @@ Partial Public Class RfPanel
     Public Delegate Sub OnONEventHandler(ByVal pDeviceIp As String, ByVal pDeviceSerial As String, ByVal pDeviceModel As String, ByVal pDeviceTitle As String, ByVal pDeviceData As daDeviceData)
     Public Delegate Sub OnShowedEventHandler(ByRef pPanel As RfPanel, ByVal pIp As String, ByVal pMAC As String, ByVal pName As String, ByVal pTrace As Integer)
     Public Delegate Sub OnTestDataEventHandler(ByVal pDeviceIp As String, ByVal pDataType As String, ByVal pData As Object)
-    Public Delegate Sub PanelCloseCallback()
 
     Private Enum PanelType
         NormalPanel = 0
@@ -385,8 +384,5 @@ Partial Public Class RfPanel
 
     Public Delegate Sub RunEventCommandCallback(ByVal pCommEvent As String, ByVal pData1 As String, ByVal pData2 As String)
     Public Delegate Sub SetResponseCallback(ByVal text As String)
-    Public Delegate Sub ShowPanelCloseCallback(ByVal pMsg As String)
-    Public Delegate Sub prs_closeOnErrorCallback(ByVal pErrorMsg As String)
-    Public Delegate Sub prs_exitCloseOnErrorCallback()
 
 End Class

@@ -165,7 +165,7 @@ Partial Public Class RfPanel2
 
     Private Sub SetPassword(ByVal pPwd As String)
         Dim _dbPath As String = SharedFunctions.GetDBPath()
-        Dim _pwd As String = IxriBex.Share.ShareFunctions.Code(pPwd, "1234")
+        Dim _pwd As String = SharedFunctions.Code(pPwd, "1234")
         If pr_dbFunc.OpenDB(_dbPath, "", "", "", "") Then
             pr_dbFunc.SetPwd(_pwd)
             pr_dbFunc.CloseDB()
@@ -189,14 +189,14 @@ Partial Public Class RfPanel2
         If pr_lockParameters AndAlso Not pService Then Return False
         labAdminUser.Text = ""
         labAbilitazioni.Text = ""
-        Dim _comparepwd As String = IxriBex.Share.ShareFunctions.Code("1234", "1234")
+        Dim _comparepwd As String = SharedFunctions.Code("1234", "1234")
         If pr_dbFunc.OpenDB(_dbPath, "", "", "", "") Then
             _comparepwd = pr_dbFunc.GetPwd
-            If _comparepwd = "" Then _comparepwd = IxriBex.Share.ShareFunctions.Code("1234", "1234")
+            If _comparepwd = "" Then _comparepwd = SharedFunctions.Code("1234", "1234")
             pr_dbFunc.CloseDB()
         End If
         Dim _model = pr_daqDevice.GetParameter("DEVICEMODEL", False)
-        If IxriBex.Share.ShareFunctions.Code(pr_password, "1234") = _comparepwd And Not pService Then
+        If SharedFunctions.Code(pr_password, "1234") = _comparepwd And Not pService Then
             prs_sendControlCommand(_model, "LOCKWD", SkinnedWatchDogMode.Disable3, 0)
             rbReportSelect.Enabled = True
             rrbCalibrations.Enabled = True

@@ -230,18 +230,18 @@ Partial Public Class RfPanel2
                 ' The stored password is kept coded, so the typed password is coded with the same
                 ' key before every comparison below. If the database cannot be opened, or holds no
                 ' password, the code of a fixed value is used instead.
-                vPwd = ShareFunctions.Code("1234", "1234")
+                vPwd = SharedFunctions.Code("1234", "1234")
 
                 If pr_dbFunc.OpenDB(vDBPath, "", "", "", "") Then
                     vPwd = pr_dbFunc.GetPwd()
                     If vPwd = "" Then
-                        vPwd = ShareFunctions.Code("1234", "1234")
+                        vPwd = SharedFunctions.Code("1234", "1234")
                     End If
                     pr_dbFunc.CloseDB()
                 End If
 
                 If pAction = "newsampletype" Then
-                    If ShareFunctions.Code(pr_password, "1234") = vPwd Then
+                    If SharedFunctions.Code(pr_password, "1234") = vPwd Then
                         daqPopUpValue.Type = "T"
                         daqPopUpValue.Action = "newsampletype"
                         daqPopUpValue.Title = "SAMPLE TYPE"
@@ -264,7 +264,7 @@ Partial Public Class RfPanel2
                         prs_showDialog(daqAlertMessage)
                     End If
                 ElseIf pAction = "editsampletype" Then
-                    If ShareFunctions.Code(pr_password, "1234") = vPwd Then
+                    If SharedFunctions.Code(pr_password, "1234") = vPwd Then
                         prs_editSampleType(daqPopUpStartAnalysis.AnalysisType, False)
                     Else
                         daqAlertMessage.AlertEnabled = True
@@ -279,7 +279,7 @@ Partial Public Class RfPanel2
                     ' A match with the stored password gives the service level (LOCKWD with 3).
                     ' Otherwise the password is looked up as an administrator user (LOCKWD with
                     ' 4). If neither matches, the "pwdfail" alert is shown.
-                    If ShareFunctions.Code(pr_password, "1234") = vPwd Then
+                    If SharedFunctions.Code(pr_password, "1234") = vPwd Then
                         prs_sendControlCommand(vInstrType, "LOCKWD", 3, 0)
 
                         rbReportSelect.Enabled = True

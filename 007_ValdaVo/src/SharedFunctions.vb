@@ -1108,6 +1108,16 @@ Public Class SharedFunctions
     End If
   End Function
 
+  ''' <summary>
+  ''' Encodes a password with a key, as the panel stores it in the database and compares it: the
+  ''' hex HMAC-SHA256 of the text keyed by pKey.
+  ''' </summary>
+  Public Shared Function Code(ByVal pText As String, ByVal pKey As String) As String
+    Dim lHmac As New System.Security.Cryptography.HMACSHA256(System.Text.Encoding.UTF8.GetBytes(pKey))
+    Dim lHash As Byte() = lHmac.ComputeHash(System.Text.Encoding.UTF8.GetBytes(If(pText, "")))
+    Return BitConverter.ToString(lHash).Replace("-", "")
+  End Function
+
   Public Class TestInterval
     Public DeviceName As String
     Public StartTime As DateTime

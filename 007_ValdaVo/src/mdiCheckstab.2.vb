@@ -38,7 +38,7 @@ Partial Public Class mdiCheckstab
                 Me.pr_broadcastMutex.ReleaseMutex()
                 Return False
             End Try
-            Me.pr_broadcast.trace = Interfaces.ICommTrace.NONE
+            Me.pr_broadcast.trace = Interfaces.ICommTrace.TRC_NORMAL_LEVEL_0
         End If
 
         If Me.pr_timer Is Nothing Then
@@ -132,16 +132,16 @@ Partial Public Class mdiCheckstab
     Private Sub pr_broadcast_onCommReset() Handles pr_broadcast.onCommReset
     End Sub
 
-    Private Sub pr_broadcast_onCommTrace(pTrace As Interfaces.ICommTrace, pSource As String, pMsg As String)
+    Private Sub pr_broadcast_onCommTrace(pTrace As Interfaces.ICommTrace, pSource As String, pMsg As String) Handles pr_broadcast.onCommTrace
         Select Case pTrace
-            Case Interfaces.ICommTrace.FATAL
-            Case Interfaces.ICommTrace.ERROR
-            Case Interfaces.ICommTrace.WARNING
-            Case Interfaces.ICommTrace.INFORMATION
-            Case Interfaces.ICommTrace.DEBUG
-            Case Interfaces.ICommTrace.TRACE
-            Case Interfaces.ICommTrace.VERBOSE
-            Case Interfaces.ICommTrace.ALL
+            Case Interfaces.ICommTrace.TRC_NORMAL_LEVEL_0
+            Case Interfaces.ICommTrace.TRC_LOG_LEVEL_1
+            Case Interfaces.ICommTrace.TRC_ERROR_LEVEL_2
+            Case Interfaces.ICommTrace.TRC_EVENT_LEVEL_3
+            Case Interfaces.ICommTrace.TRC_VIEW_LEVEL_4
+            Case Interfaces.ICommTrace.TRC_READ_LEVEL_5
+            Case Interfaces.ICommTrace.TRC_WRITE_LEVEL_6
+            Case Interfaces.ICommTrace.TRC_DEBUG_LEVEL_7
         End Select
     End Sub
 

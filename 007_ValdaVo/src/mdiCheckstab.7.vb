@@ -208,6 +208,35 @@ Partial Public Class mdiCheckstab
         End If
     End Sub
     ''' <summary>
+    ''' Runs beside the start-up check. Device panels, started by hand or by schedule at their
+    ''' stored positions, are moved back inside the main window when they lie outside it; the
+    ''' move is stored through the panel's Move event. Returns True when a panel was moved.
+    ''' </summary>
+    Private Function prf_startMoving() As Boolean
+        Dim tempMoved As Boolean = False
+
+        If pr_closing OrElse Not IsHandleCreated Then Return False
+        If InvokeRequired Then
+            Try
+                Return CBool(Me.Invoke(New Func(Of Boolean)(AddressOf prf_startMoving)))
+            Catch ex As Exception
+                Return False
+            End Try
+        End If
+
+        Dim tempArea As Rectangle = Me.ClientRectangle
+        For Each tempPanel As RfPanel In Me.MdiChildren.OfType(Of RfPanel)()
+            If tempPanel.WindowState = FormWindowState.Normal Then
+                If tempPanel.Left < 0 OrElse tempPanel.Top < 0 OrElse tempPanel.Left > tempArea.Width - 50 OrElse tempPanel.Top > tempArea.Height - 50 Then
+                    tempPanel.Location = New Point(Math.Max(0, Math.Min(tempPanel.Left, tempArea.Width - tempPanel.Width)),
+                                                   Math.Max(0, Math.Min(tempPanel.Top, tempArea.Height - tempPanel.Height)))
+                    tempMoved = True
+                End If
+            End If
+        Next
+        Return tempMoved
+    End Function
+    ''' <summary>
     ''' Checks every device's weekly schedule. It starts devices whose time has come and refreshes
     ''' the countdown text on the others. Any exception aborts the rest of the pass without a
     ''' message, and the next pass runs on a later timer tick.

@@ -8,7 +8,6 @@ Partial Public Class mdiCheckstab
     Inherits System.Windows.Forms.Form
 
     '   Delegato  *************************************************************
-    Delegate Function AddDeviceDelegate(pIP As String, pName As String, pMAC As String, pTop As Decimal, pLeft As Decimal) As Boolean
     '   *****************************************************************************************************
     '   *****************************************************************************************************
     '   Variabili     ************************************************************

@@ -73,7 +73,7 @@ Public Class rabLanWizard
             Return False
         End Try
 
-        pr_broadcast.trace = ICommTrace.eTrace
+        pr_broadcast.trace = ICommTrace.TRC_NORMAL_LEVEL_0
         Return True
     End Function
 
@@ -82,7 +82,7 @@ Public Class rabLanWizard
         pr_timer = New Timers.Timer
         pr_timer.Enabled = False
 
-        pr_broadcast.setParameter(ICommParameter.eLocalAddress, IPAddress.Parse(pAdapterAddress), False)
+        pr_broadcast.setParameter(ICommParameter.PAR_LOCALADDRESS, IPAddress.Parse(pAdapterAddress), False)
         pr_broadcast.Open()
         If pr_broadcast.isOpened() Then
             WriteLog("broadcast comm", "opened", "")
@@ -199,21 +199,21 @@ Public Class rabLanWizard
 
     Private Sub pr_broadcast_onCommTrace(pTrace As ICommTrace, ByVal pSource As String, ByVal pMsg As String) Handles pr_broadcast.onCommTrace
         Select Case pTrace
-            Case ICommTrace.eTrace
+            Case ICommTrace.TRC_NORMAL_LEVEL_0
                 WriteLog("broadcast comm", "trace - " & pSource, pMsg)
-            Case ICommTrace.eLog
+            Case ICommTrace.TRC_LOG_LEVEL_1
                 WriteLog("broadcast comm", "log trace - " & pSource, pMsg)
-            Case ICommTrace.eError
+            Case ICommTrace.TRC_ERROR_LEVEL_2
                 WriteLog("broadcast comm", "error trace - " & pSource, pMsg)
-            Case ICommTrace.eEvent
+            Case ICommTrace.TRC_EVENT_LEVEL_3
                 WriteLog("broadcast comm", "event trace - " & pSource, pMsg)
-            Case ICommTrace.eShow
+            Case ICommTrace.TRC_VIEW_LEVEL_4
                 WriteLog("broadcast comm", "view trace - " & pSource, pMsg)
-            Case ICommTrace.eRead
+            Case ICommTrace.TRC_READ_LEVEL_5
                 WriteLog("broadcast comm", "read trace - " & pSource, pMsg)
-            Case ICommTrace.eWrite
+            Case ICommTrace.TRC_WRITE_LEVEL_6
                 WriteLog("broadcast comm", "write trace - " & pSource, pMsg)
-            Case ICommTrace.eDebug
+            Case ICommTrace.TRC_DEBUG_LEVEL_7
                 WriteLog("broadcast comm", "debug trace - " & pSource, pMsg)
         End Select
     End Sub

@@ -15,7 +15,7 @@ Public Class rfDeviceGraphicsHistory
         Me.pr_deviceGraphic.AddNewNote(pDevice, pNote)
         Me.Cursor = Cursors.Default
     End Sub
-    Public Property HistoryDeviceData() As DA.Temp70Interfaces.daDeviceTests
+    Public Property HistoryDeviceData() As daDeviceTests
         Get
             Return Me.pr_deviceGraphic.HistoryDeviceData
         End Get

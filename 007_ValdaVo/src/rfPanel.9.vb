@@ -206,7 +206,7 @@ Partial Public Class RfPanel
             Return False
         End If
         ' The password is asked for only after a usable update has been found on the drive.
-        If Not VerifyPassword(True) Then
+        If Not VerifyPassword(True, False) Then
             Return False
         End If
 

@@ -1,7 +1,8 @@
 Imports System.ServiceModel
-Imports ZENBERA.Services.Base
-Imports ZENBERA.Services.Interfaces
+Imports DA.Services.Base
+Imports DA.Services.Interfaces
 
+Namespace Global.DA.Services
 ''' <summary>
 ''' Client for the temperature-sensor service. Each call catches every exception and logs it when a
 ''' startup path is set. It reports failure through its return value, and through poutErrorMsg where
@@ -203,3 +204,4 @@ Public Class daTemp70Client
 #End Region
 
 End Class
+End Namespace

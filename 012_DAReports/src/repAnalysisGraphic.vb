@@ -6,7 +6,7 @@ Partial Public Class repAnalysisGraphic
     Protected pr_enabled As Boolean
     Protected pr_baseGraphic As Controls.Graphics.daBaseGraphicXY
     Protected pr_graphic As Controls.daDAQGraphics
-    Protected pr_dbFunctions As Core.Devices.Data.daDAQDBSFunctions
+    Protected pr_dbFunctions As TeltaVan.Devices.Data.daDAQDBSFunctions
     Protected pr_dbPath As String
     Protected pr_claristarPath As String
 
@@ -30,7 +30,7 @@ Partial Public Class repAnalysisGraphic
         pr_graphic = New Controls.daDAQGraphics(pr_baseGraphic)
         ' The step count is taken from the chart's size as set in the designer.
         pr_graphic.setNumSteps(Me.chtGraphic.Width.Value, Me.chtGraphic.Height.Value)
-        pr_dbFunctions = New Core.Devices.Data.daDAQDBSFunctions
+        pr_dbFunctions = New TeltaVan.Devices.Data.daDAQDBSFunctions
         If pr_dbFunctions.OpenDB(pr_dbPath, "", "", "", "") Then
             pr_enabled = True
         End If

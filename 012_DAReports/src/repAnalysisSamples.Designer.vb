@@ -210,7 +210,7 @@ Partial Class repAnalysisSamples
         ReportParameter2.Visible = True
         ReportParameter3.Name = "StartMeasure"
         resources.ApplyResources(ReportParameter3, "ReportParameter3")
-        ReportParameter3.Type = Telerik.Reporting.ReportParameterType.DateTime
+        ReportParameter3.Type = Telerik.Reporting.ReportParameterType.Float
         Me.ReportParameters.Add(ReportParameter1)
         Me.ReportParameters.Add(ReportParameter2)
         Me.ReportParameters.Add(ReportParameter3)

@@ -3,11 +3,12 @@ Imports System.Data.SqlClient
 
 
 Partial Public Class repAnalysisSamples
+    Inherits Telerik.Reporting.Report
 #Region "Variables"
 
 
     Protected pr_enabled As Boolean
-    Protected pr_dbFunctions As Core.Devices.Data.daDAQDBSFunctions
+    Protected pr_dbFunctions As TeltaVan.Devices.Data.daDAQDBSFunctions
     Protected pr_dbPath As String
     Protected pr_claristarPath As String
 
@@ -23,7 +24,7 @@ Partial Public Class repAnalysisSamples
         ' The report stays disabled unless OpenDB returns True, so a failed open renders with no
         ' rows.
         pr_enabled = False
-        pr_dbFunctions = New Core.Devices.Data.daDAQDBSFunctions
+        pr_dbFunctions = New TeltaVan.Devices.Data.daDAQDBSFunctions
         If pr_dbFunctions.OpenDB(pr_dbPath, "", "", "", "") = True Then
             pr_enabled = True
         End If

@@ -219,7 +219,7 @@ Public Class daAccessOle
     End Try
   End Sub
 
-  Public Function ExecuteSql(ByRef pConn As Object, ByVal pSql As String, ByRef pTrans As Object) As Integer Implements daInterfaceDB.ExecuteSql
+  Public Function ExecuteSql(ByRef pConn As Object, ByVal pSql As String, Optional ByRef pTrans As Object = Nothing) As Integer Implements daInterfaceDB.ExecuteSql
     Dim ret As Integer
     Try
       Dim lcmd As New OleDb.OleDbCommand(pSql, pConn)
@@ -288,7 +288,7 @@ Public Class daAccessOle
     End Try
   End Sub
 
-  Public Sub SelectSql(ByRef pConn As Object, ByVal pSql As String, ByRef pTrans As Object, ByRef poutReader As IDataReader) Implements daInterfaceDB.SelectSql
+  Public Sub SelectSql(ByRef pConn As Object, ByVal pSql As String, Optional ByRef pTrans As Object = Nothing, Optional ByRef poutReader As IDataReader = Nothing) Implements daInterfaceDB.SelectSql
     Try
       Dim lcmd As New OleDb.OleDbCommand(pSql, pConn)
       If Not IsNothing(pTrans) Then

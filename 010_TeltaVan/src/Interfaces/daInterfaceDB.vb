@@ -30,7 +30,7 @@ Public Interface daInterfaceDB
     Sub ResetConnection(ByRef pConn As Object)
     Function ExecuteSql(ByRef pConn As Object, _
                         ByVal pSql As String, _
-                        ByRef pTrans As Object) As Integer
+                        Optional ByRef pTrans As Object = Nothing) As Integer
     ''' <summary>
     ''' Field names and values come back through ByRef arrays, which an implementation may reassign
     ''' or resize.
@@ -48,8 +48,8 @@ Public Interface daInterfaceDB
     Sub RollbackTransaction(ByRef pTrans As Object)
     Sub SelectSql(ByRef pConn As Object, _
                   ByVal pSql As String, _
-                  ByRef pTrans As Object, _
-                  ByRef poutReader As System.Data.IDataReader)
+                  Optional ByRef pTrans As Object = Nothing, _
+                  Optional ByRef poutReader As System.Data.IDataReader = Nothing)
     Function SQLDateFormat(pDate As Date) As String
     Function SQLDateTimeFormat(pDate As Date) As String
     Function SQLTextFormat(pText As String) As String

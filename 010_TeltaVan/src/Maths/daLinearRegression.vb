@@ -67,10 +67,10 @@ Namespace Maths
                 End If
 
                 For i = pStartIndex To pEndIndex
-                    sumx += pSamples.Sample(i)
+                    sumx += pSamples.SampleX(i)
                     sumy += pSamples.SampleY(i)
-                    sumxy += pSamples.Sample(i) * pSamples.SampleY(i)
-                    sumx2 += pSamples.Sample(i) ^ 2
+                    sumxy += pSamples.SampleX(i) * pSamples.SampleY(i)
+                    sumx2 += pSamples.SampleX(i) ^ 2
                 Next
                 Dim np As Integer = pEndIndex - pStartIndex + 1
                 ' From here on, sumx and sumy hold the means, which the slope formula below relies
@@ -81,7 +81,7 @@ Namespace Maths
                 pr_mediaY = sumy
                 For i = pStartIndex To pEndIndex
                     ' One deviation pair per point, in sample order.
-                    pr_scarti.AddPoint(pSamples.Sample(i) - sumx, pSamples.SampleY(i) - sumy)
+                    pr_scarti.AddPoint(pSamples.SampleX(i) - sumx, pSamples.SampleY(i) - sumy)
                 Next
                 ' Example: points (1,2), (2,4), (3,6) give means 2 and 4, sumxy 28 and sumx2 14.
                 ' The slope is (28-24)/(14-12) = 2 and the offset is 0.

@@ -54,13 +54,13 @@ Namespace Maths
             Loop
 
             Try
-                x1 = pr_samples.Sample(1)
+                x1 = pr_samples.SampleX(1)
                 ' Math.Log returns NaN for a negative Y and negative infinity for zero without
                 ' throwing; the checks below catch both.
                 y1 = Math.Log(pr_samples.SampleY(1))
-                x2 = pr_samples.Sample(maxpointstocalculate)
+                x2 = pr_samples.SampleX(maxpointstocalculate)
                 y2 = Math.Log(pr_samples.SampleY(maxpointstocalculate))
-                x3 = pr_samples.Sample(pr_samples.Count - 2)
+                x3 = pr_samples.SampleX(pr_samples.Count - 2)
                 y3 = Math.Log(pr_samples.SampleY(pr_samples.Count - 2))
 
                 pr_coefficient(1) = x1 * y1 * (y3 - y2) + _

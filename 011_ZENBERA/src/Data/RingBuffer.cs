@@ -1,6 +1,6 @@
 using System.Threading;
 
-namespace ZENBERA.Data
+namespace DA.Data
 {
     
     // fixed size multithread safe buffer
@@ -116,4 +116,4 @@ namespace ZENBERA.Data
         }
 
     } //RingBuffer
-} //ZENBERA.Data
+} //DA.Data

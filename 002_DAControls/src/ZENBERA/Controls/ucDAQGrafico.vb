@@ -1,35 +1,6 @@
 Imports DA.Controls
-Namespace Global.ZENBERA.Controls
 Partial Class ucDAQGrafico
     Inherits System.Windows.Forms.UserControl
-
-    ''' <summary>
-    ''' This must be assigned before prs_resizeBottom runs, because every rescale call goes through
-    ''' it and would throw a NullReferenceException while it is Nothing.
-    ''' </summary>
-    Private pr_resize2 As Core.Utilities.talveNo
-
-
-#Region "Declarations - User Controls"
-
-    ''' <summary>
-    ''' rpHeader is not rescaled through pr_resize2. Its height is derived at the end of
-    ''' prs_resizeBottom from the controls it holds.
-    ''' </summary>
-    Friend WithEvents rpHeader As Telerik.WinControls.UI.RadPanel
-    Friend WithEvents rrbMinicontact As Telerik.WinControls.UI.RadRadioButton
-    Friend WithEvents rrbRelative As Telerik.WinControls.UI.RadRadioButton
-    Friend WithEvents rrbSaturation As Telerik.WinControls.UI.RadRadioButton
-    Friend WithEvents rrbDifferential As Telerik.WinControls.UI.RadRadioButton
-    Friend WithEvents rcbForecast As Telerik.WinControls.UI.RadCheckBox
-    Friend WithEvents rcbScaleX As Telerik.WinControls.UI.RadCheckBox
-    Friend WithEvents rcbPerc As Telerik.WinControls.UI.RadCheckBox
-    Friend WithEvents rddlSampleType As Telerik.WinControls.UI.RadDropDownList
-    Friend WithEvents rcbScaleY As Telerik.WinControls.UI.RadCheckBox
-    Friend WithEvents rcbISTC20 As Telerik.WinControls.UI.RadCheckBox
-    Friend WithEvents rcbISTC4 As Telerik.WinControls.UI.RadCheckBox
-    Friend WithEvents btnMoveLegend As System.Windows.Forms.Button
-#End Region
 
 #Region "Methods - Private Routines"
 
@@ -135,4 +106,3 @@ Partial Class ucDAQGrafico
 #End Region
 
 End Class
-End Namespace

@@ -1,4 +1,4 @@
-Namespace ZENBERA.Controls
+Namespace DA.Controls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ucTouchLed
     Inherits System.Windows.Forms.UserControl

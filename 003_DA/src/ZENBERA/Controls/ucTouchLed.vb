@@ -1,6 +1,6 @@
 Imports System.Timers
 
-Namespace ZENBERA.Controls
+Namespace DA.Controls
 Public Class ucTouchLed
     Private WithEvents pr_timer As Timer
     Private Sub ucLed_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -251,7 +251,7 @@ Namespace Devices.Protocols
                                 ) As Boolean Implements Interfaces.daStdProtocolInterface.IsTxCmdEnabled
 
             ' The result depends only on the command and flags, never on model or version.
-            Return daDAQRainbowBaseConstants.IsEnabled(pTxCommand, pFlags)
+            Return torvaNiaRainbowBaseConstants.IsEnabled(pTxCommand, pFlags)
 
         End Function
 

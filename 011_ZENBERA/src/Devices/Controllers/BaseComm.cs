@@ -1,9 +1,9 @@
-using ZENBERA.Devices.Controllers;
-using ZENBERA.Devices.Interfaces;
+using DA.Devices.Controllers;
+using DA.Devices.Interfaces;
 using System;
 using System.Threading;
 
-namespace ZENBERA.Devices.Controllers
+namespace DA.Devices.Controllers
 {
     /// <summary>
     /// BaseComm comunication class
@@ -650,4 +650,4 @@ namespace ZENBERA.Devices.Controllers
         #endregion
         
     } // BaseComm
-}    // ZENBERA.Devices.Controllers
+}    // DA.Devices.Controllers

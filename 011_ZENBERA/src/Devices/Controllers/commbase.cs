@@ -4,12 +4,12 @@ using System.Net;
 using System.Net.Sockets;
 using System.Net.NetworkInformation;
 
-using ZENBERA.Devices.Interfaces;
-using ZENBERA.Data;
+using DA.Devices.Interfaces;
+using DA.Data;
 
 // simple BROADCAST comm
 
-namespace ZENBERA.Devices.Controllers {
+namespace DA.Devices.Controllers {
     // /**
     //  * `BroadcastMsg` class
     //  * manage a broadcast message received from a remote station
@@ -47,11 +47,71 @@ namespace ZENBERA.Devices.Controllers {
         /// Destination address for every send; the default is the limited broadcast address.
         /// </summary>
         protected string pr_red;
-        // if not null listen only brodcast message from a specific remote station
+        // if not null the local address the sends go out from (PAR_LOCALADDRESS)
         protected IPAddress pr_remoteAddress;
         protected UdpClient pr_client;
         protected RingBuffer pr_received;
         
+
+        /// <summary>
+        /// Listens on pr_port for the messages of every station, this one's own broadcasts
+        /// included; sends bound to a local address (PAR_LOCALADDRESS) share the port.
+        /// </summary>
+        protected override bool prf_open() {
+            try {
+                pr_client = new UdpClient();
+                pr_client.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, true);
+                pr_client.Client.Bind(new IPEndPoint(IPAddress.Any, pr_port));
+                pr_client.EnableBroadcast = true;
+            } catch (Exception e) {
+                addTrace(ICommTrace.TRC_ERROR_LEVEL_2, "prf_open", e.Message);
+                pr_client = null;
+                return false;
+            }
+            pr_received.Reset();
+            return true;
+        }
+
+        /// <summary>
+        /// Queues one waiting message as a BroadcastMsg without blocking, so each onComm has one
+        /// to Read; returns 1, -2 when none waits, -1 on a socket error.
+        /// </summary>
+        protected override int prf_receive() {
+            try {
+                if (pr_client.Available <= 0) {
+                    return -2;
+                }
+                IPEndPoint lRemote = new IPEndPoint(IPAddress.Any, 0);
+                byte[] lBytes = pr_client.Receive(ref lRemote);
+                if (!pr_received.Write(new BroadcastMsg(Encoding.ASCII.GetString(lBytes), lRemote.Address.ToString()))) {
+                    addTrace(ICommTrace.TRC_ERROR_LEVEL_2, "prf_receive", "buffer full - dropped");
+                    return -2;
+                }
+            } catch (Exception e) {
+                addTrace(ICommTrace.TRC_ERROR_LEVEL_2, "prf_receive", e.Message);
+                return -1;
+            }
+            return 1;
+        }
+
+        protected override bool prf_setParameter(ICommParameter pParameter, object pData, bool pTemporary) {
+            switch(pParameter) {
+            case ICommParameter.PAR_PORT:
+                pr_port = Convert.ToInt32(pData);
+                return true;
+            case ICommParameter.PAR_RXTOUT:
+                pr_tout = Convert.ToInt32(pData);
+                return true;
+            case ICommParameter.PAR_RESETERRORS:
+                pr_resetOnErrorCount = Convert.ToInt32(pData);
+                return true;
+            case ICommParameter.PAR_LOCALADDRESS:
+                pr_remoteAddress = (IPAddress)pData;
+                return true;
+            default:
+                return false;
+            }
+        }
 
         protected override void prs_close() {
             if (pr_client !=null)
@@ -105,7 +165,10 @@ namespace ZENBERA.Devices.Controllers {
                     udpc = new UdpClient();
                 } else {
                     // Binds the sending socket locally to pr_remoteAddress on pr_port.
-                    udpc = new UdpClient(new IPEndPoint(pr_remoteAddress.Address, pr_port));
+                    // Shares pr_port with the listening socket of prf_open.
+                    udpc = new UdpClient();
+                    udpc.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, true);
+                    udpc.Client.Bind(new IPEndPoint(pr_remoteAddress, pr_port));
                 }
             } catch (SocketException e) {
                 return e.Message;
@@ -158,8 +221,9 @@ namespace ZENBERA.Devices.Controllers {
             pr_received = new RingBuffer(20);
             
             pr_port = 51024;
-            pr_red = "255.255.255.255";
+            // BROADCAST_ADDRESS, when set, points the sends elsewhere (127.0.0.1 for runs and tests on this machine).
+            pr_red = Environment.GetEnvironmentVariable("BROADCAST_ADDRESS") ?? "255.255.255.255";
             pr_remoteAddress = null;
         }
     } //BroadcastComm
-} //ZENBERA.Devices.Controllers
+} //DA.Devices.Controllers

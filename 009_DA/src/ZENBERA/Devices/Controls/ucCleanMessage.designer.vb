@@ -1,4 +1,4 @@
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ucCleanMessage
     Inherits System.Windows.Forms.UserControl

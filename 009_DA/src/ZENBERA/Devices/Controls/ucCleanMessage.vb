@@ -1,7 +1,7 @@
 Imports TeltaVan.Utilities
 Imports System.ComponentModel
 
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 Public Class ucCleanMessage
 
 #Region " Private Declarations "

@@ -1,4 +1,4 @@
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 ''' <summary>
 ''' Shows a correction factor with its unit and reports the user's choice through OnAccept or
 ''' OnRefuse. It keeps no record of which one was chosen.

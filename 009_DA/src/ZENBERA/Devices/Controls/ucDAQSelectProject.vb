@@ -1,4 +1,4 @@
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 Public Class ucDAQSelectProject
 
 #Region " CONTROL EVENTS "

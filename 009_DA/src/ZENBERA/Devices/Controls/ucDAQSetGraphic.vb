@@ -1,55 +1,8 @@
 Imports Telerik.WinControls.UI
 
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 Partial Public Class ucDAQSetGraphic
     Inherits System.Windows.Forms.UserControl
-
-    Friend WithEvents rtbXMin As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rlXMin As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rlMessage As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rtbYRef1 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbXMax As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rlXMax As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rtbYRef2 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbTesto1 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents cdSet As System.Windows.Forms.ColorDialog
-    Friend WithEvents rtbTesto2 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbYRef3 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbTesto3 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbYRef4 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbTesto4 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbYRef5 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents ttMain As System.Windows.Forms.ToolTip
-    Friend WithEvents rtbP5 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbP4 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbP3 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbP2 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rtbP1 As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents pbCancel As System.Windows.Forms.PictureBox
-    Friend WithEvents pbAccept As System.Windows.Forms.PictureBox
-    Friend WithEvents rtbSampleTime As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rlSampleTime As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rlSampleType As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rtbSampleMemories As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rlSampleMemories As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rlSec As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rlMemories As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rlDuration As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rbColor4 As System.Windows.Forms.Label
-    Friend WithEvents rbColor2 As System.Windows.Forms.Label
-    Friend WithEvents rbColor3 As System.Windows.Forms.Label
-    Friend WithEvents rbColor1 As System.Windows.Forms.Label
-    Friend WithEvents rlRangeMCL As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents rtbMCLDuration As Telerik.WinControls.UI.RadTextBox
-    Friend WithEvents rlMCLDuration As Telerik.WinControls.UI.RadLabel
-    Friend WithEvents pbSampleType As System.Windows.Forms.PictureBox
-    Friend WithEvents rtbTemp As Telerik.WinControls.UI.RadTextBox
-
-    Private pr_displayMode As String
-
-    Private pr_new As Boolean
-
-    Public Event OnCancel As OnCancelEventHandler
 
 #Region "Method"
     Public Sub SetParameter(ByVal pSampleType As String, _
@@ -462,11 +415,6 @@ Partial Public Class ucDAQSetGraphic
         End If
     End Sub
 #End Region
-
-    Private pr_analysisType As String
-
-
-    Private pr_resizeSet As Boolean = False
 
     ''' <summary>
     ''' Tooltips are attached after InitializeComponent because ttMain and the picture boxes are

@@ -1,4 +1,4 @@
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ucDAQWTC2_CheckTermometer
     Inherits System.Windows.Forms.UserControl

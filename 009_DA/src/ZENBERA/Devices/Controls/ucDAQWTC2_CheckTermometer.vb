@@ -1,6 +1,6 @@
 Imports TeltaVan
 Imports TeltaVan.Utilities
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 ''' <summary>
 ''' Wizard step for the reference thermometer check. Callers update it through SetTermometer and
 ''' Clear, which may be called from any thread, and it reports back through OnNext, OnCancel and

@@ -1,4 +1,4 @@
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class ucDAQWTC6_Complete
     Inherits System.Windows.Forms.UserControl

@@ -2,7 +2,7 @@ Imports ZENBERA.BL.Objects
 
 
 
-Namespace ZENBERA.Devices.Controls
+Namespace DA.Devices.Controls
 ''' <summary>
 ''' Final status panel of the WTC6 calibration. A step number sets which indicators show, and one
 ''' flag per indicator sets each icon to Ok or CANCEL. It also raises events for opening the PDF

@@ -1,0 +1,54 @@
+Imports DA.Devices.Controls
+Imports Telerik.WinControls.UI
+Imports Xunit
+
+Public Class SetGraphicTests
+
+    Private Function prf_popUp(ByRef pForm As Form, ByVal pNew As Boolean) As ucDAQSetGraphic
+        Dim vPopUp As New ucDAQSetGraphic()
+        pForm = Host(vPopUp)
+        vPopUp.SetParameter("WINE", False, "MCO", "10", "120", "", "MCO", 0, 1200, _
+                            0D, 0D, 0D, 0D, 2000D, 0D, 0D, 0D, 0D, 0D, "", "", "", "", _
+                            Color.Red, Color.Green, Color.Blue, Color.Yellow, -50D, pNew)
+        Return vPopUp
+    End Function
+
+    <Fact>
+    Public Sub Accept_RaisesOnConfigureWithTheSettings()
+        Dim vForm As Form = Nothing
+        Dim vPopUp As ucDAQSetGraphic = prf_popUp(vForm, True)
+        Dim vConfigured As String = Nothing
+        AddHandler vPopUp.OnConfigure, Sub(pType, pTime, pMemories, pMCL, pMode, pXMin, pXMax, pY1, pY2, pY3, pY4, pY5, pP1, pP2, pP3, pP4, pP5, pT1, pT2, pT3, pT4, pC1, pC2, pC3, pC4, pTemp, pNew)
+                                           vConfigured = String.Join("|", pType, pTime, pMemories, pMode, pXMin, pXMax, pY1, pY5, pNew)
+                                       End Sub
+        Click(Ctl(Of PictureBox)(vPopUp, "pbAccept"))
+        vForm.Dispose()
+        Assert.Equal("MCO|10|120|MCO|0|1200|0|2000|True", vConfigured)
+    End Sub
+
+    <Fact>
+    Public Sub Accept_RefusesAReferenceOutOfOrder()
+        Dim vForm As Form = Nothing
+        Dim vPopUp As ucDAQSetGraphic = prf_popUp(vForm, False)
+        Ctl(Of RadTextBox)(vPopUp, "rtbYRef5").Text = "-10"
+        Dim vConfigured As Boolean = False
+        AddHandler vPopUp.OnConfigure, Sub(pType, pTime, pMemories, pMCL, pMode, pXMin, pXMax, pY1, pY2, pY3, pY4, pY5, pP1, pP2, pP3, pP4, pP5, pT1, pT2, pT3, pT4, pC1, pC2, pC3, pC4, pTemp, pNew) vConfigured = True
+        Click(Ctl(Of PictureBox)(vPopUp, "pbAccept"))
+        Dim vMessage As String = Ctl(Of RadLabel)(vPopUp, "rlMessage").Text
+        vForm.Dispose()
+        Assert.False(vConfigured)
+        Assert.NotEqual("", vMessage)
+    End Sub
+
+    <Fact>
+    Public Sub Cancel_RaisesOnCancelWithTheNewFlag()
+        Dim vForm As Form = Nothing
+        Dim vPopUp As ucDAQSetGraphic = prf_popUp(vForm, True)
+        Dim vCancelled As Boolean? = Nothing
+        AddHandler vPopUp.OnCancel, Sub(pNew) vCancelled = pNew
+        Click(Ctl(Of PictureBox)(vPopUp, "pbCancel"))
+        vForm.Dispose()
+        Assert.Equal(True, vCancelled)
+    End Sub
+
+End Class

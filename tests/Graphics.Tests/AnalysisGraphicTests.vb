@@ -1,0 +1,129 @@
+Imports System.Windows.Forms.DataVisualization.Charting
+Imports DA.GraphicControls
+Imports Xunit
+
+' daAnalysisGraphic (001) on the framework chart, shown in a form under the test display.
+Public Class AnalysisGraphicTests
+
+    ' Two readings 150 s apart, as the device panel stores them.
+    Private Shared Function prf_samples() As DataTable
+        Dim dt As New DataTable
+        dt.Columns.Add("sequence", GetType(Integer))
+        dt.Columns.Add("SampleTime", GetType(Date))
+        dt.Columns.Add("temperature", GetType(Decimal))
+        dt.Columns.Add("MCMeasure", GetType(Decimal))
+        dt.Columns.Add("InKHTMeasure", GetType(Decimal))
+        dt.Columns.Add("OutKHTMeasure", GetType(Decimal))
+        dt.Rows.Add(0, New Date(2020, 5, 4, 10, 0, 0), 10D, 1200D, 3200D, 3150D)
+        dt.Rows.Add(30, New Date(2020, 5, 4, 10, 2, 30), 12D, 1150D, 3300D, 3000D)
+        Return dt
+    End Function
+
+    Private Shared Function prf_chart(pGraphic As daAnalysisGraphic) As Chart
+        Return pGraphic.Controls.OfType(Of Chart)().Single()
+    End Function
+
+    Private Shared Function prf_points(pSeries As Series) As String
+        Return String.Join(" ", pSeries.Points.Select(Function(p) p.XValue.ToString(Globalization.CultureInfo.InvariantCulture) & ":" & Math.Round(p.YValues(0), 2).ToString(Globalization.CultureInfo.InvariantCulture)))
+    End Function
+
+    Private Shared Sub prs_draw(pChart As Chart)
+        ' The chart paints its lines: some pixels differ from the white background.
+        Using bmp As New Bitmap(pChart.Width, pChart.Height)
+            pChart.DrawToBitmap(bmp, New Rectangle(0, 0, bmp.Width, bmp.Height))
+            Dim blue As Integer = 0
+            For px As Integer = 0 To bmp.Width - 1 Step 2
+                For py As Integer = 0 To bmp.Height - 1 Step 2
+                    Dim c = bmp.GetPixel(px, py)
+                    If c.B > 200 AndAlso c.R < 60 AndAlso c.G < 60 Then blue += 1
+                Next
+            Next
+            Assert.True(blue > 0, "no series line drawn")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PlotsAnalysesInEveryMode()
+        Using frm As New Form, g As New daAnalysisGraphic
+            g.Dock = DockStyle.Fill
+            frm.Controls.Add(g)
+            frm.Show()
+            Dim crt = prf_chart(g)
+            Dim dt = prf_samples()
+
+            ' Relative is the starting mode: change from the first reading against seconds.
+            Assert.Equal(1S, g.AddAnalysis(7, "A", daAnalysisGraphic.AnalysisType.MCO, dt))
+            Assert.Equal("0:0 150:-50", prf_points(crt.Series("A")))
+            prs_draw(crt)
+
+            g.GraphicMode = daAnalysisGraphic.GraphicType.Minicontact
+            Assert.Equal("0:1200 150:1150", prf_points(crt.Series("A")))
+            g.GraphicMode = daAnalysisGraphic.GraphicType.PercentageRelative
+            Assert.Equal("0:0 150:-4.17", prf_points(crt.Series("A")))
+            prs_draw(crt)
+
+            ' A saturation run: the Curve mode of the device panel, three series per analysis.
+            g.AnalysisClear()
+            g.GraphicMode = daAnalysisGraphic.GraphicType.Curve
+            g.AddAnalysis(8, "S", daAnalysisGraphic.AnalysisType.SAT, dt)
+            Assert.Equal(daAnalysisGraphic.GraphicType.Saturation, g.GraphicMode)
+            Assert.Equal("10:3200 12:3300", prf_points(crt.Series("S +KHT")))
+            Assert.Equal("10:3150 12:3000", prf_points(crt.Series("S -KHT")))
+            Assert.Equal("0:1200 150:1150", prf_points(crt.Series("S MCO")))
+            prs_draw(crt)
+
+            g.GraphicMode = daAnalysisGraphic.GraphicType.Differential
+            Assert.Equal("10:50 12:300", prf_points(crt.Series("S")))
+            prs_draw(crt)
+
+            ' A calcium analysis turns an empty chart to Calcium mode.
+            g.AnalysisClear()
+            g.AddAnalysis(9, "C", daAnalysisGraphic.AnalysisType.MCC, dt)
+            Assert.Equal(daAnalysisGraphic.GraphicType.Calcium, g.GraphicMode)
+            Assert.Equal("0:1200 150:1150", prf_points(crt.Series("C")))
+            prs_draw(crt)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CalciumNeverSharesTheChart()
+        Using g As New daAnalysisGraphic
+            Dim dt = prf_samples()
+            g.AddAnalysis(1, "C", daAnalysisGraphic.AnalysisType.MCC, dt)
+            Assert.Equal(-1S, g.AddAnalysis(2, "M", daAnalysisGraphic.AnalysisType.MCO, dt))
+            g.AnalysisClear()
+            g.GraphicMode = daAnalysisGraphic.GraphicType.Relative
+            g.AddAnalysis(2, "M", daAnalysisGraphic.AnalysisType.MCO, dt)
+            Assert.Equal(-1S, g.AddAnalysis(1, "C", daAnalysisGraphic.AnalysisType.MCC, dt))
+            ' A time mode refuses Calcium while a time analysis is loaded; the mode stays.
+            g.GraphicMode = daAnalysisGraphic.GraphicType.Calcium
+            Assert.Equal(daAnalysisGraphic.GraphicType.Relative, g.GraphicMode)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ISTC4HalvesISTCReadingsInTheCurrentMode()
+        Using g As New daAnalysisGraphic
+            Dim crt = prf_chart(g)
+            g.GraphicMode = daAnalysisGraphic.GraphicType.Minicontact
+            g.AddAnalysis(3, "I", daAnalysisGraphic.AnalysisType.IST, prf_samples())
+            g.ISTC4 = True
+            Assert.Equal(daAnalysisGraphic.GraphicType.Minicontact, g.GraphicMode)
+            Assert.Equal("0:600 150:575", prf_points(crt.Series("I")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RemoveAnalysisByIDDropsTheAnalysisAndItsForecast()
+        Using g As New daAnalysisGraphic
+            Dim crt = prf_chart(g)
+            Dim dt = prf_samples()
+            g.AddAnalysis(5, "L", daAnalysisGraphic.AnalysisType.MCL, dt)
+            g.AddAnalysis(5, "F", daAnalysisGraphic.AnalysisType.MCLFORECAST, dt)
+            g.AddAnalysis(6, "O", daAnalysisGraphic.AnalysisType.MCO, dt)
+            g.RemoveAnalysisByID(5)
+            Assert.Equal({"O"}, crt.Series.Select(Function(s) s.Name).ToArray())
+        End Using
+    End Sub
+
+End Class
