@@ -13,8 +13,8 @@ Partial Public Class ucDAQGrafico
             ISTCDisplay = Me.rcbISTC20.Visible
         End Get
         Set(value As Boolean)
-            Me.rcbISTC20.Visible = False
-            Me.rcbISTC4.Visible = False
+            Me.rcbISTC20.Visible = value
+            Me.rcbISTC4.Visible = value
         End Set
     End Property
 

@@ -100,7 +100,7 @@ Partial Public Class RfPanel
             Me.pr_certificati = Nothing
             Dim alertStart As Boolean = Me.pr_dbFunc.OpenDB(risultatimomentanei)
             If alertStart Then
-                Me.pr_certificati = Me.pr_dbFunc.GetCertification()
+                Me.pr_certificati = Me.pr_dbFunc.GetCertification("")
                 Me.pr_dbFunc.CloseDB()
                 'Elimina risultati momentanei piu vecchi di 1 anno
                 Dim filtro = "crt_data < #" & Format(DateAdd(DateInterval.Year, -1, Today), "yyyy-MM-dd") & "#"

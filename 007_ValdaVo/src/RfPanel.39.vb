@@ -380,7 +380,7 @@ Partial Public Class RfPanel
 
                 pr_lastManualValueTime = Now()
 
-            Case CalibrationWizardStep.CheckingToTemp
+            Case CalibrationWizardStep.CheckingTermometer
 
                 Dim currentvalue As TemperaturePoint
                 Dim isprimarydeviceon As Boolean
@@ -474,12 +474,12 @@ Partial Public Class RfPanel
 
                 daqWTC_CheckTermometer.SetTermometer(temp70Enabled, isprimarydeviceon, temp70currentvalue, temp70stable, templicense, isauthorized)
 
-            Case CalibrationWizardStep.ForceValue
+            Case CalibrationWizardStep.InsertCustomerData
 
 
-            Case CalibrationWizardStep.LoopSamples
+            Case CalibrationWizardStep.RunCalibration
 
-            Case CalibrationWizardStep.CalibrationCompleted
+            Case CalibrationWizardStep.CalibrationComplete
                 ' Steps 2, 6 and 7 have no action here.
                 Select Case pr_tempCertificationCompleteStep
                     Case 1

@@ -33,7 +33,7 @@ Partial Public Class RfPanel2
     Private Sub prs_reportExport(pAnaIds As ArrayList, pAnaNames As ArrayList, pTypId As Integer, pDisplayType As String, pDisplayForecast As Boolean, pTypes As String, pAttach As Boolean, pEmail1 As String, pEmail2 As String, pEmail3 As String, pEmail4 As String, pEmail5 As String)
         Dim vStr As String = ""
         Dim vIpt As Decimal
-        OffPrecipitation4 = True
+        Dim OffPrecipitation4 As Boolean = True
 
         Dim vPrinterSettings As System.Drawing.Printing.PrinterSettings
         Dim vDir As String

@@ -75,7 +75,7 @@ Partial Public Class RfPanel2
                     pr_daqDevice.Write("SET&TMP")
                     daqPopUpProbeCalibration.DryDevice = False
                 End If
-                prs_sendControlCommand(_model, "LOCKWD", SkinnedWatchDogMode.Disable1, 0)
+                prs_sendControlCommand(_model, "LOCKWD", 7, 0)
                 SetCalibrationWindow(_model)
                 pr_daqDevice.Write("SCALEDOWN")
 
@@ -197,7 +197,7 @@ Partial Public Class RfPanel2
         End If
         Dim _model = pr_daqDevice.GetParameter("DEVICEMODEL", False)
         If SharedFunctions.Code(pr_password, "1234") = _comparepwd And Not pService Then
-            prs_sendControlCommand(_model, "LOCKWD", SkinnedWatchDogMode.Disable3, 0)
+            prs_sendControlCommand(_model, "LOCKWD", 3, 0)
             rbReportSelect.Enabled = True
             rrbCalibrations.Enabled = True
             rrbCellsHistory.Enabled = True
@@ -275,9 +275,9 @@ Partial Public Class RfPanel2
             If pr_adminUser IsNot Nothing Then
                 labAdminUser.Text = pr_adminUser.UserName & " " & pr_adminUser.UserSurname + vbNewLine + pr_adminUser.UserFirm + " (" + pr_adminUser.UserNation + ")"
                 If pService Then
-                    prs_sendControlCommand(_model, "LOCKWD", SkinnedWatchDogMode.Disable4, 0)
+                    prs_sendControlCommand(_model, "LOCKWD", 4, 0)
                 Else
-                    prs_sendControlCommand(_model, "LOCKWD", SkinnedWatchDogMode.Disable3, 0)
+                    prs_sendControlCommand(_model, "LOCKWD", 3, 0)
                 End If
                 rbTemperatureCertification.Visible = True
                 rbImportTempCertification.Visible = True

@@ -28,7 +28,7 @@ Partial Public Class RfPanel2
         Dim dbpath As String
         ' Holds True when the "claristar" module is NOT enabled, and is passed as such to
         ' GetSampleTypesDT.
-        Dim isclaristar As Boolean = Not IsModuleEnabled("claristar")
+        Dim isclaristar As Boolean = Not RabInfo.IsModuleEnabled("claristar")
         Dim superuser As Integer = If(pr_adminUser IsNot Nothing AndAlso pr_adminUser.Superuser, 1, 0)
 
         ' A nonzero Integer converts to True. Without an admin user, or for a non-superuser,
@@ -166,7 +166,7 @@ Partial Public Class RfPanel2
             Exit Sub
         End If
 
-        isclaristar = Not IsModuleEnabled("claristar")
+        isclaristar = Not RabInfo.IsModuleEnabled("claristar")
 
         If pr_daqDevice.IsOpened Then
             flags = pr_daqDevice.GetParameter("DEVICECOMMANDFLAGS")

@@ -91,13 +91,13 @@ Partial Public Class RfPanel2
     End Sub
 
 
-    Private Sub daqPopUpTemperatureCalibration_OnMeasurePointJoin()
+    Private Sub daqPopUpTemperatureCalibration_OnMeasurePointJoin() Handles daqPopUpTemperatureCalibration.OnMeasurePointJoin
         pr_primaryMeasureJoinPointStart = Now
         pr_primaryMeasureJoinPointCounter = 0
         pr_primaryMeasureJoinPointSet = False
     End Sub
 
-    Private Sub daqPopUpTemperatureCalibration_OnPointJoin()
+    Private Sub daqPopUpTemperatureCalibration_OnPointJoin() Handles daqPopUpTemperatureCalibration.OnPointJoin
         pr_primaryJoinPointStart = Now
         pr_primaryJoinPointCounter = 0
         pr_primaryJoinPointSet = False

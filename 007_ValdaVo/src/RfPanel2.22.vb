@@ -15,7 +15,6 @@ Partial Public Class RfPanel2
     ' EXECUTION VARIABLES
 
 
-    Private Property pr_daqDevice As daDAQDevice
 #End Region
 
 #Region "PRIVATE DEVICE CONTROL EVENTS"
@@ -244,7 +243,7 @@ Partial Public Class RfPanel2
                         ' RIEMPIMENTO ELEMENTI SU DBS
                         If pr_dbFunc.OpenDB(strDBPath) = True Then
                             daqPopUpStartAnalysis.ProjectsDT = pr_dbFunc.GetProjectDT("V")
-                            daqPopUpStartAnalysis.AnalysisTypeSampleTypeDT = pr_dbFunc.GetSampleTypeParametersDT()
+                            daqPopUpStartAnalysis.AnalysisTypeSampleTypeDT = pr_dbFunc.GetSampleTypeParametersDT(0)
                             daqPopUpStartAnalysis.SampleTypesDT = pr_dbFunc.GetSampleTypesDT(l_useClarisTar)
                             pr_dbFunc.CloseDB()
                         Else
@@ -340,7 +339,7 @@ Partial Public Class RfPanel2
                                     Exit Sub
                                 End If
                                 pr_dbFunc.DeleteSampleType(l_id)
-                                daqPopUpStartAnalysis.AnalysisTypeSampleTypeDT = pr_dbFunc.GetSampleTypeParametersDT()
+                                daqPopUpStartAnalysis.AnalysisTypeSampleTypeDT = pr_dbFunc.GetSampleTypeParametersDT(0)
                                 daqPopUpStartAnalysis.SampleTypesDT = pr_dbFunc.GetSampleTypesDT(l_useClarisTar)
                                 pr_dbFunc.CloseDB()
                             End If

@@ -372,8 +372,8 @@ Partial Public Class RfPanel2
 
         modello = pr_daqDevice.GetParameter("DEVICEMODEL", False)
         daqAlertClean.InfoVisible = False
-        ' The clean alert's info is hidden, then CLOSEW is sent at DebugInfo trace level.
-        Me.prs_sendControlCommand(modello, "CLOSEW", enm_TraceLevel.DebugInfo, 0)
+        ' The clean alert's info is hidden, then CLOSEW is sent for window 5.
+        Me.prs_sendControlCommand(modello, "CLOSEW", 5, 0)
     End Sub
     Private Sub prs_updateTempCertificate()
         Dim resOK As Boolean

@@ -85,7 +85,7 @@ Partial Public Class RfPanel2
             End If
             ' When the magic module is enabled, AreaEnabled is switched off before the results
             ' database is opened.
-            If IsModuleEnabled("magic") Then Me.pr_dbFunc.AreaEnabled = False
+            If RabInfo.IsModuleEnabled("magic") Then Me.pr_dbFunc.AreaEnabled = False
             res = Me.pr_dbFunc.OpenDB(dbpath, "", "", "", "")
             If res Then
                 Me.pr_resultdt = Me.pr_dbFunc.GetResultsDT
@@ -141,8 +141,8 @@ Partial Public Class RfPanel2
                     Return
             End Select
 
-            Me.pr_daqDevice.SetParameter("MAGICENABLED", IsModuleEnabled("magic"), False)
-            Me.pr_daqDevice.SetParameter("CLARISTARENABLED", IsModuleEnabled("claristar"), False)
+            Me.pr_daqDevice.SetParameter("MAGICENABLED", RabInfo.IsModuleEnabled("magic"), False)
+            Me.pr_daqDevice.SetParameter("CLARISTARENABLED", RabInfo.IsModuleEnabled("claristar"), False)
 
             ' In VB a Nothing string compares equal to "", so an unset or empty name is filled
             ' from the device. A name is sent to the device only when the device already defines

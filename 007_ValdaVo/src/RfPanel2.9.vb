@@ -18,7 +18,6 @@ Partial Public Class RfPanel2
 #End Region ' Declarations
 
 #Region "Declarations Buttons"
-    Private Property pr_daqDevice As TeltaVan.Devices.Controllers.daDAQDevice
 #End Region
 
 #Region "Declarations functions"

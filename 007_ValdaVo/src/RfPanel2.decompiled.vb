@@ -47,6 +47,11 @@ Partial Public Class RfPanel2
         InsertCustomerData = 4
         RunCalibration = 5
         CalibrationComplete = 6
+        ConnectingPt100 = 7
+        SettingTemperature = 8
+        CheckingPt100Temperature = 9
+        ConnectingWTC1 = 10
+        Setting1List = 11
     End Enum
 
     Private Enum PanelType As Integer
@@ -227,14 +232,6 @@ Partial Public Class RfPanel2
                 prf_sendInt16Parameter("BATHSPEED", pSpeed / 10, "SET&VLX", 0, 10, "0 to 10 %*10", rlParameters)
             End If
         End If
-    End Sub
-
-    Private Sub daqPopUpTemperatureCalibration_OnMeasurePointJoin() Handles daqPopUpTemperatureCalibration.OnMeasurePointJoin
-
-    End Sub
-
-    Private Sub daqPopUpTemperatureCalibration_OnPointJoin() Handles daqPopUpTemperatureCalibration.OnPointJoin
-
     End Sub
 
 

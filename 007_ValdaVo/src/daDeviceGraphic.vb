@@ -312,10 +312,13 @@ Public Class daDeviceGraphic
         xIndexNote = pr_devicesHistory.AddNote(pNote.DeviceName, pNote, -1)
         prs_addGraphicNote(xIndexNote, pNote)
     End Sub
-    Public ReadOnly Property HistoryDeviceData As daDeviceTests
+    Public Property HistoryDeviceData As daDeviceTests
         Get
             Return pr_devicesHistory
         End Get
+        Set(ByVal value As daDeviceTests)
+            pr_devicesHistory = value
+        End Set
     End Property
     Public Sub New(ByRef pGraphic As ucGraphicXY, ByRef pRtbeStartTime As Telerik.WinControls.UI.RadTrackBarElement, ByRef pRleStartTime As Telerik.WinControls.UI.RadLabelElement, ByRef pRddlNote As Telerik.WinControls.UI.RadDropDownList)
         pr_graphic = pGraphic

@@ -358,7 +358,7 @@ Public Class daTemp70ServiceWcf
                 pr_correctionError(0) = myFunc.GetCDec(CosValue(6))
                 pr_correctionError(1) = myFunc.GetCDec(CosValue(7))
                 pr_correctionError(2) = myFunc.GetCDec(CosValue(8))
-                If Me.pr_linear.Calculate(pr_samples) = True Then
+                If Me.pr_linear.Calculate(pr_samples, 1, pr_samples.Count) = True Then
                     pr_correctionCoefficient = Me.pr_linear.Coefficient
                     pr_correctionOffset = Me.pr_linear.Offset
                     pr_mediaReadTemperatures = Me.pr_linear.MediaX

@@ -284,7 +284,7 @@ Partial Public Class mdiCheckstab
             w_name = ""
             w_control = ""
             For w_Index = 0 To pr_devices.FieldCount - 1
-                If My.Resources.MU_addDevice2 + pr_devices.GetFieldValueByIndex(w_Index) = DirectCast(sender, Telerik.WinControls.UI.RadMenuItem).Name Then
+                If My.Resources.MU_addDevice5 + pr_devices.GetFieldValueByIndex(w_Index) = DirectCast(sender, Telerik.WinControls.UI.RadMenuItem).Name Then
                     w_control = pr_devices.GetFieldKey(w_Index)
                     w_name = pr_devices.GetFieldValueByIndex(w_Index)
                     Exit For
@@ -293,7 +293,7 @@ Partial Public Class mdiCheckstab
 
             w_macKey = ""
             For w_Index = 0 To pr_macDevices.FieldCount - 1
-                If My.Resources.MU_addDevice2 + pr_macDevices.GetFieldValueByIndex(w_Index) = DirectCast(sender, Telerik.WinControls.UI.RadMenuItem).Name Then
+                If My.Resources.MU_addDevice5 + pr_macDevices.GetFieldValueByIndex(w_Index) = DirectCast(sender, Telerik.WinControls.UI.RadMenuItem).Name Then
                     w_macKey = pr_macDevices.GetFieldKey(w_Index)
                     Exit For
                 End If

@@ -144,7 +144,7 @@ Partial Public Class mdiCheckstab
             old = System.IO.File.ReadAllText(pPath)
             ' An existing file keeps its content, and the new entry is added after a carriage
             ' return, so each call adds one entry.
-            ris = old & ControlChars.Return & ris
+            ris = old & ControlChars.Cr & ris
         End If
         System.IO.File.WriteAllText(pPath, ris)
         '

@@ -42,7 +42,7 @@ Partial Public Class repCells
         pr_enabled = False
         pr_dbFunctions = New Data.daDAQDBSFunctions
 
-        If makShareFunctions.RabInfo.IsModuleEnabled("magic") Then
+        If RabInfo.IsModuleEnabled("magic") Then
             pr_dbFunctions.AreaEnabled = False
         End If
 

@@ -36,7 +36,7 @@ Public Class rfDeviceGraphicsHistory
         InitializeComponent()
 
         ' Aggiungere le eventuali istruzioni di inizializzazione dopo la chiamata InitializeComponent().
-        Me.pr_deviceGraphic = New DA.Devices.daDeviceGraphic(Me.ugTemperatureData, Me.rtbeStartTime, Me.rleStartTime, Me.rddlNote)
+        Me.pr_deviceGraphic = New daDeviceGraphic(Me.ugTemperatureData, Me.rtbeStartTime, Me.rleStartTime, Me.rddlNote)
 
     End Sub
 

@@ -91,6 +91,79 @@ Partial Public Class RfPanel2
     End Sub
 
     ''' <summary>
+    ''' Handles the device's answer to a window, parameter, history or analysis command. For the
+    ''' window and parameter events pData1 is the window and pData2 the error code (hex, "0000"
+    ''' when done); for the analysis events pData1 is Running or the error and pData2 the values.
+    ''' Like SetResponse it runs on the UI thread.
+    ''' </summary>
+    Private Sub RunEventCommand(ByVal pCommEvent As String, ByVal pData1 As String, ByVal pData2 As String)
+        If Me.rlCommandStatus.InvokeRequired Then
+            Dim d As New RunEventCommandCallback(AddressOf RunEventCommand)
+            Try
+                Me.Invoke(d, New Object() {pCommEvent, pData1, pData2})
+            Catch ex As Exception
+                Try
+                    TeltaVan.Devices.Data.daDAQDBSFunctions.WriteLog("EXCEPTION", "rfPanel2", "INVOKE RunEventCommand " & pCommEvent & ": " & ex.Message)
+                Catch exlog As Exception
+                End Try
+            End Try
+            Return
+        End If
+
+        Dim lError As Integer = 0
+        Try
+            utlCommunication.Touch()
+        Catch
+            Return
+        End Try
+
+        Select Case pCommEvent
+            Case "LOCK WINDOW", "UNLOCK WINDOW", "CLOSE WINDOW", "CHECK WINDOW",
+                 "PARAMETER MCLDURATION", "PARAMETER ISTC 1", "PARAMETER ISTC 2", "PARAMETER PROBECALIBRATIONDURATION", "PARAMETER FLAGS"
+                Try
+                    lError = Convert.ToInt32(pData2, 16)
+                Catch ex As Exception
+                    lError = -1
+                End Try
+                If lError <> 0 Then
+                    rlCommandStatus.Text = pCommEvent & " ERROR " & pData2
+                    daDAQDBSFunctions.WriteLog("ERROR", "rfPanel2", pCommEvent & " window " & pData1 & " error " & pData2)
+                Else
+                    rlCommandStatus.Text = pCommEvent
+                    ' A parameter confirmed by the device is shown again with its new value.
+                    If pCommEvent.StartsWith("PARAMETER") AndAlso Not pr_lockParameters Then
+                        prs_refreshParameters(CStr(pr_daqDevice.GetParameter("DEVICEMODEL", False)))
+                    End If
+                End If
+
+            Case "HISTORY SYNC REQUEST"
+                ' The device asks for the history of a window: it is sent with HISTRY.
+                Try
+                    pr_daqDevice.Write("HISTRY|" & Convert.ToInt32(pData1, 16) & "&" & Convert.ToInt32(pData2, 16))
+                Catch ex As Exception
+                    daDAQDBSFunctions.WriteLog("ERROR", "rfPanel2", pCommEvent & " " & pData1 & " " & pData2 & ": " & ex.Message)
+                End Try
+
+            Case "ANALYSIS STARTED", "ANALYSIS STATUS"
+                If pData1 IsNot Nothing AndAlso pData1.Trim.ToUpper.StartsWith("ERR") Then
+                    rlCommandStatus.Text = pCommEvent & " " & pData1
+                    daDAQDBSFunctions.WriteLog("ERROR", "rfPanel2", pCommEvent & " " & pData1 & " " & pData2)
+                    If pCommEvent = "ANALYSIS STARTED" Then
+                        pr_startAnalysisLocked = False
+                        daqAlertMessage.AlertEnabled = True
+                        daqAlertMessage.YesNo = False
+                        daqAlertMessage.OnlyWait = False
+                        daqAlertMessage.Message = "Attention! The analysis did not start: " & pData1 & " " & pData2
+                        daqAlertMessage.Action = ""
+                        prs_showDialog(daqAlertMessage)
+                    End If
+                Else
+                    rlCommandStatus.Text = pCommEvent
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>
     ''' Queues a received status for the worker thread. pInsert lets the status use the reserved
     ''' slots.
     ''' </summary>

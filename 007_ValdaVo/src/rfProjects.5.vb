@@ -1,4 +1,4 @@
-Imports daDAQ, DA, System.Xml, My.Resources
+Imports daDAQ, DA, System.Xml
 
 Partial Public Class rfProjects
     Inherits Telerik.WinControls.UI.RadForm
@@ -198,7 +198,7 @@ Partial Public Class rfProjects
                         ' Below 20 µS the low-precipitation text is used and the 4h/24h/INF values
                         ' are not read.
                         If Math.Abs(loc_absMeasure) < 20 Then
-                            loc_descr = PP_SystemMathAbsLowPrec
+                            loc_descr = My.Resources.PP_SystemMathAbsLowPrec
                         Else
                             ' Forecast chain: each stage (4h, 24h, INF) is kept only if it is at
                             ' least the previous value and still below the start measure. The
@@ -219,13 +219,13 @@ Partial Public Class rfProjects
                                     If loc_absMeasure <= loc_measureFin And loc_initialMeasure > loc_measureFin Then
                                         loc_descr = loc_descr & "  At INF: " & Format(loc_measureFin, "###0.0") & " µS"
                                     Else
-                                        loc_descr = PP_SystemMathAbsLowInvaFore
+                                        loc_descr = My.Resources.PP_SystemMathAbsLowInvaFore
                                     End If
                                 Else
-                                    loc_descr = PP_SystemMathAbsLowInvaFore
+                                    loc_descr = My.Resources.PP_SystemMathAbsLowInvaFore
                                 End If
                             Else
-                                loc_descr = PP_SystemMathAbsLowInvaFore
+                                loc_descr = My.Resources.PP_SystemMathAbsLowInvaFore
                             End If
                         End If
 

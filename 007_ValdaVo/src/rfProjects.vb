@@ -44,15 +44,15 @@ Partial Public Class rfProjects
     'variabile che memorizza la funzione abbreviata
     Private pr_function As String
     ''' <summary>
-    ''' The event is Private, so only code inside this class can raise or handle it.
+    ''' Raised for each e-mail request; the main window queues and sends it.
     ''' </summary>
-    Private Event OnEmail As OnEmailEventHandler
+    Public Event OnEmail As OnEmailEventHandler
 
     ''' <summary>
     ''' This thread is not the UI thread, so code running on it must not touch the form's controls
     ''' directly. Windows Forms controls may only be used from the thread that created them.
     ''' </summary>
-    Private pr_checkDBThread As Threading.Thread
+    Private pr_checkDBThread As System.Threading.Thread
     'var used for DB serch
     Private pr_searchdata As SearchData
     'var that memorize the aktive project
@@ -76,7 +76,7 @@ Partial Public Class rfProjects
     Private pr_archiveFilename As String
 
     'Threads to archive data and to restore
-    Private pr_archiveAnalysisThread As Threading.Thread
-    Private pr_archiveProjectsThread As Threading.Thread
+    Private pr_archiveAnalysisThread As System.Threading.Thread
+    Private pr_archiveProjectsThread As System.Threading.Thread
 
 End Class

@@ -3,7 +3,7 @@ Imports system.data.sqlclient
 Imports DA.DBDrivers.SqlServer
 Imports DA.Graphics
 Imports DA.Utilities
-Imports DA.DBDrivers
+Imports TeltaVan.DBDrivers
 Imports TeltaVan
 Imports DA.Test
 Imports DA.Devices
@@ -56,14 +56,14 @@ Partial Public Class rfProjects2
                 Dim semailTo As String
                 ' On the first run no value is saved yet, so the value from My.Settings is used
                 ' and then stored for later calls.
-                semailTo = GetSetting("emailto", smSaved)
+                semailTo = RabInfo.GetSetting("emailto", smSaved)
                 If Not smSaved Then
                     Try
                         semailTo = My.Settings.emailTo
                     Catch ex As Exception
                         semailTo = ""
                     End Try
-                    SaveSetting("emailTo", semailTo)
+                    RabInfo.SaveSetting("emailTo", semailTo)
                 End If
                 Try
                     ' A failure to apply the saved recipients is ignored, and the dialog opens
@@ -100,7 +100,7 @@ Partial Public Class rfProjects2
         ' With no address selected, nothing is saved and no e-mail is sent.
         If stoEmail > "" Then
             stoEmail = stoEmail.Substring(1)
-            SaveSetting("emailTo", stoEmail)
+            RabInfo.SaveSetting("emailTo", stoEmail)
             prs_sendEmail(stoEmail, True)
         End If
     End Sub
@@ -124,7 +124,7 @@ Partial Public Class rfProjects2
         If daqAlertMessage.Action = "CSV" Then
             Me.Cursor = Cursors.WaitCursor
             Dim fopath As String
-            fopath = GetExportPath()
+            fopath = RabInfo.GetExportPath()
             ' The export folder is created if it does not exist yet.
             If Not System.IO.Directory.Exists(fopath) Then System.IO.Directory.CreateDirectory(fopath)
             ' One CSV export is made for each analysis id shown in the graphic control.
@@ -297,7 +297,7 @@ Partial Public Class rfProjects2
                                     pr_archiveCount += 1
                                 Next
                             End If
-                            pr_archiveAnalysisThread = New Threading.Thread(AddressOf prs_archiveAnalysisThread)
+                            pr_archiveAnalysisThread = New System.Threading.Thread(AddressOf prs_archiveAnalysisThread)
                             pr_archiveAnalysisThread.Start()
                         End If
                     Catch ex As Exception
@@ -415,7 +415,7 @@ Partial Public Class rfProjects2
                                 End If
                             Next
                             ' The thread starts only when at least one project id was collected.
-                            pr_archiveProjectsThread = New Threading.Thread(AddressOf prs_archiveProjectsThread)
+                            pr_archiveProjectsThread = New System.Threading.Thread(AddressOf prs_archiveProjectsThread)
                             pr_archiveProjectsThread.Start()
                         End If
                     Catch ex As Exception

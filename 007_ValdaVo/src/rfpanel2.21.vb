@@ -254,7 +254,7 @@ Partial Public Class RfPanel2
                         ' sample types.
                         If pr_dbFunc.OpenDB(dataTmp) Then
                             daqPopUpStartAnalysis.ProjectsDT = pr_dbFunc.GetProjectDT("V")
-                            daqPopUpStartAnalysis.AnalysisTypeSampleTypeDT = pr_dbFunc.GetSampleTypeParametersDT()
+                            daqPopUpStartAnalysis.AnalysisTypeSampleTypeDT = pr_dbFunc.GetSampleTypeParametersDT(0)
                             daqPopUpStartAnalysis.SampleTypesDT = pr_dbFunc.GetSampleTypesDT(LicenseModuleFST)
                             pr_dbFunc.CloseDB()
                         Else

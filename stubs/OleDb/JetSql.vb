@@ -1,7 +1,8 @@
 ' Stand-in for the Access (Jet/ACE) engine: the part that reads Jet SQL.
 ' It turns the Jet dialect that daAccessOle and daDAQDBSFunctions issue into the SQL that SQLite
 ' (through Mono.Data.Sqlite) runs: #date# literals, SELECT TOP n, DELETE * / DELETE t.* FROM a
-' join, Now(), double-quoted text and @name parameters. Nothing else is translated.
+' join, Now(), double-quoted text, @name parameters and Access text columns in CREATE/ALTER TABLE.
+' Nothing else is translated.
 Imports System.Globalization
 Imports System.Text
 Imports System.Text.RegularExpressions
@@ -98,6 +99,12 @@ Namespace Global.System.Data.OleDb
           If lTable.Success AndAlso Not Regex.IsMatch(lTable.Groups(1).Value, "^(JOIN|FROM|ON|AND|OR)$", RegexOptions.IgnoreCase) Then lTableName = lTable.Groups(1).Value
           lText2 = "DELETE FROM " & lTableName & " WHERE rowid IN (SELECT " & lAlias & ".rowid FROM " & lFrom & lWhere & ")"
         End If
+      End If
+
+      ' Access compares text without regard to case: text columns made by CREATE/ALTER TABLE
+      ' get SQLite's NOCASE collation.
+      If Regex.IsMatch(lText2, "^\s*(CREATE|ALTER)\s+TABLE\b", RegexOptions.IgnoreCase) Then
+        lText2 = Regex.Replace(lText2, "\b(varchar|char|text|memo|longtext)\b(\s*\(\s*\d+\s*\))?", "$0 COLLATE NOCASE", RegexOptions.IgnoreCase)
       End If
 
       ' Parameter markers, bound by position as OLE DB does.

@@ -11,7 +11,6 @@ Imports Mono.Data.Sqlite
 Namespace Global.System.Data.OleDb
 
   Public Class OleDbConnection
-    Implements IDisposable
 
     Private pr_connectionString As String = ""
     Friend pr_conn As SqliteConnection
@@ -69,10 +68,6 @@ Namespace Global.System.Data.OleDb
       pr_transaction = New OleDbTransaction(Me, pr_conn.BeginTransaction())
       Return pr_transaction
     End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-      Close()
-    End Sub
   End Class
 
   Public Class OleDbTransaction
@@ -126,7 +121,6 @@ Namespace Global.System.Data.OleDb
   End Class
 
   Public Class OleDbCommand
-    Implements IDisposable
 
     Private pr_sql As String
     Private pr_owner As OleDbConnection
@@ -183,9 +177,6 @@ Namespace Global.System.Data.OleDb
       If TypeOf pValue Is Decimal Then Return CDbl(pValue)
       Return pValue
     End Function
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-    End Sub
   End Class
 
   ''' <summary>

@@ -34,6 +34,9 @@ Namespace Telerik.Reporting
             If PlotArea.YAxis.AxisLabel.TextBlock.Text > "" Then axes &= "Y: " & PlotArea.YAxis.AxisLabel.TextBlock.Text & "  "
             If PlotArea.YAxis2.AxisLabel.TextBlock.Text > "" Then axes &= "Y2: " & PlotArea.YAxis2.AxisLabel.TextBlock.Text
             If axes.Trim() > "" Then lines.Add(axes.Trim())
+            For Each z As ChartMarkedZone In PlotArea.MarkedZones
+                If z.Visible AndAlso z.Label.TextBlock.Text > "" Then lines.Add(z.Label.TextBlock.Text)
+            Next
             If Series.Count = 0 Then
                 If PlotArea.EmptySeriesMessage.Visible AndAlso PlotArea.EmptySeriesMessage.TextBlock.Text > "" Then
                     lines.Add(PlotArea.EmptySeriesMessage.TextBlock.Text)
@@ -45,7 +48,9 @@ Namespace Telerik.Reporting
                 lines.Add(s.Name)
                 Dim points As New List(Of String)
                 For Each p As ChartSeriesItem In s.Items
-                    points.Add(p.XValue.ToString("0.###", pCulture) & "; " & p.YValue.ToString("0.###", pCulture))
+                    Dim point As String = p.XValue.ToString("0.###", pCulture) & "; " & p.YValue.ToString("0.###", pCulture)
+                    If p.Label.TextBlock.Text > "" Then point &= " " & p.Label.TextBlock.Text
+                    points.Add(point)
                 Next
                 ' A few points a line, so that long series stay readable.
                 For i As Integer = 0 To points.Count - 1 Step 6

@@ -126,7 +126,10 @@ Namespace Telerik.Reporting.Processing
                 If prf_Accept("*") Then
                     l = prf_Number(l) * prf_Number(prf_Unary())
                 ElseIf prf_Accept("/") Then
-                    l = prf_Number(l) / prf_Number(prf_Unary())
+                    Dim divisor As Double = prf_Number(prf_Unary())
+                    ' A division by zero is an error: the item shows nothing.
+                    If divisor = 0 Then Throw New DivideByZeroException()
+                    l = prf_Number(l) / divisor
                 ElseIf prf_Accept("%") Then
                     l = prf_Number(l) Mod prf_Number(prf_Unary())
                 Else

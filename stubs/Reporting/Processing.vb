@@ -269,7 +269,13 @@ Namespace Telerik.Reporting.Processing
             End If
 
             If pDef.DataSource Is Nothing Then
-                pDef.prs_RaiseNeedDataSource(proc)
+                Try
+                    pDef.prs_RaiseNeedDataSource(proc)
+                Catch ex As Exception
+                    ' As the library does, a failing report shows the error in its place.
+                    pLines.Add(New String() {prf_ErrorText(pDef.Name, ex)})
+                    Return
+                End Try
             End If
             Dim data As Object = If(proc.DataSource, pDef.DataSource)
 
@@ -351,9 +357,15 @@ Namespace Telerik.Reporting.Processing
             section.Report = pProc
             section.Style.prs_CopyFrom(pSection.Style)
 
-            pSection.prs_RaiseItemDataBinding(section)
-            prs_BuildItems(pSection.Items, section, pData, pProc)
-            pSection.prs_RaiseItemDataBound(section)
+            Try
+                pSection.prs_RaiseItemDataBinding(section)
+                prs_BuildItems(pSection.Items, section, pData, pProc)
+                pSection.prs_RaiseItemDataBound(section)
+            Catch ex As Exception
+                ' As the library does, a failing section shows the error in its place.
+                pLines.Add(New String() {prf_ErrorText(pSection.Name, ex)})
+                Return
+            End Try
 
             If Not section.Visible Then Return
             Dim blocks As New List(Of prBlock)
@@ -459,6 +471,10 @@ Namespace Telerik.Reporting.Processing
             Next
             flush()
         End Sub
+
+        Private Shared Function prf_ErrorText(ByVal pName As String, ByVal pError As Exception) As String
+            Return "An error has occurred while processing " & pName & ": " & pError.Message
+        End Function
 
         Private Shared Function prf_FiltersPass(ByVal pFilters As FilterCollection, ByVal pData As IDataObject, ByVal pProc As Report) As Boolean
             For Each f As Filter In pFilters

@@ -245,6 +245,7 @@ Namespace Microsoft.Reporting.WinForms
 
         Public Sub RefreshReport()
             pr_text.Text = System.Text.Encoding.UTF8.GetString(pr_localReport.Render("TEXT"))
+            pr_text.Select(0, 0)
         End Sub
 
         Public ReadOnly Property DisplayedText As String

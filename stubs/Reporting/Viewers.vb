@@ -76,6 +76,7 @@ Namespace Telerik.ReportViewer.WinForms
             End If
             Dim lines As List(Of String()) = ReportRenderer.prf_RenderSource(pr_reportSource)
             pr_text.Text = PlainDocumentWriter.prf_Text(lines)
+            pr_text.Select(0, 0)
         End Sub
 
         Private Sub prs_Export(ByVal pExtension As String)

@@ -53,7 +53,29 @@ Namespace Telerik.WinControls.UI
         Implements ISupportInitialize
         Public Property ThemeName As String = ""
         Public ReadOnly Property RootElement As New RootRadElement()
-        Public Property DisplayStyle As DisplayStyle = DisplayStyle.ImageAndText
+        Private pr_displayStyle As DisplayStyle = DisplayStyle.ImageAndText
+        Private pr_text As String = ""
+
+        ''' <summary>DisplayStyle Image shows the image alone: the text is kept but not drawn.</summary>
+        Public Property DisplayStyle As DisplayStyle
+            Get
+                Return pr_displayStyle
+            End Get
+            Set(value As DisplayStyle)
+                pr_displayStyle = value
+                MyBase.Text = If(value = DisplayStyle.Image, "", pr_text)
+            End Set
+        End Property
+
+        Public Overrides Property Text As String
+            Get
+                Return pr_text
+            End Get
+            Set(value As String)
+                pr_text = If(value, "")
+                MyBase.Text = If(pr_displayStyle = DisplayStyle.Image, "", pr_text)
+            End Set
+        End Property
         Public Property ImageAlignment As ContentAlignment
             Get
                 Return ImageAlign
@@ -65,17 +87,6 @@ Namespace Telerik.WinControls.UI
         Private Sub prs_BeginInit() Implements ISupportInitialize.BeginInit
         End Sub
         Private Sub prs_EndInit() Implements ISupportInitialize.EndInit
-        End Sub
-        Protected Overrides Sub OnPaint(pevent As PaintEventArgs)
-            ' DisplayStyle Image: the button shows its image and no text.
-            If DisplayStyle = DisplayStyle.Image AndAlso Text <> "" Then
-                Dim w_text As String = Text
-                MyBase.Text = ""
-                MyBase.OnPaint(pevent)
-                MyBase.Text = w_text
-            Else
-                MyBase.OnPaint(pevent)
-            End If
         End Sub
     End Class
 

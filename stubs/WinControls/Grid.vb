@@ -82,6 +82,8 @@ Namespace Telerik.WinControls.UI
             End Get
             Set(value As Integer)
                 GridColumn.Width = Math.Max(value, GridColumn.MinimumWidth)
+                ' When the columns fill the grid, their widths share it out.
+                GridColumn.FillWeight = Math.Max(1, Math.Min(value, 10000))
             End Set
         End Property
 
@@ -206,6 +208,7 @@ Namespace Telerik.WinControls.UI
         Friend Sub New(pGrid As DataGridView)
             pr_grid = pGrid
             Columns = New GridViewColumnCollection(pGrid)
+            AddHandler pGrid.ColumnAdded, Sub(s, e) prs_SizeColumn(e.Column)
         End Sub
 
         Public ReadOnly Property Columns As GridViewColumnCollection
@@ -301,13 +304,20 @@ Namespace Telerik.WinControls.UI
             End Get
             Set(value As GridViewAutoSizeColumnsMode)
                 pr_autoSizeColumnsMode = value
-                Select Case value
-                    Case GridViewAutoSizeColumnsMode.Fill : pr_grid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
-                    Case GridViewAutoSizeColumnsMode.HeaderAndCells : pr_grid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells
-                    Case Else : pr_grid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None
-                End Select
+                For Each w_column As DataGridViewColumn In pr_grid.Columns
+                    prs_SizeColumn(w_column)
+                Next
             End Set
         End Property
+
+        ''' <summary>Each column sizes itself the template's way (set per column, which Mono's grid honours).</summary>
+        Private Sub prs_SizeColumn(pColumn As DataGridViewColumn)
+            Select Case pr_autoSizeColumnsMode
+                Case GridViewAutoSizeColumnsMode.Fill : pColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+                Case GridViewAutoSizeColumnsMode.HeaderAndCells : pColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
+                Case Else : pColumn.AutoSizeMode = DataGridViewAutoSizeColumnMode.NotSet
+            End Select
+        End Sub
 
         Private Sub prs_BeginInit() Implements ISupportInitialize.BeginInit
         End Sub

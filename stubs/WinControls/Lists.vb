@@ -200,6 +200,8 @@ Namespace Telerik.WinControls.UI
             Set(value As Object)
                 pr_dataSource = value
                 pr_items.prs_Bind(value, pr_displayMember, pr_valueMember)
+                ' A bound list starts on its first item.
+                If pr_items.Count > 0 Then SelectedIndex = 0
             End Set
         End Property
 

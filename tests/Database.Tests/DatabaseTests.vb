@@ -119,7 +119,7 @@ Public Class DatabaseTests
     Dim lTipId As Integer = pr_db.CreateSampleType(prf_analysis("P1", "T1"), "T1", "SAT")
 
     Assert.True(lProId > 0)
-    Assert.Equal(lProId, pr_db.SaveProject("P1"))
+    Assert.Equal(lProId, pr_db.SaveProject("p1"))
     Assert.Equal(lSprId, pr_db.SaveSubProject(lProId, "S1"))
     Assert.Equal("P1", pr_db.GetProjectDT().Rows.Find(lProId)("Code"))
     Assert.Equal("S1", pr_db.GetSubProjectDT(lProId).Rows.Find(lSprId)("Description"))

@@ -81,6 +81,20 @@ Public Class DAQGraficoTests
     End Sub
 
     <Fact>
+    Public Sub ISTCViewPlotsTheHalvedTitleOnceShown()
+        Using frm As New Form With {.Width = 900, .Height = 500}, g As New ucDAQGrafico
+            g.Dock = DockStyle.Fill
+            frm.Controls.Add(g)
+            frm.Show()
+            g.ISTCDisplay = True
+            Assert.True(g.ISTCDisplay)
+            CType(g.Controls.Find("rcbISTC4", True).Single(), Telerik.WinControls.UI.RadCheckBox).Checked = True
+            g.GraphicAdd(12, "CAMPIONE", "ISTC / 30.0", "ISTC / 15.0", 1, "IST", prf_samples(), 1)
+            Assert.Equal("ISTC / 15.0", g.ugGraphic.Title)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FilteringAveragesACentredWindow()
         Dim dt As New DataTable
         dt.Columns.Add("MCMeasure", GetType(Decimal))

@@ -48,315 +48,329 @@ Partial Public MustInherit Class daDAQRainbowBase
         If pRxMsg Is Nothing Then Return False
         prf_getCommand(pLastTxCommand, vCmd, vProc, vPars)
 
-        ' Downloads come as bytes (or as text when the link reads text) and go to the file.
-        Select Case pRxStatus
-            Case "GCERPD", "GCERTX", "GLIQPD", "GPRYPD"
-                Return prf_parseDownload(pRxStatus, pRxMsg, poutMsgData, poutMoreRxMsgStatus, poutRxError)
-        End Select
+        Try
 
-        vMsg = CStr(pRxMsg)
-        WriteLog("COMM", "ParseRxMsg " & pLastTxCommand & " " & pRxStatus, vMsg)
+            ' Downloads come as bytes (or as text when the link reads text) and go to the file.
+            Select Case pRxStatus
+                Case "GCERPD", "GCERTX", "GLIQPD", "GPRYPD"
+                    Return prf_parseDownload(pRxStatus, pRxMsg, poutMsgData, poutMoreRxMsgStatus, poutRxError)
+            End Select
 
-        Select Case pRxStatus
-            Case "TURNON", "TESTMODE"
-                ' Power-on: a full status frame means the device is up and the chain goes on to
-                ' READST. Anything else (the echo of the turn-on, a short counter frame, a NACK)
-                ' counts down pr_contatore; below 0 GetTxMsg sends the turn-on again.
-                If prf_isStatusFrame(vMsg) AndAlso vMsg.Substring(46, 1) = "A" AndAlso prf_applyREADMS(vMsg, False, vError) Then
-                    pr_contatore = 0
-                    pr_data.SetParameter("PROCEDURESTATUS", "TURNON", False)
-                Else
-                    pr_contatore -= 1
-                End If
-                vStatus = "PWR ON"
-                poutTxCommand = pLastTxCommand
+            vMsg = CStr(pRxMsg)
+            WriteLog("COMM", "ParseRxMsg " & pLastTxCommand & " " & pRxStatus, vMsg)
 
-            Case "READST"
-                Dim vSerial As String = CStr(pr_data.GetParameter("SERIAL", False))
-                If Not prf_applyREADST(vMsg, vError) Then
-                    vStatus = prf_errorStatus(vError)
-                Else
-                    vStatus = prf_chainStatus(vCmd)
-                    If vSerial > "" AndAlso vSerial <> CStr(pr_data.GetParameter("SERIAL", False)) Then
-                        vData = New daDAQCommStatus
-                        vData.SetParameter("DAQCOMMEVENT", "SERIAL CHANGED", False)
-                    End If
-                    prs_chainNext(vCmd, pLastTxCommand, "READST", poutTxCommand)
-                End If
-
-            Case "CKS", "SCA", "TSB", "FLG", "VLX", "MMC", "TMC", "SMD", "PST", "TMP", "C1V", "C2V", "C1B", "C2B", _
-                 "CEL", "CMC", "CST", "CML", "BSV", "SLV", "OFV", "BSB", "SLB", "OFB", "OFA", "MAT", "TAR"
-                ' Setting replies: SETxxx/CALIxx/CHKTAR, two hex fields, A or N, station digit.
-                If Not prf_applySetting(pRxStatus, vMsg, vError) Then
-                    If vError = "" OrElse vError = "NACK" Then
-                        vStatus = "NACK"
-                    Else
-                        poutRxError = vError
-                        Return False
-                    End If
-                ElseIf vCmd = "START" Then
-                    ' The tare check (CHKTAR) ends a probe calibration.
-                    pr_data.SetParameter("PROCEDURESTATUS", "", False)
-                    pr_data.SetParameter("PROCEDURENAME", "", False)
-                    If pr_lastReadmsOk > "" Then prf_applyREADMS(pr_lastReadmsOk, True, vError)
-                    vStatus = "OK"
-                Else
-                    vStatus = prf_chainStatus(vCmd)
-                    prs_chainNext(vCmd, pLastTxCommand, pRxStatus, poutTxCommand)
-                End If
-
-            Case "GETCOL", "SETTIME", "SETDEV", "SETNET", "PADMCL", "PADCEL", "PAIST1", "PAIST2", "PAFLAG", "GETINF"
-                Dim vEvent As String = ""
-                Dim vData1 As String = ""
-                Dim vData2 As String = ""
-                Dim vValid As Boolean
-                Dim vReadms As String = ""
-                prs_parseCOMMAND(vMsg, pRxStatus, vEvent, vData1, vData2, vError, vValid, vReadms)
-                If Not vValid Then
-                    poutRxError = IIf(vError > "", vError, "INVALID")
-                    Return False
-                End If
-                If vCmd = "ON" OrElse vCmd = "CONFIGURATION" Then
-                    prs_applyCommandReply(pRxStatus, vData1, vData2)
-                    vStatus = prf_chainStatus(vCmd)
-                    prs_chainNext(vCmd, pLastTxCommand, pRxStatus, poutTxCommand)
-                Else
-                    If pRxStatus = "GETCOL" Then prs_applyCommandReply(pRxStatus, vData1, vData2)
-                    vData = New daDAQCommStatus
-                    vData.SetParameter("DAQCOMMEVENT", vEvent, False)
-                    vData.SetParameter("DAQCOMMDATA1", vData1, False)
-                    vData.SetParameter("DAQCOMMDATA2", vData2, False)
-                    vStatus = "RUNNING"
-                End If
-
-            Case "HISTRY"
-                If Not prf_parseHistoryReply(vCmd, pLastTxCommand, vMsg, vStatus, poutMoreRxMsgStatus, poutTxCommand, vError) Then
-                    poutRxError = vError
-                    Return False
-                End If
-
-            Case "SYNCROPROJECT", "SYNCENDPROJECTS", "SYNCROSAMPLETYPE", "SYNCENDSAMPLETYPES", "SYNCROSAMPLETYPESET", "SYNCENDSAMPLETYPESSET"
-                ' The device answers each synchronised item; the end tags go out as status reads.
-                If prf_isStatusFrame(vMsg) Then prf_applyREADMS(vMsg, False, vError)
-                If vCmd = "ON" OrElse vCmd = "CONFIGURATION" Then
-                    Select Case pRxStatus
-                        Case "SYNCROPROJECT" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO PROJECTS", False)
-                        Case "SYNCENDPROJECTS" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO END PROJECTS", False)
-                        Case "SYNCROSAMPLETYPE" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO SAMPLETYPES", False)
-                        Case "SYNCENDSAMPLETYPES" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO END SAMPLETYPES", False)
-                        Case "SYNCROSAMPLETYPESET" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO SAMPLETYPES SETTINGS", False)
-                        Case "SYNCENDSAMPLETYPESSET" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO END SAMPLETYPES SETTINGS", False)
-                    End Select
-                    vStatus = "PWR ON SYNCRONIZING"
-                    poutTxCommand = pLastTxCommand
-                Else
-                    ' A SYNCRO command goes on with the next item of the same list.
-                    Select Case pRxStatus
-                        Case "SYNCROPROJECT"
-                            poutTxCommand = "SYNCRO|5&1"
-                            vStatus = "SYNCRONIZING"
-                        Case "SYNCROSAMPLETYPE"
-                            poutTxCommand = "SYNCRO|4&1"
-                            vStatus = "SYNCRONIZING"
-                        Case "SYNCROSAMPLETYPESET"
-                            poutTxCommand = "SYNCRO|11&1"
-                            vStatus = "SYNCRONIZING"
-                        Case Else
-                            vStatus = "OK"
-                    End Select
-                End If
-
-            Case "ONUPGR"
-                ' The lock of window 0 before an upgrade at power-on.
-                pr_data.SetParameter("PROCEDURESTATUS", "START UPGRADE", False)
-                vStatus = "PWR ON"
-                poutTxCommand = pLastTxCommand
-
-            Case "UPGRSW"
-                If vMsg.StartsWith("TRANSFER*") Then
-                    Dim vEnd As Boolean
-                    Dim vValid As Boolean
-                    prs_parseUPGRSWTransfer(vMsg, pRxStatus, "", vError, vValid, vEnd)
-                    If Not vValid Then
-                        poutRxError = vError
-                        Return False
-                    End If
-                    If vEnd Then
-                        ' The device has the whole package and installs it.
-                        pr_data.SetParameter("PROCEDURESTATUS", "", False)
-                        pr_data.SetParameter("UPGRADEPROGRESS", 100, False)
-                        pr_uploadType = ""
-                        vStatus = "UPGRADING"
-                    ElseIf pr_upgradeEnd Then
-                        ' Last block sent: wait for the device's END.
-                        vStatus = "SENDING DEVICE UPGRADE"
-                        poutMoreRxMsgStatus = "UPGRSW"
-                    Else
-                        vStatus = "SENDING DEVICE UPGRADE"
-                        poutTxCommand = "TRANSFER"
-                    End If
-                Else
-                    Dim vDisabled As Boolean
-                    Dim vValid As Boolean
-                    prs_parseUPGRSW(vMsg, pRxStatus, "", vError, vValid, vDisabled)
-                    If Not vValid Then
-                        poutRxError = vError
-                        Return False
-                    End If
-                    If vDisabled OrElse pr_upgradePath = "" Then
-                        pr_data.SetParameter("PROCEDURESTATUS", "", False)
-                        vStatus = "NACK"
-                    Else
-                        pr_uploadType = "upgrade"
-                        pr_upgradeFile = Nothing
-                        pr_upgradeEnd = False
-                        pr_data.SetParameter("PROCEDURESTATUS", "SENDING UPGRADE", False)
-                        pr_data.SetParameter("UPGRADEPROGRESS", 0, False)
-                        vStatus = "SENDING DEVICE UPGRADE"
-                        poutTxCommand = "TRANSFER"
-                    End If
-                End If
-
-            Case "CERPDF", "CERTXT", "LIQPDF", "PRYPDF"
-                If vMsg.StartsWith("TRANSFER*") Then
-                    Dim vEnd As Boolean
-                    Dim vValid As Boolean
-                    prs_parseUploadTransfer(vMsg, pRxStatus, "", vError, vValid, vEnd)
-                    If Not vValid Then
-                        poutRxError = vError
-                        Return False
-                    End If
-                    If vEnd Then
-                        pr_data.SetParameter("PROCEDURESTATUS", "", False)
-                        vStatus = "OK"
-                    ElseIf pr_uploadEnd Then
-                        vStatus = "RUNNING"
-                        poutMoreRxMsgStatus = pRxStatus
-                    Else
-                        vStatus = "RUNNING"
-                        poutTxCommand = "TRANSFER"
-                    End If
-                Else
-                    Dim vDisabled As Boolean
-                    Dim vValid As Boolean
-                    prs_parseUpload(vMsg, pRxStatus, "", vError, vValid, vDisabled)
-                    If Not vValid Then
-                        poutRxError = vError
-                        Return False
-                    End If
-                    If vDisabled Then
-                        pr_data.SetParameter("PROCEDURESTATUS", "", False)
-                        vStatus = "NACK"
-                    Else
-                        pr_data.SetParameter("PROCEDURESTATUS", "UPLOADING", False)
-                        vStatus = "RUNNING"
-                        poutTxCommand = "TRANSFER"
-                    End If
-                End If
-
-            Case "READAN"
-                If Not prf_parseAnalysisReply(vMsg, vStatus, poutMoreRxMsgStatus, vError) Then
-                    If vError = "NACK" Then
-                        vStatus = "NACK"
-                    Else
-                        poutRxError = vError
-                        Return False
-                    End If
-                End If
-
-            Case "MCO", "IST", "MCC", "FST", "SAT", "MCL", "DIT", "CAL", "LAV", "FCO"
-                If vCmd = "SET" OrElse vCmd = "GET" Then
-                    ' SET/GET of the correction factor.
-                    If prf_applySetting(pRxStatus, vMsg, vError) Then
-                        vStatus = "OK"
-                    ElseIf vError = "" OrElse vError = "NACK" Then
-                        vStatus = "NACK"
-                    Else
-                        poutRxError = vError
-                        Return False
-                    End If
-                ElseIf vMsg.StartsWith("PADHIS") Then
-                    ' A history request from the device in place of the status: the procedure
-                    ' goes on with the next read.
-                    prf_executeCheckStabCommand("PADHIS", vMsg, vData)
-                    poutMsgData = vData
-                    poutTxCommand = pLastTxCommand
-                    poutTxWait = 500
-                    Return True
-                Else
-                    If Not prf_parseProcedureReply(pRxStatus, vCmd, pLastTxCommand, vMsg, vStatus, poutTxCommand, poutTxWait, vError) Then
-                        poutRxError = vError
-                        Return False
-                    End If
-                End If
-
-            Case "TURNOF"
-                If prf_applyREADMS(vMsg, False, vError) Then
-                    pr_data.SetParameter("DEVICESTATUS", "OFF", False)
-                    pr_data.SetParameter("PROCEDURESTATUS", "", False)
-                    pr_data.SetParameter("PROCEDURENAME", "", False)
-                    pr_contatore = -1
-                    vStatus = "OK"
-                Else
-                    vStatus = prf_errorStatus(vError)
-                End If
-
-            Case "READMS"
-                ' Status frames, and the frames the device sends in their place (window locks,
-                ' history requests, analysis events).
-                prs_checkCheckStabCommands(vMsg, vCheck)
-                If vCmd = "ON" AndAlso DirectCast(pr_data.GetParameter("DEVICESTATUS", False), String) = "OFF" Then
-                    ' The last read of the power-on chain.
-                    If prf_isStatusFrame(vMsg) Then
-                        prf_applyREADMS(vMsg, True, vError)
-                    ElseIf pr_lastReadmsOk > "" Then
-                        prf_applyREADMS(pr_lastReadmsOk, True, vError)
-                    End If
-                    If vError = "NACK" OrElse vError = "INVALID" Then
-                        vStatus = vError
-                    Else
+            Select Case pRxStatus
+                Case "TURNON", "TESTMODE"
+                    ' Power-on: a full status frame means the device is up and the chain goes on to
+                    ' READST. Anything else (the echo of the turn-on, a short counter frame, a NACK)
+                    ' counts down pr_contatore; below 0 GetTxMsg sends the turn-on again.
+                    If prf_isStatusFrame(vMsg) AndAlso vMsg.Substring(46, 1) = "A" AndAlso prf_applyREADMS(vMsg, False, vError) Then
                         pr_contatore = 0
-                        pr_data.SetParameter("PROCEDURESTATUS", "", False)
-                        vStatus = "OK"
+                        pr_data.SetParameter("PROCEDURESTATUS", "TURNON", False)
+                    Else
+                        pr_contatore -= 1
                     End If
-                ElseIf vCheck > "" Then
-                    prf_executeCheckStabCommand(vCheck, vMsg, vData)
-                    poutMsgData = vData
-                    Return True
-                Else
-                    If vCmd = "STOP" AndAlso prf_isStatusFrame(vMsg) AndAlso vMsg.Substring(46, 1) = "A" Then
-                        ' The analysis is stopped: the device goes back to its own status.
+                    vStatus = "PWR ON"
+                    poutTxCommand = pLastTxCommand
+
+                Case "READST"
+                    Dim vSerial As String = CStr(pr_data.GetParameter("SERIAL", False))
+                    If Not prf_applyREADST(vMsg, vError) Then
+                        vStatus = prf_errorStatus(vError)
+                    Else
+                        vStatus = prf_chainStatus(vCmd)
+                        If vSerial > "" AndAlso vSerial <> CStr(pr_data.GetParameter("SERIAL", False)) Then
+                            vData = New daDAQCommStatus
+                            vData.SetParameter("DAQCOMMEVENT", "SERIAL CHANGED", False)
+                        End If
+                        prs_chainNext(vCmd, pLastTxCommand, "READST", poutTxCommand)
+                    End If
+
+                Case "CKS", "SCA", "TSB", "FLG", "VLX", "MMC", "TMC", "SMD", "PST", "TMP", "C1V", "C2V", "C1B", "C2B", _
+                     "CEL", "CMC", "CST", "CML", "BSV", "SLV", "OFV", "BSB", "SLB", "OFB", "OFA", "MAT", "TAR"
+                    ' Setting replies: SETxxx/CALIxx/CHKTAR, two hex fields, A or N, station digit.
+                    If Not prf_applySetting(pRxStatus, vMsg, vError) Then
+                        If vError = "" OrElse vError = "NACK" Then
+                            vStatus = "NACK"
+                        Else
+                            poutRxError = vError
+                            Return False
+                        End If
+                    ElseIf vCmd = "START" Then
+                        ' The tare check (CHKTAR) ends a probe calibration.
                         pr_data.SetParameter("PROCEDURESTATUS", "", False)
                         pr_data.SetParameter("PROCEDURENAME", "", False)
+                        If pr_lastReadmsOk > "" Then prf_applyREADMS(pr_lastReadmsOk, True, vError)
+                        vStatus = "OK"
+                    Else
+                        vStatus = prf_chainStatus(vCmd)
+                        prs_chainNext(vCmd, pLastTxCommand, pRxStatus, poutTxCommand)
                     End If
-                    If prf_applyREADMS(vMsg, True, vError) Then
-                        If vError = "NODOS" Then vStatus = "NODOS" Else vStatus = "OK"
-                        Select Case vCmd
-                            Case "CONFIGURATION"
-                                pr_data.SetParameter("PROCEDURESTATUS", "", False)
-                            Case "OFF"
-                                ' The stop of any analysis comes first, then the turn-off.
-                                If pr_data.GetParameter("PROCEDURESTATUS", False) <> "TURNOF" Then
-                                    pr_data.SetParameter("PROCEDURESTATUS", "TURNOF", False)
-                                    poutTxCommand = pLastTxCommand
-                                End If
-                            Case "RESET"
-                                vStatus = "DEVICE RESET"
+
+                Case "GETCOL", "SETTIME", "SETDEV", "SETNET", "PADMCL", "PADCEL", "PAIST1", "PAIST2", "PAFLAG", "GETINF"
+                    Dim vEvent As String = ""
+                    Dim vData1 As String = ""
+                    Dim vData2 As String = ""
+                    Dim vValid As Boolean
+                    Dim vReadms As String = ""
+                    prs_parseCOMMAND(vMsg, pRxStatus, vEvent, vData1, vData2, vError, vValid, vReadms)
+                    If Not vValid Then
+                        poutRxError = IIf(vError > "", vError, "INVALID")
+                        Return False
+                    End If
+                    If vCmd = "ON" OrElse vCmd = "CONFIGURATION" Then
+                        prs_applyCommandReply(pRxStatus, vData1, vData2)
+                        vStatus = prf_chainStatus(vCmd)
+                        prs_chainNext(vCmd, pLastTxCommand, pRxStatus, poutTxCommand)
+                    Else
+                        If pRxStatus = "GETCOL" Then prs_applyCommandReply(pRxStatus, vData1, vData2)
+                        vData = New daDAQCommStatus
+                        vData.SetParameter("DAQCOMMEVENT", vEvent, False)
+                        vData.SetParameter("DAQCOMMDATA1", vData1, False)
+                        vData.SetParameter("DAQCOMMDATA2", vData2, False)
+                        vStatus = "RUNNING"
+                    End If
+
+                Case "HISTRY"
+                    If Not prf_parseHistoryReply(vCmd, pLastTxCommand, vMsg, vStatus, poutMoreRxMsgStatus, poutTxCommand, vError) Then
+                        poutRxError = vError
+                        Return False
+                    End If
+
+                Case "SYNCROPROJECT", "SYNCENDPROJECTS", "SYNCROSAMPLETYPE", "SYNCENDSAMPLETYPES", "SYNCROSAMPLETYPESET", "SYNCENDSAMPLETYPESSET"
+                    ' The device answers each synchronised item; the end tags go out as status reads.
+                    If prf_isStatusFrame(vMsg) Then prf_applyREADMS(vMsg, False, vError)
+                    If vCmd = "ON" OrElse vCmd = "CONFIGURATION" Then
+                        Select Case pRxStatus
+                            Case "SYNCROPROJECT" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO PROJECTS", False)
+                            Case "SYNCENDPROJECTS" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO END PROJECTS", False)
+                            Case "SYNCROSAMPLETYPE" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO SAMPLETYPES", False)
+                            Case "SYNCENDSAMPLETYPES" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO END SAMPLETYPES", False)
+                            Case "SYNCROSAMPLETYPESET" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO SAMPLETYPES SETTINGS", False)
+                            Case "SYNCENDSAMPLETYPESSET" : pr_data.SetParameter("PROCEDURESTATUS", "SYNCRO END SAMPLETYPES SETTINGS", False)
                         End Select
+                        vStatus = "PWR ON SYNCRONIZING"
+                        poutTxCommand = pLastTxCommand
+                    Else
+                        ' A SYNCRO command goes on with the next item of the same list.
+                        Select Case pRxStatus
+                            Case "SYNCROPROJECT"
+                                poutTxCommand = "SYNCRO|5&1"
+                                vStatus = "SYNCRONIZING"
+                            Case "SYNCROSAMPLETYPE"
+                                poutTxCommand = "SYNCRO|4&1"
+                                vStatus = "SYNCRONIZING"
+                            Case "SYNCROSAMPLETYPESET"
+                                poutTxCommand = "SYNCRO|11&1"
+                                vStatus = "SYNCRONIZING"
+                            Case Else
+                                vStatus = "OK"
+                        End Select
+                    End If
+
+                Case "ONUPGR"
+                    ' The lock of window 0 before an upgrade at power-on.
+                    pr_data.SetParameter("PROCEDURESTATUS", "START UPGRADE", False)
+                    vStatus = "PWR ON"
+                    poutTxCommand = pLastTxCommand
+
+                Case "UPGRSW"
+                    If vMsg.StartsWith("TRANSFER*") Then
+                        Dim vEnd As Boolean
+                        Dim vValid As Boolean
+                        prs_parseUPGRSWTransfer(vMsg, pRxStatus, "", vError, vValid, vEnd)
+                        If Not vValid Then
+                            poutRxError = vError
+                            Return False
+                        End If
+                        If vEnd Then
+                            ' The device has the whole package and installs it.
+                            pr_data.SetParameter("PROCEDURESTATUS", "", False)
+                            pr_data.SetParameter("UPGRADEPROGRESS", 100, False)
+                            pr_uploadType = ""
+                            vStatus = "UPGRADING"
+                        ElseIf pr_upgradeEnd Then
+                            ' Last block sent: wait for the device's END.
+                            vStatus = "SENDING DEVICE UPGRADE"
+                            poutMoreRxMsgStatus = "UPGRSW"
+                        Else
+                            vStatus = "SENDING DEVICE UPGRADE"
+                            poutTxCommand = "TRANSFER"
+                        End If
+                    Else
+                        Dim vDisabled As Boolean
+                        Dim vValid As Boolean
+                        prs_parseUPGRSW(vMsg, pRxStatus, "", vError, vValid, vDisabled)
+                        If Not vValid Then
+                            poutRxError = vError
+                            Return False
+                        End If
+                        If vDisabled OrElse pr_upgradePath = "" Then
+                            pr_data.SetParameter("PROCEDURESTATUS", "", False)
+                            vStatus = "NACK"
+                        Else
+                            pr_uploadType = "upgrade"
+                            pr_upgradeFile = Nothing
+                            pr_upgradeEnd = False
+                            pr_data.SetParameter("PROCEDURESTATUS", "SENDING UPGRADE", False)
+                            pr_data.SetParameter("UPGRADEPROGRESS", 0, False)
+                            vStatus = "SENDING DEVICE UPGRADE"
+                            poutTxCommand = "TRANSFER"
+                        End If
+                    End If
+
+                Case "CERPDF", "CERTXT", "LIQPDF", "PRYPDF"
+                    If vMsg.StartsWith("TRANSFER*") Then
+                        Dim vEnd As Boolean
+                        Dim vValid As Boolean
+                        prs_parseUploadTransfer(vMsg, pRxStatus, "", vError, vValid, vEnd)
+                        If Not vValid Then
+                            poutRxError = vError
+                            Return False
+                        End If
+                        If vEnd Then
+                            pr_data.SetParameter("PROCEDURESTATUS", "", False)
+                            vStatus = "OK"
+                        ElseIf pr_uploadEnd Then
+                            vStatus = "RUNNING"
+                            poutMoreRxMsgStatus = pRxStatus
+                        Else
+                            vStatus = "RUNNING"
+                            poutTxCommand = "TRANSFER"
+                        End If
+                    Else
+                        Dim vDisabled As Boolean
+                        Dim vValid As Boolean
+                        prs_parseUpload(vMsg, pRxStatus, "", vError, vValid, vDisabled)
+                        If Not vValid Then
+                            poutRxError = vError
+                            Return False
+                        End If
+                        If vDisabled Then
+                            pr_data.SetParameter("PROCEDURESTATUS", "", False)
+                            vStatus = "NACK"
+                        Else
+                            pr_data.SetParameter("PROCEDURESTATUS", "UPLOADING", False)
+                            vStatus = "RUNNING"
+                            poutTxCommand = "TRANSFER"
+                        End If
+                    End If
+
+                Case "READAN"
+                    If Not prf_parseAnalysisReply(vMsg, vStatus, poutMoreRxMsgStatus, vError) Then
+                        If vError = "NACK" Then
+                            vStatus = "NACK"
+                        Else
+                            poutRxError = vError
+                            Return False
+                        End If
+                    End If
+
+                Case "MCO", "IST", "MCC", "FST", "SAT", "MCL", "DIT", "CAL", "LAV", "FCO"
+                    If vCmd = "SET" OrElse vCmd = "GET" Then
+                        ' SET/GET of the correction factor.
+                        If prf_applySetting(pRxStatus, vMsg, vError) Then
+                            vStatus = "OK"
+                        ElseIf vError = "" OrElse vError = "NACK" Then
+                            vStatus = "NACK"
+                        Else
+                            poutRxError = vError
+                            Return False
+                        End If
+                    ElseIf vMsg.StartsWith("PADHIS") Then
+                        ' A history request from the device in place of the status: the procedure
+                        ' goes on with the next read.
+                        prf_executeCheckStabCommand("PADHIS", vMsg, vData)
+                        poutMsgData = vData
+                        poutTxCommand = pLastTxCommand
+                        poutTxWait = 500
+                        Return True
+                    Else
+                        If Not prf_parseProcedureReply(pRxStatus, vCmd, pLastTxCommand, vMsg, vStatus, poutTxCommand, poutTxWait, vError) Then
+                            poutRxError = vError
+                            Return False
+                        End If
+                    End If
+
+                Case "TURNOF"
+                    If prf_applyREADMS(vMsg, False, vError) Then
+                        pr_data.SetParameter("DEVICESTATUS", "OFF", False)
+                        pr_data.SetParameter("PROCEDURESTATUS", "", False)
+                        pr_data.SetParameter("PROCEDURENAME", "", False)
+                        pr_contatore = -1
+                        vStatus = "OK"
                     Else
                         vStatus = prf_errorStatus(vError)
                     End If
-                End If
 
-            Case Else
-                poutRxError = "SYNC ERROR"
-                Return False
-        End Select
+                Case "READMS"
+                    ' Status frames, and the frames the device sends in their place (window locks,
+                    ' history requests, analysis events).
+                    prs_checkCheckStabCommands(vMsg, vCheck)
+                    If vCmd = "ON" AndAlso DirectCast(pr_data.GetParameter("DEVICESTATUS", False), String) = "OFF" Then
+                        ' The last read of the power-on chain.
+                        If prf_isStatusFrame(vMsg) Then
+                            prf_applyREADMS(vMsg, True, vError)
+                        ElseIf pr_lastReadmsOk > "" Then
+                            prf_applyREADMS(pr_lastReadmsOk, True, vError)
+                        End If
+                        If vError = "NACK" OrElse vError = "INVALID" Then
+                            vStatus = vError
+                        Else
+                            pr_contatore = 0
+                            pr_data.SetParameter("PROCEDURESTATUS", "", False)
+                            vStatus = "OK"
+                        End If
+                    ElseIf vCheck > "" Then
+                        prf_executeCheckStabCommand(vCheck, vMsg, vData)
+                        poutMsgData = vData
+                        Return True
+                    Else
+                        If vCmd = "STOP" AndAlso prf_isStatusFrame(vMsg) AndAlso vMsg.Substring(46, 1) = "A" Then
+                            ' The analysis is stopped: the device goes back to its own status.
+                            pr_data.SetParameter("PROCEDURESTATUS", "", False)
+                            pr_data.SetParameter("PROCEDURENAME", "", False)
+                        End If
+                        If prf_applyREADMS(vMsg, True, vError) Then
+                            If vError = "NODOS" Then vStatus = "NODOS" Else vStatus = "OK"
+                            Select Case vCmd
+                                Case "CONFIGURATION"
+                                    pr_data.SetParameter("PROCEDURESTATUS", "", False)
+                                Case "OFF"
+                                    ' The stop of any analysis comes first, then the turn-off.
+                                    If pr_data.GetParameter("PROCEDURESTATUS", False) <> "TURNOF" Then
+                                        pr_data.SetParameter("PROCEDURESTATUS", "TURNOF", False)
+                                        poutTxCommand = pLastTxCommand
+                                    End If
+                                Case "RESET"
+                                    vStatus = "DEVICE RESET"
+                                Case "MCLRES", "DITRES"
+                                    ' A resumed MCL or DIT goes on with its dosing reads.
+                                    vStatus = "RUNNING"
+                                    poutTxCommand = "START&" & CStr(pr_data.GetParameter("PROCEDURENAME", False))
+                                    poutTxWait = 1000
+                            End Select
+                        Else
+                            vStatus = prf_errorStatus(vError)
+                        End If
+                    End If
 
-        If vData Is Nothing Then vData = New daDAQCommStatus
-        vData.SetParameter("DAQCOMMSTATUS", vStatus, False)
-        poutMsgData = vData
-        Return True
+                Case Else
+                    poutRxError = "SYNC ERROR"
+                    Return False
+            End Select
+
+            If vData Is Nothing Then vData = New daDAQCommStatus
+            vData.SetParameter("DAQCOMMSTATUS", vStatus, False)
+            poutMsgData = vData
+            Return True
+
+        Catch ex As Exception
+            ' A frame the parsers cannot take is answered as an error, so the link sends again.
+            poutRxError = "ParseRxMsg::: Catched Error :::" & ex.Message
+            WriteLog("EXCEPTION", "ParseRxMsg " & pLastTxCommand & " " & pRxStatus, ex.Message)
+            Return False
+        End Try
 
     End Function
 
@@ -549,12 +563,9 @@ Partial Public MustInherit Class daDAQRainbowBase
             End If
         Next
         For i As Integer = 0 To vNames.Length - 1
-            If vNames(i) = "SAMPLECALBEFORE" OrElse vNames(i) = "SAMPLECALAFTER" Then
-                ' The tare values belong to the analysis record.
-                If pr_data.IsParameter(vNames(i)) Then pr_data.SetParameter(vNames(i), vValues(i), False)
-            Else
-                pr_data.SetParameter(vNames(i), vValues(i), False)
-            End If
+            ' Values the device data has no place for (the cell's month and year) are read and
+            ' dropped.
+            If pr_data.IsParameter(vNames(i)) Then pr_data.SetParameter(vNames(i), vValues(i), False)
         Next
         Return True
     End Function
@@ -613,7 +624,10 @@ Partial Public MustInherit Class daDAQRainbowBase
 
         If pMsg.StartsWith("HISTRY") OrElse pMsg.StartsWith("HISDIS") Then
             prs_parseHISTORY(pMsg, "HISTRY", vEvent, vData1, vData2, poutError, vValid, vFlag)
-            If Not vValid Then Return False
+            If Not vValid Then
+                If poutError = "" Then poutError = "INVALID"
+                Return False
+            End If
             pr_histryWindow = Convert.ToInt32(vData1, 16)
             If vFlag Then
                 vEnd = True
@@ -642,7 +656,10 @@ Partial Public MustInherit Class daDAQRainbowBase
                         poutError = "INVALID"
                     End If
             End Select
-            If Not vValid Then Return False
+            If Not vValid Then
+                If poutError = "" Then poutError = "INVALID"
+                Return False
+            End If
             If Not vEnd Then
                 poutMoreRxMsgStatus = "HISTRY"
                 Return True
@@ -772,19 +789,22 @@ Partial Public MustInherit Class daDAQRainbowBase
             Return True
         End If
 
-        If pCmd = "ACCEPT" Then
+        If pCmd = "ACCEPT" OrElse pCmd = "REFUSE" Then
+            ' The operator answered a confirmation; the procedure goes on with its own reads.
             vNext = "START&" & pTag
-            If vMCL Then
-                pr_data.SetParameter("PROCEDURESTATUS", "MCL" & pTag, False)
-            Else
-                pr_data.SetParameter("PROCEDURESTATUS", "MCO" & pTag, False)
+            If pCmd = "ACCEPT" AndAlso vPRC = pTag & "CONFIRM" Then
+                If vMCL Then
+                    pr_data.SetParameter("PROCEDURESTATUS", "MCL" & pTag, False)
+                Else
+                    pr_data.SetParameter("PROCEDURESTATUS", "MCO" & pTag, False)
+                End If
             End If
             pr_data.SetParameter("DEVICESTATUS", "WORKING", False)
         ElseIf pCmd = "STOP" Then
             prs_endProcedure(pMsg)
             poutStatus = "OK"
             Return True
-        ElseIf vPRC = "" OrElse CStr(pr_data.GetParameter("PROCEDURENAME", False)) <> IIf(pTag = "CAL", "CAL", pTag) Then
+        ElseIf vPRC = "" OrElse CStr(pr_data.GetParameter("PROCEDURENAME", False)) <> pTag Then
             ' First reply: the procedure starts here.
             pr_data.SetParameter("PROCEDURENAME", pTag, False)
             pr_data.SetParameter("ANALYSISTYPE", pTag, False)
