@@ -193,7 +193,7 @@ Public Class RabInfo
     End Function
 
     Public Shared Function GetExportPath() As String
-        Return Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, "ValdaVo", "Export")
+        Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory), "ValdaVo", "Export")
     End Function
 
     Public Shared Function GetModulePath(ByVal pModule As String, ByVal pCreate As Boolean) As String

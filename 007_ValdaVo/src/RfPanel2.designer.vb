@@ -154,7 +154,6 @@ Partial Class RfPanel2
         Me.daqPopUpValue = New DA.Devices.Controls.ucValue()
         Me.rlDeviceColor = New Telerik.WinControls.UI.RadLabel()
         Me.rcbStabilabSimulation = New Telerik.WinControls.UI.RadCheckBox()
-        Me.rlStabilab = New Telerik.WinControls.UI.RadLabel()
         Me.rpPanels.SuspendLayout()
         Me.rpSample.SuspendLayout()
         Me.rpBath.SuspendLayout()
@@ -788,7 +787,6 @@ Partial Class RfPanel2
         Me.rpSample.Controls.Add(Me.rlSampleConductivityL2)
         Me.rpSample.Controls.Add(Me.rlSampleTemperatureL)
         Me.rpSample.Controls.Add(Me.rlSampleTemperature)
-        Me.rpSample.Controls.Add(Me.rlStabilab)
         Me.rpSample.Controls.Add(Me.rcbISTCDissolution)
         Me.rpSample.Location = New System.Drawing.Point(5, 120)
         Me.rpSample.Name = "rpSample"
@@ -1160,13 +1158,6 @@ Partial Class RfPanel2
         Me.rcbStabilabSimulation.Name = "rcbStabilabSimulation"
         Me.rcbStabilabSimulation.Size = New System.Drawing.Size(150, 18)
         Me.rcbStabilabSimulation.Text = "Simulation"
-        '
-        'rlStabilab
-        '
-        Me.rlStabilab.Location = New System.Drawing.Point(5, 78)
-        Me.rlStabilab.Name = "rlStabilab"
-        Me.rlStabilab.Size = New System.Drawing.Size(85, 16)
-        Me.rlStabilab.Text = ""
         '
         'ttMain
         '

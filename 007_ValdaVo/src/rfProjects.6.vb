@@ -251,7 +251,7 @@ Partial Public Class rfProjects
     Dim vValue As Decimal
     Dim vException As Exception
 
-    vSamplesDT = pr_dbFunctions.NewAnalysisSampleDT()
+    Return Global.DA.Devices.Controls.daDAQExtrapolation.Extrapolation(pr_dbFunctions, pSamplesDT, pLastTime, pr_function)
     ReDim vRows(7)
     vSamples = New TeltaVan.Maths.daSamples()
 

@@ -480,7 +480,7 @@ Namespace Controllers
                             laddress(2) = 255
                             laddress(3) = 255
 
-                            pr_service = New IPEndPoint(New System.Net.IPAddress(laddress), pr_port)
+                            pr_service = New IPEndPoint(System.Net.IPAddress.Parse(If(Environment.GetEnvironmentVariable("BROADCAST_ADDRESS"), "255.255.255.255")), pr_port)
 
                             pr_socket = New Socket(AddressFamily.InterNetwork, SocketType.Dgram, pr_protocol)
                             pr_socket.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Broadcast, True)
@@ -621,7 +621,7 @@ Namespace Controllers
                             laddress(2) = 255
                             laddress(3) = 255
 
-                            pr_service = New IPEndPoint(New System.Net.IPAddress(laddress), pr_port)
+                            pr_service = New IPEndPoint(System.Net.IPAddress.Parse(If(Environment.GetEnvironmentVariable("BROADCAST_ADDRESS"), "255.255.255.255")), pr_port)
 
                             pr_socket = New Socket(AddressFamily.InterNetwork, SocketType.Dgram, pr_protocol)
                             pr_socket.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.Broadcast, True)
