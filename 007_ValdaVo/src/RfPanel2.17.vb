@@ -415,7 +415,7 @@ Partial Public Class RfPanel2
 
 #Region "Graphic"
 
-    Private Sub daqPopUpSetGraphic_OnCancel(ByVal pNew As Boolean)
+    Private Sub daqPopUpSetGraphic_OnCancel(ByVal pNew As Boolean) Handles daqPopUpSetGraphic.OnCancel
         ' The start dialog is restored only if it was showing when the graph dialog opened.
         If pr_startVisible Then
             daqPopUpStartAnalysis.Visible = True

@@ -99,6 +99,7 @@ Partial Public Class mdiCheckstab
             Me.prs_saveDeviceIconPositions()
             Me.pr_closing = True
             Me.timMain.Stop()
+            Temp70Service.StopService()
         End If
     End Sub
     Private Sub prs_saveDeviceIconPositions()
@@ -388,6 +389,8 @@ Partial Public Class mdiCheckstab
             ' inserisce la gestione della temperatura
             '
             Me.prs_addTermometer()
+            ' The shared-thermometer host opens only when its licence check lets it.
+            Temp70Service.StartService(Application.StartupPath)
             If Me.prf_isTestEnabled() Then Me.prs_addTestButton()
 
 

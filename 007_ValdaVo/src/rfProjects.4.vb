@@ -80,7 +80,7 @@ Partial Public Class rfProjects
 #End Region
 
 #Region "uc Set Graphic"
-    Private Sub daqPopUpSetGraphic_OnCancel()
+    Private Sub daqPopUpSetGraphic_OnCancel() Handles daqPopUpSetGraphic.OnCancel
 
         Me.prs_hideDialog(daqPopUpSetGraphic)
 

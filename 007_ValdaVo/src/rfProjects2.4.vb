@@ -373,7 +373,7 @@ Partial Public Class rfProjects2
 
     End Sub
 
-    Private Sub daqPopUpSetGraphic_OnCancel()
+    Private Sub daqPopUpSetGraphic_OnCancel() Handles daqPopUpSetGraphic.OnCancel
         prs_hideDialog(Me.daqPopUpSetGraphic)
 
     End Sub
