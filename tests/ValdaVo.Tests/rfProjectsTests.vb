@@ -1,0 +1,58 @@
+Imports Mono.Data.Sqlite
+Imports Xunit
+
+''' <summary>
+''' The program's database for the tests of the projects window, the reports and the e-mail
+''' settings: a new file built from the shipped schema, which GetDBPath finds through dbpath.txt
+''' as the program does. Tests using it run one at a time.
+''' </summary>
+<CollectionDefinition("ValdaVo database", DisableParallelization:=True)>
+Public Class ValdaVoDatabaseCollection
+End Class
+
+Friend Module TestDatabase
+
+    Friend Function CreateDatabase() As String
+        Dim lPath As String = IO.Path.Combine(IO.Path.GetTempPath(), "valdavo-tests-" & Guid.NewGuid().ToString("N") & ".mdb")
+        Using conn As New SqliteConnection("Data Source=" & lPath)
+            conn.Open()
+            Using cmd As New SqliteCommand(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "daq.sql")), conn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim lInfo As String = IO.Path.GetDirectoryName(Application.CommonAppDataPath)
+        IO.Directory.CreateDirectory(lInfo)
+        IO.File.WriteAllText(IO.Path.Combine(lInfo, "dbpath.txt"), lPath)
+        Return lPath
+    End Function
+
+    ''' <summary>One saved MCL analysis of project pProject, with its sample type; returns its id.</summary>
+    Friend Function AddAnalysis(ByVal pDB As String, ByVal pProject As String, ByVal pDescription As String, ByVal pType As String, ByVal pStart As Decimal, ByVal pPrecipitation As Decimal) As Integer
+        Using conn As New SqliteConnection("Data Source=" & pDB)
+            conn.Open()
+            Dim lProId, lTipId As Long
+            Using cmd As New SqliteCommand("INSERT INTO progetto (pro_codice, pro_descrizione, pro_tempoInserimento, pro_nascosto) VALUES (@c, @c, @t, 0); SELECT last_insert_rowid();", conn)
+                cmd.Parameters.AddWithValue("@c", pProject)
+                cmd.Parameters.AddWithValue("@t", "2024-03-01 09:00:00")
+                lProId = CLng(cmd.ExecuteScalar())
+            End Using
+            Using cmd As New SqliteCommand("SELECT min(tip_id) FROM tipologiaCampione", conn)
+                lTipId = CLng(cmd.ExecuteScalar())
+            End Using
+            Using cmd As New SqliteCommand("INSERT INTO analisi (pro_id, tip_id, ana_codiceCampione, ana_descrizione, ana_tipo, ana_tempoInizio, ana_tempoFine, ana_tempoInserimento, ana_conduttivitaInizio, ana_conduttivitaFine, ana_abbattimentoFinale, ana_frequenza, ana_nascosta) VALUES (@p, @t, @c, @d, @y, @s, @e, @e, @m, @f, @a, 30, 0); SELECT last_insert_rowid();", conn)
+                cmd.Parameters.AddWithValue("@p", lProId)
+                cmd.Parameters.AddWithValue("@t", lTipId)
+                cmd.Parameters.AddWithValue("@c", "S1")
+                cmd.Parameters.AddWithValue("@d", pDescription)
+                cmd.Parameters.AddWithValue("@y", pType)
+                cmd.Parameters.AddWithValue("@s", "2024-03-01 10:00:00")
+                cmd.Parameters.AddWithValue("@e", "2024-03-01 10:30:00")
+                cmd.Parameters.AddWithValue("@m", pStart)
+                cmd.Parameters.AddWithValue("@f", pStart - pPrecipitation)
+                cmd.Parameters.AddWithValue("@a", pPrecipitation)
+                Return CInt(cmd.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+End Module
