@@ -110,7 +110,8 @@ Public Class daInstrumentServer
     Private pr_serialPath As String
     Private pr_listener As TcpListener
     Private pr_udp As UdpClient
-    Private pr_serial As IO.Ports.SerialPort
+    Private pr_serial As FileStream
+    Private pr_serialOut As FileStream
     Private pr_running As Boolean
     Private pr_threads As New List(Of Thread)
 
@@ -144,11 +145,13 @@ Public Class daInstrumentServer
             Console.WriteLine("instrument: LAN search UDP {0}:{1}, MAC {2}", pr_address, pr_udpPort, pr_device.Mac)
         End If
         If pr_serialPath > "" Then
-            pr_serial = New IO.Ports.SerialPort(pr_serialPath, 9600, IO.Ports.Parity.None, 8, IO.Ports.StopBits.One)
-            pr_serial.ReadTimeout = 300
-            pr_serial.Open()
+            ' The instrument's end of the pty pair is read as a file: Mono's SerialPort asks a
+            ' pseudo-terminal for its modem lines, which Linux refuses (ENOTTY). socat sets the
+            ' line raw; speed and framing are the program end's (9600 8N1).
+            pr_serial = New FileStream(pr_serialPath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+            pr_serialOut = New FileStream(pr_serialPath, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
             prs_thread(AddressOf prs_serialLoop)
-            Console.WriteLine("instrument: serial {0} 9600 8N1", pr_serialPath)
+            Console.WriteLine("instrument: serial {0}", pr_serialPath)
         End If
     End Sub
 
@@ -164,6 +167,7 @@ Public Class daInstrumentServer
         End Try
         Try
             If pr_serial IsNot Nothing Then pr_serial.Close()
+            If pr_serialOut IsNot Nothing Then pr_serialOut.Close()
         Catch ex As Exception
         End Try
     End Sub
@@ -211,16 +215,25 @@ Public Class daInstrumentServer
     End Sub
 
     Private Sub prs_serialLoop()
-        Dim vSession As New daInstrumentSession(pr_device, Sub(b) pr_serial.Write(b, 0, b.Length))
+        Dim vSession As New daInstrumentSession(pr_device, Sub(b)
+                                                              pr_serialOut.Write(b, 0, b.Length)
+                                                              pr_serialOut.Flush()
+                                                          End Sub)
         Dim vBuffer(4095) As Byte
+        Dim vRead As Task(Of Integer) = Nothing
         While pr_running
             Try
-                Dim vCount As Integer = pr_serial.Read(vBuffer, 0, vBuffer.Length)
-                If vCount > 0 Then vSession.Feed(vBuffer, vCount)
-            Catch ex As TimeoutException
-                vSession.Idle()
+                If vRead Is Nothing Then vRead = pr_serial.ReadAsync(vBuffer, 0, vBuffer.Length)
+                If vRead.Wait(300) Then
+                    Dim vCount As Integer = vRead.Result
+                    vRead = Nothing
+                    If vCount > 0 Then vSession.Feed(vBuffer, vCount) Else Thread.Sleep(100)
+                Else
+                    vSession.Idle()
+                End If
             Catch ex As Exception
                 If pr_running Then Console.WriteLine("instrument: serial: {0}", ex.Message)
+                vRead = Nothing
                 Thread.Sleep(300)
             End Try
         End While

@@ -290,8 +290,12 @@ Namespace Telerik.WinControls.UI
         End Property
     End Class
 
+    ''' <summary>An item of a command bar strip: it shows its image only unless DrawText is set.</summary>
     Public Class RadCommandBarBaseItem
         Inherits RadItem
+        Public Sub New()
+            DrawText = False
+        End Sub
         Public Property VisibleInOverflowMenu As Boolean = True
     End Class
 

@@ -53,7 +53,7 @@ Public Class InstrumentTests
             Assert.True(vServer.Device.IsOn)
             Assert.Equal("1A2B", vDevice.GetParameter("SERIAL", False))
             Assert.True(prf_waitFor(Function() CStr(vDevice.GetParameter("DEVICESTATUS", False)) = "RUNNING", 20))
-            Assert.Equal(20D, vDevice.GetParameter("SAMPLETEMPERATURE", False))
+            Assert.Equal(25D, vDevice.GetParameter("WORKINGTEMPERATURE", False))
         Finally
             vDevice.Close()
             vServer.Stop()
