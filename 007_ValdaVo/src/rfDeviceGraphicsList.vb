@@ -47,7 +47,7 @@ Public Class rfDeviceGraphicsList
         For I = 0 To filesName.Length - 1
             ' File names must end in a 16-character suffix: a separator, yyyyMMdd, a separator, HH
             ' and ".txt". The device name is what comes before it, and shorter names throw.
-            Device = filesName(I).Substring(filesName(I).LastIndexOf("\") + 1, filesName(I).Length - (filesName(I).LastIndexOf("\") + 17))
+            Device = filesName(I).Substring(filesName(I).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, filesName(I).Length - (filesName(I).LastIndexOf(IO.Path.DirectorySeparatorChar) + 17))
             If Not rddlDevice.Items.Contains(Device) Then
                 rddlDevice.Items.Add(Device)
             End If
@@ -175,12 +175,12 @@ Public Class rfDeviceGraphicsList
         Dim Device As String
         Dim sDate As String
         For I = filesName.Length - 1 To 0 Step -1
-            Device = filesName(I).Substring(filesName(I).LastIndexOf("\") + 1, filesName(I).Length - (filesName(I).LastIndexOf("\") + 17))
+            Device = filesName(I).Substring(filesName(I).LastIndexOf(IO.Path.DirectorySeparatorChar) + 1, filesName(I).Length - (filesName(I).LastIndexOf(IO.Path.DirectorySeparatorChar) + 17))
             If rddlDevice.SelectedItem.Text = Device Then
                 ' pr_device stays empty unless at least one file matches the selected device.
                 pr_device = Device
                 ' The +2 skips the backslash and the separator after the device name.
-                sDate = filesName(I).Substring(filesName(I).LastIndexOf("\") + 2 + Device.Length)
+                sDate = filesName(I).Substring(filesName(I).LastIndexOf(IO.Path.DirectorySeparatorChar) + 2 + Device.Length)
                 ' "20140523_12.txt" becomes "2014-05-23 12:00". The character at index 8 is
                 ' skipped.
                 sDate = sDate.Substring(0, 4) & "-" & sDate.Substring(4, 2) & "-" & sDate.Substring(6, 2) & " " & sDate.Substring(9, 2) & ":00"

@@ -56,3 +56,51 @@ Friend Module TestDatabase
     End Function
 
 End Module
+
+''' <summary>The projects window lists the saved analyses and hides the selected one.</summary>
+<Collection("ValdaVo database")>
+Public Class rfProjectsTests
+
+    Private Shared Function prf_grid(ByVal pForm As Object, ByVal pName As String) As Telerik.WinControls.UI.RadGridView
+        Return CType(pForm.GetType().GetProperty(pName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pForm, Nothing), Telerik.WinControls.UI.RadGridView)
+    End Function
+
+    Private Shared Sub prs_waitRows(ByVal pGrid As Telerik.WinControls.UI.RadGridView, ByVal pCount As Integer)
+        Dim lWait As Date = Now.AddSeconds(10)
+        Do While pGrid.Rows.Count <> pCount AndAlso Now < lWait
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    <Fact>
+    Public Sub ProjectsListSavedAnalysesAndHideOne()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 7", "WINE 12", "MCL", 1500D, 120.5D)
+
+        Dim lForm As New Global.ValdaVo.rfProjects()
+        lForm.Show()
+        Dim lProjects = prf_grid(lForm, "rgvProjects")
+        Dim lAnalysis = prf_grid(lForm, "rgvAnalysis")
+        prs_waitRows(lProjects, 1)
+        Assert.Equal(1, lProjects.Rows.Count)
+        lProjects.Rows(0).IsSelected = True
+        prs_waitRows(lAnalysis, 1)
+        Assert.Equal(lId, CInt(lAnalysis.Rows(0).Cells("anaId").Value))
+        Assert.Equal("WINE 12", CStr(lAnalysis.Rows(0).Cells("description").Value))
+
+        lAnalysis.Rows(0).IsSelected = True
+        GetType(Global.ValdaVo.rfProjects).GetMethod("rmiHideA_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lForm, New Object() {Nothing, EventArgs.Empty})
+
+        Assert.Equal(0, lAnalysis.Rows.Count)
+        Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)
+            conn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT ana_nascosta FROM analisi WHERE ana_id = @id", conn)
+                cmd.Parameters.AddWithValue("@id", lId)
+                Assert.NotEqual(0, CInt(cmd.ExecuteScalar()))
+            End Using
+        End Using
+        lForm.Close()
+    End Sub
+
+End Class
