@@ -1117,9 +1117,9 @@ Partial Class RfPanel
         '
         'udgGrafico
         '
-        Me.udgGrafico.Location = New System.Drawing.Point(310, 14)
+        Me.udgGrafico.Location = New System.Drawing.Point(306, 14)
         Me.udgGrafico.Name = "udgGrafico"
-        Me.udgGrafico.Size = New System.Drawing.Size(10, 10)
+        Me.udgGrafico.Size = New System.Drawing.Size(645, 586)
         '
         'daqAlertContinueAnalysis
         '
@@ -1143,7 +1143,7 @@ Partial Class RfPanel
         '
         Me.rlDeviceColor.Location = New System.Drawing.Point(0, 0)
         Me.rlDeviceColor.Name = "rlDeviceColor"
-        Me.rlDeviceColor.Size = New System.Drawing.Size(310, 10)
+        Me.rlDeviceColor.Size = New System.Drawing.Size(950, 10)
         Me.rlDeviceColor.Text = ""
         '
         'rcbStabilabSimulation
@@ -1168,7 +1168,7 @@ Partial Class RfPanel
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(310, 605)
+        Me.ClientSize = New System.Drawing.Size(944, 605)
         Me.Controls.Add(Me.daqAlertClean)
         Me.Controls.Add(Me.daqAlertContinueAnalysis)
         Me.Controls.Add(Me.daqAlertCorrectionFactor)

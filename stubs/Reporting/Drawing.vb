@@ -164,11 +164,12 @@ Namespace Telerik.Reporting.Drawing
         ''' <summary>Takes margins (hundredths of an inch), orientation and paper from the printer's page settings.</summary>
         Public Sub New(ByVal pPageSettings As System.Drawing.Printing.PageSettings, ByVal pPrinterSettings As System.Drawing.Printing.PrinterSettings)
             If pPageSettings Is Nothing Then Return
-            Margins.Left = Unit.Inch(pPageSettings.Margins.Left / 100.0)
-            Margins.Right = Unit.Inch(pPageSettings.Margins.Right / 100.0)
-            Margins.Top = Unit.Inch(pPageSettings.Margins.Top / 100.0)
-            Margins.Bottom = Unit.Inch(pPageSettings.Margins.Bottom / 100.0)
             Try
+                ' Under Mono reading the margins also needs an installed printer.
+                Margins.Left = Unit.Inch(pPageSettings.Margins.Left / 100.0)
+                Margins.Right = Unit.Inch(pPageSettings.Margins.Right / 100.0)
+                Margins.Top = Unit.Inch(pPageSettings.Margins.Top / 100.0)
+                Margins.Bottom = Unit.Inch(pPageSettings.Margins.Bottom / 100.0)
                 Landscape = pPageSettings.Landscape
                 If pPageSettings.PaperSize IsNot Nothing Then PaperKind = pPageSettings.PaperSize.Kind
             Catch ex As Exception

@@ -62,15 +62,7 @@ Module Program
     ''' </summary>
     Private Function prf_reply(ByVal pPending As List(Of Byte), ByVal pType As String) As Byte()
         While pPending.Count > 0
-            If pPending(0) = AscW("&"c) Then
-                If pPending.Count < 3 Then Return Nothing
-                If pPending(1) = AscW("A"c) AndAlso pPending(2) = AscW("#"c) Then
-                    pPending.RemoveRange(0, 3)
-                    If pType = "2" Then Return Encoding.ASCII.GetBytes("T70" & vbCr)
-                    Dim vHex As String = CInt(prf_temperature() * 100D + 10000D).ToString("X4")
-                    Return Encoding.ASCII.GetBytes("<P" & vHex & "><T" & vHex & ">")
-                End If
-            ElseIf pPending(0) = &H26 AndAlso pType = "2" Then
+            If pPending(0) = &H26 AndAlso pType = "2" AndAlso pPending.Count >= 2 AndAlso pPending(1) = &H4 Then
                 If pPending.Count < 4 Then Return Nothing
                 If pPending(1) = &H4 AndAlso pPending(2) = &H1 AndAlso pPending(3) = &HD4 Then
                     pPending.RemoveRange(0, 4)
@@ -83,6 +75,14 @@ Module Program
                         vFrame(18 + k) = CByte((vValue >> (8 * k)) And &HFF)
                     Next
                     Return vFrame
+                End If
+            ElseIf pPending(0) = AscW("&"c) Then
+                If pPending.Count < 3 Then Return Nothing
+                If pPending(1) = AscW("A"c) AndAlso pPending(2) = AscW("#"c) Then
+                    pPending.RemoveRange(0, 3)
+                    If pType = "2" Then Return Encoding.ASCII.GetBytes("T70" & vbCr)
+                    Dim vHex As String = CInt(prf_temperature() * 100D + 10000D).ToString("X4")
+                    Return Encoding.ASCII.GetBytes("<P" & vHex & "><T" & vHex & ">")
                 End If
             End If
             pPending.RemoveAt(0)

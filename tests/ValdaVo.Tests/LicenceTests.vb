@@ -9,7 +9,7 @@ Public Class LicenceTests
     <Fact>
     Public Sub GatedModulesRefuseWithoutLicence()
         For Each lModule As String In {"temp70", "certcal", "istc50", "claristar", "magic"}
-            Assert.False(ValdaVo.RabInfo.IsModuleEnabled(lModule), lModule)
+            Assert.False(Global.ValdaVo.RabInfo.IsModuleEnabled(lModule), lModule)
         Next
     End Sub
 
@@ -24,7 +24,7 @@ Public Class LicenceTests
         Dim lFlag As Boolean = True
         Dim lMsg As String = ""
 
-        Assert.False(ValdaVo.RabInfo.IsModuleEnabled("certcal", lDays, "1A", lUpdate, lSource, lFile, lDrive, lAttached, lFlag, lMsg))
+        Assert.False(Global.ValdaVo.RabInfo.IsModuleEnabled("certcal", lDays, "1A", lUpdate, lSource, lFile, lDrive, lAttached, lFlag, lMsg))
         Assert.Equal(0S, lDays)
         Assert.Null(lUpdate)
         Assert.Null(lAttached)
@@ -32,10 +32,10 @@ Public Class LicenceTests
         Assert.False(lFlag)
         Assert.NotEqual("", lMsg)
 
-        Assert.Equal(0, ValdaVo.RabInfo.ChangeLicense("file", "certcal", "1A", Nothing, Nothing, Nothing))
-        Assert.False(ValdaVo.RabInfo.SendLicenseFile(1, "certpdf", "x.pdf"))
-        Assert.False(ValdaVo.RabInfo.CheckService())
-        Assert.Null(ValdaVo.RabInfo.GetAdminUser("1234"))
+        Assert.Equal(0, Global.ValdaVo.RabInfo.ChangeLicense("file", "certcal", "1A", Nothing, Nothing, Nothing))
+        Assert.False(Global.ValdaVo.RabInfo.SendLicenseFile(1, "certpdf", "x.pdf"))
+        Assert.False(Global.ValdaVo.RabInfo.CheckService())
+        Assert.Null(Global.ValdaVo.RabInfo.GetAdminUser("1234"))
     End Sub
 
 End Class

@@ -74,51 +74,62 @@ Public Class RfSMTPTests
         End Sub
     End Class
 
-    Private Shared Sub prs_set(ByVal pForm As Object, ByVal pControl As String, ByVal pText As String)
-        Dim lControl = pForm.GetType().GetProperty(pControl, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pForm, Nothing)
-        CType(lControl, Control).Text = pText
+    Private Shared Function prf_member(ByVal pForm As Object, ByVal pName As String) As Object
+        Return pForm.GetType().GetProperty(pName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pForm, Nothing)
+    End Function
+
+    Private Shared Sub prs_invoke(ByVal pForm As Object, ByVal pMethod As String, ParamArray pArgs() As Object)
+        pForm.GetType().GetMethod(pMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pForm, pArgs)
+    End Sub
+
+    Private Shared Sub prs_waitRows(ByVal pGrid As Telerik.WinControls.UI.RadGridView)
+        Dim lWait As Date = Now.AddSeconds(10)
+        Do While pGrid.Rows.Count = 0 AndAlso Now < lWait
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
     End Sub
 
     <Fact>
     Public Sub SavedSmtpSettingsCarryResultEmailToLocalServer()
-        TestDatabase.CreateDatabase()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        TestDatabase.AddAnalysis(lDB, "CELLAR 7", "WINE 12", "MCL", 1500D, 120.5D)
         Dim lSink As New SmtpSink()
 
+        ' The e-mail settings window stores the sender and the server.
         Dim lSmtp As New Global.ValdaVo.RfSMTP()
         lSmtp.Show()
-        prs_set(lSmtp, "rtbEmail", "lab@example.org")
-        prs_set(lSmtp, "rtbServer", "127.0.0.1")
-        prs_set(lSmtp, "rtbPort", CStr(lSink.Port))
-        prs_set(lSmtp, "rtbNotifyEmail", "boss@example.org")
-        GetType(Global.ValdaVo.RfSMTP).GetMethod("pbAccept_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lSmtp, New Object() {Nothing, EventArgs.Empty})
+        CType(prf_member(lSmtp, "rtbEmail"), Control).Text = "lab@example.org"
+        CType(prf_member(lSmtp, "rtbServer"), Control).Text = "127.0.0.1"
+        CType(prf_member(lSmtp, "rtbLogin"), Control).Text = "lab"
+        CType(prf_member(lSmtp, "rtbPwd"), Control).Text = "secret"
+        CType(prf_member(lSmtp, "rtbPort"), Control).Text = CStr(lSink.Port)
+        prs_invoke(lSmtp, "pbAccept_Click", Nothing, EventArgs.Empty)
 
-        ' Read back as the projects window reads them.
-        Dim lDb As New TeltaVan.Devices.Data.daDAQDBSFunctions()
-        Assert.True(lDb.OpenDB(Global.ValdaVo.SharedFunctions.GetDBPath(), "", "", "", ""))
-        Dim lMail As String = "", lServer As String = "", lLogin As String = "", lPwd As String = "", lNotify As String = ""
-        Dim lPort As Short = 0
-        Dim lSsl As Boolean = True
-        lDb.LoadSMTP(lMail, lServer, lLogin, lPwd, lPort, lSsl, lNotify)
-        lDb.CloseDB()
-        Assert.Equal("lab@example.org", lMail)
-        Assert.Equal("127.0.0.1", lServer)
-        Assert.Equal(CShort(lSink.Port), lPort)
-        Assert.False(lSsl)
-        Assert.Equal("boss@example.org", lNotify)
-
-        ' The projects window raises OnEmail; the main window sends it with System.Net.Mail.
+        ' The projects window mails the analysis in its graph; the main window sends it.
         Dim lError As String = Nothing
         Dim lProjects As New Global.ValdaVo.rfProjects()
         AddHandler lProjects.OnEmail, Sub(ByRef pSource As Object, pSubject As String, pBody As String, pAttach() As String, pFrom As String, pFromDisplay As String, pTo As String, pToDisplay As String, pServer As String, pLogin As String, pPwd As String, pPort As String, pSSL As Boolean, pNotify As Boolean)
                                           lError = Global.ValdaVo.mdiCheckstab.SendEmail(pSubject, pBody, pAttach, pFrom, pFromDisplay, pTo, pToDisplay, pServer, pLogin, pPwd, pPort, pSSL)
                                       End Sub
-        lProjects.SendEmail("Analysis WINE 12", "<b>Precipitation 120.5</b>", Nothing, lMail, lMail, lNotify, lNotify, lServer, lLogin, lPwd, CStr(lPort), lSsl)
+        lProjects.Show()
+        Dim lProjectGrid = CType(prf_member(lProjects, "rgvProjects"), Telerik.WinControls.UI.RadGridView)
+        Dim lAnalysisGrid = CType(prf_member(lProjects, "rgvAnalysis"), Telerik.WinControls.UI.RadGridView)
+        prs_waitRows(lProjectGrid)
+        lProjectGrid.Rows(0).IsSelected = True
+        prs_waitRows(lAnalysisGrid)
+        lAnalysisGrid.Rows(0).Cells("graphic").Value = True
+        prs_invoke(lProjects, "prs_graphicRefresh")
+        prs_invoke(lProjects, "rbSendEmail_Click", Nothing, EventArgs.Empty)
+        prs_invoke(lProjects, "daqEmails_OnSelect", New String() {"boss@example.org"}, New String() {"Boss"})
         lSink.WaitDone()
+        lProjects.Close()
 
         Assert.Equal("", lError)
-        Assert.Contains("RCPT TO:<boss@example.org>", lSink.Received)
         Assert.Contains("MAIL FROM:<lab@example.org>", lSink.Received)
-        Assert.Contains("Analysis WINE 12", lSink.Received)
+        Assert.Contains("RCPT TO:<boss@example.org>", lSink.Received)
+        Assert.Contains("Report WINE 12", lSink.Received)
+        Assert.Contains("application/pdf", lSink.Received)
     End Sub
 
 End Class

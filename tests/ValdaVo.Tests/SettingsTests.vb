@@ -11,11 +11,11 @@ Public Class SettingsTests
         Dim lKey As String = "test" & Guid.NewGuid.ToString("N")
         Dim lFound As Boolean = True
 
-        Assert.Equal("", ValdaVo.RabInfo.GetSetting(lKey, lFound))
+        Assert.Equal("", Global.ValdaVo.RabInfo.GetSetting(lKey, lFound))
         Assert.False(lFound)
 
-        ValdaVo.RabInfo.SaveSetting(lKey, "10.0.0.5")
-        Assert.Equal("10.0.0.5", ValdaVo.RabInfo.GetSetting(lKey.ToUpper, lFound))
+        Global.ValdaVo.RabInfo.SaveSetting(lKey, "10.0.0.5")
+        Assert.Equal("10.0.0.5", Global.ValdaVo.RabInfo.GetSetting(lKey.ToUpper, lFound))
         Assert.True(lFound)
     End Sub
 

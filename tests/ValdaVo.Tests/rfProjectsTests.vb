@@ -26,11 +26,12 @@ Friend Module TestDatabase
         Return lPath
     End Function
 
-    ''' <summary>One saved MCL analysis of project pProject, with its sample type; returns its id.</summary>
+    ''' <summary>One saved analysis of three readings in a new project pProject; returns its id.</summary>
     Friend Function AddAnalysis(ByVal pDB As String, ByVal pProject As String, ByVal pDescription As String, ByVal pType As String, ByVal pStart As Decimal, ByVal pPrecipitation As Decimal) As Integer
         Using conn As New SqliteConnection("Data Source=" & pDB)
             conn.Open()
             Dim lProId, lTipId As Long
+            Dim lAnaId As Integer
             Using cmd As New SqliteCommand("INSERT INTO progetto (pro_codice, pro_descrizione, pro_tempoInserimento, pro_nascosto) VALUES (@c, @c, @t, 0); SELECT last_insert_rowid();", conn)
                 cmd.Parameters.AddWithValue("@c", pProject)
                 cmd.Parameters.AddWithValue("@t", "2024-03-01 09:00:00")
@@ -39,7 +40,7 @@ Friend Module TestDatabase
             Using cmd As New SqliteCommand("SELECT min(tip_id) FROM tipologiaCampione", conn)
                 lTipId = CLng(cmd.ExecuteScalar())
             End Using
-            Using cmd As New SqliteCommand("INSERT INTO analisi (pro_id, tip_id, ana_codiceCampione, ana_descrizione, ana_tipo, ana_tempoInizio, ana_tempoFine, ana_tempoInserimento, ana_conduttivitaInizio, ana_conduttivitaFine, ana_abbattimentoFinale, ana_frequenza, ana_nascosta) VALUES (@p, @t, @c, @d, @y, @s, @e, @e, @m, @f, @a, 30, 0); SELECT last_insert_rowid();", conn)
+            Using cmd As New SqliteCommand("INSERT INTO analisi (pro_id, tip_id, ana_codiceCampione, ana_descrizione, ana_tipo, ana_tempoInizio, ana_tempoFine, ana_tempoInserimento, ana_conduttivitaInizio, ana_conduttivitaFine, ana_abbattimentoFinale, ana_abbattimentoPrevisto4, ana_abbattimentoPrevisto12, ana_abbattimentoPrevisto24, ana_abbattimentoPrevistoINF, ana_temperaturaSaturazione, ana_ipt, ana_frequenza, ana_nascosta) VALUES (@p, @t, @c, @d, @y, @s, @e, @e, @m, @f, @a, @a, @a, @a, @a, 0, 0, 30, 0); SELECT last_insert_rowid();", conn)
                 cmd.Parameters.AddWithValue("@p", lProId)
                 cmd.Parameters.AddWithValue("@t", lTipId)
                 cmd.Parameters.AddWithValue("@c", "S1")
@@ -50,20 +51,34 @@ Friend Module TestDatabase
                 cmd.Parameters.AddWithValue("@m", pStart)
                 cmd.Parameters.AddWithValue("@f", pStart - pPrecipitation)
                 cmd.Parameters.AddWithValue("@a", pPrecipitation)
-                Return CInt(cmd.ExecuteScalar())
+                lAnaId = CInt(cmd.ExecuteScalar())
             End Using
+            For i As Integer = 0 To 2
+                Using cmd As New SqliteCommand("INSERT INTO analisi_campione (ana_id, ana_cam_consecutivo, ana_cam_tempo, ana_cam_temperaturaMC, ana_cam_conduttivitaMC, ana_cam_conduttivitaConKHT, ana_cam_conduttivitaSenzaKHT, ana_cam_temperaturaCampione) VALUES (@a, @c, @t, -4, @m, 0, 0, 20)", conn)
+                    cmd.Parameters.AddWithValue("@a", lAnaId)
+                    cmd.Parameters.AddWithValue("@c", i + 1)
+                    cmd.Parameters.AddWithValue("@t", New Date(2024, 3, 1, 10, 0, 0).AddSeconds(30 * (i + 1)).ToString("yyyy-MM-dd HH:mm:ss"))
+                    cmd.Parameters.AddWithValue("@m", pStart - pPrecipitation * i / 2)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+            Return lAnaId
         End Using
     End Function
 
 End Module
 
-''' <summary>The projects window lists the saved analyses and hides the selected one.</summary>
+''' <summary>The projects window lists the saved analyses, renames one, shows its report and hides it.</summary>
 <Collection("ValdaVo database")>
 Public Class rfProjectsTests
 
     Private Shared Function prf_grid(ByVal pForm As Object, ByVal pName As String) As Telerik.WinControls.UI.RadGridView
         Return CType(pForm.GetType().GetProperty(pName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pForm, Nothing), Telerik.WinControls.UI.RadGridView)
     End Function
+
+    Private Shared Sub prs_invoke(ByVal pForm As Object, ByVal pMethod As String, ParamArray pArgs() As Object)
+        pForm.GetType().GetMethod(pMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pForm, pArgs)
+    End Sub
 
     Private Shared Sub prs_waitRows(ByVal pGrid As Telerik.WinControls.UI.RadGridView, ByVal pCount As Integer)
         Dim lWait As Date = Now.AddSeconds(10)
@@ -74,7 +89,7 @@ Public Class rfProjectsTests
     End Sub
 
     <Fact>
-    Public Sub ProjectsListSavedAnalysesAndHideOne()
+    Public Sub ProjectsListRenameReportAndHideAnalysis()
         Dim lDB As String = TestDatabase.CreateDatabase()
         Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 7", "WINE 12", "MCL", 1500D, 120.5D)
 
@@ -89,8 +104,27 @@ Public Class rfProjectsTests
         Assert.Equal(lId, CInt(lAnalysis.Rows(0).Cells("anaId").Value))
         Assert.Equal("WINE 12", CStr(lAnalysis.Rows(0).Cells("description").Value))
 
+        ' Rename: the description dialog opens on the selected analysis and its OK renames it.
         lAnalysis.Rows(0).IsSelected = True
-        GetType(Global.ValdaVo.rfProjects).GetMethod("rmiHideA_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(lForm, New Object() {Nothing, EventArgs.Empty})
+        prs_invoke(lForm, "rmiRenameA_Click", Nothing, EventArgs.Empty)
+        Dim lDescription = lForm.GetType().GetProperty("uctDescription", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lForm, Nothing)
+        Assert.Equal("WINE 12", CStr(CallByName(lDescription, "Value", CallType.Get)))
+        CallByName(lDescription, "Value", CallType.Let, "WINE 13")
+        prs_invoke(lForm, "uctDescription_OnOK", "rename analysis")
+        prs_waitRows(lAnalysis, 1)
+        Assert.Equal("WINE 13", CStr(lAnalysis.Rows(0).Cells("description").Value))
+
+        ' Report: the analysis ticked for the graph opens in the report viewer.
+        lAnalysis.Rows(0).Cells("graphic").Value = True
+        prs_invoke(lForm, "prs_graphicRefresh")
+        prs_invoke(lForm, "rbReport_Click", Nothing, EventArgs.Empty)
+        Dim lViewer = Application.OpenForms.OfType(Of Global.ValdaVo.RfReports)().Last()
+        Dim lShown = CType(lViewer.GetType().GetProperty("rpvReports", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lViewer, Nothing), Telerik.ReportViewer.WinForms.ReportViewer)
+        Assert.Contains("WINE 13", lShown.DisplayedText)
+        lViewer.Close()
+
+        lAnalysis.Rows(0).IsSelected = True
+        prs_invoke(lForm, "rmiHideA_Click", Nothing, EventArgs.Empty)
 
         Assert.Equal(0, lAnalysis.Rows.Count)
         Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)

@@ -1,0 +1,93 @@
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' The program's start and its instrument job: the main window opens with its toolbar and the
+''' info window, and a device added by IP opens its panel, connects to the instrument on this
+''' machine and shows its live status.
+''' </summary>
+<Collection("ValdaVo database")>
+Public Class MainWindowTests
+
+    Private Shared Function prf_get(ByVal pObject As Object, ByVal pName As String) As Object
+        Dim lProperty As PropertyInfo = pObject.GetType().GetProperty(pName, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic)
+        If lProperty IsNot Nothing Then Return lProperty.GetValue(pObject, Nothing)
+        Return pObject.GetType().GetField(pName, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).GetValue(pObject)
+    End Function
+
+    Private Shared Function prf_noShowInfo() As String
+        Return IO.Path.Combine(IO.Path.GetDirectoryName(Application.CommonAppDataPath), "noshowinfo.txt")
+    End Function
+
+    Private Shared Sub prs_wait(ByVal pSeconds As Integer, ByVal pDone As Func(Of Boolean))
+        Dim lEnd As Date = Now.AddSeconds(pSeconds)
+        While Now < lEnd AndAlso Not pDone()
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
+    <Fact>
+    Public Sub StartOpensToolbarAndInfoWindow()
+        TestDatabase.CreateDatabase()
+        If IO.File.Exists(prf_noShowInfo()) Then IO.File.Delete(prf_noShowInfo())
+        Dim lInfoShown As Boolean = False
+        Dim lTimer As New Timer With {.Interval = 200}
+        AddHandler lTimer.Tick, Sub()
+                                    For Each lForm As Form In Application.OpenForms
+                                        If TypeOf lForm Is Global.ValdaVo.RabInfo AndAlso lForm.Visible Then
+                                            lInfoShown = True
+                                            lForm.Close()
+                                        End If
+                                    Next
+                                End Sub
+        lTimer.Start()
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            lMain.Show()
+            lTimer.Stop()
+            Assert.True(lInfoShown)
+            Dim lNames As New List(Of String)
+            For Each lItem As Object In CType(prf_get(prf_get(lMain, "seMainBar"), "Items"), IEnumerable)
+                lNames.Add(CStr(prf_get(lItem, "Name")))
+            Next
+            Assert.Subset(New HashSet(Of String)(lNames), New HashSet(Of String)({"ddbLingue", "bProjects", "bAddDevice", "bSMTP", "bArrange", "bInfo"}))
+        Finally
+            lTimer.Dispose()
+            lMain.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeviceAddedByIpConnectsAndShowsLiveStatus()
+        TestDatabase.CreateDatabase()
+        IO.File.WriteAllText(prf_noShowInfo(), "")
+        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument("6", "1A2B", "00A0B1C2D3E4", 30), Net.IPAddress.Loopback, 4883, 0, "")
+        lInstrument.Start()
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            lMain.Show()
+            Assert.True(lMain.AddDevice("127.0.0.1", "LAB1", "", -1D, -1D))
+            Dim lNames As New List(Of String)
+            For Each lItem As Object In CType(prf_get(prf_get(lMain, "seMainBar"), "Items"), IEnumerable)
+                lNames.Add(CStr(prf_get(lItem, "Name")))
+            Next
+            Assert.Contains("LAB1", lNames)
+
+            Dim lPanel As Global.ValdaVo.RfPanel = Nothing
+            prs_wait(60, Function()
+                             lPanel = lMain.MdiChildren.OfType(Of Global.ValdaVo.RfPanel)().FirstOrDefault()
+                             Return lPanel IsNot Nothing AndAlso CStr(prf_get(prf_get(lPanel, "rlCommandStatus"), "Text")) = "OK"
+                         End Function)
+            Assert.NotNull(lPanel)
+            Assert.Equal("OK", CStr(prf_get(prf_get(lPanel, "rlCommandStatus"), "Text")))
+            ' The instrument's conductivity and sample temperature reach the panel.
+            Assert.NotEqual("8888", CStr(prf_get(prf_get(lPanel, "rlSampleConductivity"), "Text")))
+            Assert.NotEqual("8888", CStr(prf_get(prf_get(lPanel, "rlSampleTemperature"), "Text")))
+        Finally
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
+End Class
