@@ -303,6 +303,8 @@ Partial Public Class RfPanel
         Dim lR As Integer
         Dim lPacketData() As Byte
 
+        ' The main window's online graph gets the same record the test receiver does.
+        RaiseEvent OnTestData(pDevice, "DATA", pData)
         ' Each record is fields joined by "$" and ended by a carriage return. For example, a
         ' sample temperature of 23.5 becomes "0023.50" and a measure of 12.3 becomes "000012.30".
         pr_dataToSend &= pDevice & "$" &

@@ -437,7 +437,12 @@ Partial Public Class mdiCheckstab
     End Sub
 
     Protected Sub Device_OnTestData(pDeviceIp As String, pDataType As String, pData As Object)
-
+        ' Test data opens the online graph window, again if it was closed, and goes into it.
+        If pr_devicesOnlineGraphics Is Nothing OrElse pr_devicesOnlineGraphics.IsDisposed Then
+            pr_devicesOnlineGraphics = New rfDeviceGraphicsOnline
+            pr_devicesOnlineGraphics.Show()
+        End If
+        If pDataType = "DATA" Then pr_devicesOnlineGraphics.AddNewData(pDeviceIp, pData)
     End Sub
 
     Protected Sub Device_OnEmail(ByRef pSourcePanel As Object, pSubject As String, pBody As String, pAttachFiles() As String _

@@ -17,6 +17,7 @@ Partial Public Class mdiCheckstab
     Private pr_runningDevices As New Hashtable
     Private pr_runningDevicesData As New Hashtable
     Private pr_devicesHistoryList As New Collections.SortedList
+    Private pr_devicesOnlineGraphics As rfDeviceGraphicsOnline
     '   *****************************************************************************************************
 
     '   Services      *************************************************************

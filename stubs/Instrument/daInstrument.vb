@@ -21,6 +21,9 @@ Public Class daInstrument
     Private Const ST_MEASURE1 As Integer = 4
     Private Const ST_PAUSE As Integer = 16
     Private Const ST_CLEANING As Integer = 32
+    ' Set while the liquid level is right (the parsers read it inverted); on Alfa 2012 WIS it
+    ' means charging, on DRY/iDRY lamp failure, so there it stays clear.
+    Private Const ST_LEVELOK As Integer = 64
     Private Const ST_STANDBY As Integer = 128
 
     Private pr_lock As New Object
@@ -40,6 +43,7 @@ Public Class daInstrument
     Private pr_defrost As Boolean
     Private pr_job As Integer
     Private pr_jobName As String = ""
+    Private pr_charged As Boolean
     Private pr_jobEnd As Double
     Private pr_jobStartMeasure As Decimal
     Private pr_measure As Decimal = 50D
@@ -159,6 +163,7 @@ Public Class daInstrument
     End Function
 
     Private Sub prs_startJob(ByVal pName As String, ByVal pBit As Integer)
+        pr_charged = False
         pr_jobName = pName
         pr_job = pBit
         pr_jobStartMeasure = pr_measure
@@ -184,6 +189,7 @@ Public Class daInstrument
 
     Private Sub prs_stopJob()
         If pr_job <> 0 Then Console.WriteLine("instrument: {0} stopped", pr_jobName)
+        pr_charged = False
         pr_job = 0
         pr_jobName = ""
     End Sub
@@ -218,6 +224,7 @@ Public Class daInstrument
         Else
             vByte = vByte Or ST_PAUSE
         End If
+        If pr_model <> "4" AndAlso pr_model <> "7" AndAlso pr_model <> "9" Then vByte = vByte Or ST_LEVELOK
         If pr_standby Then vByte = vByte Or ST_STANDBY
         If pr_defrost OrElse pr_jobName = "LAV" Then vByte = vByte Or ST_CLEANING
         Dim vJob As Integer = pr_job Or JOB_CALIBRATED
@@ -362,7 +369,16 @@ Public Class daInstrument
                     pr_jobName = ""
                 End If
             Case "STRMCO", "STRMCC", "STRFST", "STRIS2", "STRIS4"
-                If pr_job = 0 Then prs_startJob(IIf(vCode.StartsWith("STRIS"), "IST", vCode.Substring(3)), JOB_MCORUNNING)
+                ' The first start charges the sample out and waits for the operator's
+                ' confirmation; the start sent after it measures.
+                If pr_job = 0 Then
+                    If pr_charged Then
+                        prs_startJob(IIf(vCode.StartsWith("STRIS"), "IST", vCode.Substring(3)), JOB_MCORUNNING)
+                    Else
+                        pr_charged = True
+                        Console.WriteLine("instrument: sample charged out")
+                    End If
+                End If
             Case "STRSAT"
                 prs_startJob("SAT", JOB_SATUPNOMEM)
             Case "STRDOS"

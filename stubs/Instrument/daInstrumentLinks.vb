@@ -114,6 +114,7 @@ Public Class daInstrumentServer
     Private pr_serialOut As FileStream
     Private pr_running As Boolean
     Private pr_threads As New List(Of Thread)
+    Private pr_clients As New List(Of Socket)
 
     Public Sub New(ByVal pDevice As daInstrument, ByVal pAddress As IPAddress, ByVal pPort As Integer, ByVal pUdpPort As Integer, ByVal pSerialPath As String)
         pr_device = pDevice
@@ -161,6 +162,14 @@ Public Class daInstrumentServer
             If pr_listener IsNot Nothing Then pr_listener.Stop()
         Catch ex As Exception
         End Try
+        SyncLock pr_clients
+            For Each vClient In pr_clients
+                Try
+                    vClient.Close()
+                Catch ex As Exception
+                End Try
+            Next
+        End SyncLock
         Try
             If pr_udp IsNot Nothing Then pr_udp.Close()
         Catch ex As Exception
@@ -183,6 +192,9 @@ Public Class daInstrumentServer
         While pr_running
             Try
                 Dim vClient As Socket = pr_listener.AcceptSocket()
+                SyncLock pr_clients
+                    pr_clients.Add(vClient)
+                End SyncLock
                 Dim vThread As New Thread(Sub() prs_clientLoop(vClient))
                 vThread.IsBackground = True
                 vThread.Start()
@@ -211,6 +223,9 @@ Public Class daInstrumentServer
             Console.WriteLine("instrument: connection: {0}", ex.Message)
         End Try
         Console.WriteLine("instrument: connection closed")
+        SyncLock pr_clients
+            pr_clients.Remove(pClient)
+        End SyncLock
         pClient.Close()
     End Sub
 

@@ -4,7 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' The program's start and its instrument job: the main window opens with its toolbar and the
 ''' info window, and a device added by IP opens its panel, connects to the instrument on this
-''' machine and shows its live status.
+''' machine (127.0.0.2, on the program's port 4883) and shows its live status.
 ''' </summary>
 <Collection("ValdaVo database")>
 Public Class MainWindowTests
@@ -34,7 +34,7 @@ Public Class MainWindowTests
         Dim lInfoShown As Boolean = False
         Dim lTimer As New Timer With {.Interval = 200}
         AddHandler lTimer.Tick, Sub()
-                                    For Each lForm As Form In Application.OpenForms
+                                    For Each lForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                         If TypeOf lForm Is Global.ValdaVo.RabInfo AndAlso lForm.Visible Then
                                             lInfoShown = True
                                             lForm.Close()
@@ -62,12 +62,12 @@ Public Class MainWindowTests
     Public Sub DeviceAddedByIpConnectsAndShowsLiveStatus()
         TestDatabase.CreateDatabase()
         IO.File.WriteAllText(prf_noShowInfo(), "")
-        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument("6", "1A2B", "00A0B1C2D3E4", 30), Net.IPAddress.Loopback, 4883, 0, "")
+        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument("6", "1A2B", "00A0B1C2D3E4", 30), Net.IPAddress.Parse("127.0.0.2"), 4883, 0, "")
         lInstrument.Start()
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Try
             lMain.Show()
-            Assert.True(lMain.AddDevice("127.0.0.1", "LAB1", "", -1D, -1D))
+            Assert.True(lMain.AddDevice("127.0.0.2", "LAB1", "", -1D, -1D))
             Dim lNames As New List(Of String)
             For Each lItem As Object In CType(prf_get(prf_get(lMain, "seMainBar"), "Items"), IEnumerable)
                 lNames.Add(CStr(prf_get(lItem, "Name")))
