@@ -4,6 +4,7 @@ Imports Xunit
 ''' <summary>
 ''' The device panel's handling of the instrument's answers to window and parameter commands.
 ''' </summary>
+<Collection("ValdaVo database")>
 Public Class RfPanelTests
 
     <Fact>

@@ -342,6 +342,11 @@ Partial Public MustInherit Class daDAQRainbowBase
                                         pr_data.SetParameter("PROCEDURESTATUS", "TURNOF", False)
                                         poutTxCommand = pLastTxCommand
                                     End If
+                                Case "STATUS", "ACCEPT"
+                                    ' A poll, or the confirmation that lets the device go on,
+                                    ' ends nothing: the device is running. "OK" is kept for a
+                                    ' command that completes (daDAQDevice saves a procedure on it).
+                                    vStatus = "RUNNING"
                                 Case "RESET"
                                     vStatus = "DEVICE RESET"
                                 Case "MCLRES", "DITRES"

@@ -1,0 +1,183 @@
+Imports System.Reflection
+Imports Xunit
+
+''' <summary>
+''' The projects window's commands on saved analyses, each through the method its button or menu
+''' item calls; modal dialogs are answered from a timer, as a user would.
+''' </summary>
+<Collection("ValdaVo database")>
+Public Class rfProjectsCommandsTests
+
+    Private Const PR_FLAGS As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+
+    Private Shared Function prf_get(ByVal pObject As Object, ByVal pName As String) As Object
+        Dim lProperty As PropertyInfo = pObject.GetType().GetProperty(pName, PR_FLAGS)
+        If lProperty IsNot Nothing Then Return lProperty.GetValue(pObject, Nothing)
+        Return pObject.GetType().GetField(pName, PR_FLAGS).GetValue(pObject)
+    End Function
+
+    Private Shared Sub prs_set(ByVal pObject As Object, ByVal pName As String, ByVal pValue As Object)
+        pObject.GetType().GetField(pName, PR_FLAGS).SetValue(pObject, pValue)
+    End Sub
+
+    Private Shared Sub prs_invoke(ByVal pObject As Object, ByVal pMethod As String, ParamArray pArgs() As Object)
+        pObject.GetType().GetMethod(pMethod, PR_FLAGS).Invoke(pObject, pArgs)
+    End Sub
+
+    Private Shared Sub prs_wait(ByVal pDone As Func(Of Boolean))
+        Dim lEnd As Date = Now.AddSeconds(10)
+        Do While Now < lEnd AndAlso Not pDone()
+            Application.DoEvents()
+            Threading.Thread.Sleep(50)
+        Loop
+    End Sub
+
+    Private Shared Function prf_scalar(ByVal pDB As String, ByVal pSql As String, ByVal pId As Integer) As Object
+        Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & pDB)
+            conn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand(pSql, conn)
+                cmd.Parameters.AddWithValue("@id", pId)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>The projects window on the database, all projects selected and their analyses listed.</summary>
+    Private Shared Function prf_open(ByVal pAnalyses As Integer, Optional ByVal pSelect As Boolean = True) As Global.ValdaVo.rfProjects
+        Dim lForm As New Global.ValdaVo.rfProjects()
+        lForm.Show()
+        Dim lProjects As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvProjects")
+        Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvAnalysis")
+        ' The window lists the projects again when its database check ends on its thread.
+        prs_wait(Function() Not CType(prf_get(lForm, "pr_checkDBThread"), Threading.Thread).IsAlive AndAlso lProjects.Rows.Count > 0)
+        Application.DoEvents()
+        If Not pSelect Then Return lForm
+        lProjects.Rows(0).IsSelected = True
+        prs_wait(Function() lAnalysis.Rows.Count = pAnalyses)
+        Return lForm
+    End Function
+
+    Private Shared Function prf_row(ByVal pForm As Global.ValdaVo.rfProjects, ByVal pId As Integer) As Telerik.WinControls.UI.GridViewRowInfo
+        Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(pForm, "rgvAnalysis")
+        Return lAnalysis.Rows.First(Function(r) CInt(r.Cells("anaId").Value) = pId)
+    End Function
+
+    ''' <summary>Ticks the analysis for the graph and redraws it, as a click in its first cell does.</summary>
+    Private Shared Sub prs_graph(ByVal pForm As Global.ValdaVo.rfProjects, ByVal pId As Integer)
+        prf_row(pForm, pId).Cells("graphic").Value = True
+        prs_invoke(pForm, "prs_graphicRefresh")
+    End Sub
+
+    <Fact>
+    Public Sub SearchListsOnlyAnalysesOfTheSampleName()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        TestDatabase.AddAnalysis(lDB, "CELLAR 1", "WINE RED", "MCL", 1500D, 120.5D)
+        Dim lWhite As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 2", "WINE WHITE", "MCL", 1400D, 90D)
+        Dim lForm = prf_open(2, False)
+        Dim lTimer As New Timer With {.Interval = 200}
+        AddHandler lTimer.Tick, Sub()
+                                    Dim lSearch = Application.OpenForms.OfType(Of Global.ValdaVo.rfSearch)().FirstOrDefault(Function(f) f.Visible)
+                                    If lSearch Is Nothing Then Return
+                                    lTimer.Stop()
+                                    CType(prf_get(lSearch, "rtbSampleName"), Control).Text = "WHITE"
+                                    prs_invoke(lSearch, "pbAccept_Click", Nothing, EventArgs.Empty)
+                                End Sub
+        lTimer.Start()
+        prs_invoke(lForm, "rbSearch_Click", Nothing, EventArgs.Empty)
+        lTimer.Dispose()
+
+        Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvAnalysis")
+        prs_wait(Function() lAnalysis.Rows.Count = 1)
+        Assert.Equal(1, lAnalysis.Rows.Count)
+        Assert.Equal(lWhite, CInt(lAnalysis.Rows(0).Cells("anaId").Value))
+        lForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CsvExportWritesEachGraphedAnalysis()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lName As String = "WINE CSV " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 3", lName, "MCL", 1500D, 120.5D)
+        Dim lForm = prf_open(1)
+        prs_graph(lForm, lId)
+        prs_invoke(lForm, "rbCSV_Click", Nothing, EventArgs.Empty)
+        ' The confirmation is the window's own message panel; its YES runs the export.
+        Assert.Equal("CSV", CStr(prf_get(prf_get(lForm, "daqAlertMessage"), "Action")))
+        prs_invoke(lForm, "daqAlertMessage_OnYES")
+
+        Dim lFile As String = IO.Path.Combine(Global.ValdaVo.RabInfo.GetExportPath(), lName & "_" & Format(lId, "00000") & "_" & Format(Now, "yyyy-MM-dd") & ".csv")
+        Try
+            Assert.True(IO.File.Exists(lFile), lFile)
+            Assert.Contains(lName, IO.File.ReadAllText(lFile))
+        Finally
+            If IO.File.Exists(lFile) Then IO.File.Delete(lFile)
+            lForm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NoteIsSavedWithTheViewedAnalysis()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 4", "WINE 4", "MCL", 1500D, 120.5D)
+        Dim lForm = prf_open(1)
+        prs_graph(lForm, lId)
+        prs_invoke(lForm, "rbNotes_Click", Nothing, EventArgs.Empty)
+        Assert.True(CType(prf_get(lForm, "daqPopUpSetNote"), Control).Visible)
+        prs_invoke(lForm, "daqPopUpSetNote_OnConfigure", "FILTERED BEFORE TEST")
+        Assert.Equal("FILTERED BEFORE TEST", CStr(prf_scalar(lDB, "SELECT ana_commento FROM analisi WHERE ana_id = @id", lId)))
+        lForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub GraphShowsAnalysisWithItsForecast()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 5", "WINE 5", "MCL", 1500D, 120.5D)
+        Dim lForm = prf_open(1)
+        Dim lGraph As Object = prf_get(lForm, "udgGrafico")
+        prs_graph(lForm, lId)
+        Assert.Equal({lId}, CType(lGraph.AnalysisIds, ArrayList).Cast(Of Integer)().ToArray())
+        ' Ticking the forecast redraws the graph with the forecast series beside the measured one.
+        ' The forecast series is kept under the negated id, which AnalysisIds leaves out.
+        lGraph.DisplayForecast = True
+        Assert.Equal(2, CInt(prf_get(lGraph, "pr_numAnalysis")))
+        Assert.Equal({lId, -lId}, CType(prf_get(lGraph, "pr_analysisId"), IEnumerable).Cast(Of Object)().Take(2).Select(Function(i) CInt(i)).ToArray())
+        lForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnalysisMovesToAnotherProjectAndIsDeleted()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 6", "WINE 6", "MCL", 1500D, 120.5D)
+        Dim lOther As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 7", "WINE 7", "MCL", 1400D, 90D)
+        Dim lForm = prf_open(1)
+        Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvAnalysis")
+
+        lAnalysis.ClearSelection()
+        prf_row(lForm, lId).IsSelected = True
+        prs_invoke(lForm, "rmiChangeProject_Click", Nothing, EventArgs.Empty)
+        Assert.True(CType(prf_get(lForm, "uctProject"), Control).Visible)
+        prs_invoke(lForm, "uctProject_OnSelect", "CELLAR 7")
+        Assert.Equal(prf_scalar(lDB, "SELECT pro_id FROM analisi WHERE ana_id = @id", lOther), prf_scalar(lDB, "SELECT pro_id FROM analisi WHERE ana_id = @id", lId))
+
+        ' Delete asks in a message box; it is answered Yes.
+        Dim lProjects As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvProjects")
+        lProjects.Rows.First(Function(r) CStr(r.Cells("Code").Value) = "CELLAR 7").IsSelected = True
+        prs_wait(Function() lAnalysis.Rows.Count = 2)
+        lAnalysis.ClearSelection()
+        prf_row(lForm, lId).IsSelected = True
+        Dim lTimer As New Timer With {.Interval = 200}
+        AddHandler lTimer.Tick, Sub()
+                                    Dim lBox = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name.Contains("MessageBox"))
+                                    If lBox Is Nothing Then Return
+                                    lTimer.Stop()
+                                    lBox.DialogResult = DialogResult.Yes
+                                End Sub
+        lTimer.Start()
+        prs_invoke(lForm, "rmiDeleteA_Click", Nothing, EventArgs.Empty)
+        lTimer.Dispose()
+        Assert.Equal(0L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_id = @id", lId)))
+        Assert.Equal(1L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_id = @id", lOther)))
+        lForm.Close()
+    End Sub
+
+End Class
