@@ -36,9 +36,9 @@ Public Class ProtocolTests
     End Function
 
     <Theory>
-    <InlineData("04", "0000", "A", "OK", "RUNNING", "MEASURE1")>
-    <InlineData("10", "0002", "A", "OK", "WAITING", "PAUSE")>
-    <InlineData("84", "0004", "A", "OK", "STANDBY", "MEASURE1")>
+    <InlineData("04", "0000", "A", "RUNNING", "RUNNING", "MEASURE1")>
+    <InlineData("10", "0002", "A", "RUNNING", "WAITING", "PAUSE")>
+    <InlineData("84", "0004", "A", "RUNNING", "STANDBY", "MEASURE1")>
     <InlineData("04", "0000", "N", "NACK", "OFF", "")>
     Public Sub StatusReplyAckAndNack(ByVal pByte1 As String, ByVal pJob As String, ByVal pAck As String, ByVal pStatus As String, ByVal pDevice As String, ByVal pProbe As String)
         Dim p As New daDAQLife
@@ -157,6 +157,10 @@ Public Class ProtocolTests
         Assert.Equal("MCOCONFIRM", data.GetParameter("PROCEDURESTATUS", False))
         Assert.Equal("WAITING", data.GetParameter("DEVICESTATUS", False))
         Assert.Equal("", r.NextTx)
+        ' While the operator is asked, a poll finds the device running, not done.
+        r = Parse(p, "STATUS", "READMS", StatusFrame("READMS", "04", "4000", "A"))
+        Assert.Equal("RUNNING", StatusOf(r))
+        Assert.Equal("MCOCONFIRM", data.GetParameter("PROCEDURESTATUS", False))
 
         tag = p.GetTxMsg("ACCEPT", data, tx, more)
         Assert.Equal("STRMCOW0" & vbCr, tx)

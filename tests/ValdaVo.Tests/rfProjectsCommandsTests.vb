@@ -137,8 +137,11 @@ Public Class rfProjectsCommandsTests
         prs_graph(lForm, lId)
         Assert.Equal({lId}, CType(lGraph.AnalysisIds, ArrayList).Cast(Of Integer)().ToArray())
         ' Ticking the forecast redraws the graph with the forecast series beside the measured one.
-        ' The forecast series is kept under the negated id, which AnalysisIds leaves out.
-        lGraph.DisplayForecast = True
+        ' A click on the graph's forecast box redraws it with the forecast series, kept under
+        ' the negated id (which AnalysisIds leaves out).
+        Dim lForecast As CheckBox = prf_get(lGraph, "rcbForecast")
+        lForecast.GetType().GetMethod("OnClick", PR_FLAGS).Invoke(lForecast, New Object() {EventArgs.Empty})
+        Assert.True(lGraph.DisplayForecast)
         Assert.Equal(2, CInt(prf_get(lGraph, "pr_numAnalysis")))
         Assert.Equal({lId, -lId}, CType(prf_get(lGraph, "pr_analysisId"), IEnumerable).Cast(Of Object)().Take(2).Select(Function(i) CInt(i)).ToArray())
         lForm.Close()
@@ -178,6 +181,59 @@ Public Class rfProjectsCommandsTests
         Assert.Equal(0L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_id = @id", lId)))
         Assert.Equal(1L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_id = @id", lOther)))
         lForm.Close()
+    End Sub
+
+    ''' <summary>Answers every message box with pResult while pAction runs (message boxes are modal).</summary>
+    Private Shared Sub prs_answering(ByVal pResult As DialogResult, ByVal pAction As Action)
+        Dim lTimer As New Timer With {.Interval = 200}
+        AddHandler lTimer.Tick, Sub()
+                                    For Each lBox As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name.Contains("MessageBox")).ToList()
+                                        lBox.DialogResult = pResult
+                                    Next
+                                End Sub
+        lTimer.Start()
+        Try
+            pAction()
+        Finally
+            lTimer.Dispose()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnalysisIsArchivedAndRestored()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 8", "WINE 8", "MCL", 1500D, 120.5D)
+        ' The archive: an empty database of the program's schema, as daqArchive.mdb is.
+        Dim lArchive As String = IO.Path.Combine(IO.Path.GetTempPath(), "valdavo-archive-" & Guid.NewGuid().ToString("N") & ".mdb")
+        Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lArchive)
+            conn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "daq.sql")), conn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim lForm = prf_open(1)
+        Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvAnalysis")
+
+        ' What the archive command hands its worker once the file is chosen.
+        prs_set(lForm, "pr_archiveFilename", lArchive)
+        prs_set(lForm, "pr_archiveIds", New Integer() {lId})
+        prs_set(lForm, "pr_archiveCount", 1)
+        prs_answering(DialogResult.OK, Sub() prs_invoke(lForm, "prs_archiveAnalysisThread"))
+        Assert.Equal(0L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_id = @id", lId)))
+        Assert.Equal(1L, CLng(prf_scalar(lArchive, "SELECT count(*) FROM analisi WHERE ana_descrizione = 'WINE 8' AND @id > 0", lId)))
+        Assert.Equal(0, lAnalysis.Rows.Count)
+
+        ' Restore: what the command does with the archive chosen in its open dialog (the
+        ' platform's file dialog is not driven here).
+        Dim lOle As New TeltaVan.DBDrivers.daAccessOle
+        Dim lCn As Object = lOle.NewConnection()
+        lOle.OpenConnection(lCn, lArchive, "", "", "", "")
+        Assert.True(CBool(prf_get(lForm, "pr_dbFunctions").RestoreAnalysis(lOle, lCn)))
+        lOle.CloseConnection(lCn)
+        prs_invoke(lForm, "prs_refreshProjects", False)
+        Assert.Equal(1L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_descrizione = 'WINE 8' AND @id > 0", lId)))
+        lForm.Close()
+        IO.File.Delete(lArchive)
     End Sub
 
 End Class
