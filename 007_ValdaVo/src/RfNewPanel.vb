@@ -239,10 +239,10 @@ Public Class RfNewPanel
         comPortNames = IO.Ports.SerialPort.GetPortNames()
         For intI = 0 To comPortNames.Length - 1
             com = comPortNames(intI)
-            ' Port names longer than 5 characters keep their first 5, e.g. "COM12x" becomes
+            ' COM names longer than 5 characters keep their first 5, e.g. "COM12x" becomes
             ' "COM12". A 5-character name that does not end in a digit keeps its first 4, e.g.
             ' "COM3x" becomes "COM3".
-            If com.Length > 5 Then
+            If com.Length > 5 AndAlso com.StartsWith("COM") Then
                 rddlComType.Items.Add(com.Substring(0, 5))
             ElseIf com.Length = 5 Then
                 If com.Substring(4, 1) >= "0" AndAlso com.Substring(4, 1) <= "9" Then

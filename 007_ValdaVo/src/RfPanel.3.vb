@@ -145,7 +145,7 @@ Partial Public Class RfPanel
 
 
             'se la connessione è lanlife
-            If pDeviceIp.StartsWith("COM") Then
+            If pDeviceIp.StartsWith("COM") OrElse pDeviceIp.StartsWith("/dev/") Then
                 tipo = "SERIAL"
 
             Else
@@ -223,7 +223,7 @@ Partial Public Class RfPanel
             Me.pr_daqDevice.SetParameter("SWVERSION", Application.ProductVersion)
 
         Catch ex As Exception
-            If pDeviceIp.StartsWith("COM") Then
+            If pDeviceIp.StartsWith("COM") OrElse pDeviceIp.StartsWith("/dev/") Then
                 If pr_panelAutomaticStart Then
                     ' With automatic start only one retry is made: the first failure raises the
                     ' counter to 1 and retries, the second finds it above 0, turns automatic start
@@ -382,7 +382,7 @@ Partial Public Class RfPanel
             Me.pr_closeOnError = True
             If Not pr_daqDevice.isOpened Then Me.pr_daqDevice.Close()
 
-            If Me.pr_ip.StartsWith("COM") Then
+            If Me.pr_ip.StartsWith("COM") OrElse Me.pr_ip.StartsWith("/dev/") Then
                 If pr_panelAutomaticStart Then
                     If pr_panelAutomaticStartErrors > 0 Then
                         pr_panelAutomaticStart = False

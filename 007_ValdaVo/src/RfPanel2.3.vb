@@ -107,9 +107,9 @@ Partial Public Class RfPanel2
 
 
             Dim mycon As String
-            ' A value beginning with "COM" is taken as a serial port name. Anything else is a LAN
+            ' A value beginning with "COM" (or "/dev/", Mono's names) is taken as a serial port name. Anything else is a LAN
             ' host, always on port 4883.
-            If pDeviceIp.StartsWith("COM") Then
+            If pDeviceIp.StartsWith("COM") OrElse pDeviceIp.StartsWith("/dev/") Then
                 mycon = "SERIAL"
             Else
                 mycon = "LAN"
@@ -170,7 +170,7 @@ Partial Public Class RfPanel2
             Me.pr_daqDevice.SetParameter("SETDBPARS", "", False)
 
         Catch ex As Exception
-            If pDeviceIp.StartsWith("COM") Then
+            If pDeviceIp.StartsWith("COM") OrElse pDeviceIp.StartsWith("/dev/") Then
                 If pr_panelAutomaticStart Then
                     ' Automatic start allows one retry. The first failure bumps the counter and
                     ' retries. A failure with the counter already above zero turns automatic start
@@ -358,7 +358,7 @@ Partial Public Class RfPanel2
             If Me.pr_daqDevice.IsOpened = False Then
                 Me.pr_daqDevice.Close()
             End If
-            If Me.pr_ip.StartsWith("COM") Then
+            If Me.pr_ip.StartsWith("COM") OrElse Me.pr_ip.StartsWith("/dev/") Then
                 If pr_panelAutomaticStart Then
                     If pr_panelAutomaticStartErrors > 0 Then
                         pr_panelAutomaticStart = False

@@ -206,7 +206,7 @@ Public Class daTemp70ServiceWcf
 
                 If detectPort = True Then
                     daSharedUtility.AddLog("prs_serialTimerEvent", "TESTING PORT", s, pr_applicationPath)
-                    If s.Length > 5 Then
+                    If s.Length > 5 AndAlso s.StartsWith("COM") Then
                         pr_serialport = s.Substring(0, 5)
                     ElseIf s.Length = 5 Then
                         If s.Substring(4, 1) >= "0" AndAlso s.Substring(4, 1) <= "9" Then
@@ -231,7 +231,7 @@ Public Class daTemp70ServiceWcf
                 Else
                     daSharedUtility.AddLog("prs_serialTimerEvent", "SKIPPING PORT", s, pr_applicationPath)
                     'così tolgo la porta precedentemente testata
-                    If s.Length > 5 Then
+                    If s.Length > 5 AndAlso s.StartsWith("COM") Then
                         If pr_serialport = s.Substring(0, 5) Then
                             pr_serialport = ""
                         End If

@@ -488,13 +488,15 @@ Public Class daInstrument
 
     ''' <summary>
     ''' The reply to a UDP message of the LAN search, or Nothing. SET, SAVELAN and RESTORELAN
-    ''' for this device's MAC change its LAN settings and have no reply.
+    ''' for this device's MAC change its LAN settings and have no reply. The search reply names
+    ''' the model, serial, firmware version (third: RfPanelList compares it with 1.4.8 and 2.1.0)
+    ''' and the hex id (last four characters, as RfNewPanel reads it).
     ''' </summary>
     Public Function LanReply(ByVal pMsg As String) As String
         SyncLock pr_lock
             If pMsg = "CHECKSTAB-SEARCH" Then
                 Return "CHECKSTAB-INFO:" & pr_mac & IIf(pr_lanSaved, " >> ", " > ") & prf_modelName() & " " & _
-                       pr_version & "." & pr_revision & " " & pr_serial & " " & pr_id
+                       pr_serial & " " & pr_version & "." & pr_revision & " " & pr_id
             ElseIf pMsg.StartsWith("CHECKSTAB-IPSEARCH-") Then
                 Dim vMac As String = pMsg.Substring(19)
                 If String.Equals(vMac, pr_mac, StringComparison.OrdinalIgnoreCase) Then Return "CHECKSTAB-MAC:" & vMac

@@ -3,8 +3,8 @@ Imports Xunit
 
 ''' <summary>
 ''' Test mode (teston.txt beside the program, its text the test receiver's address, here this
-''' machine): a device's live readings open the online graph window, and the TEST button's
-''' list of recorded intervals opens them in the history window.
+''' machine): a device's live readings open the online graph window, where notes are added,
+''' and the TEST button's list of recorded intervals opens them in the history window.
 ''' </summary>
 <Collection("ValdaVo database")>
 Public Class TestModeTests
@@ -42,6 +42,24 @@ Public Class TestModeTests
                                     IO.Directory.GetFiles(lFolder, lDevice & " *.txt").Length > 0)
             Assert.True(Application.OpenForms.OfType(Of Global.ValdaVo.rfDeviceGraphicsOnline)().Any())
             Assert.NotEmpty(IO.Directory.GetFiles(lFolder, lDevice & " *.txt"))
+
+            ' A note for the device, given in the online window's note dialog (modal), is recorded.
+            Dim lOnline = Application.OpenForms.OfType(Of Global.ValdaVo.rfDeviceGraphicsOnline)().First()
+            Dim lNoteTimer As New Timer With {.Interval = 200}
+            AddHandler lNoteTimer.Tick, Sub()
+                                        Dim lNote = Application.OpenForms.OfType(Of Global.ValdaVo.rfDeviceNote)().FirstOrDefault(Function(f) f.Visible)
+                                        If lNote Is Nothing Then Return
+                                        lNoteTimer.Stop()
+                                        Dim lDevices As Telerik.WinControls.UI.RadDropDownList = prf_get(lNote, "rddlDevice")
+                                        lDevices.SelectedIndex = lDevices.Items.IndexOf(lDevices.Items.First(Function(i) i.Text = lDevice))
+                                        lNote.DeviceNote = "SAMPLE CHANGED"
+                                        lNote.GetType().GetMethod("pbAccept_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lNote, New Object() {Nothing, EventArgs.Empty})
+                                    End Sub
+            lNoteTimer.Start()
+            lOnline.GetType().GetMethod("rbNotes_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lOnline, New Object() {Nothing, EventArgs.Empty})
+            lNoteTimer.Dispose()
+            prs_wait(10, Function() IO.Directory.GetFiles(lFolder, lDevice & " *.txt").Any(Function(f) IO.File.ReadAllText(f).Contains("SAMPLE CHANGED")))
+            Assert.Contains(IO.Directory.GetFiles(lFolder, lDevice & " *.txt"), Function(f) IO.File.ReadAllText(f).Contains("<%NOTE ") AndAlso IO.File.ReadAllText(f).Contains("SAMPLE CHANGED"))
 
             ' The list dialog is modal: it is driven as a user would, picking the device, its
             ' recorded hour, adding the interval and accepting.

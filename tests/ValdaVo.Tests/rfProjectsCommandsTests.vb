@@ -168,16 +168,7 @@ Public Class rfProjectsCommandsTests
         prs_wait(Function() lAnalysis.Rows.Count = 2)
         lAnalysis.ClearSelection()
         prf_row(lForm, lId).IsSelected = True
-        Dim lTimer As New Timer With {.Interval = 200}
-        AddHandler lTimer.Tick, Sub()
-                                    Dim lBox = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name.Contains("MessageBox"))
-                                    If lBox Is Nothing Then Return
-                                    lTimer.Stop()
-                                    lBox.DialogResult = DialogResult.Yes
-                                End Sub
-        lTimer.Start()
-        prs_invoke(lForm, "rmiDeleteA_Click", Nothing, EventArgs.Empty)
-        lTimer.Dispose()
+        prs_answering(DialogResult.Yes, Sub() prs_invoke(lForm, "rmiDeleteA_Click", Nothing, EventArgs.Empty))
         Assert.Equal(0L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_id = @id", lId)))
         Assert.Equal(1L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_id = @id", lOther)))
         lForm.Close()
@@ -199,6 +190,36 @@ Public Class rfProjectsCommandsTests
         End Try
     End Sub
 
+    ''' <summary>Types pFile into the open file dialog's name box and presses pButton, as a user does.</summary>
+    Private Shared Sub prs_fileDialog(ByVal pFile As String, ByVal pButton As String, ByVal pAction As Action)
+        Dim lTimer As New Timer With {.Interval = 200}
+        AddHandler lTimer.Tick, Sub()
+                                    Dim lDialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "DialogForm")
+                                    If lDialog Is Nothing Then Return
+                                    Dim lControls As New List(Of Control)
+                                    Dim lAdd As Action(Of Control) = Nothing
+                                    lAdd = Sub(c)
+                                               lControls.Add(c)
+                                               For Each lChild As Control In c.Controls
+                                                   lAdd(lChild)
+                                               Next
+                                           End Sub
+                                    lAdd(lDialog)
+                                    Dim lName = lControls.OfType(Of ComboBox)().FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                    Dim lButton = lControls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text = pButton)
+                                    If lName Is Nothing OrElse lButton Is Nothing Then Return
+                                    lTimer.Stop()
+                                    lName.Text = pFile
+                                    lButton.PerformClick()
+                                End Sub
+        lTimer.Start()
+        Try
+            prs_answering(DialogResult.OK, pAction)
+        Finally
+            lTimer.Dispose()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AnalysisIsArchivedAndRestored()
         Dim lDB As String = TestDatabase.CreateDatabase()
@@ -214,24 +235,18 @@ Public Class rfProjectsCommandsTests
         Dim lForm = prf_open(1)
         Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvAnalysis")
 
-        ' What the archive command hands its worker once the file is chosen.
-        prs_set(lForm, "pr_archiveFilename", lArchive)
-        prs_set(lForm, "pr_archiveIds", New Integer() {lId})
-        prs_set(lForm, "pr_archiveCount", 1)
-        prs_answering(DialogResult.OK, Sub() prs_invoke(lForm, "prs_archiveAnalysisThread"))
+        ' Archive: the analysis selected, the archive chosen in the save dialog; a worker moves it.
+        prf_row(lForm, lId).IsSelected = True
+        prs_fileDialog(lArchive, "Save", Sub() prs_invoke(lForm, "rmiArchiveAnalysis_Click", Nothing, EventArgs.Empty))
+        prs_answering(DialogResult.OK, Sub() prs_wait(Function() Not CType(prf_get(lForm, "pr_archiveAnalysisThread"), Threading.Thread).IsAlive))
+        prs_wait(Function() lAnalysis.Rows.Count = 0)
         Assert.Equal(0L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_id = @id", lId)))
-        Assert.Equal(1L, CLng(prf_scalar(lArchive, "SELECT count(*) FROM analisi WHERE ana_descrizione = 'WINE 8' AND @id > 0", lId)))
+        Assert.Equal(1L, CLng(prf_scalar(lArchive, "SELECT count(*) FROM analisi WHERE ana_descrizione = 'WINE 8'", lId)))
         Assert.Equal(0, lAnalysis.Rows.Count)
 
-        ' Restore: what the command does with the archive chosen in its open dialog (the
-        ' platform's file dialog is not driven here).
-        Dim lOle As New TeltaVan.DBDrivers.daAccessOle
-        Dim lCn As Object = lOle.NewConnection()
-        lOle.OpenConnection(lCn, lArchive, "", "", "", "")
-        Assert.True(CBool(prf_get(lForm, "pr_dbFunctions").RestoreAnalysis(lOle, lCn)))
-        lOle.CloseConnection(lCn)
-        prs_invoke(lForm, "prs_refreshProjects", False)
-        Assert.Equal(1L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_descrizione = 'WINE 8' AND @id > 0", lId)))
+        ' Restore: the archive chosen in the open dialog gives its analyses back.
+        prs_fileDialog(lArchive, "Open", Sub() prs_invoke(lForm, "rmiRestore_Click", Nothing, EventArgs.Empty))
+        Assert.Equal(1L, CLng(prf_scalar(lDB, "SELECT count(*) FROM analisi WHERE ana_descrizione = 'WINE 8'", lId)))
         lForm.Close()
         IO.File.Delete(lArchive)
     End Sub
