@@ -142,7 +142,7 @@ Partial Class mdiCheckstab
                 ' and answering No returns before anything is changed. Serial ports and network
                 ' devices differ only in the prompt text and in the arguments passed to
                 ' RemoveDevice.
-                If pIP.StartsWith("COM") Then
+                If pIP.StartsWith("COM") OrElse pIP.StartsWith("/dev/") Then
                     If MsgBox(My.Resources.MB_addDevice1 & " " & wOldDevName & " " & My.Resources.MB_addDevice2, vbQuestion + vbYesNo) = vbYes Then
                         If pr_devices.IsField(pIP) Then
                             ' wOldIP receives the name stored under pIP, so the button removed

@@ -66,7 +66,7 @@ Partial Public Class mdiCheckstab
         ' Keys starting with "COM" go in the MAC argument with an empty name. Any other key goes
         ' in the name argument with "4883". DeleteDevice passes the same pair, so both places must
         ' change together.
-        If w_control.StartsWith("COM") Then
+        If w_control.StartsWith("COM") OrElse w_control.StartsWith("/dev/") Then
             w_controlName = ""
             w_controlMac = w_control
         Else
@@ -504,7 +504,7 @@ Partial Public Class mdiCheckstab
 
             w_dbPath = SharedFunctions.GetDBPath()
             If pr_dbFunctions.OpenDB(w_dbPath, "", "", "", "") Then
-                If w_control.StartsWith("COM") Then
+                If w_control.StartsWith("COM") OrElse w_control.StartsWith("/dev/") Then
                     pr_dbFunctions.RemoveDevice("", w_control, DirectCast(sender, Telerik.WinControls.UI.RadMenuItem).Name.Substring(My.Resources.MU_addDevice11.Length), "")
                 Else
                     pr_dbFunctions.RemoveDevice(w_control, "4883", DirectCast(sender, Telerik.WinControls.UI.RadMenuItem).Name.Substring(My.Resources.MU_addDevice11.Length), w_macKey)

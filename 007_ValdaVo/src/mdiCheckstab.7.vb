@@ -285,7 +285,7 @@ Partial Public Class mdiCheckstab
                     tempSerial = pr_devices.GetFieldValueByIndex(tempCounter)
                     ' COM keys carry no MAC. Any other key is used as the MAC, and its COM is the
                     ' pr_macDevices key whose value equals this serial.
-                    If tempDeviceKey.StartsWith("COM") Then
+                    If tempDeviceKey.StartsWith("COM") OrElse tempDeviceKey.StartsWith("/dev/") Then
                         tempCom = ""
                         tempMac = ""
                         tempWeekDay = tempDeviceKey

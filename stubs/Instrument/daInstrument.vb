@@ -417,7 +417,11 @@ Public Class daInstrument
                     Return prf_statusFrame("CLOSEW") & vbCr
                 End If
                 Return "CLOSEW" & pField1 & pField2 & "A0" & vbCr
-            Case "LOCKWD", "UNLOCK", "CHKWND", "GETINF"
+            Case "LOCKWD", "UNLOCK", "CHKWND"
+                ' The program's window commands are answered with the status (010 frames them as READMS).
+                If pMode = "W" Then Return prf_statusFrame("READMS") & vbCr
+                Return pCode & pField1 & pField2 & "A0" & vbCr
+            Case "GETINF"
                 Return pCode & pField1 & pField2 & "A0" & vbCr
         End Select
         If pCode.StartsWith("SET") OrElse pCode.StartsWith("CALI") OrElse pCode.StartsWith("PA") Then

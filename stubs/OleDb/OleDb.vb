@@ -49,6 +49,8 @@ Namespace Global.System.Data.OleDb
       lSqlite.DataSource = lFile
       lSqlite.FailIfMissing = True
       lSqlite.DefaultTimeout = 30
+      ' Access takes no part in System.Transactions; Mono.Data.Sqlite would enlist in the ambient one.
+      lSqlite.Enlist = False
       pr_conn = New SqliteConnection(lSqlite.ConnectionString)
       pr_conn.Open()
     End Sub

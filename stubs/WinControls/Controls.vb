@@ -160,8 +160,20 @@ Namespace Telerik.WinControls.UI
                 CheckState = CType(value, CheckState)
             End Set
         End Property
+        ' Mono's Checked setter calls only OnCheckedChanged, its CheckState setter (a click) both: either one
+        ' raises ToggleStateChanged, once for each new state.
+        Private pr_lastState As ToggleState
+        Protected Overrides Sub OnCheckedChanged(e As EventArgs)
+            MyBase.OnCheckedChanged(e)
+            prs_RaiseToggleStateChanged()
+        End Sub
         Protected Overrides Sub OnCheckStateChanged(e As EventArgs)
             MyBase.OnCheckStateChanged(e)
+            prs_RaiseToggleStateChanged()
+        End Sub
+        Private Sub prs_RaiseToggleStateChanged()
+            If ToggleState = pr_lastState Then Return
+            pr_lastState = ToggleState
             RaiseEvent ToggleStateChanged(Me, New StateChangedEventArgs(ToggleState))
         End Sub
         Private Sub prs_BeginInit() Implements ISupportInitialize.BeginInit

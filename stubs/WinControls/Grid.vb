@@ -524,6 +524,7 @@ Namespace Telerik.WinControls.UI
         Implements ISupportInitialize
         Private ReadOnly pr_grid As New DataGridView()
         Private pr_syncingSort As Boolean
+        Private pr_binding As Boolean
 
         Public Property ThemeName As String = ""
         Public ReadOnly Property RootElement As New RootRadElement()
@@ -551,8 +552,8 @@ Namespace Telerik.WinControls.UI
             ChildRows = Rows
             AddHandler pr_grid.CellClick, Sub(s, e) RaiseEvent CellClick(Me, prf_CellArgs(e))
             AddHandler pr_grid.CellDoubleClick, Sub(s, e) RaiseEvent CellDoubleClick(Me, prf_CellArgs(e))
-            AddHandler pr_grid.SelectionChanged, Sub(s, e) RaiseEvent SelectionChanged(Me, e)
-            AddHandler pr_grid.CurrentCellChanged, Sub(s, e) RaiseEvent CurrentRowChanged(Me, e)
+            AddHandler pr_grid.SelectionChanged, Sub(s, e) If Not pr_binding Then RaiseEvent SelectionChanged(Me, e)
+            AddHandler pr_grid.CurrentCellChanged, Sub(s, e) If Not pr_binding Then RaiseEvent CurrentRowChanged(Me, e)
             AddHandler pr_grid.RowPrePaint, AddressOf prs_RowPrePaint
             AddHandler pr_grid.Sorted, AddressOf prs_GridSorted
             AddHandler pr_grid.DataBindingComplete, Sub(s, e) prs_ApplyDescriptors()
@@ -589,7 +590,7 @@ Namespace Telerik.WinControls.UI
                 Return pr_grid.DataSource
             End Get
             Set(value As Object)
-                pr_grid.DataSource = value
+                prs_Bind(Sub() pr_grid.DataSource = value)
             End Set
         End Property
 
@@ -598,7 +599,7 @@ Namespace Telerik.WinControls.UI
                 Return pr_grid.DataMember
             End Get
             Set(value As String)
-                pr_grid.DataMember = value
+                prs_Bind(Sub() pr_grid.DataMember = value)
             End Set
         End Property
 
@@ -674,6 +675,17 @@ Namespace Telerik.WinControls.UI
         Protected Overrides Sub OnContextMenuStripChanged(e As EventArgs)
             MyBase.OnContextMenuStripChanged(e)
             pr_grid.ContextMenuStrip = ContextMenuStrip
+        End Sub
+
+        ''' <summary>Binds with no selection events: while the grid is bound to a DataSet with no DataMember yet,
+        ''' its rows hold no row's values; the callers look at the rows once DataSource and DataMember both stand.</summary>
+        Private Sub prs_Bind(pBind As Action)
+            pr_binding = True
+            Try
+                pBind()
+            Finally
+                pr_binding = False
+            End Try
         End Sub
 
         Private Function prf_DataRows() As IList(Of DataGridViewRow)

@@ -39,18 +39,29 @@ Public Class RfPanelAnalysisTests
         End Using
     End Function
 
+    Private Shared Function prf_count(ByVal pDB As String) As Long
+        Using lConn As New SqliteConnection("Data Source=" & pDB)
+            lConn.Open()
+            Using lCmd As New SqliteCommand("SELECT count(*) FROM analisi_campione", lConn)
+                Return Convert.ToInt64(lCmd.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
     <Fact>
     Public Sub AnalysisStartedFromThePanelIsSaved()
         Dim lDB As String = TestDatabase.CreateDatabase()
         IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(Application.CommonAppDataPath), "noshowinfo.txt"), "")
-        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument("6", "1A2B", "00A0B1C2D3E4", 4), Net.IPAddress.Parse("127.0.0.7"), 4883, 0, "")
+        ' A loopback address of its own, so that other runs of the instrument on port 4883 don't meet it.
+        Dim lIp As String = "127.0.1." & New Random().Next(2, 250)
+        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument("1", "1A2B", "00A0B1C2D3E4", 4), Net.IPAddress.Parse(lIp), 4883, 0, "")
         lInstrument.Start()
         Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = Nothing
         Try
             lMain.Show()
-            Assert.True(lMain.AddDevice("127.0.0.7", "LAB2", "", -1D, -1D))
+            Assert.True(lMain.AddDevice(lIp, "LAB2", "", -1D, -1D))
             Dim lPanel As Global.ValdaVo.RfPanel = Nothing
-            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = Nothing
             Assert.True(prf_wait(40, Function()
                                          lPanel = lMain.MdiChildren.OfType(Of Global.ValdaVo.RfPanel)().FirstOrDefault()
                                          If lPanel Is Nothing Then Return False
@@ -58,18 +69,38 @@ Public Class RfPanelAnalysisTests
                                          Return lDevice IsNot Nothing AndAlso lDevice.IsOpened() AndAlso lDevice.GetProtocol().IsTxCmdEnabled("START&MCO", lDevice.GetParameter("DEVICECOMMANDFLAGS", False))
                                      End Function), "no analysis can start")
 
-            ' The panel's start button opens the pop-up; its start raises OnStart on the panel.
-            prs_invoke(lPanel, "rbStartStopClean_Click")
+            ' On connecting the panel asks whether to start an analysis: the operator says No and
+            ' uses the start button, whose pop-up's start raises OnStart on the panel.
+            Dim lAsk As Object = prf_get(lPanel, "daqAlertMessage")
             Dim lPopUp As Object = prf_get(lPanel, "daqPopUpStartAnalysis")
-            Assert.True(CType(lPopUp, Control).Visible)
+            If prf_wait(10, Function() CType(lAsk, Control).Visible AndAlso lAsk.Action = "REQUESTANALYSIS") Then prs_invoke(lAsk, "pbCancel_Click")
+            prs_invoke(lPanel, "rbStartStopClean_Click")
+            Assert.True(prf_wait(5, Function() CType(lPopUp, Control).Visible))
             prf_get(lPopUp, "rrbMCO").IsChecked = True
             prf_get(lPopUp, "rcbProject").Text = "CELLAR 9"
             prf_get(lPopUp, "rcbSampleType").Text = "DEFAULT"
             prf_get(lPopUp, "rtbSample").Text = "WINE 9"
             prs_invoke(lPopUp, "pbAccept_Click")
 
-            Assert.True(prf_wait(30, Function() prf_analyses(lDB) <> ""), "the analysis was not saved")
+            ' The operator answers each message the panel shows, as a person does, once it has
+            ' stood for a moment (the device is polled meanwhile).
+            Dim lMessages() As Control = {CType(prf_get(lPanel, "daqAlertMessage"), Control), CType(prf_get(lPanel, "daqAlertContinueAnalysis"), Control), CType(prf_get(lPanel, "daqAlertEndAnalysis"), Control)}
+            Dim lShown As New Dictionary(Of Control, Date)
+            Assert.True(prf_wait(40, Function()
+                                         For Each lMessage As Control In lMessages
+                                             If Not lMessage.Visible Then
+                                                 lShown.Remove(lMessage)
+                                             ElseIf Not lShown.ContainsKey(lMessage) Then
+                                                 lShown(lMessage) = Now
+                                             ElseIf Now > lShown(lMessage).AddSeconds(2) Then
+                                                 lShown.Remove(lMessage)
+                                                 prs_invoke(lMessage, "pbAccept_Click")
+                                             End If
+                                         Next
+                                         Return prf_analyses(lDB) <> ""
+                                     End Function), "the analysis was not saved")
             Assert.Equal("MCO WINE 9", prf_analyses(lDB))
+            Assert.True(prf_count(lDB) > 0, "the analysis was saved without readings")
         Finally
             lInstrument.Stop()
             lMain.Dispose()

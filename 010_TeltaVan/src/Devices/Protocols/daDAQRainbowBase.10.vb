@@ -765,8 +765,9 @@ Partial Public MustInherit Class daDAQRainbowBase
     ''' Replies of a running procedure. Steps: STARTEDxxx until the sample temperature is
     ''' stable, STABLExxx counting pr_contatore down to the charge-out, xxxCONFIRM waiting for
     ''' ACCEPT, MCOxxx (MCLxxx) for the dosing start, DOSxxx until the device's job ends (MCL and
-    ''' DIT: until prf_addMCLMeasure stops the acquisition). The end reports OK, which saves the
-    ''' analysis. Each step asks for the same command again.
+    ''' DIT: until prf_addMCLMeasure stops the acquisition). The end of MCL and DIT reports OK,
+    ''' which saves the analysis; the others read the device's samples first (READAN), whose end
+    ''' reports OK. Each step asks for the same command again.
     ''' </summary>
     Private Function prf_parseProcedureReply(ByVal pTag As String, ByVal pCmd As String, ByVal pLastTxCommand As String, ByVal pMsg As String, _
                                              ByRef poutStatus As String, ByRef poutTxCommand As String, ByRef poutTxWait As Integer, _
@@ -878,8 +879,11 @@ Partial Public MustInherit Class daDAQRainbowBase
                     ElseIf pr_readmsJob > "" Then
                         pr_mclStarted = True
                     ElseIf pr_mclStarted Then
+                        ' The device's job ended: its memories are read (READAN), whose end saves.
                         prs_endProcedure(pMsg)
-                        poutStatus = "OK"
+                        poutStatus = "READING DATA"
+                        poutTxCommand = "ANALYSIS"
+                        poutTxWait = 500
                         Return True
                     End If
             End Select
