@@ -13,7 +13,7 @@ Module Program
         While i < pArgs.Length
             If pArgs(i) = "--mode" AndAlso i + 1 < pArgs.Length Then
                 Dim vParts() As String = pArgs(i + 1).Split("="c)
-                daCheckStabMonitorService.SetRequestedMode(vParts(0), If(vParts.Length > 1, vParts(1), ""))
+                daMonitorService.SetRequestedMode(vParts(0), If(vParts.Length > 1, vParts(1), ""))
                 i += 1
             Else
                 vAddress = pArgs(i)
@@ -25,7 +25,7 @@ Module Program
         Dim vBinding As New NetTcpBinding(SecurityMode.Message)
         vBinding.Security.Message.ClientCredentialType = MessageCredentialType.Windows
 
-        Dim vHost As New ServiceHost(GetType(daCheckStabMonitorService))
+        Dim vHost As New ServiceHost(GetType(daMonitorService))
         Try
             vHost.AddServiceEndpoint(GetType(ICheckStabMonitorService), vBinding, New Uri(vAddress))
             vHost.Open()

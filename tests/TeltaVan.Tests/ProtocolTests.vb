@@ -172,10 +172,11 @@ Public Class ProtocolTests
         Assert.Equal("DOSMCO", data.GetParameter("PROCEDURESTATUS", False))
         Parse(p, "START&MCO", "MCO", StatusFrame("READMS", "04", "0004", "A"))
 
-        ' The device's job ends: OK, which makes the device controller save the analysis.
+        ' The device's job ends: its samples are read (READAN), whose OK makes the device
+        ' controller save the analysis.
         r = Parse(p, "START&MCO", "MCO", StatusFrame("READMS", "04", "0000", "A"))
-        Assert.Equal("OK", StatusOf(r))
-        Assert.Equal("", r.NextTx)
+        Assert.Equal("READING DATA", StatusOf(r))
+        Assert.Equal("ANALYSIS", r.NextTx)
         Assert.Equal("", data.GetParameter("PROCEDURESTATUS", False))
         Assert.Equal("RUNNING", data.GetParameter("DEVICESTATUS", False))
         Assert.Equal(50D, data.GetParameter("ANALYSISENDMEASURE", False))

@@ -4,7 +4,7 @@
 ' program never calls answer with a fault.
 
 <ServiceBehavior(InstanceContextMode:=InstanceContextMode.PerSession, ConcurrencyMode:=ConcurrencyMode.Multiple)>
-Public Class daCheckStabMonitorService
+Public Class daMonitorService
     Inherits daBaseService
     Implements ICheckStabMonitorService
 
