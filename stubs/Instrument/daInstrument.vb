@@ -56,6 +56,13 @@ Public Class daInstrument
     Private pr_lastStart As Decimal
     Private pr_lastEnd As Decimal
     Private pr_lastSamples As New List(Of Decimal)
+    ' iLIFE/iDRY: the analysis the program handed over (STARTANALYSIS: type, project, sample
+    ' type, sample), the analyses its history holds not yet read (window 5) and the event frame
+    ' sent in place of the next status.
+    Private pr_analysis() As String
+    Private pr_analysisStart As Date
+    Private pr_history As New List(Of String)
+    Private pr_event As String = ""
 
     ' LAN settings the search messages change.
     Private pr_lanSaved As Boolean
@@ -183,12 +190,34 @@ Public Class daInstrument
         pr_lastStart = pr_jobStartMeasure
         pr_lastEnd = pr_measure
         Console.WriteLine("instrument: {0} ended ({1} -> {2})", pr_jobName, pr_lastStart, pr_lastEnd)
+        If pr_analysis IsNot Nothing Then
+            ' The analysis goes into the history, and the program is asked to read it.
+            pr_history.Add(prf_historyRecord())
+            pr_analysis = Nothing
+            pr_event = "PADHIS" & prf_hex4(5) & prf_hex4(0) & "A0"
+        End If
         pr_job = 0
         pr_jobName = ""
     End Sub
 
+    ''' <summary>
+    ''' STARTANALYSIS|type|project|sample type|sample|...: the device runs the analysis by itself
+    ''' and answers it with STRANA (RUN, or ERR while another job runs) in place of the next status.
+    ''' </summary>
+    Private Sub prs_startAnalysis(ByVal pFields() As String)
+        If pr_job <> 0 OrElse pFields.Length < 5 Then
+            pr_event = "STRANA*ERR*WORKING*"
+            Return
+        End If
+        prs_startJob(pFields(1), IIf(pFields(1) = "SAT", JOB_SATUPNOMEM, JOB_MCORUNNING))
+        pr_analysis = pFields
+        pr_analysisStart = Now
+        pr_event = "STRANA*RUN*" & prf_text(pr_sampleT) & "," & prf_text(pr_sampleT - 2D) & "*"
+    End Sub
+
     Private Sub prs_stopJob()
         If pr_job <> 0 Then Console.WriteLine("instrument: {0} stopped", pr_jobName)
+        pr_analysis = Nothing
         pr_charged = False
         pr_job = 0
         pr_jobName = ""
@@ -234,6 +263,26 @@ Public Class daInstrument
                prf_hex4(CInt(vSet * 10D)) & pr_settings("SETFCO").Substring(0, 4) & prf_hex4(pr_counter) & prf_hex4(220) & pAck & "0"
     End Function
 
+    Private Shared Function prf_text(ByVal pValue As Decimal) As String
+        Return pValue.ToString(Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
+    ''' An analysis of the history (window 5): HISDAT*key*type*project*sample type*sample*start*end*
+    ''' factor*start measure*end measure*precipitation*saturation temp*sample time s*sample temp*
+    ''' samples (MC, "/" between them)*, times as yyyyMMddHHmmss.
+    ''' </summary>
+    Private Function prf_historyRecord() As String
+        Dim vSamples As New List(Of String)
+        For Each vSample In pr_lastSamples
+            vSamples.Add(prf_text(vSample))
+        Next
+        Return "HISDAT*" & pr_counter.ToString("000000") & "*" & pr_analysis(1) & "*" & pr_analysis(2) & "*" & pr_analysis(3) & "*" & pr_analysis(4) & "*" & _
+               pr_analysisStart.ToString("yyyyMMddHHmmss") & "*" & Now.ToString("yyyyMMddHHmmss") & "*" & _
+               prf_text(Convert.ToInt32(pr_settings("SETFCO").Substring(0, 4), 16) / 10D) & "*" & prf_text(pr_lastStart) & "*" & prf_text(pr_lastEnd) & "*" & _
+               prf_text(pr_lastStart - pr_lastEnd) & "*" & prf_text(pr_sampleT) & "*1*" & prf_text(pr_sampleT) & "*" & String.Join("/", vSamples) & "*"
+    End Function
+
     Private Function prf_readstFrame() As String
         Return "READST" & "00" & (pr_version And 15).ToString("X1") & prf_hex2(pr_revision) & pr_serial & "19" & "0C" & pr_model & _
                "0000" & "0100" & "0000" & "0000" & "0100" & "0000" & "00" & "A0"
@@ -270,15 +319,16 @@ Public Class daInstrument
 
     ''' <summary>
     ''' HISTRY: the echo of the window asked for, then its records (none kept here but the
-    ''' analyses of window 5, by counter), ended by the 999999 key.
+    ''' analyses of window 5 not yet read, which are read with it), ended by the 999999 key.
     ''' </summary>
     Private Function prf_historyFrames(ByVal pWindow As String, ByVal pObject As String) As String
         Dim vOut As New StringBuilder
         vOut.Append("HISTRY" & pWindow & pObject & "A0" & vbCr)
         If Convert.ToInt32(pWindow, 16) = 5 Then
-            For i As Integer = 1 To pr_counter
-                vOut.Append("HISDAT*" & i.ToString("000000") & "*" & pr_serial & "*" & vbCr)
+            For Each vRecord In pr_history
+                vOut.Append(vRecord & vbCr)
             Next
+            pr_history.Clear()
         End If
         vOut.Append("HISDAT*999999*END*" & vbCr)
         Return vOut.ToString()
@@ -308,7 +358,10 @@ Public Class daInstrument
         ElseIf pLine.StartsWith("SYNCRO") Then
             pr_syncItems += 1
             Return pLine.Split("|"c)(0) & "*OK*" & vbCr
-        ElseIf pLine.StartsWith("READANALYSIS|") OrElse pLine.StartsWith("STARTANALYSIS|") OrElse pLine.StartsWith("PRESETANALYSIS|") Then
+        ElseIf pLine.StartsWith("STARTANALYSIS|") Then
+            prs_startAnalysis(pLine.Split("|"c))
+            Return prf_statusFrame("READMS") & vbCr
+        ElseIf pLine.StartsWith("READANALYSIS|") OrElse pLine.StartsWith("PRESETANALYSIS|") Then
             Return prf_statusFrame("READMS") & vbCr
         End If
         If pLine.Length < 8 Then Return ""
@@ -322,6 +375,12 @@ Public Class daInstrument
         ' code + W + station
         Select Case vCode
             Case "READMS"
+                prs_advance()
+                If pr_event > "" Then
+                    Dim vEvent As String = pr_event
+                    pr_event = ""
+                    Return vEvent & vbCr
+                End If
                 Return prf_statusFrame("READMS") & vbCr
             Case "READST"
                 Return prf_readstFrame() & vbCr
@@ -416,6 +475,7 @@ Public Class daInstrument
                     If pr_job = 0 Then prs_startJob("MCO", JOB_MCORUNNING)
                     Return prf_statusFrame("CLOSEW") & vbCr
                 End If
+                If pMode = "W" Then Return prf_statusFrame("READMS") & vbCr
                 Return "CLOSEW" & pField1 & pField2 & "A0" & vbCr
             Case "LOCKWD", "UNLOCK", "CHKWND"
                 ' The program's window commands are answered with the status (010 frames them as READMS).

@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The program's start and its instrument job: the main window opens with its toolbar and the
-''' info window, and a device added by IP opens its panel, connects to the instrument on this
+''' info window, and a device added by IP or by serial port opens its panel, connects to the instrument on this
 ''' machine (127.0.0.2, on the program's port 4883) and shows its live status.
 ''' </summary>
 <Collection("ValdaVo database")>
@@ -58,16 +58,31 @@ Public Class MainWindowTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub DeviceAddedByIpConnectsAndShowsLiveStatus()
+    ' By serial port: a socat pseudo-terminal pair, the program on one end (/dev/pts/N, as Mono
+    ' names a port) and the instrument on the other.
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub DeviceAddedConnectsAndShowsLiveStatus(ByVal pBySerial As Boolean)
         TestDatabase.CreateDatabase()
         IO.File.WriteAllText(prf_noShowInfo(), "")
-        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument("6", "1A2B", "00A0B1C2D3E4", 30), Net.IPAddress.Parse("127.0.0.2"), 4883, 0, "")
+        Dim lAddress As String = "127.0.0.2"
+        Dim lInstrumentEnd As String = ""
+        Dim lSocat As Process = Nothing
+        If pBySerial Then
+            Dim lProgramEnd As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))
+            lInstrumentEnd = lProgramEnd & "-instrument"
+            lSocat = Process.Start("socat", "pty,raw,echo=0,link=" & lProgramEnd & " pty,raw,echo=0,link=" & lInstrumentEnd)
+            prs_wait(10, Function() IO.File.Exists(lProgramEnd) AndAlso IO.File.Exists(lInstrumentEnd))
+            Dim lReadlink As New ProcessStartInfo("readlink", lProgramEnd) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+            lAddress = Process.Start(lReadlink).StandardOutput.ReadToEnd().Trim()
+        End If
+        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument("6", "1A2B", "00A0B1C2D3E4", 30), Net.IPAddress.Parse("127.0.0.2"), 4883, 0, lInstrumentEnd)
         lInstrument.Start()
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Try
             lMain.Show()
-            Assert.True(lMain.AddDevice("127.0.0.2", "LAB1", "", -1D, -1D))
+            Assert.True(lMain.AddDevice(lAddress, "LAB1", "", -1D, -1D))
             Dim lNames As New List(Of String)
             For Each lItem As Object In CType(prf_get(prf_get(lMain, "seMainBar"), "Items"), IEnumerable)
                 lNames.Add(CStr(prf_get(lItem, "Name")))
@@ -87,6 +102,7 @@ Public Class MainWindowTests
         Finally
             lInstrument.Stop()
             lMain.Dispose()
+            If lSocat IsNot Nothing Then lSocat.Kill()
         End Try
     End Sub
 

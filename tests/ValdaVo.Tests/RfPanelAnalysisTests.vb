@@ -48,13 +48,17 @@ Public Class RfPanelAnalysisTests
         End Using
     End Function
 
-    <Fact>
-    Public Sub AnalysisStartedFromThePanelIsSaved()
+    ' On a Life (1) the panel runs the analysis; an iLIFE (6) runs it itself after STARTANALYSIS
+    ' and, at its end, asks for its history to be read, from which the analysis is saved.
+    <Theory>
+    <InlineData("1")>
+    <InlineData("6")>
+    Public Sub AnalysisStartedFromThePanelIsSaved(ByVal pModel As String)
         Dim lDB As String = TestDatabase.CreateDatabase()
         IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(Application.CommonAppDataPath), "noshowinfo.txt"), "")
         ' A loopback address of its own, so that other runs of the instrument on port 4883 don't meet it.
         Dim lIp As String = "127.0.1." & New Random().Next(2, 250)
-        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument("1", "1A2B", "00A0B1C2D3E4", 4), Net.IPAddress.Parse(lIp), 4883, 0, "")
+        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument(pModel, "1A2B", "00A0B1C2D3E4", 4), Net.IPAddress.Parse(lIp), 4883, 0, "")
         lInstrument.Start()
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = Nothing

@@ -634,6 +634,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                 Return False
             End If
             pr_histryWindow = Convert.ToInt32(vData1, 16)
+            pr_histryAnalysisSaved = False
             If vFlag Then
                 vEnd = True
             Else
@@ -651,12 +652,12 @@ Partial Public MustInherit Class daDAQRainbowBase
                 Case 4
                     prs_parseProjectsHISTORY(pMsg, "HISTRY", vEvent, vData1, vData2, poutError, vValid, vEnd)
                 Case Else
-                    ' Analyses: the key of the record is kept for LoadAnalysis.
+                    ' Analyses: each record is saved, and its id kept for LoadAnalysis.
                     Dim vFields() As String = pMsg.Split("*"c)
                     vValid = vFields.Length > 1
                     If vValid Then
                         vEnd = vFields(1) >= "999999"
-                        If Not vEnd AndAlso IsNumeric(vFields(1)) Then pr_data.SetParameter("HISTRYID", CInt(vFields(1)), False)
+                        If Not vEnd Then prs_saveAnalysisHISTORY(vFields)
                     Else
                         poutError = "INVALID"
                     End If
@@ -685,11 +686,51 @@ Partial Public MustInherit Class daDAQRainbowBase
                 Case Else : pr_data.SetParameter("PROCEDURESTATUS", "GET ANALYSIS", False)
             End Select
             poutTxCommand = pLastTxCommand
+        ElseIf pr_histryAnalysisSaved Then
+            ' An analysis read from the history: daDAQDevice loads it (HISTRYID) and reports it saved.
+            pr_histryAnalysisSaved = False
+            poutStatus = "END"
         Else
             poutStatus = "OK"
         End If
         Return True
     End Function
+
+    Private pr_histryAnalysisSaved As Boolean
+
+    ''' <summary>
+    ''' An analysis record of the history (window 5): HISDAT*key*type*project*sample type*sample*
+    ''' start*end*factor*start measure*end measure*precipitation*saturation temp*sample time*
+    ''' sample temp*MC values ("/" between them)*, times as yyyyMMddHHmmss. It is saved with
+    ''' SaveAnalysisHeader (the subproject the panel set) and SaveAnalysisSample, and the new id
+    ''' becomes HISTRYID. Like the other windows, a record that cannot be saved is skipped.
+    ''' </summary>
+    Private Sub prs_saveAnalysisHISTORY(ByVal pFields() As String)
+        Dim fcore As New TeltaVan.Utilities.daFunctions
+        If pFields.Length < 16 Then Exit Sub
+        If Not pr_dbEnabled OrElse Not pr_dbFunctions.IsOpened() Then
+            pr_dbEnabled = pr_dbFunctions.OpenDB(pr_data.GetParameter("DBSERVER", False), pr_dbUID, pr_dbPWD, pr_data.GetParameter("DBNAME", False), pr_dbOptions)
+        End If
+        If Not pr_dbEnabled Then Exit Sub
+        Try
+            Dim vStart As Date = Date.ParseExact(pFields(6), "yyyyMMddHHmmss", Globalization.CultureInfo.InvariantCulture)
+            Dim vEnd As Date = Date.ParseExact(pFields(7), "yyyyMMddHHmmss", Globalization.CultureInfo.InvariantCulture)
+            Dim vScale As String = CStr(pr_data.GetParameter("MEASURESCALE", False))
+            Dim vSampleT As Decimal = fcore.GetCDec(pFields(14))
+            Dim vAnaId As Integer = pr_dbFunctions.SaveAnalysisHeader(pFields(3), CStr(pr_data.GetParameter("ANALYSISSUBPROJECTSET", False)), pFields(5), pFields(2), pFields(4), _
+                                                                     vEnd, vStart, vEnd, fcore.GetCDec(pFields(8)), vScale, fcore.GetCDec(pFields(9)), fcore.GetCDec(pFields(10)), _
+                                                                     fcore.GetCDec(pFields(11)), fcore.GetCDec(pFields(12)), CInt(pFields(13)), vStart, False, 0, 0, 0, pr_statusId, False)
+            If vAnaId <= 0 Then Exit Sub
+            Dim vSamples() As String = pFields(15).Split("/"c)
+            For i As Integer = 0 To vSamples.Length - 1
+                If vSamples(i) > "" Then pr_dbFunctions.SaveAnalysisSample(vAnaId, pFields(2), i + 1, vStart, 0, 0, 0, vScale, fcore.GetCDec(vSamples(i)), vSampleT, vScale, 0, 0, vSampleT)
+            Next
+            pr_data.SetParameter("HISTRYID", vAnaId, False)
+            pr_histryAnalysisSaved = True
+        Catch ex As Exception
+            WriteLog("WARNING", "prs_saveAnalysisHISTORY", ex.Message)
+        End Try
+    End Sub
 
     ''' <summary>
     ''' READAN: the analysis summary, then as many READANDATA lines as its data number tells,
