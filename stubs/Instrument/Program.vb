@@ -3,6 +3,7 @@
 '                       [--serial-number XXXX] [--mac HEX12] [--job-seconds N]
 ' address:port defaults to 127.0.0.1:4883; the LAN search listens on the same address, UDP
 ' port 51024 (0 turns it off). --serial opens the instrument's end of a socat pty pair.
+' Typed on its console, "probe pause", "probe measure" or "probe clean" moves the probe.
 
 Module Program
 
@@ -38,6 +39,15 @@ Module Program
         Dim vServer As New daInstrumentServer(New daInstrument(vModel, vSerialNumber, vMac, vJobSeconds), vAddress, vPort, vUdpPort, vSerial)
         vServer.Start()
         Console.WriteLine("instrument: ready (model {0}, serial {1})", vModel, vSerialNumber)
+        ' The operator's hand on the console: "probe pause", "probe measure" or "probe clean".
+        Dim vLine As String = Console.ReadLine()
+        While vLine IsNot Nothing
+            Dim vWords() As String = vLine.Trim().ToUpperInvariant().Split(" "c)
+            If vWords.Length = 2 AndAlso vWords(0) = "PROBE" AndAlso (vWords(1) = "PAUSE" OrElse vWords(1) = "MEASURE" OrElse vWords(1) = "CLEAN") Then
+                vServer.Device.Probe = vWords(1)
+            End If
+            vLine = Console.ReadLine()
+        End While
         Thread.Sleep(Timeout.Infinite)
     End Sub
 

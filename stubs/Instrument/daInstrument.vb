@@ -39,11 +39,17 @@ Public Class daInstrument
     Private pr_jobSeconds As Double
 
     Private pr_on As Boolean
+    ' Where the operator put the probe: MEASURE (in the sample), PAUSE (rest) or CLEAN.
+    Private pr_probe As String = "MEASURE"
     Private pr_standby As Boolean
     Private pr_defrost As Boolean
     Private pr_job As Integer
     Private pr_jobName As String = ""
+    ' The analysis under way from its first start to the end of its measuring part (a SAT
+    ' saturates, then measures as SAT).
+    Private pr_analysisName As String = ""
     Private pr_charged As Boolean
+    Private pr_fcoPrevious As String = ""
     Private pr_jobEnd As Double
     Private pr_jobStartMeasure As Decimal
     Private pr_measure As Decimal = 50D
@@ -58,11 +64,13 @@ Public Class daInstrument
     Private pr_lastSamples As New List(Of Decimal)
     ' iLIFE/iDRY: the analysis the program handed over (STARTANALYSIS: type, project, sample
     ' type, sample), the analyses its history holds not yet read (window 5) and the event frame
-    ' sent in place of the next status.
+    ' sent in place of the next status; the history request follows the status that shows the
+    ' analysis ended.
     Private pr_analysis() As String
     Private pr_analysisStart As Date
     Private pr_history As New List(Of String)
     Private pr_event As String = ""
+    Private pr_eventAfterStatus As String = ""
 
     ' LAN settings the search messages change.
     Private pr_lanSaved As Boolean
@@ -120,6 +128,23 @@ Public Class daInstrument
                 Return pr_jobName
             End SyncLock
         End Get
+    End Property
+
+    ''' <summary>
+    ''' The probe's position, moved by the operator's hand: MEASURE, PAUSE or CLEAN.
+    ''' </summary>
+    Public Property Probe As String
+        Get
+            SyncLock pr_lock
+                Return pr_probe
+            End SyncLock
+        End Get
+        Set(ByVal value As String)
+            SyncLock pr_lock
+                pr_probe = value.ToUpperInvariant()
+                Console.WriteLine("instrument: probe {0}", pr_probe)
+            End SyncLock
+        End Set
     End Property
 
     Public ReadOnly Property LanSettings As String
@@ -181,12 +206,16 @@ Public Class daInstrument
 
     Private Sub prs_endJob()
         If pr_job = JOB_FCORUNNING Then
-            ' The correction factor waits for ACTFCO or RFUFCO.
+            ' The factor found (the measure's fall over the run, %/1.5) is shown in the status and
+            ' waits for ACTFCO (kept) or RFUFCO (the previous one back).
+            pr_fcoPrevious = pr_settings("SETFCO")
+            pr_settings("SETFCO") = prf_hex4(CInt(Math.Min(99D, Math.Max(1D, Math.Round((pr_jobStartMeasure - pr_measure) / 1.5D * 10D))))) & "0000"
             pr_job = JOB_FCOWAITING
             Return
         End If
         pr_counter += 1
         pr_lastAnalysis = pr_jobName
+        If pr_jobName <> "SAT" OrElse pr_job <> JOB_SATUPNOMEM Then pr_analysisName = ""
         pr_lastStart = pr_jobStartMeasure
         pr_lastEnd = pr_measure
         Console.WriteLine("instrument: {0} ended ({1} -> {2})", pr_jobName, pr_lastStart, pr_lastEnd)
@@ -194,7 +223,7 @@ Public Class daInstrument
             ' The analysis goes into the history, and the program is asked to read it.
             pr_history.Add(prf_historyRecord())
             pr_analysis = Nothing
-            pr_event = "PADHIS" & prf_hex4(5) & prf_hex4(0) & "A0"
+            pr_eventAfterStatus = "PADHIS" & prf_hex4(5) & prf_hex4(0) & "A0"
         End If
         pr_job = 0
         pr_jobName = ""
@@ -218,6 +247,7 @@ Public Class daInstrument
     Private Sub prs_stopJob()
         If pr_job <> 0 Then Console.WriteLine("instrument: {0} stopped", pr_jobName)
         pr_analysis = Nothing
+        pr_analysisName = ""
         pr_charged = False
         pr_job = 0
         pr_jobName = ""
@@ -249,7 +279,11 @@ Public Class daInstrument
         If pr_on Then
             If pr_sampleT > vSet Then vByte = vByte Or ST_COOLER
             If pr_sampleT < vSet Then vByte = vByte Or ST_HEATER
-            vByte = vByte Or ST_MEASURE1
+            Select Case pr_probe
+                Case "PAUSE" : vByte = vByte Or ST_PAUSE
+                Case "CLEAN" : vByte = vByte Or ST_CLEANING
+                Case Else : vByte = vByte Or ST_MEASURE1
+            End Select
         Else
             vByte = vByte Or ST_PAUSE
         End If
@@ -381,7 +415,10 @@ Public Class daInstrument
                     pr_event = ""
                     Return vEvent & vbCr
                 End If
-                Return prf_statusFrame("READMS") & vbCr
+                Dim vStatus As String = prf_statusFrame("READMS")
+                pr_event = pr_eventAfterStatus
+                pr_eventAfterStatus = ""
+                Return vStatus & vbCr
             Case "READST"
                 Return prf_readstFrame() & vbCr
             Case "READAN"
@@ -423,7 +460,7 @@ Public Class daInstrument
                 prs_startJob("FCO", JOB_FCORUNNING)
             Case "ACTFCO", "RFUFCO"
                 If pr_job = JOB_FCOWAITING Then
-                    If vCode = "ACTFCO" Then pr_counter += 1
+                    If vCode = "ACTFCO" Then pr_counter += 1 Else pr_settings("SETFCO") = pr_fcoPrevious
                     pr_job = 0
                     pr_jobName = ""
                 End If
@@ -431,18 +468,20 @@ Public Class daInstrument
                 ' The first start charges the sample out and waits for the operator's
                 ' confirmation; the start sent after it measures.
                 If pr_job = 0 Then
+                    If pr_analysisName = "" Then pr_analysisName = IIf(vCode.StartsWith("STRIS"), "IST", vCode.Substring(3))
                     If pr_charged Then
-                        prs_startJob(IIf(vCode.StartsWith("STRIS"), "IST", vCode.Substring(3)), JOB_MCORUNNING)
+                        prs_startJob(pr_analysisName, JOB_MCORUNNING)
                     Else
                         pr_charged = True
                         Console.WriteLine("instrument: sample charged out")
                     End If
                 End If
             Case "STRSAT"
+                pr_analysisName = "SAT"
                 prs_startJob("SAT", JOB_SATUPNOMEM)
             Case "STRDOS"
                 ' The doser starts the measuring part of the analysis that waits for it.
-                If pr_job = 0 Then prs_startJob("MCO", JOB_MCORUNNING) Else pr_jobEnd = pr_clock.Elapsed.TotalSeconds + pr_jobSeconds
+                If pr_job = 0 Then prs_startJob(IIf(pr_analysisName > "", pr_analysisName, "MCO"), JOB_MCORUNNING) Else pr_jobEnd = pr_clock.Elapsed.TotalSeconds + pr_jobSeconds
             Case "STRTAR"
                 prs_startJob("CAL", JOB_CALRUNNING)
             Case "STRLAV"
@@ -475,6 +514,14 @@ Public Class daInstrument
                     If pr_job = 0 Then prs_startJob("MCO", JOB_MCORUNNING)
                     Return prf_statusFrame("CLOSEW") & vbCr
                 End If
+                If pMode = "W" AndAlso Convert.ToInt32(pField1, 16) = 0 Then
+                    ' Window 0 is the i-series' switch-off screen: closed from the program, the
+                    ' device switches off.
+                    prs_stopJob()
+                    pr_on = False
+                    pr_standby = False
+                    Console.WriteLine("instrument: off")
+                End If
                 If pMode = "W" Then Return prf_statusFrame("READMS") & vbCr
                 Return "CLOSEW" & pField1 & pField2 & "A0" & vbCr
             Case "LOCKWD", "UNLOCK", "CHKWND"
@@ -492,6 +539,9 @@ Public Class daInstrument
             End If
             Dim vValue As String = pr_settings(pCode)
             If pMode = "R" AndAlso (pCode = "SETCMC" OrElse pCode = "SETCST" OrElse pCode = "SETCML") Then vValue = prf_counterFields(pCode)
+            ' A user-page parameter written from the program is answered with the status, as the
+            ' window commands (010 frames them as READMS); read in the power-on chain, it is echoed.
+            If pMode = "W" AndAlso pCode.StartsWith("PA") Then Return prf_statusFrame("READMS") & vbCr
             Return pCode & vValue & "A0" & vbCr
         End If
         Return ""

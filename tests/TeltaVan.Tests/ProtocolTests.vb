@@ -146,7 +146,9 @@ Public Class ProtocolTests
         Assert.Equal("RUNNING", StatusOf(r))
         Assert.Equal("STARTEDMCO", data.GetParameter("PROCEDURESTATUS", False))
         Assert.Equal("WORKING", data.GetParameter("DEVICESTATUS", False))
-        Assert.Equal("START&MCO", r.NextTx)
+        ' The link goes idle between steps (a queued STOP can go); the next poll sends the next step.
+        Assert.Equal("", r.NextTx)
+        Assert.Equal("START&MCO", Parse(p, "STATUS", "READMS", StatusFrame("READMS", "04", "0000", "A")).NextTx)
 
         ' Stable sample temperature, then the countdown to the confirmation.
         For i As Integer = 1 To 10
@@ -166,7 +168,7 @@ Public Class ProtocolTests
         Assert.Equal("STRMCOW0" & vbCr, tx)
         r = Parse(p, "ACCEPT", tag, StatusFrame("STRMCO", "04", "0004", "A"))
         Assert.Equal("MCOMCO", data.GetParameter("PROCEDURESTATUS", False))
-        tag = p.GetTxMsg(r.NextTx, data, tx, more)
+        tag = p.GetTxMsg("START&MCO", data, tx, more)
         Assert.Equal("STRDOSW0" & vbCr, tx)
         Parse(p, "START&MCO", tag, StatusFrame("STRDOS", "04", "0004", "A"))
         Assert.Equal("DOSMCO", data.GetParameter("PROCEDURESTATUS", False))

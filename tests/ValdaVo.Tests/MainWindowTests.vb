@@ -99,10 +99,17 @@ Public Class MainWindowTests
             ' The instrument's conductivity and sample temperature reach the panel.
             Assert.NotEqual("8888", CStr(prf_get(prf_get(lPanel, "rlSampleConductivity"), "Text")))
             Assert.NotEqual("8888", CStr(prf_get(prf_get(lPanel, "rlSampleTemperature"), "Text")))
+            If pBySerial Then
+                ' The line hangs up (the other end gone): the link is closed, not polled on.
+                Dim lDevice As Object = prf_get(lPanel, "pr_daqDevice")
+                lSocat.Kill()
+                prs_wait(10, Function() Not lDevice.IsOpened())
+                Assert.False(lDevice.IsOpened())
+            End If
         Finally
             lInstrument.Stop()
             lMain.Dispose()
-            If lSocat IsNot Nothing Then lSocat.Kill()
+            If lSocat IsNot Nothing AndAlso Not lSocat.HasExited Then lSocat.Kill()
         End Try
     End Sub
 

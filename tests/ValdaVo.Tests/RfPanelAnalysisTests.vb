@@ -11,17 +11,17 @@ Public Class RfPanelAnalysisTests
 
     Private Const pr_flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic
 
-    Private Shared Function prf_get(ByVal pObject As Object, ByVal pName As String) As Object
+    Friend Shared Function prf_get(ByVal pObject As Object, ByVal pName As String) As Object
         Dim lProperty As PropertyInfo = pObject.GetType().GetProperty(pName, pr_flags)
         If lProperty IsNot Nothing Then Return lProperty.GetValue(pObject, Nothing)
         Return pObject.GetType().GetField(pName, pr_flags).GetValue(pObject)
     End Function
 
-    Private Shared Sub prs_invoke(ByVal pObject As Object, ByVal pName As String)
+    Friend Shared Sub prs_invoke(ByVal pObject As Object, ByVal pName As String)
         pObject.GetType().GetMethod(pName, pr_flags).Invoke(pObject, New Object() {Nothing, EventArgs.Empty})
     End Sub
 
-    Private Shared Function prf_wait(ByVal pSeconds As Integer, ByVal pDone As Func(Of Boolean)) As Boolean
+    Friend Shared Function prf_wait(ByVal pSeconds As Integer, ByVal pDone As Func(Of Boolean)) As Boolean
         Dim lEnd As Date = Now.AddSeconds(pSeconds)
         While Now < lEnd AndAlso Not pDone()
             Application.DoEvents()
@@ -49,11 +49,13 @@ Public Class RfPanelAnalysisTests
     End Function
 
     ' On a Life (1) the panel runs the analysis; an iLIFE (6) runs it itself after STARTANALYSIS
-    ' and, at its end, asks for its history to be read, from which the analysis is saved.
+    ' and, at its end, asks for its history to be read, from which the analysis is saved. A SAT
+    ' on a Life saturates, then the panel has it measured.
     <Theory>
-    <InlineData("1")>
-    <InlineData("6")>
-    Public Sub AnalysisStartedFromThePanelIsSaved(ByVal pModel As String)
+    <InlineData("1", "MCO")>
+    <InlineData("6", "MCO")>
+    <InlineData("1", "SAT")>
+    Public Sub AnalysisStartedFromThePanelIsSaved(ByVal pModel As String, ByVal pType As String)
         Dim lDB As String = TestDatabase.CreateDatabase()
         IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(Application.CommonAppDataPath), "noshowinfo.txt"), "")
         ' A loopback address of its own, so that other runs of the instrument on port 4883 don't meet it.
@@ -80,7 +82,7 @@ Public Class RfPanelAnalysisTests
             If prf_wait(10, Function() CType(lAsk, Control).Visible AndAlso lAsk.Action = "REQUESTANALYSIS") Then prs_invoke(lAsk, "pbCancel_Click")
             prs_invoke(lPanel, "rbStartStopClean_Click")
             Assert.True(prf_wait(5, Function() CType(lPopUp, Control).Visible))
-            prf_get(lPopUp, "rrbMCO").IsChecked = True
+            prf_get(lPopUp, "rrb" & pType).IsChecked = True
             prf_get(lPopUp, "rcbProject").Text = "CELLAR 9"
             prf_get(lPopUp, "rcbSampleType").Text = "DEFAULT"
             prf_get(lPopUp, "rtbSample").Text = "WINE 9"
@@ -103,8 +105,11 @@ Public Class RfPanelAnalysisTests
                                          Next
                                          Return prf_analyses(lDB) <> ""
                                      End Function), "the analysis was not saved")
-            Assert.Equal("MCO WINE 9", prf_analyses(lDB))
+            Assert.Equal(pType & " WINE 9", prf_analyses(lDB))
             Assert.True(prf_count(lDB) > 0, "the analysis was saved without readings")
+            ' The device is still read after the analysis: the probe lifted is seen.
+            lInstrument.Device.Probe = "PAUSE"
+            Assert.True(prf_wait(10, Function() lDevice.GetParameter("PROBEPOSITION", False) = "PAUSE"), "the device is no longer read")
         Finally
             lInstrument.Stop()
             lMain.Dispose()

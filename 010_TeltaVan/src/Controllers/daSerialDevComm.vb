@@ -175,6 +175,8 @@ Namespace Controllers
             While Not pr_closing AndAlso lPort Is pr_serialPort
                 Try
                     lCount = lPort.Read(pr_RXBuffer, 0, CO_BUFFERSIZE)
+                    ' Nothing read without a timeout: the line hung up (the other end closed).
+                    If lCount = 0 Then Throw New System.IO.IOException(DevCommType + "::: Read ::: Port hung up")
                 Catch ex As TimeoutException
                     lCount = 0
                 Catch ex As Exception

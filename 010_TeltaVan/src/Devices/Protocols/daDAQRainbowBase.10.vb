@@ -347,6 +347,9 @@ Partial Public MustInherit Class daDAQRainbowBase
                                     ' ends nothing: the device is running. "OK" is kept for a
                                     ' command that completes (daDAQDevice saves a procedure on it).
                                     vStatus = "RUNNING"
+                                    ' A procedure the program runs takes its next step after each poll, so that
+                                    ' between its steps the link is free for a command the user queued (STOP).
+                                    If vCmd = "STATUS" AndAlso CStr(pr_data.GetParameter("PROCEDURENAME", False)) > "" AndAlso CStr(pr_data.GetParameter("DEVICESTATUS", False)) = "WORKING" Then poutTxCommand = "START&" & CStr(pr_data.GetParameter("PROCEDURENAME", False))
                                 Case "RESET"
                                     vStatus = "DEVICE RESET"
                                 Case "MCLRES", "DITRES"
@@ -456,6 +459,7 @@ Partial Public MustInherit Class daDAQRainbowBase
         pr_data.SetParameter("SAMPLETEMPERATURESTABILITY", vStable, False)
         pr_data.SetParameter("CORRECTIONFACTOR", vFactor, False)
         pr_data.SetParameter("SATURATIONAUTOEXIT", vAutoExit, False)
+        pr_data.SetParameter("PROBECALIBRATIONOK", vCalOk, False)
 
         If pSetDeviceStatus AndAlso CStr(pr_data.GetParameter("PROCEDURENAME", False)) = "" Then
             Dim vDevice As String
@@ -687,9 +691,11 @@ Partial Public MustInherit Class daDAQRainbowBase
             End Select
             poutTxCommand = pLastTxCommand
         ElseIf pr_histryAnalysisSaved Then
-            ' An analysis read from the history: daDAQDevice loads it (HISTRYID) and reports it saved.
+            ' An analysis read from the history: daDAQDevice loads it (HISTRYID) and reports it saved;
+            ' a status read follows, whose RUNNING gives back the command flags the reading cleared.
             pr_histryAnalysisSaved = False
             poutStatus = "END"
+            poutTxCommand = "STATUS"
         Else
             poutStatus = "OK"
         End If
@@ -808,14 +814,13 @@ Partial Public MustInherit Class daDAQRainbowBase
     ''' ACCEPT, MCOxxx (MCLxxx) for the dosing start, DOSxxx until the device's job ends (MCL and
     ''' DIT: until prf_addMCLMeasure stops the acquisition). The end of MCL and DIT reports OK,
     ''' which saves the analysis; the others read the device's samples first (READAN), whose end
-    ''' reports OK. Each step asks for the same command again.
+    ''' reports OK. Each step goes on from the controller's next status poll (READMS above).
     ''' </summary>
     Private Function prf_parseProcedureReply(ByVal pTag As String, ByVal pCmd As String, ByVal pLastTxCommand As String, ByVal pMsg As String, _
                                              ByRef poutStatus As String, ByRef poutTxCommand As String, ByRef poutTxWait As Integer, _
                                              ByRef poutError As String) As Boolean
         Dim vPRC As String = CStr(pr_data.GetParameter("PROCEDURESTATUS", False))
         Dim vMCL As Boolean = (pTag = "MCL" OrElse pTag = "DIT")
-        Dim vNext As String = pLastTxCommand
 
         If Not prf_isStatusFrame(pMsg) Then
             poutError = "SYNC ERROR"
@@ -838,7 +843,6 @@ Partial Public MustInherit Class daDAQRainbowBase
 
         If pCmd = "ACCEPT" OrElse pCmd = "REFUSE" Then
             ' The operator answered a confirmation; the procedure goes on with its own reads.
-            vNext = "START&" & pTag
             If pCmd = "ACCEPT" AndAlso vPRC = pTag & "CONFIRM" Then
                 If vMCL Then
                     pr_data.SetParameter("PROCEDURESTATUS", "MCL" & pTag, False)
@@ -884,16 +888,14 @@ Partial Public MustInherit Class daDAQRainbowBase
                         pr_data.SetParameter("PROCEDURESTATUS", "STARTED" & pTag, False)
                     End If
                 Case "STABLE" & pTag
-                    If pr_contatore < 0 OrElse pMsg.StartsWith("STR") Then
-                        ' Charged out (or no dispenser): the operator confirms.
+                    If pr_contatore < 0 OrElse pMsg.StartsWith("STR") OrElse (vMCL AndAlso pr_contatore = 10) Then
+                        ' Charged out (or no dispenser): the operator confirms. MCL and DIT send no
+                        ' start: GetTxMsg sets the count to 10 when it charges out.
                         pr_data.SetParameter("PROCEDURESTATUS", pTag & "CONFIRM", False)
                         pr_data.SetParameter("DEVICESTATUS", "WAITING", False)
-                        vNext = ""
                     Else
                         pr_contatore -= 1
                     End If
-                Case pTag & "CONFIRM"
-                    vNext = ""
                 Case "MCO" & pTag, "MCL" & pTag
                     pr_data.SetParameter("PROCEDURESTATUS", "DOS" & pTag, False)
                     If vMCL Then
@@ -916,7 +918,6 @@ Partial Public MustInherit Class daDAQRainbowBase
                             poutStatus = "OK"
                             Return True
                         End If
-                        poutTxWait = 1000
                     ElseIf pr_readmsJob > "" Then
                         pr_mclStarted = True
                     ElseIf pr_mclStarted Then
@@ -929,8 +930,6 @@ Partial Public MustInherit Class daDAQRainbowBase
                     End If
             End Select
         End If
-        poutTxCommand = vNext
-        If vNext > "" AndAlso poutTxWait = 0 Then poutTxWait = 500
         Return True
     End Function
 
