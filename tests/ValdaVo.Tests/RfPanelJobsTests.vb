@@ -8,38 +8,6 @@ Imports Xunit
 <Collection("ValdaVo database")>
 Public Class RfPanelJobsTests
 
-    ''' <summary>
-    ''' The panel of a device added by IP, once the device can be commanded; the question asked on
-    ''' connecting (start an analysis?) is answered No.
-    ''' </summary>
-    Private Shared Function prf_openPanel(ByVal pMain As Global.ValdaVo.mdiCheckstab, ByVal pIp As String) As Global.ValdaVo.RfPanel
-        Dim lPanel As Global.ValdaVo.RfPanel = Nothing
-        IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(Application.CommonAppDataPath), "noshowinfo.txt"), "")
-        pMain.Show()
-        Assert.True(pMain.AddDevice(pIp, "LAB2", "", -1D, -1D))
-        Assert.True(RfPanelAnalysisTests.prf_wait(40, Function()
-                                                          lPanel = pMain.MdiChildren.OfType(Of Global.ValdaVo.RfPanel)().FirstOrDefault()
-                                                          If lPanel Is Nothing Then Return False
-                                                          Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = prf_device(lPanel)
-                                                          Return lDevice IsNot Nothing AndAlso lDevice.IsOpened() AndAlso lDevice.GetProtocol().IsTxCmdEnabled("START&MCO", lDevice.GetParameter("DEVICECOMMANDFLAGS", False))
-                                                      End Function), "the device is not up")
-        Dim lAsk As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqAlertMessage")
-        If RfPanelAnalysisTests.prf_wait(10, Function() CType(lAsk, Control).Visible AndAlso lAsk.Action = "REQUESTANALYSIS") Then RfPanelAnalysisTests.prs_invoke(lAsk, "pbCancel_Click")
-        Return lPanel
-    End Function
-
-    Private Shared Function prf_device(ByVal pPanel As Global.ValdaVo.RfPanel) As TeltaVan.Devices.Controllers.daDAQDevice
-        Return CType(RfPanelAnalysisTests.prf_get(pPanel, "pr_daqDevice"), TeltaVan.Devices.Controllers.daDAQDevice)
-    End Function
-
-    Private Shared Function prf_startInstrument(ByVal pModel As String, ByRef poutIp As String, Optional ByVal pJobSeconds As Double = 4) As Global.Instrument.daInstrumentServer
-        ' A loopback address of its own, so that other runs of the instrument on port 4883 don't meet it.
-        poutIp = "127.0.1." & New Random().Next(2, 250)
-        Dim lInstrument As New Global.Instrument.daInstrumentServer(New Global.Instrument.daInstrument(pModel, "1A2B", "00A0B1C2D3E4", pJobSeconds), Net.IPAddress.Parse(poutIp), 4883, 0, "")
-        lInstrument.Start()
-        Return lInstrument
-    End Function
-
     ' With the probe at rest the stand-by button puts the device in stand-by and back (a Life
     ' with RUN, an iLIFE with STYOFF); OFF switches a Life off at once, an iLIFE after the
     ' operator's confirmation.
@@ -49,11 +17,11 @@ Public Class RfPanelJobsTests
     Public Sub StandbyAndOffFromThePanel(ByVal pModel As String)
         TestDatabase.CreateDatabase()
         Dim lIp As String = ""
-        Dim lInstrument As Global.Instrument.daInstrumentServer = prf_startInstrument(pModel, lIp)
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument(pModel, lIp)
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Try
-            Dim lPanel As Global.ValdaVo.RfPanel = prf_openPanel(lMain, lIp)
-            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = prf_device(lPanel)
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = RfPanelAnalysisTests.prf_device(lPanel)
             lInstrument.Device.Probe = "PAUSE"
             Assert.True(RfPanelAnalysisTests.prf_wait(10, Function() lDevice.GetParameter("PROBEPOSITION", False) = "PAUSE"))
 
@@ -81,10 +49,10 @@ Public Class RfPanelJobsTests
     Public Sub ProbeCalibrationIsSaved()
         Dim lDB As String = TestDatabase.CreateDatabase()
         Dim lIp As String = ""
-        Dim lInstrument As Global.Instrument.daInstrumentServer = prf_startInstrument("1", lIp)
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp)
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Try
-            Dim lPanel As Global.ValdaVo.RfPanel = prf_openPanel(lMain, lIp)
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
             RfPanelAnalysisTests.prs_invoke(lPanel, "rbCalibrate_Click")
             Dim lPassword As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqPopUpPassword")
             Assert.True(RfPanelAnalysisTests.prf_wait(5, Function() CType(lPassword, Control).Visible), "no password asked")
@@ -114,11 +82,11 @@ Public Class RfPanelJobsTests
     Public Sub ParametersSetFromThePanelReachTheDevice()
         TestDatabase.CreateDatabase()
         Dim lIp As String = ""
-        Dim lInstrument As Global.Instrument.daInstrumentServer = prf_startInstrument("6", lIp)
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("6", lIp)
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Try
-            Dim lPanel As Global.ValdaVo.RfPanel = prf_openPanel(lMain, lIp)
-            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = prf_device(lPanel)
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = RfPanelAnalysisTests.prf_device(lPanel)
             Dim lValue As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqPopUpValue")
             Dim lStart As Decimal = CDec(lDevice.GetParameter("SAMPLETEMPERATURE", False))
             For Each lParameter As String() In {New String() {"MCLDURATION", "120"}, New String() {"WORKINGTEMPERATURE", "-4"}}
@@ -141,37 +109,15 @@ Public Class RfPanelJobsTests
     Public Sub StopFromThePanelStopsTheRunningAnalysis()
         TestDatabase.CreateDatabase()
         Dim lIp As String = ""
-        Dim lInstrument As Global.Instrument.daInstrumentServer = prf_startInstrument("1", lIp, 60)
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp, 60)
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Try
-            Dim lPanel As Global.ValdaVo.RfPanel = prf_openPanel(lMain, lIp)
-            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = prf_device(lPanel)
-            RfPanelAnalysisTests.prs_invoke(lPanel, "rbStartStopClean_Click")
-            Dim lPopUp As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqPopUpStartAnalysis")
-            Assert.True(RfPanelAnalysisTests.prf_wait(5, Function() CType(lPopUp, Control).Visible))
-            RfPanelAnalysisTests.prf_get(lPopUp, "rrbMCO").IsChecked = True
-            RfPanelAnalysisTests.prf_get(lPopUp, "rcbProject").Text = "CELLAR 9"
-            RfPanelAnalysisTests.prf_get(lPopUp, "rcbSampleType").Text = "DEFAULT"
-            RfPanelAnalysisTests.prf_get(lPopUp, "rtbSample").Text = "WINE 9"
-            RfPanelAnalysisTests.prs_invoke(lPopUp, "pbAccept_Click")
-
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = RfPanelAnalysisTests.prf_device(lPanel)
+            RfPanelAnalysisTests.prs_startAnalysis(lPanel, "MCO")
             ' The operator answers the panel's messages (the charged-out sample's confirmation
-            ' among them) once they have stood for a moment.
-            Dim lMessages() As Control = {CType(RfPanelAnalysisTests.prf_get(lPanel, "daqAlertMessage"), Control), CType(RfPanelAnalysisTests.prf_get(lPanel, "daqAlertContinueAnalysis"), Control)}
-            Dim lShown As New Dictionary(Of Control, Date)
-            Assert.True(RfPanelAnalysisTests.prf_wait(30, Function()
-                                                              For Each lMessage As Control In lMessages
-                                                                  If Not lMessage.Visible Then
-                                                                      lShown.Remove(lMessage)
-                                                                  ElseIf Not lShown.ContainsKey(lMessage) Then
-                                                                      lShown(lMessage) = Now
-                                                                  ElseIf Now > lShown(lMessage).AddSeconds(2) Then
-                                                                      lShown.Remove(lMessage)
-                                                                      RfPanelAnalysisTests.prs_invoke(lMessage, "pbAccept_Click")
-                                                                  End If
-                                                              Next
-                                                              Return lInstrument.Device.JobName = "MCO"
-                                                          End Function), "the analysis does not measure")
+            ' among them).
+            Assert.True(RfPanelAnalysisTests.prf_answerUntil(lPanel, {"daqAlertMessage", "daqAlertContinueAnalysis"}, 30, Function() lInstrument.Device.JobName = "MCO"), "the analysis does not measure")
 
             RfPanelAnalysisTests.prs_invoke(lPanel, "rbStartStopClean_Click")
             Dim lAsk As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqAlertMessage")
