@@ -136,7 +136,8 @@ Public Class RfPanelAnalysisTests
             prs_startAnalysis(lPanel, pType)
             Assert.True(prf_answerUntil(lPanel, {"daqAlertMessage", "daqAlertContinueAnalysis", "daqAlertEndAnalysis"}, 40, Function() prf_analyses(lDB) <> ""), "the analysis was not saved")
             Assert.Equal(pType & " WINE 9", prf_analyses(lDB))
-            Assert.True(prf_count(lDB) > 0, "the analysis was saved without readings")
+            ' The readings are written after the analysis' row.
+            Assert.True(prf_wait(5, Function() prf_count(lDB) > 0), "the analysis was saved without readings")
             ' The device is still read after the analysis: the probe lifted is seen.
             lInstrument.Device.Probe = "PAUSE"
             Assert.True(prf_wait(10, Function() lDevice.GetParameter("PROBEPOSITION", False) = "PAUSE"), "the device is no longer read")
