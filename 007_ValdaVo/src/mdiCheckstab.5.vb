@@ -299,6 +299,8 @@ Partial Public Class mdiCheckstab
                     End If
                 End If
             End If
+            ' Timer and link threads (and, under Mono, what they Invoke on this thread) take the default.
+            System.Globalization.CultureInfo.DefaultThreadCurrentUICulture = Threading.Thread.CurrentThread.CurrentUICulture
 
         Catch ex As Exception
             If fpath > "" Then System.IO.File.AppendAllText(fpath, "Configuration error 4: " & ex.Message & ControlChars.NewLine)
