@@ -240,8 +240,88 @@ Partial Public Class rfProjects
   End Function
 
   Private Function prf_newExtrapolation(ByVal pSamplesDT As DataTable, ByVal pLastTime As Integer) As DataTable
-    ' The forecast is shared with the reports: DA.Devices.Controls.daDAQExtrapolation.
-    Return Global.DA.Devices.Controls.daDAQExtrapolation.Extrapolation(pr_dbFunctions, pSamplesDT, pLastTime, pr_function)
+    Dim vSamplesDT As DataTable
+    Dim vRows() As Object
+    Dim vInitIndex As Integer
+    Dim vEndIndex As Integer
+    Dim vSamples As daSamples
+    Dim vter As Integer
+    Dim vMaxIndex As Integer
+    Dim vLastTime As Integer
+    Dim vValue As Decimal
+    Dim vException As Exception
+
+    vSamplesDT = pr_dbFunctions.NewAnalysisSampleDT()
+    ReDim vRows(7)
+    vSamples = New TeltaVan.Maths.daSamples()
+
+    vInitIndex = 0
+    vEndIndex = pSamplesDT.Rows.Count - 1
+
+    ' The drop detection, fit points and measured-row copy work the same way as in
+    ' prf_extrapolation.
+    For vter = 0 To vEndIndex
+      If vInitIndex = 0 And vter > 0 Then
+        If pSamplesDT.Rows(0)("MCMeasure") > pSamplesDT.Rows(vter)("MCMeasure") Then
+          vInitIndex = vter
+        End If
+      End If
+      If vInitIndex > 0 Then
+        vSamples.AddPoint(DateDiff(DateInterval.Second, pSamplesDT.Rows(vInitIndex)("SampleTime"), pSamplesDT.Rows(vter)("SampleTime")), pSamplesDT.Rows(vter)("MCMeasure"))
+      End If
+    Next
+
+    For vter = 0 To vInitIndex
+      Try
+        vValue = pSamplesDT.Rows(vter)("MCMeasure")
+        vLastTime = DateDiff(DateInterval.Second, pSamplesDT.Rows(0)("SampleTime"), pSamplesDT.Rows(vter)("SampleTime"))
+        vRows(0) = 0
+        vRows(1) = vLastTime
+        vRows(2) = 0
+        vRows(3) = vValue
+        vRows(4) = DBNull.Value
+        vRows(5) = DBNull.Value
+        vRows(6) = DBNull.Value
+        vRows(7) = DBNull.Value
+        vSamplesDT.LoadDataRow(vRows, True)
+      Catch vException
+      End Try
+    Next
+
+    If vInitIndex > 0 Then
+      Dim vResult As Boolean
+      Dim vLogExtrapolation As daLogExtrapolation
+
+      vResult = False
+      vLogExtrapolation = New daLogExtrapolation()
+      vLogExtrapolation.CalculateCoefficients(vSamples, 80)
+      ' Curve rows are added only when the fit validates. Otherwise the result holds just the
+      ' measured rows up to the drop. Unlike prf_extrapolation, the curve starts right at the row
+      ' after the drop, with no ±3 check.
+      If vLogExtrapolation.FunctionValidated Then
+        pr_function = vLogExtrapolation.GetFunction()
+        vLastTime = DateDiff(DateInterval.Second, pSamplesDT.Rows(0)("SampleTime"), pSamplesDT.Rows(vInitIndex)("SampleTime"))
+        vter = vInitIndex + 1
+        vMaxIndex = DateDiff(DateInterval.Second, pSamplesDT.Rows(0)("SampleTime"), pSamplesDT.Rows(vter)("SampleTime"))
+        vMaxIndex = vMaxIndex - vLastTime
+        For vter = vMaxIndex To 14400 Step 10
+          Try
+            vValue = vLogExtrapolation.GetY(vter)
+            vRows(0) = 0
+            vRows(1) = vter + vLastTime
+            vRows(2) = 0
+            vRows(3) = vValue
+            vRows(4) = DBNull.Value
+            vRows(5) = DBNull.Value
+            vRows(6) = DBNull.Value
+            vRows(7) = DBNull.Value
+            vSamplesDT.LoadDataRow(vRows, True)
+          Catch vException
+          End Try
+        Next
+      End If
+    End If
+    prf_newExtrapolation = vSamplesDT
   End Function
 
   Private Sub rmiRename_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles rmiRename.Click

@@ -284,8 +284,126 @@ Partial Public Class rfProjects2
     End Function
 
     Private Function prf_newExtrapolation(ByVal pSamplesDT As DataTable, ByVal pLastTime As Integer) As DataTable
-        ' The forecast is shared with rfProjects and the reports: DA.Devices.Controls.daDAQExtrapolation.
-        Return Global.DA.Devices.Controls.daDAQExtrapolation.Extrapolation(pr_dbFunctions, pSamplesDT, pLastTime, pr_function)
+
+        Dim _Index As Integer
+
+        Dim _TableDT As DataTable
+
+        Dim _LastIndex As Integer
+
+        Dim _logExtrapolation As TeltaVan.Maths.daLogExtrapolation
+
+        Dim _Samples As TeltaVan.Maths.daSamples
+
+        Dim _LastReal As Integer
+
+        Dim _TimeOne As Integer
+
+        Dim _Valid As Boolean
+
+        Dim newrow(7) As Object
+
+        Dim _TimeTwo As Integer
+
+        Dim _ValueOne As Decimal
+
+        _TableDT = pr_dbFunctions.NewAnalysisSampleDT()
+
+        _Samples = New TeltaVan.Maths.daSamples
+
+        _LastReal = 0
+        _LastIndex = pSamplesDT.Rows.Count - 1
+        For _Index = 0 To _LastIndex
+
+            If _LastReal = 0 And _Index > 0 Then
+                If pSamplesDT.Rows(0)("MCMeasure") > pSamplesDT.Rows(_Index)("MCMeasure") Then
+                    _LastReal = _Index
+                End If
+            End If
+
+            If _LastReal > 0 Then
+                _Samples.AddPoint(DateDiff(DateInterval.Second, CType(pSamplesDT.Rows(_LastReal)("SampleTime"), Date), CType(pSamplesDT.Rows(_Index)("SampleTime"), Date)), CDbl(pSamplesDT.Rows(_Index)("MCMeasure")))
+            End If
+
+        Next
+
+        For _Index = 0 To _LastReal
+
+            Try
+
+                _ValueOne = CDec(pSamplesDT.Rows(_Index)("MCMeasure"))
+                _TimeTwo = CInt(DateDiff(DateInterval.Second, CType(pSamplesDT.Rows(0)("SampleTime"), Date), CType(pSamplesDT.Rows(_Index)("SampleTime"), Date)))
+
+                newrow(0) = 0
+                newrow(1) = _TimeTwo
+                newrow(2) = 0
+                newrow(3) = _ValueOne
+                newrow(4) = DBNull.Value
+                newrow(5) = DBNull.Value
+                newrow(6) = DBNull.Value
+                newrow(7) = DBNull.Value
+                _TableDT.LoadDataRow(newrow, True)
+
+            Catch ex As Exception
+
+            End Try
+
+        Next
+
+        If _LastReal > 0 Then
+
+            _Valid = False
+
+            _logExtrapolation = New daLogExtrapolation
+
+            _logExtrapolation.CalculateCoefficients(_Samples, 80)
+
+            ' The curve is written only when the fit validates. Otherwise the table holds just the
+            ' real rows up to the first drop, and pr_function keeps its previous value.
+            If _logExtrapolation.FunctionValidated Then
+
+                pr_function = _logExtrapolation.GetFunction()
+
+                'Desde la muestra real hasta el primer estable se imprimen los estables estimados
+                _TimeOne = CInt(DateDiff(DateInterval.Second, CType(pSamplesDT.Rows(0)("SampleTime"), Date), CType(pSamplesDT.Rows(_LastReal)("SampleTime"), Date)))
+
+                _Index = _LastReal + 1
+
+                _TimeTwo = CInt(DateDiff(DateInterval.Second, CType(pSamplesDT.Rows(0)("SampleTime"), Date), CType(pSamplesDT.Rows(_Index)("SampleTime"), Date)))
+
+                _Index = _TimeTwo - _TimeOne
+
+                ' This version has no real-versus-fit comparison. The curve starts at the first
+                ' sample after the drop and runs to 14400 s of curve time, offset by _TimeOne in
+                ' the table.
+                For _TimeTwo = _Index To 14400 Step 10
+
+                    Try
+
+                        _ValueOne = CDec(_logExtrapolation.GetY(_TimeTwo))
+
+                        newrow(0) = 0
+                        newrow(1) = _TimeTwo + _TimeOne
+                        newrow(2) = 0
+                        newrow(3) = _ValueOne
+                        newrow(4) = DBNull.Value
+                        newrow(5) = DBNull.Value
+                        newrow(6) = DBNull.Value
+                        newrow(7) = DBNull.Value
+                        _TableDT.LoadDataRow(newrow, True)
+
+                    Catch ex As Exception
+
+                    End Try
+
+                Next
+
+            End If
+
+        End If
+
+        Return _TableDT
+
     End Function
 
 #End Region

@@ -148,31 +148,31 @@ Namespace Maths
                     ' e.g. 1, 3, 6 and 10 for 11 samples.
                     sol.Dimension = 4
 
-                    sol.Matrix(0, 0) = Math.Pow(pr_samples(1), 2) * Math.Pow(pr_samples.SampleY(1), 2)
-                    sol.Matrix(0, 1) = Math.Pow(pr_samples(1), 2) * pr_samples.SampleY(1)
-                    sol.Matrix(0, 2) = pr_samples(1) * Math.Pow(pr_samples.SampleY(1), 2)
-                    sol.Matrix(0, 3) = pr_samples(1) * pr_samples.SampleY(1)
-                    sol.Matrix(0, 4) = 1
+                    sol.Equation(0, 0) = Math.Pow(pr_samples(1), 2) * Math.Pow(pr_samples.SampleY(1), 2)
+                    sol.Equation(0, 1) = Math.Pow(pr_samples(1), 2) * pr_samples.SampleY(1)
+                    sol.Equation(0, 2) = pr_samples(1) * Math.Pow(pr_samples.SampleY(1), 2)
+                    sol.Equation(0, 3) = pr_samples(1) * pr_samples.SampleY(1)
+                    sol.Equation(0, 4) = 1
 
-                    sol.Matrix(1, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(1, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
-                    sol.Matrix(1, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(1, 3) = pr_samples(i) * pr_samples.SampleY(i)
-                    sol.Matrix(1, 4) = 1
+                    sol.Equation(1, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(1, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
+                    sol.Equation(1, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(1, 3) = pr_samples(i) * pr_samples.SampleY(i)
+                    sol.Equation(1, 4) = 1
 
                     i = i * 2
-                    sol.Matrix(2, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(2, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
-                    sol.Matrix(2, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(2, 3) = pr_samples(i) * pr_samples.SampleY(i)
-                    sol.Matrix(2, 4) = 1
+                    sol.Equation(2, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(2, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
+                    sol.Equation(2, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(2, 3) = pr_samples(i) * pr_samples.SampleY(i)
+                    sol.Equation(2, 4) = 1
 
                     i = pr_samples.Count - 1
-                    sol.Matrix(3, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(3, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
-                    sol.Matrix(3, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(3, 3) = pr_samples(i) * pr_samples.SampleY(i)
-                    sol.Matrix(3, 4) = 1
+                    sol.Equation(3, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(3, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
+                    sol.Equation(3, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(3, 3) = pr_samples(i) * pr_samples.SampleY(i)
+                    sol.Equation(3, 4) = 1
 
                     ' A solver failure is swallowed, and "" is returned.
                     Try
@@ -268,31 +268,31 @@ Namespace Maths
 
                     sol.Dimension = 4
 
-                    sol.Matrix(0, 0) = Math.Pow(pr_samples(1), 2) * Math.Pow(pr_samples.SampleY(1), 2)
-                    sol.Matrix(0, 1) = Math.Pow(pr_samples(1), 2) * pr_samples.SampleY(1)
-                    sol.Matrix(0, 2) = pr_samples(1) * Math.Pow(pr_samples.SampleY(1), 2)
-                    sol.Matrix(0, 3) = pr_samples(1) * pr_samples.SampleY(1)
-                    sol.Matrix(0, 4) = 1
+                    sol.Equation(0, 0) = Math.Pow(pr_samples(1), 2) * Math.Pow(pr_samples.SampleY(1), 2)
+                    sol.Equation(0, 1) = Math.Pow(pr_samples(1), 2) * pr_samples.SampleY(1)
+                    sol.Equation(0, 2) = pr_samples(1) * Math.Pow(pr_samples.SampleY(1), 2)
+                    sol.Equation(0, 3) = pr_samples(1) * pr_samples.SampleY(1)
+                    sol.Equation(0, 4) = 1
 
-                    sol.Matrix(1, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(1, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
-                    sol.Matrix(1, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(1, 3) = pr_samples(i) * pr_samples.SampleY(i)
-                    sol.Matrix(1, 4) = 1
+                    sol.Equation(1, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(1, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
+                    sol.Equation(1, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(1, 3) = pr_samples(i) * pr_samples.SampleY(i)
+                    sol.Equation(1, 4) = 1
 
                     i = i * 2
-                    sol.Matrix(2, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(2, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
-                    sol.Matrix(2, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(2, 3) = pr_samples(i) * pr_samples.SampleY(i)
-                    sol.Matrix(2, 4) = 1
+                    sol.Equation(2, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(2, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
+                    sol.Equation(2, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(2, 3) = pr_samples(i) * pr_samples.SampleY(i)
+                    sol.Equation(2, 4) = 1
 
                     i = pr_samples.Count - 1
-                    sol.Matrix(3, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(3, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
-                    sol.Matrix(3, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
-                    sol.Matrix(3, 3) = pr_samples(i) * pr_samples.SampleY(i)
-                    sol.Matrix(3, 4) = 1
+                    sol.Equation(3, 0) = Math.Pow(pr_samples(i), 2) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(3, 1) = Math.Pow(pr_samples(i), 2) * pr_samples.SampleY(i)
+                    sol.Equation(3, 2) = pr_samples(i) * Math.Pow(pr_samples.SampleY(i), 2)
+                    sol.Equation(3, 3) = pr_samples(i) * pr_samples.SampleY(i)
+                    sol.Equation(3, 4) = 1
 
 
                     ' At a fixed x the curve is a quadratic in y: (a·x² + c·x)·y² + (b·x² + d·x)·y

@@ -42,7 +42,7 @@ Namespace Maths
         ''' Columns run from 0 to Dimension, one more than the rows, because the last column holds
         ''' the constant.
         ''' </summary>
-        Default Public Property Matrix(ByVal pRow As Integer, ByVal pColumn As Integer) As Double
+        Default Public Property Equation(ByVal pRow As Integer, ByVal pColumn As Integer) As Double
             Get
                 If pRow < 0 Or pRow >= pr_numeroIncognite Or pColumn < 0 Or pColumn > pr_numeroIncognite Then
                     Throw New Exception("daSystem::: Get Matrix ::: Out of Range ::: Row " & CStr(pRow) & " Column " & CStr(pColumn))

@@ -1108,7 +1108,7 @@ Namespace Devices.Controllers
 		End Sub
 
 		Public Sub Write(ByVal pTx() As Byte) Implements daStdCommInterface.Write
-			If IsOpened() Then pr_device.Write(pTx)
+
 		End Sub
 
 		Public Function Read() As Object Implements daStdCommInterface.Read
