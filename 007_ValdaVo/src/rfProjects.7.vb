@@ -112,6 +112,8 @@ Partial Public Class rfProjects
             ' Runs from the top of the projects label to the bottom of the samples grid.
             udgGrafico.Height = rgvAnalysisSamples.Top + rgvAnalysisSamples.Height - labHelpProjects.Top
             prs_setSizeGraphic()
+            ' The window opens in the normal view: the chart goes back beside the samples grid.
+            prs_resizeNormal()
             pr_resizeSet = True
             pr_resizing = False
         End If
