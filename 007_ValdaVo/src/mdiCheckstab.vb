@@ -227,7 +227,7 @@ Partial Public Class mdiCheckstab
         Me.bInfo.DisplayName = "Info"
         Me.bInfo.Image = My.Resources.Resources.INFO3
         Me.bInfo.Name = "bInfo"
-        Me.bInfo.Text = "CommandBarButton1"
+        Me.bInfo.Text = "Info"
         Me.bInfo.Visibility = Telerik.WinControls.ElementVisibility.Visible
         '
         'CommandBarSeparator2
