@@ -1095,6 +1095,7 @@ Partial Class RfPanel
         '
         Me.utlCommunication.Location = New System.Drawing.Point(5, 5)
         Me.utlCommunication.Name = "utlCommunication"
+        Me.utlCommunication.Size = New System.Drawing.Size(30, 30)
         '
         'rbGraphicSet
         '
@@ -1205,9 +1206,9 @@ Partial Class RfPanel
         Me.Controls.Add(Me.rpProbe)
         Me.Controls.Add(Me.rpStatus)
         Me.Controls.Add(Me.rpStatusBar)
-        Me.Controls.Add(Me.udgGrafico)
         Me.Controls.Add(Me.rpParameters)
         Me.Controls.Add(Me.rpSettings)
+        Me.Controls.Add(Me.udgGrafico)
         Me.Name = "RfPanel"
         Me.Text = "RfPanel"
         Me.rpPanels.ResumeLayout(False)
