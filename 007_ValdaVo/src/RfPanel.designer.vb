@@ -18,6 +18,7 @@ Partial Class RfPanel
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(RfPanel))
         Me.daqAlertCorrectionFactor = New DA.Devices.Controls.ucDAQCorrectionFactor()
         Me.daqPopUpExport = New DA.Devices.Controls.ucDAQExport()
         Me.daqPopUpTemperatureCalibration = New DA.Devices.Controls.ucDAQTemperatureCalibration()
@@ -262,28 +263,28 @@ Partial Class RfPanel
         Me.rcbCSVON.Location = New System.Drawing.Point(435, 179)
         Me.rcbCSVON.Name = "rcbCSVON"
         Me.rcbCSVON.Size = New System.Drawing.Size(200, 18)
-        Me.rcbCSVON.Text = "CSV"
+        resources.ApplyResources(Me.rcbCSVON, "rcbCSVON")
         '
         'rcbExportON
         '
         Me.rcbExportON.Location = New System.Drawing.Point(435, 157)
         Me.rcbExportON.Name = "rcbExportON"
         Me.rcbExportON.Size = New System.Drawing.Size(200, 18)
-        Me.rcbExportON.Text = "Export"
+        resources.ApplyResources(Me.rcbExportON, "rcbExportON")
         '
         'rcbMCLAutoScale
         '
         Me.rcbMCLAutoScale.Location = New System.Drawing.Point(435, 135)
         Me.rcbMCLAutoScale.Name = "rcbMCLAutoScale"
         Me.rcbMCLAutoScale.Size = New System.Drawing.Size(200, 18)
-        Me.rcbMCLAutoScale.Text = "MCL auto scale"
+        resources.ApplyResources(Me.rcbMCLAutoScale, "rcbMCLAutoScale")
         '
         'rcbMCLFC
         '
         Me.rcbMCLFC.Location = New System.Drawing.Point(435, 113)
         Me.rcbMCLFC.Name = "rcbMCLFC"
         Me.rcbMCLFC.Size = New System.Drawing.Size(200, 18)
-        Me.rcbMCLFC.Text = "MCL with correction factor"
+        resources.ApplyResources(Me.rcbMCLFC, "rcbMCLFC")
         '
         'lvReadOnlyPars
         '
@@ -298,12 +299,12 @@ Partial Class RfPanel
         '
         'ColumnHeader5
         '
-        Me.ColumnHeader5.Text = "Description"
+        resources.ApplyResources(Me.ColumnHeader5, "ColumnHeader5")
         Me.ColumnHeader5.Width = 260
         '
         'ColumnHeader6
         '
-        Me.ColumnHeader6.Text = "Value"
+        resources.ApplyResources(Me.ColumnHeader6, "ColumnHeader6")
         Me.ColumnHeader6.Width = 150
         '
         'rcbAcceptFC
@@ -311,14 +312,14 @@ Partial Class RfPanel
         Me.rcbAcceptFC.Location = New System.Drawing.Point(435, 69)
         Me.rcbAcceptFC.Name = "rcbAcceptFC"
         Me.rcbAcceptFC.Size = New System.Drawing.Size(200, 18)
-        Me.rcbAcceptFC.Text = "Accept correction factor"
+        resources.ApplyResources(Me.rcbAcceptFC, "rcbAcceptFC")
         '
         'rlParameters
         '
         Me.rlParameters.Location = New System.Drawing.Point(5, 5)
         Me.rlParameters.Name = "rlParameters"
         Me.rlParameters.Size = New System.Drawing.Size(400, 18)
-        Me.rlParameters.Text = "Parameters"
+        resources.ApplyResources(Me.rlParameters, "rlParameters")
         '
         'lvParameters
         '
@@ -333,17 +334,17 @@ Partial Class RfPanel
         '
         'chSetValue
         '
-        Me.chSetValue.Text = "Set"
+        resources.ApplyResources(Me.chSetValue, "chSetValue")
         Me.chSetValue.Width = 70
         '
         'chDescription
         '
-        Me.chDescription.Text = "Description"
+        resources.ApplyResources(Me.chDescription, "chDescription")
         Me.chDescription.Width = 220
         '
         'chDisplayValue
         '
-        Me.chDisplayValue.Text = "Value"
+        resources.ApplyResources(Me.chDisplayValue, "chDisplayValue")
         Me.chDisplayValue.Width = 120
         '
         'rcbAutomaticOutON
@@ -351,21 +352,21 @@ Partial Class RfPanel
         Me.rcbAutomaticOutON.Location = New System.Drawing.Point(435, 91)
         Me.rcbAutomaticOutON.Name = "rcbAutomaticOutON"
         Me.rcbAutomaticOutON.Size = New System.Drawing.Size(200, 18)
-        Me.rcbAutomaticOutON.Text = "Automatic out"
+        resources.ApplyResources(Me.rcbAutomaticOutON, "rcbAutomaticOutON")
         '
         'rcbFreezerON
         '
         Me.rcbFreezerON.Location = New System.Drawing.Point(435, 47)
         Me.rcbFreezerON.Name = "rcbFreezerON"
         Me.rcbFreezerON.Size = New System.Drawing.Size(200, 18)
-        Me.rcbFreezerON.Text = "Freezer"
+        resources.ApplyResources(Me.rcbFreezerON, "rcbFreezerON")
         '
         'rbChangeRepPar
         '
         Me.rbChangeRepPar.Location = New System.Drawing.Point(540, 420)
         Me.rbChangeRepPar.Name = "rbChangeRepPar"
         Me.rbChangeRepPar.Size = New System.Drawing.Size(95, 30)
-        Me.rbChangeRepPar.Text = "Export"
+        resources.ApplyResources(Me.rbChangeRepPar, "rbChangeRepPar")
         '
         'rpSaturationMode
         '
@@ -373,7 +374,7 @@ Partial Class RfPanel
         Me.rpSaturationMode.Location = New System.Drawing.Point(435, 205)
         Me.rpSaturationMode.Name = "rpSaturationMode"
         Me.rpSaturationMode.Size = New System.Drawing.Size(200, 50)
-        Me.rpSaturationMode.Text = "Saturation mode"
+        resources.ApplyResources(Me.rpSaturationMode, "rpSaturationMode")
         '
         'rpReports
         '
@@ -385,42 +386,42 @@ Partial Class RfPanel
         Me.rpReports.Location = New System.Drawing.Point(435, 260)
         Me.rpReports.Name = "rpReports"
         Me.rpReports.Size = New System.Drawing.Size(200, 150)
-        Me.rpReports.Text = "Reports"
+        resources.ApplyResources(Me.rpReports, "rpReports")
         '
         'rbReportSelect
         '
         Me.rbReportSelect.Location = New System.Drawing.Point(5, 62)
         Me.rbReportSelect.Name = "rbReportSelect"
         Me.rbReportSelect.Size = New System.Drawing.Size(190, 24)
-        Me.rbReportSelect.Text = "Report"
+        resources.ApplyResources(Me.rbReportSelect, "rbReportSelect")
         '
         'rrbCellsHistory
         '
         Me.rrbCellsHistory.Location = New System.Drawing.Point(5, 20)
         Me.rrbCellsHistory.Name = "rrbCellsHistory"
         Me.rrbCellsHistory.Size = New System.Drawing.Size(190, 18)
-        Me.rrbCellsHistory.Text = "Cells history"
+        resources.ApplyResources(Me.rrbCellsHistory, "rrbCellsHistory")
         '
         'rrbCalibrations
         '
         Me.rrbCalibrations.Location = New System.Drawing.Point(5, 40)
         Me.rrbCalibrations.Name = "rrbCalibrations"
         Me.rrbCalibrations.Size = New System.Drawing.Size(190, 18)
-        Me.rrbCalibrations.Text = "Calibrations"
+        resources.ApplyResources(Me.rrbCalibrations, "rrbCalibrations")
         '
         'rbPasswd
         '
         Me.rbPasswd.Location = New System.Drawing.Point(435, 420)
         Me.rbPasswd.Name = "rbPasswd"
         Me.rbPasswd.Size = New System.Drawing.Size(95, 30)
-        Me.rbPasswd.Text = "Password"
+        resources.ApplyResources(Me.rbPasswd, "rbPasswd")
         '
         'rbReadAnalysis
         '
         Me.rbReadAnalysis.Location = New System.Drawing.Point(5, 90)
         Me.rbReadAnalysis.Name = "rbReadAnalysis"
         Me.rbReadAnalysis.Size = New System.Drawing.Size(190, 24)
-        Me.rbReadAnalysis.Text = "Read analysis"
+        resources.ApplyResources(Me.rbReadAnalysis, "rbReadAnalysis")
         '
         'lvConfiguration
         '
@@ -435,17 +436,17 @@ Partial Class RfPanel
         '
         'ColumnHeader1
         '
-        Me.ColumnHeader1.Text = "Description"
+        resources.ApplyResources(Me.ColumnHeader1, "ColumnHeader1")
         Me.ColumnHeader1.Width = 220
         '
         'ColumnHeader2
         '
-        Me.ColumnHeader2.Text = "Value"
+        resources.ApplyResources(Me.ColumnHeader2, "ColumnHeader2")
         Me.ColumnHeader2.Width = 120
         '
         'ColumnHeader3
         '
-        Me.ColumnHeader3.Text = "Set"
+        resources.ApplyResources(Me.ColumnHeader3, "ColumnHeader3")
         Me.ColumnHeader3.Width = 70
         '
         'rcbDispenser
@@ -453,42 +454,42 @@ Partial Class RfPanel
         Me.rcbDispenser.Location = New System.Drawing.Point(435, 25)
         Me.rcbDispenser.Name = "rcbDispenser"
         Me.rcbDispenser.Size = New System.Drawing.Size(200, 18)
-        Me.rcbDispenser.Text = "Dispenser"
+        resources.ApplyResources(Me.rcbDispenser, "rcbDispenser")
         '
         'rbPasswdC
         '
         Me.rbPasswdC.Location = New System.Drawing.Point(435, 313)
         Me.rbPasswdC.Name = "rbPasswdC"
         Me.rbPasswdC.Size = New System.Drawing.Size(200, 30)
-        Me.rbPasswdC.Text = "Password"
+        resources.ApplyResources(Me.rbPasswdC, "rbPasswdC")
         '
         'rbDefault
         '
         Me.rbDefault.Location = New System.Drawing.Point(435, 279)
         Me.rbDefault.Name = "rbDefault"
         Me.rbDefault.Size = New System.Drawing.Size(200, 30)
-        Me.rbDefault.Text = "Default"
+        resources.ApplyResources(Me.rbDefault, "rbDefault")
         '
         'rbCounterReset
         '
         Me.rbCounterReset.Location = New System.Drawing.Point(435, 109)
         Me.rbCounterReset.Name = "rbCounterReset"
         Me.rbCounterReset.Size = New System.Drawing.Size(200, 30)
-        Me.rbCounterReset.Text = "Counter reset"
+        resources.ApplyResources(Me.rbCounterReset, "rbCounterReset")
         '
         'rbTemperatureCalibration
         '
         Me.rbTemperatureCalibration.Location = New System.Drawing.Point(435, 75)
         Me.rbTemperatureCalibration.Name = "rbTemperatureCalibration"
         Me.rbTemperatureCalibration.Size = New System.Drawing.Size(200, 30)
-        Me.rbTemperatureCalibration.Text = "Temperature calibration"
+        resources.ApplyResources(Me.rbTemperatureCalibration, "rbTemperatureCalibration")
         '
         'rlConfiguration
         '
         Me.rlConfiguration.Location = New System.Drawing.Point(5, 5)
         Me.rlConfiguration.Name = "rlConfiguration"
         Me.rlConfiguration.Size = New System.Drawing.Size(400, 18)
-        Me.rlConfiguration.Text = "Configuration"
+        resources.ApplyResources(Me.rlConfiguration, "rlConfiguration")
         '
         'daqAlertMessage
         '
@@ -524,7 +525,7 @@ Partial Class RfPanel
         Me.rpBattery.Location = New System.Drawing.Point(5, 235)
         Me.rpBattery.Name = "rpBattery"
         Me.rpBattery.Size = New System.Drawing.Size(300, 80)
-        Me.rpBattery.Text = "Battery"
+        resources.ApplyResources(Me.rpBattery, "rpBattery")
         Me.rpBattery.Visible = False
         '
         'rlVolt
@@ -560,7 +561,7 @@ Partial Class RfPanel
         Me.rlProbeLife.Location = New System.Drawing.Point(100, 10)
         Me.rlProbeLife.Name = "rlProbeLife"
         Me.rlProbeLife.Size = New System.Drawing.Size(120, 16)
-        Me.rlProbeLife.Text = "Probe life"
+        resources.ApplyResources(Me.rlProbeLife, "rlProbeLife")
         '
         'daqPopUpText
         '
@@ -592,7 +593,7 @@ Partial Class RfPanel
         Me.rcbDosatore2.Location = New System.Drawing.Point(435, 47)
         Me.rcbDosatore2.Name = "rcbDosatore2"
         Me.rcbDosatore2.Size = New System.Drawing.Size(200, 18)
-        Me.rcbDosatore2.Text = "Dispenser 2"
+        resources.ApplyResources(Me.rcbDosatore2, "rcbDosatore2")
         '
         'pbLightFail
         '
@@ -607,14 +608,14 @@ Partial Class RfPanel
         Me.rbDefrost.Location = New System.Drawing.Point(80, 58)
         Me.rbDefrost.Name = "rbDefrost"
         Me.rbDefrost.Size = New System.Drawing.Size(71, 40)
-        Me.rbDefrost.Text = "Defrost"
+        resources.ApplyResources(Me.rbDefrost, "rbDefrost")
         '
         'rbUpgrade
         '
         Me.rbUpgrade.Location = New System.Drawing.Point(5, 118)
         Me.rbUpgrade.Name = "rbUpgrade"
         Me.rbUpgrade.Size = New System.Drawing.Size(190, 24)
-        Me.rbUpgrade.Text = "Upgrade"
+        resources.ApplyResources(Me.rbUpgrade, "rbUpgrade")
         '
         'labAdminUser
         '
@@ -635,42 +636,42 @@ Partial Class RfPanel
         Me.rbUpdateTempCertificate.Location = New System.Drawing.Point(435, 245)
         Me.rbUpdateTempCertificate.Name = "rbUpdateTempCertificate"
         Me.rbUpdateTempCertificate.Size = New System.Drawing.Size(200, 30)
-        Me.rbUpdateTempCertificate.Text = "Update certificate"
+        resources.ApplyResources(Me.rbUpdateTempCertificate, "rbUpdateTempCertificate")
         '
         'rcbBekerClosed
         '
         Me.rcbBekerClosed.Location = New System.Drawing.Point(435, 25)
         Me.rcbBekerClosed.Name = "rcbBekerClosed"
         Me.rcbBekerClosed.Size = New System.Drawing.Size(200, 18)
-        Me.rcbBekerClosed.Text = "Beaker closed"
+        resources.ApplyResources(Me.rcbBekerClosed, "rcbBekerClosed")
         '
         'rbTemperatureCertification
         '
         Me.rbTemperatureCertification.Location = New System.Drawing.Point(435, 143)
         Me.rbTemperatureCertification.Name = "rbTemperatureCertification"
         Me.rbTemperatureCertification.Size = New System.Drawing.Size(200, 30)
-        Me.rbTemperatureCertification.Text = "Temperature certification"
+        resources.ApplyResources(Me.rbTemperatureCertification, "rbTemperatureCertification")
         '
         'rcbISTCDissolution
         '
         Me.rcbISTCDissolution.Location = New System.Drawing.Point(5, 92)
         Me.rcbISTCDissolution.Name = "rcbISTCDissolution"
         Me.rcbISTCDissolution.Size = New System.Drawing.Size(85, 16)
-        Me.rcbISTCDissolution.Text = "Dissolution"
+        resources.ApplyResources(Me.rcbISTCDissolution, "rcbISTCDissolution")
         '
         'rbCheckService
         '
         Me.rbCheckService.Location = New System.Drawing.Point(435, 211)
         Me.rbCheckService.Name = "rbCheckService"
         Me.rbCheckService.Size = New System.Drawing.Size(200, 30)
-        Me.rbCheckService.Text = "Check service"
+        resources.ApplyResources(Me.rbCheckService, "rbCheckService")
         '
         'rbImportTempCertification
         '
         Me.rbImportTempCertification.Location = New System.Drawing.Point(435, 177)
         Me.rbImportTempCertification.Name = "rbImportTempCertification"
         Me.rbImportTempCertification.Size = New System.Drawing.Size(200, 30)
-        Me.rbImportTempCertification.Text = "Import certification"
+        resources.ApplyResources(Me.rbImportTempCertification, "rbImportTempCertification")
         '
         'cbSatMode
         '
@@ -725,28 +726,28 @@ Partial Class RfPanel
         Me.rbControlPanel.Location = New System.Drawing.Point(3, 3)
         Me.rbControlPanel.Name = "rbControlPanel"
         Me.rbControlPanel.Size = New System.Drawing.Size(70, 34)
-        Me.rbControlPanel.Text = "Control"
+        resources.ApplyResources(Me.rbControlPanel, "rbControlPanel")
         '
         'rbSettingsPanel
         '
         Me.rbSettingsPanel.Location = New System.Drawing.Point(225, 3)
         Me.rbSettingsPanel.Name = "rbSettingsPanel"
         Me.rbSettingsPanel.Size = New System.Drawing.Size(70, 34)
-        Me.rbSettingsPanel.Text = "Settings"
+        resources.ApplyResources(Me.rbSettingsPanel, "rbSettingsPanel")
         '
         'rbParametersPanel
         '
         Me.rbParametersPanel.Location = New System.Drawing.Point(151, 3)
         Me.rbParametersPanel.Name = "rbParametersPanel"
         Me.rbParametersPanel.Size = New System.Drawing.Size(70, 34)
-        Me.rbParametersPanel.Text = "Parameters"
+        resources.ApplyResources(Me.rbParametersPanel, "rbParametersPanel")
         '
         'rbGraphicPanel
         '
         Me.rbGraphicPanel.Location = New System.Drawing.Point(77, 3)
         Me.rbGraphicPanel.Name = "rbGraphicPanel"
         Me.rbGraphicPanel.Size = New System.Drawing.Size(70, 34)
-        Me.rbGraphicPanel.Text = "Graphic"
+        resources.ApplyResources(Me.rbGraphicPanel, "rbGraphicPanel")
         '
         'rlBathTemperature
         '
@@ -760,21 +761,21 @@ Partial Class RfPanel
         Me.rbStandBy.Location = New System.Drawing.Point(5, 58)
         Me.rbStandBy.Name = "rbStandBy"
         Me.rbStandBy.Size = New System.Drawing.Size(71, 40)
-        Me.rbStandBy.Text = "Stand-by"
+        resources.ApplyResources(Me.rbStandBy, "rbStandBy")
         '
         'rbOFF
         '
         Me.rbOFF.Location = New System.Drawing.Point(155, 58)
         Me.rbOFF.Name = "rbOFF"
         Me.rbOFF.Size = New System.Drawing.Size(71, 40)
-        Me.rbOFF.Text = "OFF"
+        resources.ApplyResources(Me.rbOFF, "rbOFF")
         '
         'rbStartStopClean
         '
         Me.rbStartStopClean.Location = New System.Drawing.Point(230, 58)
         Me.rbStartStopClean.Name = "rbStartStopClean"
         Me.rbStartStopClean.Size = New System.Drawing.Size(71, 40)
-        Me.rbStartStopClean.Text = "Start"
+        resources.ApplyResources(Me.rbStartStopClean, "rbStartStopClean")
         '
         'rpSample
         '
@@ -792,14 +793,14 @@ Partial Class RfPanel
         Me.rpSample.Location = New System.Drawing.Point(5, 120)
         Me.rpSample.Name = "rpSample"
         Me.rpSample.Size = New System.Drawing.Size(300, 110)
-        Me.rpSample.Text = "Sample"
+        resources.ApplyResources(Me.rpSample, "rpSample")
         '
         'rlSampleTemperatureL
         '
         Me.rlSampleTemperatureL.Location = New System.Drawing.Point(95, 56)
         Me.rlSampleTemperatureL.Name = "rlSampleTemperatureL"
         Me.rlSampleTemperatureL.Size = New System.Drawing.Size(120, 16)
-        Me.rlSampleTemperatureL.Text = "Temperature"
+        resources.ApplyResources(Me.rlSampleTemperatureL, "rlSampleTemperatureL")
         '
         'pbSample
         '
@@ -835,7 +836,7 @@ Partial Class RfPanel
         Me.rlSampleConductivityL.Location = New System.Drawing.Point(95, 5)
         Me.rlSampleConductivityL.Name = "rlSampleConductivityL"
         Me.rlSampleConductivityL.Size = New System.Drawing.Size(120, 16)
-        Me.rlSampleConductivityL.Text = "Conductivity"
+        resources.ApplyResources(Me.rlSampleConductivityL, "rlSampleConductivityL")
         '
         'rlSampleConductivityL2
         '
@@ -871,7 +872,7 @@ Partial Class RfPanel
         Me.rpBath.Location = New System.Drawing.Point(5, 235)
         Me.rpBath.Name = "rpBath"
         Me.rpBath.Size = New System.Drawing.Size(300, 80)
-        Me.rpBath.Text = "Bath"
+        resources.ApplyResources(Me.rpBath, "rpBath")
         '
         'rlBathUdm
         '
@@ -938,7 +939,7 @@ Partial Class RfPanel
         Me.rpProbe.Location = New System.Drawing.Point(5, 320)
         Me.rpProbe.Name = "rpProbe"
         Me.rpProbe.Size = New System.Drawing.Size(300, 80)
-        Me.rpProbe.Text = "Probe"
+        resources.ApplyResources(Me.rpProbe, "rpProbe")
         '
         'rpbProbeLife
         '
@@ -958,7 +959,7 @@ Partial Class RfPanel
         Me.rbCalibrate.Location = New System.Drawing.Point(5, 5)
         Me.rbCalibrate.Name = "rbCalibrate"
         Me.rbCalibrate.Size = New System.Drawing.Size(55, 52)
-        Me.rbCalibrate.Text = "Cal"
+        resources.ApplyResources(Me.rbCalibrate, "rbCalibrate")
         '
         'rpStatus
         '
@@ -979,7 +980,7 @@ Partial Class RfPanel
         Me.rpStatus.Location = New System.Drawing.Point(5, 405)
         Me.rpStatus.Name = "rpStatus"
         Me.rpStatus.Size = New System.Drawing.Size(300, 150)
-        Me.rpStatus.Text = "Status"
+        resources.ApplyResources(Me.rpStatus, "rpStatus")
         '
         'rlDeviceStatus
         '
@@ -993,7 +994,7 @@ Partial Class RfPanel
         Me.rlDeviceStatusL.Location = New System.Drawing.Point(5, 5)
         Me.rlDeviceStatusL.Name = "rlDeviceStatusL"
         Me.rlDeviceStatusL.Size = New System.Drawing.Size(90, 16)
-        Me.rlDeviceStatusL.Text = "Device"
+        resources.ApplyResources(Me.rlDeviceStatusL, "rlDeviceStatusL")
         '
         'rlPrecipitation4L
         '
@@ -1014,7 +1015,7 @@ Partial Class RfPanel
         Me.rlPrecipitationL.Location = New System.Drawing.Point(5, 41)
         Me.rlPrecipitationL.Name = "rlPrecipitationL"
         Me.rlPrecipitationL.Size = New System.Drawing.Size(90, 16)
-        Me.rlPrecipitationL.Text = "Precipitation"
+        resources.ApplyResources(Me.rlPrecipitationL, "rlPrecipitationL")
         '
         'rlCommandStatus
         '
@@ -1028,7 +1029,7 @@ Partial Class RfPanel
         Me.rlCommandStatusL.Location = New System.Drawing.Point(5, 23)
         Me.rlCommandStatusL.Name = "rlCommandStatusL"
         Me.rlCommandStatusL.Size = New System.Drawing.Size(90, 16)
-        Me.rlCommandStatusL.Text = "Command"
+        resources.ApplyResources(Me.rlCommandStatusL, "rlCommandStatusL")
         '
         'rlPrecipitationINF
         '
@@ -1042,7 +1043,7 @@ Partial Class RfPanel
         Me.rlPrecipitationINFL.Location = New System.Drawing.Point(5, 95)
         Me.rlPrecipitationINFL.Name = "rlPrecipitationINFL"
         Me.rlPrecipitationINFL.Size = New System.Drawing.Size(90, 16)
-        Me.rlPrecipitationINFL.Text = "Infinite"
+        resources.ApplyResources(Me.rlPrecipitationINFL, "rlPrecipitationINFL")
         '
         'rlPrecipitation24
         '
@@ -1082,14 +1083,14 @@ Partial Class RfPanel
         Me.rbNotes.Location = New System.Drawing.Point(40, 4)
         Me.rbNotes.Name = "rbNotes"
         Me.rbNotes.Size = New System.Drawing.Size(40, 32)
-        Me.rbNotes.Text = "Notes"
+        resources.ApplyResources(Me.rbNotes, "rbNotes")
         '
         'rbReport
         '
         Me.rbReport.Location = New System.Drawing.Point(84, 4)
         Me.rbReport.Name = "rbReport"
         Me.rbReport.Size = New System.Drawing.Size(40, 32)
-        Me.rbReport.Text = "Report"
+        resources.ApplyResources(Me.rbReport, "rbReport")
         '
         'utlCommunication
         '
@@ -1102,7 +1103,7 @@ Partial Class RfPanel
         Me.rbGraphicSet.Location = New System.Drawing.Point(128, 4)
         Me.rbGraphicSet.Name = "rbGraphicSet"
         Me.rbGraphicSet.Size = New System.Drawing.Size(40, 32)
-        Me.rbGraphicSet.Text = "Graph"
+        resources.ApplyResources(Me.rbGraphicSet, "rbGraphicSet")
         '
         'rpbProgress
         '
@@ -1152,7 +1153,7 @@ Partial Class RfPanel
         Me.rcbStabilabSimulation.Location = New System.Drawing.Point(155, 100)
         Me.rcbStabilabSimulation.Name = "rcbStabilabSimulation"
         Me.rcbStabilabSimulation.Size = New System.Drawing.Size(150, 18)
-        Me.rcbStabilabSimulation.Text = "Simulation"
+        resources.ApplyResources(Me.rcbStabilabSimulation, "rcbStabilabSimulation")
         '
         'rlStabilab
         '
