@@ -19,6 +19,7 @@ Partial Class RabInfo
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(RabInfo))
         Me.pbLogo = New System.Windows.Forms.PictureBox()
         Me.lblProduct = New System.Windows.Forms.Label()
         Me.lblVersion = New System.Windows.Forms.Label()
@@ -69,12 +70,12 @@ Partial Class RabInfo
         '
         'chModule
         '
-        Me.chModule.Text = "Module"
+        resources.ApplyResources(Me.chModule, "chModule")
         Me.chModule.Width = 160
         '
         'chState
         '
-        Me.chState.Text = "State"
+        resources.ApplyResources(Me.chState, "chState")
         Me.chState.Width = 180
         '
         'cbSendMonitorData
@@ -84,7 +85,7 @@ Partial Class RabInfo
         Me.cbSendMonitorData.Name = "cbSendMonitorData"
         Me.cbSendMonitorData.Size = New System.Drawing.Size(200, 17)
         Me.cbSendMonitorData.TabIndex = 4
-        Me.cbSendMonitorData.Text = "Send monitor data to assistance"
+        resources.ApplyResources(Me.cbSendMonitorData, "cbSendMonitorData")
         Me.cbSendMonitorData.UseVisualStyleBackColor = True
         '
         'cbShowOnStart
@@ -94,7 +95,7 @@ Partial Class RabInfo
         Me.cbShowOnStart.Name = "cbShowOnStart"
         Me.cbShowOnStart.Size = New System.Drawing.Size(200, 17)
         Me.cbShowOnStart.TabIndex = 5
-        Me.cbShowOnStart.Text = "Show this window at start"
+        resources.ApplyResources(Me.cbShowOnStart, "cbShowOnStart")
         Me.cbShowOnStart.UseVisualStyleBackColor = True
         '
         'bOK
@@ -104,7 +105,7 @@ Partial Class RabInfo
         Me.bOK.Name = "bOK"
         Me.bOK.Size = New System.Drawing.Size(75, 23)
         Me.bOK.TabIndex = 6
-        Me.bOK.Text = "OK"
+        resources.ApplyResources(Me.bOK, "bOK")
         Me.bOK.UseVisualStyleBackColor = True
         '
         'RabInfo
@@ -126,7 +127,7 @@ Partial Class RabInfo
         Me.Name = "RabInfo"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = "Info"
+        resources.ApplyResources(Me, "$this")
         CType(Me.pbLogo, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
