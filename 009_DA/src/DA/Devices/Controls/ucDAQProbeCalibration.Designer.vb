@@ -22,6 +22,7 @@ Partial Class ucDAQProbeCalibration
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucDAQProbeCalibration))
         Me.RadGroupBox1 = New Telerik.WinControls.UI.RadGroupBox()
         Me.daqValue = New DA.Devices.Controls.ucValue()
         Me.rpSample = New Telerik.WinControls.UI.RadPanel()
@@ -233,7 +234,7 @@ Partial Class ucDAQProbeCalibration
         Me.rbSetTmp.Name = "rbSetTmp"
         Me.rbSetTmp.Size = New System.Drawing.Size(170, 26)
         Me.rbSetTmp.TabIndex = 12
-        Me.rbSetTmp.Text = "Working temperature"
+        resources.ApplyResources(Me.rbSetTmp, "rbSetTmp")
         Me.rbSetTmp.ThemeName = "Office2010Black"
         '
         'rpSpeed
@@ -270,7 +271,7 @@ Partial Class ucDAQProbeCalibration
         Me.rlUDMSpeed.Name = "rlUDMSpeed"
         Me.rlUDMSpeed.Size = New System.Drawing.Size(40, 24)
         Me.rlUDMSpeed.TabIndex = 15
-        Me.rlUDMSpeed.Text = "rpm"
+        resources.ApplyResources(Me.rlUDMSpeed, "rlUDMSpeed")
         Me.rlUDMSpeed.ThemeName = "Office2010Black"
         '
         'rbSpeed
@@ -279,7 +280,7 @@ Partial Class ucDAQProbeCalibration
         Me.rbSpeed.Name = "rbSpeed"
         Me.rbSpeed.Size = New System.Drawing.Size(170, 26)
         Me.rbSpeed.TabIndex = 16
-        Me.rbSpeed.Text = "Stirring speed"
+        resources.ApplyResources(Me.rbSpeed, "rbSpeed")
         Me.rbSpeed.ThemeName = "Office2010Black"
         '
         'rpLast
@@ -339,7 +340,7 @@ Partial Class ucDAQProbeCalibration
         Me.chkAutomaticStart.Name = "chkAutomaticStart"
         Me.chkAutomaticStart.Size = New System.Drawing.Size(200, 20)
         Me.chkAutomaticStart.TabIndex = 21
-        Me.chkAutomaticStart.Text = "Automatic start"
+        resources.ApplyResources(Me.chkAutomaticStart, "chkAutomaticStart")
         '
         'rlMessage
         '

@@ -22,6 +22,7 @@ Partial Class ucDAQTemperatureCalibration
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucDAQTemperatureCalibration))
         Me.RadGroupBox1 = New Telerik.WinControls.UI.RadGroupBox()
         Me.daqValue = New DA.Devices.Controls.ucValue()
         Me.rrbBathProbe = New Telerik.WinControls.UI.RadRadioButton()
@@ -140,7 +141,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rrbBathProbe.Name = "rrbBathProbe"
         Me.rrbBathProbe.Size = New System.Drawing.Size(130, 18)
         Me.rrbBathProbe.TabIndex = 2
-        Me.rrbBathProbe.Text = "Bath probe"
+        resources.ApplyResources(Me.rrbBathProbe, "rrbBathProbe")
         Me.rrbBathProbe.ThemeName = "Office2010Black"
         '
         'rrbBothProbes
@@ -151,7 +152,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rrbBothProbes.Name = "rrbBothProbes"
         Me.rrbBothProbes.Size = New System.Drawing.Size(130, 18)
         Me.rrbBothProbes.TabIndex = 3
-        Me.rrbBothProbes.Text = "Both probes"
+        resources.ApplyResources(Me.rrbBothProbes, "rrbBothProbes")
         Me.rrbBothProbes.ThemeName = "Office2010Black"
         '
         'rrbSample
@@ -162,7 +163,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rrbSample.Name = "rrbSample"
         Me.rrbSample.Size = New System.Drawing.Size(130, 18)
         Me.rrbSample.TabIndex = 4
-        Me.rrbSample.Text = "Sample probe"
+        resources.ApplyResources(Me.rrbSample, "rrbSample")
         Me.rrbSample.ThemeName = "Office2010Black"
         '
         'rpSample
@@ -221,7 +222,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rpBath.Name = "rpBath"
         Me.rpBath.Size = New System.Drawing.Size(205, 60)
         Me.rpBath.TabIndex = 9
-        Me.rpBath.Text = "Bath"
+        resources.ApplyResources(Me.rpBath, "rpBath")
         Me.rpBath.ThemeName = "Office2010Black"
         '
         'rlBathTemperature
@@ -301,7 +302,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rbSetTmp.Name = "rbSetTmp"
         Me.rbSetTmp.Size = New System.Drawing.Size(170, 26)
         Me.rbSetTmp.TabIndex = 16
-        Me.rbSetTmp.Text = "Working temperature"
+        resources.ApplyResources(Me.rbSetTmp, "rbSetTmp")
         Me.rbSetTmp.ThemeName = "Office2010Black"
         '
         'rpSpeed
@@ -338,7 +339,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rlUDMSpeed.Name = "rlUDMSpeed"
         Me.rlUDMSpeed.Size = New System.Drawing.Size(40, 24)
         Me.rlUDMSpeed.TabIndex = 19
-        Me.rlUDMSpeed.Text = "rpm"
+        resources.ApplyResources(Me.rlUDMSpeed, "rlUDMSpeed")
         Me.rlUDMSpeed.ThemeName = "Office2010Black"
         '
         'rbSpeed
@@ -347,7 +348,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rbSpeed.Name = "rbSpeed"
         Me.rbSpeed.Size = New System.Drawing.Size(170, 26)
         Me.rbSpeed.TabIndex = 20
-        Me.rbSpeed.Text = "Stirring speed"
+        resources.ApplyResources(Me.rbSpeed, "rbSpeed")
         Me.rbSpeed.ThemeName = "Office2010Black"
         '
         'rpCalibration
@@ -377,7 +378,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcbPuntiCert.Name = "rcbPuntiCert"
         Me.rcbPuntiCert.Size = New System.Drawing.Size(200, 18)
         Me.rcbPuntiCert.TabIndex = 22
-        Me.rcbPuntiCert.Text = "Certification points"
+        resources.ApplyResources(Me.rcbPuntiCert, "rcbPuntiCert")
         Me.rcbPuntiCert.ThemeName = "Office2010Black"
         '
         'rcb1
@@ -388,7 +389,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcb1.Name = "rcb1"
         Me.rcb1.Size = New System.Drawing.Size(95, 18)
         Me.rcb1.TabIndex = 23
-        Me.rcb1.Text = "Point 1"
+        resources.ApplyResources(Me.rcb1, "rcb1")
         Me.rcb1.ThemeName = "Office2010Black"
         '
         'rcb2
@@ -399,7 +400,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcb2.Name = "rcb2"
         Me.rcb2.Size = New System.Drawing.Size(95, 18)
         Me.rcb2.TabIndex = 24
-        Me.rcb2.Text = "Point 2"
+        resources.ApplyResources(Me.rcb2, "rcb2")
         Me.rcb2.ThemeName = "Office2010Black"
         '
         'rcb3
@@ -410,7 +411,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcb3.Name = "rcb3"
         Me.rcb3.Size = New System.Drawing.Size(95, 18)
         Me.rcb3.TabIndex = 25
-        Me.rcb3.Text = "Point 3"
+        resources.ApplyResources(Me.rcb3, "rcb3")
         Me.rcb3.ThemeName = "Office2010Black"
         '
         'rcb4
@@ -421,7 +422,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcb4.Name = "rcb4"
         Me.rcb4.Size = New System.Drawing.Size(95, 18)
         Me.rcb4.TabIndex = 26
-        Me.rcb4.Text = "Point 4"
+        resources.ApplyResources(Me.rcb4, "rcb4")
         Me.rcb4.ThemeName = "Office2010Black"
         '
         'rcb6
@@ -432,7 +433,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcb6.Name = "rcb6"
         Me.rcb6.Size = New System.Drawing.Size(95, 18)
         Me.rcb6.TabIndex = 27
-        Me.rcb6.Text = "Point 6"
+        resources.ApplyResources(Me.rcb6, "rcb6")
         Me.rcb6.ThemeName = "Office2010Black"
         '
         'rcb7
@@ -443,7 +444,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcb7.Name = "rcb7"
         Me.rcb7.Size = New System.Drawing.Size(95, 18)
         Me.rcb7.TabIndex = 28
-        Me.rcb7.Text = "Point 7"
+        resources.ApplyResources(Me.rcb7, "rcb7")
         Me.rcb7.ThemeName = "Office2010Black"
         '
         'rcb8
@@ -454,7 +455,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcb8.Name = "rcb8"
         Me.rcb8.Size = New System.Drawing.Size(95, 18)
         Me.rcb8.TabIndex = 29
-        Me.rcb8.Text = "Point 8"
+        resources.ApplyResources(Me.rcb8, "rcb8")
         Me.rcb8.ThemeName = "Office2010Black"
         '
         'rcb9
@@ -465,7 +466,7 @@ Partial Class ucDAQTemperatureCalibration
         Me.rcb9.Name = "rcb9"
         Me.rcb9.Size = New System.Drawing.Size(95, 18)
         Me.rcb9.TabIndex = 30
-        Me.rcb9.Text = "Point 9"
+        resources.ApplyResources(Me.rcb9, "rcb9")
         Me.rcb9.ThemeName = "Office2010Black"
         '
         'rlMessage
