@@ -204,6 +204,7 @@ Namespace Telerik.WinControls.UI
         Private ReadOnly pr_grid As DataGridView
         Private pr_autoSizeColumnsMode As GridViewAutoSizeColumnsMode
         Private pr_allowEditRow As Boolean = True
+        Private pr_dataMember As String = ""
 
         Friend Sub New(pGrid As DataGridView)
             pr_grid = pGrid
@@ -289,14 +290,22 @@ Namespace Telerik.WinControls.UI
             End Set
         End Property
 
+        ''' <summary>The table of a bound DataSet to show; a bound DataTable or DataView is shown whatever it names.</summary>
         Public Property DataMember As String
             Get
-                Return pr_grid.DataMember
+                Return pr_dataMember
             End Get
             Set(value As String)
-                pr_grid.DataMember = value
+                pr_dataMember = If(value, "")
+                prs_ApplyDataMember()
             End Set
         End Property
+
+        ''' <summary>The Windows Forms grid takes the DataMember only over a DataSet (over a table it would look for a child list).</summary>
+        Friend Sub prs_ApplyDataMember()
+            Dim w_member As String = If(TypeOf pr_grid.DataSource Is DataSet, pr_dataMember, "")
+            If pr_grid.DataMember <> w_member Then pr_grid.DataMember = w_member
+        End Sub
 
         Public Property AutoSizeColumnsMode As GridViewAutoSizeColumnsMode
             Get
@@ -590,16 +599,20 @@ Namespace Telerik.WinControls.UI
                 Return pr_grid.DataSource
             End Get
             Set(value As Object)
-                prs_Bind(Sub() pr_grid.DataSource = value)
+                prs_Bind(Sub()
+                             If Not TypeOf value Is DataSet Then pr_grid.DataMember = ""
+                             pr_grid.DataSource = value
+                             MasterTemplate.prs_ApplyDataMember()
+                         End Sub)
             End Set
         End Property
 
         Public Property DataMember As String
             Get
-                Return pr_grid.DataMember
+                Return MasterTemplate.DataMember
             End Get
             Set(value As String)
-                prs_Bind(Sub() pr_grid.DataMember = value)
+                prs_Bind(Sub() MasterTemplate.DataMember = value)
             End Set
         End Property
 

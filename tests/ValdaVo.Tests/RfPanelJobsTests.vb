@@ -76,6 +76,33 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
+    ' An e-mail button of the export pop-up opens the panel's e-mail list with the stored addresses.
+    <Fact>
+    Public Sub EmailButtonListsTheStoredAddresses()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Using lConn As New SqliteConnection("Data Source=" & lDB)
+            lConn.Open()
+            Using lCmd As New SqliteCommand("INSERT INTO emails (ema_email, ema_name) VALUES (@e, 'LAB')", lConn)
+                lCmd.Parameters.AddWithValue("@e", "lab@example.org")
+                lCmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim lIp As String = ""
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp)
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+            RfPanelAnalysisTests.prs_invoke(RfPanelAnalysisTests.prf_get(lPanel, "daqPopUpExport"), "rbEmail1_Click")
+            Dim lEmails As Control = RfPanelAnalysisTests.prf_get(lPanel, "daqEmails")
+            Assert.True(lEmails.Visible, "no e-mail list")
+            Dim lGrid As Telerik.WinControls.UI.RadGridView = RfPanelAnalysisTests.prf_get(lEmails, "rgvEmails")
+            Assert.Equal({"lab@example.org"}, lGrid.Rows.Select(Function(r) CStr(r.Cells("cEmail").Value)).ToArray())
+        Finally
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' Parameters typed in the value pop-up go to the device: on an iLIFE the MCL duration (its
     ' user page, PADMCL), then the working temperature, towards which the sample then moves.
     <Fact>
