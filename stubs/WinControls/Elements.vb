@@ -215,6 +215,7 @@ Namespace Telerik.WinControls
     Public Class RadItem
         Inherits RadElement
         Private pr_image As Image
+        Private pr_owner As RadItem
 
         Public Event Click As EventHandler
 
@@ -298,8 +299,17 @@ Namespace Telerik.WinControls
             End Set
         End Property
 
-        ''' <summary>The item whose Items hold this one (Nothing at the top of a bar).</summary>
+        ''' <summary>The item on the bar or menu whose drop-down holds this one, however deep in its sub-menus
+        ''' (Nothing at the top of a bar).</summary>
         Public Property Owner As RadItem
+            Get
+                If pr_owner IsNot Nothing AndAlso pr_owner.Owner IsNot Nothing Then Return pr_owner.Owner
+                Return pr_owner
+            End Get
+            Set(value As RadItem)
+                pr_owner = value
+            End Set
+        End Property
 
         Public Sub [Select]()
             If HostItem IsNot Nothing Then HostItem.Select()

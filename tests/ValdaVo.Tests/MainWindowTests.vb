@@ -58,6 +58,38 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    ' A stored device deleted from its button's menu (confirmed) leaves the database and the toolbar.
+    <Fact>
+    Public Sub DeletedDeviceLeavesTheToolbar()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Using lConn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)
+            lConn.Open()
+            Using lCmd As New Mono.Data.Sqlite.SqliteCommand("INSERT INTO device (dev_matricola, dev_porta, dev_ip, dev_nome) VALUES ('1A2B', '4883', @ip, 'LAB9')", lConn)
+                lCmd.Parameters.AddWithValue("@ip", "127.0.0.9")
+                lCmd.ExecuteNonQuery()
+            End Using
+        End Using
+        IO.File.WriteAllText(prf_noShowInfo(), "")
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            lMain.Show()
+            Dim lItems As IEnumerable = CType(prf_get(prf_get(lMain, "seMainBar"), "Items"), IEnumerable)
+            Dim lButton = lItems.OfType(Of Telerik.WinControls.UI.CommandBarDropDownButton)().Single(Function(b) b.Name = "LAB9")
+            ' Delete sits in the button menu's one sub-menu.
+            Dim lDelete = lButton.Items.OfType(Of Telerik.WinControls.UI.RadMenuItem)().SelectMany(Function(m) m.Items).Single()
+            rfProjectsCommandsTests.prs_answering(DialogResult.Yes, Sub() lDelete.PerformClick())
+            Using lConn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)
+                lConn.Open()
+                Using lCmd As New Mono.Data.Sqlite.SqliteCommand("SELECT count(*) FROM device", lConn)
+                    Assert.Equal(0L, CLng(lCmd.ExecuteScalar()))
+                End Using
+            End Using
+            Assert.DoesNotContain(lItems.OfType(Of Telerik.WinControls.RadItem)(), Function(b) b.Name = "LAB9")
+        Finally
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' By serial port: a socat pseudo-terminal pair, the program on one end (/dev/pts/N, as Mono
     ' names a port) and the instrument on the other.
     <Theory>

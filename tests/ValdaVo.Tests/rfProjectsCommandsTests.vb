@@ -175,7 +175,7 @@ Public Class rfProjectsCommandsTests
     End Sub
 
     ''' <summary>Answers every message box with pResult while pAction runs (message boxes are modal).</summary>
-    Private Shared Sub prs_answering(ByVal pResult As DialogResult, ByVal pAction As Action)
+    Friend Shared Sub prs_answering(ByVal pResult As DialogResult, ByVal pAction As Action)
         Dim lTimer As New Timer With {.Interval = 200}
         AddHandler lTimer.Tick, Sub()
                                     For Each lBox As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso f.GetType().Name.Contains("MessageBox")).ToList()
