@@ -439,6 +439,8 @@ Namespace Telerik.WinControls.UI
                 Return GridRow.Selected
             End Get
             Set(value As Boolean)
+                ' Without MultiSelect the row selected takes the place of the selection.
+                If value AndAlso GridRow.DataGridView IsNot Nothing AndAlso Not GridRow.DataGridView.MultiSelect Then GridRow.DataGridView.ClearSelection()
                 GridRow.Selected = value
             End Set
         End Property
@@ -527,7 +529,7 @@ Namespace Telerik.WinControls.UI
 
     Public Delegate Sub RowFormattingEventHandler(sender As Object, e As RowFormattingEventArgs)
 
-    ''' <summary>A data grid: bound rows, columns, multi-row selection, sorting and cell click events.</summary>
+    ''' <summary>A data grid: bound rows, columns, row selection (several rows only with MultiSelect), sorting and cell click events.</summary>
     Public Class RadGridView
         Inherits Panel
         Implements ISupportInitialize
@@ -552,6 +554,8 @@ Namespace Telerik.WinControls.UI
         Public Sub New()
             pr_grid.Dock = DockStyle.Fill
             pr_grid.SelectionMode = DataGridViewSelectionMode.FullRowSelect
+            ' One row at a time unless MultiSelect is set.
+            pr_grid.MultiSelect = False
             pr_grid.RowHeadersVisible = False
             pr_grid.AllowUserToAddRows = False
             pr_grid.BackgroundColor = SystemColors.Window

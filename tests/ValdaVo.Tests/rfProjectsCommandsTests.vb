@@ -147,6 +147,23 @@ Public Class rfProjectsCommandsTests
         lForm.Close()
     End Sub
 
+    ' Two analyses ticked for the graph, as clicks in their first cells tick them, are drawn as two curves.
+    <Fact>
+    Public Sub GraphComparesTheTickedAnalyses()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lFirst As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 11", "WINE 11", "MCL", 1500D, 120.5D)
+        Dim lSecond As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 12", "WINE 12", "MCL", 1400D, 90D)
+        Dim lForm = prf_open(0, False)
+        Dim lProjects As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvProjects")
+        Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvAnalysis")
+        lProjects.SelectAll()
+        prs_wait(Function() lAnalysis.Rows.Count = 2)
+        prs_graph(lForm, lFirst)
+        prs_graph(lForm, lSecond)
+        Assert.Equal({lFirst, lSecond}, CType(prf_get(lForm, "udgGrafico").AnalysisIds, ArrayList).Cast(Of Integer)().OrderBy(Function(i) i).ToArray())
+        lForm.Close()
+    End Sub
+
     <Fact>
     Public Sub AnalysisMovesToAnotherProjectAndIsDeleted()
         Dim lDB As String = TestDatabase.CreateDatabase()
