@@ -12,6 +12,7 @@ Public Class daInstrument
     Public Const JOB_SATUPNOMEM As Integer = 8
     Public Const JOB_CALRUNNING As Integer = 256
     Public Const JOB_LAVRUNNING As Integer = 512
+    Public Const JOB_SATAUTOEXIT As Integer = 8192
     Public Const JOB_STABLE As Integer = 16384
     Public Const JOB_CALIBRATED As Integer = 32768
 
@@ -89,7 +90,7 @@ Public Class daInstrument
         pr_settings("SETTSB") = "00C80000"
         pr_settings("SETCKS") = "01F40000"
         pr_settings("SETSCA") = "00050000"
-        pr_settings("SETFLG") = "00010000"
+        pr_settings("SETFLG") = "00000000"
         pr_settings("SETVLX") = "00030000"
         pr_settings("SETMMC") = "00780000"
         pr_settings("SETTMC") = "000A0000"
@@ -292,9 +293,13 @@ Public Class daInstrument
         If pr_defrost OrElse pr_jobName = "LAV" Then vByte = vByte Or ST_CLEANING
         Dim vJob As Integer = pr_job Or JOB_CALIBRATED
         If pr_on AndAlso pr_sampleT = vSet Then vJob = vJob Or JOB_STABLE
+        ' The saturation's automatic exit, as SETFLG last set it (its first field).
+        If prf_signed(pr_settings("SETFLG").Substring(0, 4)) <> 0 Then vJob = vJob Or JOB_SATAUTOEXIT
+        ' The sample counter: the samples taken so far while a job runs, else the analyses done.
+        Dim vCounter As Integer = If(pr_job <> 0, pr_lastSamples.Count, pr_counter)
         Return pCode.PadRight(6).Substring(0, 6) & "00" & "00" & prf_hex2(vByte) & prf_hex4(vJob) & "00" & _
                prf_hex4(CInt(pr_measure * 10D)) & prf_hex4(CInt(pr_sampleT * 100D)) & prf_hex4(CInt((pr_sampleT - 2D) * 100D)) & _
-               prf_hex4(CInt(vSet * 10D)) & pr_settings("SETFCO").Substring(0, 4) & prf_hex4(pr_counter) & prf_hex4(220) & pAck & "0"
+               prf_hex4(CInt(vSet * 10D)) & pr_settings("SETFCO").Substring(0, 4) & prf_hex4(vCounter) & prf_hex4(220) & pAck & "0"
     End Function
 
     Private Shared Function prf_text(ByVal pValue As Decimal) As String
@@ -534,6 +539,7 @@ Public Class daInstrument
         If pCode.StartsWith("SET") OrElse pCode.StartsWith("CALI") OrElse pCode.StartsWith("PA") Then
             If pMode = "W" Then
                 pr_settings(pCode) = pField1 & pField2
+                Console.WriteLine("instrument: {0} {1} set", pCode, pField1 & pField2)
             ElseIf Not pr_settings.ContainsKey(pCode) Then
                 pr_settings(pCode) = prf_counterFields(pCode)
             End If
