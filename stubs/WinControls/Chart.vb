@@ -269,8 +269,12 @@ Namespace Telerik.Charting
         Inherits ExtendedLabel
     End Class
 
+    ''' <summary>The legend: at the chart's right until told otherwise.</summary>
     Public Class ChartLegend
         Inherits ExtendedLabel
+        Public Sub New()
+            Appearance.Position.AlignedPosition = AlignedPositions.Right
+        End Sub
     End Class
 
     Public Class ChartAxis
