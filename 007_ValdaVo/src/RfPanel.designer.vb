@@ -1119,9 +1119,16 @@ Partial Class RfPanel
         '
         'udgGrafico
         '
+        ' Docked in the form's padding, so the form gives the chart its height (from the page
+        ' buttons' top to the status bar's bottom) on every page; its own height is the
+        ' probe box's, so the first Resize grows the bath and probe boxes by nothing and the
+        ' column keeps the status bar uncovered. Its font is the form's before its size is set,
+        ' so taking the form's font does not scale that size.
+        Me.udgGrafico.Dock = System.Windows.Forms.DockStyle.Right
+        Me.udgGrafico.Font = New System.Drawing.Font("DejaVu Sans", 7.5!)
         Me.udgGrafico.Location = New System.Drawing.Point(306, 14)
         Me.udgGrafico.Name = "udgGrafico"
-        Me.udgGrafico.Size = New System.Drawing.Size(645, 586)
+        Me.udgGrafico.Size = New System.Drawing.Size(645, 80)
         '
         'daqAlertContinueAnalysis
         '
@@ -1170,7 +1177,12 @@ Partial Class RfPanel
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(944, 605)
+        ' Mono measures this font as 6 x 13, the dimensions above, so the form is not scaled
+        ' again after the first Resize has recorded its layouts; the client size is set once
+        ' the controls are added, so that Resize records them with this font. 952 is the client
+        ' width of the 960-pixel panel that Resize makes.
+        Me.Font = New System.Drawing.Font("DejaVu Sans", 7.5!)
+        Me.Padding = New System.Windows.Forms.Padding(0, 14, 1, 5)
         Me.Controls.Add(Me.daqAlertClean)
         Me.Controls.Add(Me.daqAlertContinueAnalysis)
         Me.Controls.Add(Me.daqAlertCorrectionFactor)
@@ -1210,6 +1222,7 @@ Partial Class RfPanel
         Me.Controls.Add(Me.rpParameters)
         Me.Controls.Add(Me.rpSettings)
         Me.Controls.Add(Me.udgGrafico)
+        Me.ClientSize = New System.Drawing.Size(952, 605)
         Me.Name = "RfPanel"
         Me.Text = "RfPanel"
         Me.rpPanels.ResumeLayout(False)
