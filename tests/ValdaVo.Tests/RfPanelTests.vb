@@ -2,7 +2,8 @@ Imports System.Reflection
 Imports Xunit
 
 ''' <summary>
-''' The device panel's handling of the instrument's answers to window and parameter commands.
+''' The device panel's handling of the instrument's answers to window and parameter commands, and
+''' the language of its captions.
 ''' </summary>
 <Collection("ValdaVo database")>
 Public Class RfPanelTests
@@ -22,6 +23,23 @@ Public Class RfPanelTests
             Assert.Equal("CLOSE WINDOW ERROR 0001", lLabel.Text)
         Finally
             lPanel.Dispose()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The panel's captions follow the language chosen at start: a panel created under the Italian UI
+    ''' culture shows its Parameters page button in Italian.
+    ''' </summary>
+    <Fact>
+    Public Sub PanelCaptionsFollowTheCulture()
+        Dim lCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+        Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("it")
+        Try
+            Using lPanel As New Global.ValdaVo.RfPanel
+                Assert.Equal("Parametri", RfPanelAnalysisTests.prf_get(lPanel, "rbParametersPanel").Text)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentUICulture = lCulture
         End Try
     End Sub
 
