@@ -323,7 +323,7 @@ Partial Class RfPanel
         '
         'lvParameters
         '
-        Me.lvParameters.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.chDescription, Me.chDisplayValue, Me.chSetValue})
+        Me.lvParameters.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.chSetValue, Me.chDescription, Me.chDisplayValue})
         Me.lvParameters.FullRowSelect = True
         Me.lvParameters.HideSelection = False
         Me.lvParameters.MultiSelect = False
@@ -425,7 +425,7 @@ Partial Class RfPanel
         '
         'lvConfiguration
         '
-        Me.lvConfiguration.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader1, Me.ColumnHeader2, Me.ColumnHeader3})
+        Me.lvConfiguration.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.ColumnHeader3, Me.ColumnHeader1, Me.ColumnHeader2})
         Me.lvConfiguration.FullRowSelect = True
         Me.lvConfiguration.HideSelection = False
         Me.lvConfiguration.MultiSelect = False
