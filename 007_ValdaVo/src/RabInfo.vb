@@ -26,6 +26,8 @@ Public Class RabInfo
     Private Const CO_MODULES_FILE As String = "config.dat"
     Private Const CO_SETTINGS_FILE As String = "settings.xml"
     Private Const CO_NOSHOWINFO_FILE As String = "noshowinfo.txt"
+    ' The start switches the monitor off while this file is there.
+    Private Const CO_NOASSISTANCE_FILE As String = "noassistance.txt"
     ' Last i-series 4 firmware version that this program's upgrade package carries.
     Private Const CO_ISERIES4_LASTVERSION As Integer = 400
     Private Const CO_FILTER_POINTS As Integer = 10
@@ -318,19 +320,27 @@ Public Class RabInfo
         cbShowOnStart.Checked = pr_showOnStart
     End Sub
 
-    Private Sub RabInfo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim lFile As String = Path.Combine(prf_sharedFolder(), CO_NOSHOWINFO_FILE)
+    ''' <summary>
+    ''' Keeps a choice for the next start as a file in the shared folder, there while it is off.
+    ''' </summary>
+    Private Shared Sub prs_keepChoice(ByVal pFileName As String, ByVal pOn As Boolean)
+        Dim lFile As String = Path.Combine(prf_sharedFolder(), pFileName)
 
-        pr_sendMonitorData = cbSendMonitorData.Checked
-        pr_showOnStart = cbShowOnStart.Checked
         Try
-            If pr_showOnStart Then
+            If pOn Then
                 If File.Exists(lFile) Then File.Delete(lFile)
             ElseIf Not File.Exists(lFile) Then
                 File.WriteAllText(lFile, "")
             End If
         Catch ex As Exception
         End Try
+    End Sub
+
+    Private Sub RabInfo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        pr_sendMonitorData = cbSendMonitorData.Checked
+        pr_showOnStart = cbShowOnStart.Checked
+        prs_keepChoice(CO_NOSHOWINFO_FILE, pr_showOnStart)
+        prs_keepChoice(CO_NOASSISTANCE_FILE, pr_sendMonitorData)
     End Sub
 
 #End Region

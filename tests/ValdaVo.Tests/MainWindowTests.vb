@@ -90,6 +90,41 @@ Public Class MainWindowTests
         End Try
     End Sub
 
+    ' The Info window's "Send monitor data to assistance", unticked and ticked again, is what the
+    ' next start finds.
+    <Fact>
+    Public Sub MonitorChoiceSurvivesRestart()
+        TestDatabase.CreateDatabase()
+        IO.File.WriteAllText(prf_noShowInfo(), "")
+        Dim lMain As Global.ValdaVo.mdiCheckstab = Nothing
+        For Each lSend As Boolean In {False, True}
+            Dim lTimer As New Timer With {.Interval = 200}
+            AddHandler lTimer.Tick, Sub()
+                                        Dim lInfo = Application.OpenForms.OfType(Of Global.ValdaVo.RabInfo)().FirstOrDefault(Function(f) f.Visible)
+                                        If lInfo Is Nothing Then Return
+                                        lTimer.Stop()
+                                        CType(prf_get(lInfo, "cbSendMonitorData"), CheckBox).Checked = lSend
+                                        lInfo.Close()
+                                    End Sub
+            lMain = New Global.ValdaVo.mdiCheckstab
+            Try
+                lMain.Show()
+                lTimer.Start()
+                prf_get(lMain, "bInfo").PerformClick()
+            Finally
+                lTimer.Dispose()
+                lMain.Dispose()
+            End Try
+            lMain = New Global.ValdaVo.mdiCheckstab
+            Try
+                lMain.Show()
+                Assert.Equal(lSend, CBool(prf_get(lMain, "pr_monitorEnabled")))
+            Finally
+                lMain.Dispose()
+            End Try
+        Next
+    End Sub
+
     ' By serial port: a socat pseudo-terminal pair, the program on one end (/dev/pts/N, as Mono
     ' names a port) and the instrument on the other.
     <Theory>
