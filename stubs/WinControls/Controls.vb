@@ -15,6 +15,13 @@ Namespace Telerik.WinControls.UI
         End Sub
         Private Sub prs_EndInit() Implements ISupportInitialize.EndInit
         End Sub
+        ' Mono's Form drops WM_CLOSE (Close) while the form is disabled; on .NET the form closes.
+        Protected Overrides Sub WndProc(ByRef m As Message)
+            Dim lDisabledClose As Boolean = m.Msg = &H10 AndAlso Not Enabled
+            If lDisabledClose Then Enabled = True
+            MyBase.WndProc(m)
+            If lDisabledClose AndAlso Not IsDisposed Then Enabled = False
+        End Sub
     End Class
 
     Public Class RadLabel

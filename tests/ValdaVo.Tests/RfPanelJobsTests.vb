@@ -10,7 +10,7 @@ Public Class RfPanelJobsTests
 
     ' With the probe at rest the stand-by button puts the device in stand-by and back (a Life
     ' with RUN, an iLIFE with STYOFF); OFF switches a Life off at once, an iLIFE after the
-    ' operator's confirmation.
+    ' operator's confirmation; the Life's panel then closes.
     <Theory>
     <InlineData("1")>
     <InlineData("6")>
@@ -37,6 +37,7 @@ Public Class RfPanelJobsTests
                 RfPanelAnalysisTests.prs_invoke(lAsk, "pbAccept_Click")
             End If
             Assert.True(RfPanelAnalysisTests.prf_wait(15, Function() Not lInstrument.Device.IsOn), "the device is still on")
+            If pModel = "1" Then Assert.True(RfPanelAnalysisTests.prf_wait(10, Function() Not lMain.MdiChildren.Contains(lPanel)), "the panel stays open")
         Finally
             lInstrument.Stop()
             lMain.Dispose()
