@@ -318,6 +318,10 @@ Public Class daDeviceGraphic
         End Get
         Set(ByVal value As daDeviceTests)
             pr_devicesHistory = value
+            ' The window starts at the step before now (the time of points with no relative
+            ' seconds, as the online ones come) and the data given is drawn at once.
+            pr_startTime = prf_getStartTime(Now)
+            ChangeStartTime(0)
         End Set
     End Property
     Public Sub New(ByRef pGraphic As ucGraphicXY, ByRef pRtbeStartTime As Telerik.WinControls.UI.RadTrackBarElement, ByRef pRleStartTime As Telerik.WinControls.UI.RadLabelElement, ByRef pRddlNote As Telerik.WinControls.UI.RadDropDownList)

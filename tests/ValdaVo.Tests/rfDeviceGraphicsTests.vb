@@ -53,4 +53,43 @@ Public Class rfDeviceGraphicsTests
         End Try
     End Sub
 
+    Private Shared Function prf_points(ByVal pWindow As Form) As Integer
+        Dim lChart As DA.Controls.ucGraphicXY = pWindow.GetType().GetProperty("ugTemperatureData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pWindow, Nothing)
+        Dim lSeries = CType(GetType(DA.Controls.Graphics.daBaseGraphicXY).GetField("pr_series", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lChart.GraphicFunctions), List(Of DA.Controls.Graphics.daGraphicSeries))
+        Return lSeries.Sum(Function(s) s.Points.Count + s.Marks.Count)
+    End Function
+
+    ' A panel's point has no relative time (SampleSeconds -1): the online window draws it by its
+    ' clock time as it comes, and the history window draws the recorded data when it opens.
+    <Fact>
+    Public Sub GraphsDrawTheirPoints()
+        Dim lDevice As String = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim lFolder As String = IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, "ValdaVo", "devices")
+        Dim lData As New Global.ValdaVo.SharedFunctions.TestData With {.SampleTime = Now, .SampleSeconds = -1, .SampleTemperature = 20.5D, .BathTemperature = -4D, .SampleMeasure = 1500D, .Status = "ANALYSIS"}
+        Try
+            Dim lOnline As New Global.ValdaVo.rfDeviceGraphicsOnline()
+            lOnline.Show()
+            lOnline.AddNewData(lDevice, lData)
+            Dim lWait As Date = Now.AddSeconds(10)
+            Do While Now < lWait AndAlso prf_points(lOnline) = 0
+                Application.DoEvents()
+                Threading.Thread.Sleep(100)
+            Loop
+            Assert.True(prf_points(lOnline) > 0, "no point online")
+            lOnline.FormClose()
+
+            Dim lTests As New Global.ValdaVo.daDeviceTests(False)
+            Assert.True(lTests.ReadData(lDevice, lDevice, lData.SampleTime.AddMinutes(-1), lData.SampleTime.AddMinutes(1)))
+            Dim lHistory As New Global.ValdaVo.rfDeviceGraphicsHistory()
+            lHistory.Show()
+            lHistory.HistoryDeviceData = lTests
+            Assert.True(prf_points(lHistory) > 0, "no point in the history")
+            lHistory.Close()
+        Finally
+            For Each f As String In IO.Directory.GetFiles(lFolder, lDevice & " *.txt")
+                IO.File.Delete(f)
+            Next
+        End Try
+    End Sub
+
 End Class
