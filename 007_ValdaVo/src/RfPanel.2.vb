@@ -321,6 +321,9 @@ Partial Public Class RfPanel
                 pr_connectionFails = 0
                 pr_connectionWaiting = False
             Else
+                ' Mono sets Connected after a non-blocking connect only when the socket is polled
+                ' for writing; .NET's Connected polls by itself.
+                If pr_connectionWaiting Then pr_testSocket.Poll(0, SelectMode.SelectWrite)
                 If pr_testSocket.Connected = False Then
                     If pr_connectionWaiting Then
                         ' A pending non-blocking connect with no error yet means the connection is
