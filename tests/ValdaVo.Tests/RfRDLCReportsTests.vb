@@ -7,8 +7,8 @@ Imports Xunit
 <Collection("ValdaVo database")>
 Public Class RfRDLCReportsTests
 
-    <Fact>
-    Public Sub SimulatedAnalysisRendersWithLayoutBesideProgram()
+    ''' <summary>A simulated DIT analysis of the default sample type, rendered in pDisplayMode.</summary>
+    Private Shared Function prf_renderDIT(ByVal pDisplayMode As String) As String
         Dim lDB As String = TestDatabase.CreateDatabase()
         Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "TANK 3", "WINE DIT", "DIT", 1500D, 80D)
         ' A simulated analysis saved by a device: its device snapshot and the device itself.
@@ -35,20 +35,35 @@ Public Class RfRDLCReportsTests
             Dim lReport As New Global.ValdaVo.RfRDLCReports
             lReport.AnalysisIds = New ArrayList From {lId}
             lReport.AnalysisType = "DIT"
-            lReport.DisplayMode = "MCO"
+            lReport.DisplayMode = pDisplayMode
             Dim lText As String = Text.Encoding.GetEncoding("iso-8859-1").GetString(lReport.GetReport("PDF"))
             lReport.Close()
-
-            Assert.StartsWith("%PDF", lText)
-            Assert.Contains("WINE DIT", lText)
-            ' The layout's sub-reports: the sample table and the graph's series.
-            Assert.Contains("DASamples", lText)
-            Assert.Contains("DSDatas", lText)
+            Return lText
         Finally
             For Each f As String In lCopied
                 IO.File.Delete(f)
             Next
         End Try
+    End Function
+
+    <Fact>
+    Public Sub SimulatedAnalysisRendersWithLayoutBesideProgram()
+        Dim lText As String = prf_renderDIT("MCO")
+
+        Assert.StartsWith("%PDF", lText)
+        Assert.Contains("WINE DIT", lText)
+        ' The layout's sub-reports: the sample table and the graph's series.
+        Assert.Contains("DASamples", lText)
+        Assert.Contains("DSDatas", lText)
+    End Sub
+
+    ' The relative view's chart takes its axis and band limits from the sample type's REL row.
+    <Fact>
+    Public Sub RelativeChartOfDefaultSampleTypeHasItsBands()
+        Dim lText As String = prf_renderDIT("REL")
+
+        Assert.Contains("DSParameters", lText)
+        Assert.Contains("DSDatas", lText)
     End Sub
 
 End Class
