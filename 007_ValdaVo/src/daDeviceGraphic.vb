@@ -318,8 +318,8 @@ Public Class daDeviceGraphic
         End Get
         Set(ByVal value As daDeviceTests)
             pr_devicesHistory = value
-            ' The window starts at the step before now (the time of points with no relative
-            ' seconds, as the online ones come) and the data given is drawn at once.
+            ' Points with no relative seconds (the online ones) are placed from the scroll step
+            ' before now; the data given is drawn at once.
             pr_startTime = prf_getStartTime(Now)
             ChangeStartTime(0)
         End Set
