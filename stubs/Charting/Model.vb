@@ -77,13 +77,6 @@ Namespace System.Windows.Forms.DataVisualization.Charting
                 Throw New ArgumentException("No element named " & pName)
             End Get
         End Property
-
-        Public Function FindByName(ByVal pName As String) As T
-            For Each el As T In Me
-                If el.Name = pName Then Return el
-            Next
-            Return Nothing
-        End Function
     End Class
 
     Public Class DataPoint

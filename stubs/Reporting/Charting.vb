@@ -21,7 +21,6 @@ Namespace Telerik.Reporting
         Public Property ImageFormat As System.Drawing.Imaging.ImageFormat
         Public Property IntelligentLabelsEnabled As Boolean
         Public Property AutoLayout As Boolean
-        Public Property AutoTextWrap As Boolean
         Public Property Skin As String = ""
         Public Property DefaultType As ChartSeriesType = ChartSeriesType.Line
 
@@ -415,7 +414,6 @@ Namespace Telerik.Reporting.Charting.Styles
         Public ReadOnly Property TextAppearance As New StyleTextBlock()
         Public ReadOnly Property MajorGridLines As New LineStyle()
         Public ReadOnly Property MinorGridLines As New LineStyle()
-        Public Property ValueFormat As Integer
         Public Property CustomFormat As String = ""
         Public Property MajorTick As New LineStyle()
     End Class

@@ -149,8 +149,6 @@ Namespace Telerik.Reporting
         Public Property Value As String = ""
         ''' <summary>A composite format such as "{0:N1}" applied to the bound value.</summary>
         Public Property Format As String = ""
-        Public Property CanGrow As Boolean = True
-        Public Property CanShrink As Boolean
         Public Property Multiline As Boolean = True
         Public Property TextWrap As Boolean = True
     End Class

@@ -191,7 +191,6 @@ Namespace Telerik.Reporting.Processing
         Public Property MimeType As String = ""
         Public Property Extension As String = ""
         Public Property DocumentName As String = ""
-        Public Property HasErrors As Boolean
         Public Property Errors As Exception() = New Exception() {}
     End Class
 

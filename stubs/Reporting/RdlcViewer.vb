@@ -77,13 +77,8 @@ Namespace Microsoft.Reporting.WinForms
         Public Property ReportPath As String = ""
         Public Property EnableExternalImages As Boolean
         Public ReadOnly Property DataSources As New ReportDataSourceCollection()
-        Private ReadOnly pr_parameters As New List(Of ReportParameter)
 
         Public Event SubreportProcessing As SubreportProcessingEventHandler
-
-        Public Sub SetParameters(ByVal pParameters As IEnumerable(Of ReportParameter))
-            pr_parameters.AddRange(pParameters)
-        End Sub
 
         Public Sub Refresh()
         End Sub

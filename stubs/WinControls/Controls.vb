@@ -393,11 +393,7 @@ Namespace Telerik.WinControls.UI
         Public Property BackColor2 As Color
         Public Property BackColor3 As Color
         Public Property BackColor4 As Color
-        Public Property NumberOfColors As Integer
-        Public Property GradientStyle As Integer
         Public Property DrawFill As Boolean
-        Public Property DrawBorder As Boolean
-        Public Property BorderColor As Color
     End Class
 
     ''' <summary>A bar that moves while something runs: StartWaiting/StopWaiting.</summary>

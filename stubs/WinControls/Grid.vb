@@ -99,7 +99,6 @@ Namespace Telerik.WinControls.UI
         End Property
 
         Public Property AllowGroup As Boolean = True
-        Public Property AllowSort As Boolean = True
 
         Public Property TextAlignment As ContentAlignment
             Get
@@ -223,7 +222,6 @@ Namespace Telerik.WinControls.UI
         Public Property AutoExpandGroups As Boolean
         Public Property EnableFiltering As Boolean
         Public Property EnableGrouping As Boolean = True
-        Public Property EnableSorting As Boolean = True
         Public Property ShowGroupedColumns As Boolean
 
         Public Property AllowAddNewRow As Boolean

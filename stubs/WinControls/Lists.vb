@@ -85,7 +85,6 @@ Namespace Telerik.WinControls.UI
 
     Public Class DescriptionTextListDataItem
         Inherits RadListDataItem
-        Public Property DescriptionText As String = ""
     End Class
 
     ''' <summary>The items of a list control, kept the same as the Windows Forms list that shows them.</summary>
