@@ -74,6 +74,10 @@ Public Class rfProjectsCommandsTests
         TestDatabase.AddAnalysis(lDB, "CELLAR 1", "WINE RED", "MCL", 1500D, 120.5D)
         Dim lWhite As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 2", "WINE WHITE", "MCL", 1400D, 90D)
         Dim lForm = prf_open(2, False)
+        Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvAnalysis")
+        ' Every project selected: the search binds both lists again under the selection.
+        CType(prf_get(lForm, "rgvProjects"), Telerik.WinControls.UI.RadGridView).SelectAll()
+        prs_wait(Function() lAnalysis.Rows.Count = 2)
         Dim lTimer As New Timer With {.Interval = 200}
         AddHandler lTimer.Tick, Sub()
                                     Dim lSearch = Application.OpenForms.OfType(Of Global.ValdaVo.rfSearch)().FirstOrDefault(Function(f) f.Visible)
@@ -86,7 +90,6 @@ Public Class rfProjectsCommandsTests
         prs_invoke(lForm, "rbSearch_Click", Nothing, EventArgs.Empty)
         lTimer.Dispose()
 
-        Dim lAnalysis As Telerik.WinControls.UI.RadGridView = prf_get(lForm, "rgvAnalysis")
         prs_wait(Function() lAnalysis.Rows.Count = 1)
         Assert.Equal(1, lAnalysis.Rows.Count)
         Assert.Equal(lWhite, CInt(lAnalysis.Rows(0).Cells("anaId").Value))
