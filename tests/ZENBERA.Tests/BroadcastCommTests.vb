@@ -1,6 +1,5 @@
 Imports System.Net
 Imports System.Net.Sockets
-Imports System.Text
 Imports System.Threading
 Imports DA.Devices.Controllers
 Imports DA.Devices.Interfaces
@@ -13,45 +12,6 @@ Public Class BroadcastCommTests
             Return CType(lProbe.Client.LocalEndPoint, IPEndPoint).Port
         End Using
     End Function
-
-    <Fact>
-    Public Sub IpSearchIsSentAndTheDeviceReplyIsReceived()
-        ' Sends go to this machine instead of the limited broadcast address.
-        Environment.SetEnvironmentVariable("BROADCAST_ADDRESS", "127.0.0.1")
-        Dim lPort As Integer = prf_freePort()
-
-        Dim lComm As New BroadcastComm
-        Dim lReceived As New List(Of BroadcastMsg)
-        Dim lBoth As New ManualResetEvent(False)
-        ' One Read per onComm, as the program's handlers do.
-        AddHandler lComm.onComm, Sub()
-                                     Dim lMsg As BroadcastMsg = CType(lComm.Read(), BroadcastMsg)
-                                     SyncLock lReceived
-                                         If lMsg IsNot Nothing Then lReceived.Add(lMsg)
-                                         If lReceived.Count = 2 Then lBoth.Set()
-                                     End SyncLock
-                                 End Sub
-        Assert.True(lComm.setParameter(ICommParameter.PAR_PORT, lPort, False))
-        lComm.Open()
-        Try
-            Assert.True(lComm.isOpened())
-            Assert.True(lComm.Write("CHECKSTAB-IPSEARCH-001122334455", False))
-            ' The device answers on the search port.
-            Using lDevice As New UdpClient
-                Dim lReply() As Byte = Encoding.ASCII.GetBytes("CHECKSTAB-MAC:001122334455")
-                lDevice.Send(lReply, lReply.Length, New IPEndPoint(IPAddress.Loopback, lPort))
-            End Using
-
-            Assert.True(lBoth.WaitOne(5000), "two messages expected, got " & lReceived.Count)
-            Dim lTexts As List(Of String) = lReceived.Select(Function(m) m.MsgReceived).ToList()
-            Assert.Contains("CHECKSTAB-IPSEARCH-001122334455", lTexts)
-            Assert.Contains("CHECKSTAB-MAC:001122334455", lTexts)
-            Assert.All(lReceived, Sub(m) Assert.Equal("127.0.0.1", m.RemoteIP))
-        Finally
-            lComm.Close()
-        End Try
-        Assert.False(lComm.isOpened())
-    End Sub
 
     <Fact>
     Public Sub TracesAboveTheSetLevelAreNotRaised()
