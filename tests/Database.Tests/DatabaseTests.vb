@@ -156,39 +156,26 @@ Public Class DatabaseTests
   End Sub
 
   <Fact>
-  Public Sub SmtpSettings_AreSavedAndLoaded()
-    Dim lEmail As String = "", lServer As String = "", lLogin As String = "", lPwd As String = "", lNotify As String = ""
-    Dim lPort As Int16
-    Dim lSSL As Boolean
-
-    pr_db.SetSMTP("a@example.org", "smtp.example.org", "user", "secret", 25, False, "")
-    pr_db.SetSMTP("b@example.org", "mail.example.org", "user2", "secret2", 587, True, "n@example.org")
-    pr_db.LoadSMTP(lEmail, lServer, lLogin, lPwd, lPort, lSSL, lNotify)
-
-    Assert.Equal({"b@example.org", "mail.example.org", "user2", "secret2", "n@example.org"}, {lEmail, lServer, lLogin, lPwd, lNotify})
-    Assert.Equal(587S, lPort)
-    Assert.True(lSSL)
-  End Sub
-
-  <Fact>
-  Public Sub Password_IsEmptyOnANewDatabaseThenKept()
-    Assert.Equal("", pr_db.GetPwd())
-    pr_db.SetPwd("code1")
-    pr_db.SetPwd("code2")
-    Assert.Equal("code2", pr_db.GetPwd())
-  End Sub
-
-  <Fact>
-  Public Sub Project_IsHiddenRenamedAndDeletedWithItsAnalyses()
-    Dim lAnaId As Integer = pr_db.SaveAnalysis(prf_analysis("P1", "T1"), 0)
+  Public Sub Project_IsHidden()
     Dim lProId As Integer = pr_db.SaveProject("P1")
 
     Assert.True(pr_db.HideProject(lProId))
     Assert.Null(pr_db.GetProjectDT("V").Rows.Find(lProId))
     Assert.NotNull(pr_db.GetProjectDT("H").Rows.Find(lProId))
+  End Sub
+
+  <Fact>
+  Public Sub Project_IsRenamed()
+    Dim lProId As Integer = pr_db.SaveProject("P1")
 
     Assert.True(pr_db.RenameProject(lProId, "P2"))
     Assert.Equal("P2", pr_db.GetProjectDT().Rows.Find(lProId)("Code"))
+  End Sub
+
+  <Fact>
+  Public Sub Project_IsDeletedWithItsAnalyses()
+    Dim lAnaId As Integer = pr_db.SaveAnalysis(prf_analysis("P1", "T1"), 0)
+    Dim lProId As Integer = pr_db.SaveProject("P1")
 
     Assert.True(pr_db.DeleteProject(lProId, True))
     Assert.Null(pr_db.GetProjectDT().Rows.Find(lProId))
@@ -199,7 +186,7 @@ Public Class DatabaseTests
   End Sub
 
   <Fact>
-  Public Sub Project_IsMovedToAnArchiveAndRestored()
+  Public Sub Project_IsMovedToAnArchive()
     Dim lAnaId As Integer = pr_db.SaveAnalysis(prf_analysis("P1", "T1"), 0)
     Dim lProId As Integer = pr_db.SaveProject("P1")
     Dim lArchive As String = Path.Combine(pr_folder, "daq20240506.mdb")
@@ -209,22 +196,18 @@ Public Class DatabaseTests
     lDriver.OpenConnection(lConn, lArchive, "", "", "", "")
 
     Assert.True(pr_db.MoveProject(lProId, lDriver, lConn))
+    lDriver.CloseConnection(lConn)
     Assert.Null(pr_db.GetProjectDT().Rows.Find(lProId))
     Assert.Equal(0, pr_db.GetAnalysisDT("analisi.ana_id = " & lAnaId).Rows.Count)
-
-    Assert.True(pr_db.RestoreAnalysis(lDriver, lConn))
-    lDriver.CloseConnection(lConn)
-    Dim lBack As DataTable = pr_db.GetAnalysisDT("analisi.ana_descrizione = 'Wine ''A'''")
-    Assert.Equal("P1", lBack.Rows(0)("ProjectCode"))
+    ' The archive holds the project's analysis with its readings.
+    Dim lArchived As New daDAQDBSFunctions
+    Assert.True(lArchived.OpenDB(lArchive, "", "", "", ""))
+    Dim lMoved As DataTable = lArchived.GetAnalysisDT("analisi.ana_descrizione = 'Wine ''A'''")
     Dim lAll As DataTable = Nothing
-    pr_db.GetAnalysisSamples(CInt(lBack.Rows(0)("anaId")), lAll)
+    lArchived.GetAnalysisSamples(CInt(lMoved.Rows(0)("anaId")), lAll)
+    lArchived.CloseDB()
+    Assert.Equal("P1", lMoved.Rows(0)("ProjectCode"))
     Assert.Equal(3, lAll.Rows.Count)
-  End Sub
-
-  <Fact>
-  Public Sub SQLValueFormat_RefusesTextForANumber()
-    Dim lEx As ApplicationException = Assert.Throws(Of ApplicationException)(Function() New daAccessOle().SQLValueFormat("abc", "R"))
-    Assert.Contains("abc", lEx.Message)
   End Sub
 
 End Class

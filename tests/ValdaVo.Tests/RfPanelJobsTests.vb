@@ -3,7 +3,7 @@ Imports Xunit
 
 ''' <summary>
 ''' The device panel's other jobs on the instrument on this machine: standby and switching off,
-''' the probe calibration and a parameter sent to the device.
+''' the probe calibration and the parameters set from the panel.
 ''' </summary>
 <Collection("ValdaVo database")>
 Public Class RfPanelJobsTests
@@ -105,10 +105,11 @@ Public Class RfPanelJobsTests
     End Sub
 
     ' Parameters typed in the value pop-up go to the device: on an iLIFE the MCL duration (its
-    ' user page, PADMCL), then the working temperature, towards which the sample then moves.
+    ' user page, PADMCL), then the working temperature, towards which the sample then moves; the
+    ' new password is kept in the database, coded as the password check reads it.
     <Fact>
     Public Sub ParametersSetFromThePanelReachTheDevice()
-        TestDatabase.CreateDatabase()
+        Dim lDB As String = TestDatabase.CreateDatabase()
         Dim lIp As String = ""
         Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("6", lIp)
         Dim lMain As New Global.ValdaVo.mdiCheckstab
@@ -117,13 +118,19 @@ Public Class RfPanelJobsTests
             Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = RfPanelAnalysisTests.prf_device(lPanel)
             Dim lValue As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqPopUpValue")
             Dim lStart As Decimal = CDec(lDevice.GetParameter("SAMPLETEMPERATURE", False))
-            For Each lParameter As String() In {New String() {"MCLDURATION", "120"}, New String() {"WORKINGTEMPERATURE", "-4"}}
+            For Each lParameter As String() In {New String() {"MCLDURATION", "120"}, New String() {"WORKINGTEMPERATURE", "-4"}, New String() {"PASSWORD", "5678"}}
                 lValue.Action = "parameter"
                 lValue.DataName = lParameter(0)
                 lValue.Value = lParameter(1)
                 RfPanelAnalysisTests.prs_invoke(lValue, "pbAccept_Click")
             Next
             Assert.True(RfPanelAnalysisTests.prf_wait(15, Function() CDec(lDevice.GetParameter("SAMPLETEMPERATURE", False)) < lStart - 2D), "the sample does not cool")
+            Using lConn As New SqliteConnection("Data Source=" & lDB)
+                lConn.Open()
+                Using lCmd As New SqliteCommand("SELECT cfg_password FROM configurazione", lConn)
+                    Assert.Equal(Global.ValdaVo.SharedFunctions.Code("5678", "1234"), Convert.ToString(lCmd.ExecuteScalar()))
+                End Using
+            End Using
         Finally
             lInstrument.Stop()
             lMain.Dispose()
