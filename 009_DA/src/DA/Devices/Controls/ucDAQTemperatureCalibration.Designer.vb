@@ -507,6 +507,9 @@ Partial Class ucDAQTemperatureCalibration
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        ' Mono measures this font as the 6 x 13 above, as the device panel's, so the pop-up is not
+        ' auto-scaled after its Resize has recorded its layout.
+        Me.Font = New System.Drawing.Font("DejaVu Sans", 7.5!)
         Me.Controls.Add(Me.RadGroupBox1)
         Me.Name = "ucDAQTemperatureCalibration"
         Me.Size = New System.Drawing.Size(440, 440)
