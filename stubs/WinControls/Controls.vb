@@ -22,6 +22,33 @@ Namespace Telerik.WinControls.UI
             MyBase.WndProc(m)
             If lDisabledClose AndAlso Not IsDisposed Then Enabled = False
         End Sub
+        ' Mono's Form raises Load while it makes its window, before it records the window's thread, so until Show
+        ' returns its InvokeRequired is False on every thread and its Invoke runs the call at once on the thread that
+        ' asks. The form the code was written for answers from its window's thread as soon as the window exists, so a
+        ' thread started in Load that updates the form through Invoke waits for the form's own thread.
+        Private pr_windowThread As Threading.Thread
+
+        Protected Overrides Sub OnHandleCreated(e As EventArgs)
+            pr_windowThread = Threading.Thread.CurrentThread
+            MyBase.OnHandleCreated(e)
+        End Sub
+
+        Public Shadows ReadOnly Property InvokeRequired As Boolean
+            Get
+                If pr_windowThread Is Nothing OrElse Not IsHandleCreated Then Return MyBase.InvokeRequired
+                Return pr_windowThread IsNot Threading.Thread.CurrentThread
+            End Get
+        End Property
+
+        Public Shadows Function Invoke(pMethod As [Delegate]) As Object
+            If Not InvokeRequired Then Return MyBase.Invoke(pMethod)
+            Return EndInvoke(BeginInvoke(pMethod))
+        End Function
+
+        Public Shadows Function Invoke(pMethod As [Delegate], ParamArray pArgs As Object()) As Object
+            If Not InvokeRequired Then Return MyBase.Invoke(pMethod, pArgs)
+            Return EndInvoke(BeginInvoke(pMethod, pArgs))
+        End Function
     End Class
 
     Public Class RadLabel
