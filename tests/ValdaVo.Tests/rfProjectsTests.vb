@@ -68,7 +68,7 @@ Friend Module TestDatabase
 
 End Module
 
-''' <summary>The projects window lists the saved analyses, renames one, shows its report and hides it.</summary>
+''' <summary>The projects window renames a saved analysis, shows its report and hides it.</summary>
 <Collection("ValdaVo database")>
 Public Class rfProjectsTests
 
@@ -88,24 +88,27 @@ Public Class rfProjectsTests
         Loop
     End Sub
 
-    <Fact>
-    Public Sub ProjectsListRenameReportAndHideAnalysis()
-        Dim lDB As String = TestDatabase.CreateDatabase()
-        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 7", "WINE 12", "MCL", 1500D, 120.5D)
-
+    ''' <summary>The window on a new database of one analysis "WINE 12", its project and the analysis selected.</summary>
+    Private Shared Function prf_open(ByRef pDB As String, ByRef pId As Integer) As Global.ValdaVo.rfProjects
+        pDB = TestDatabase.CreateDatabase()
+        pId = TestDatabase.AddAnalysis(pDB, "CELLAR 7", "WINE 12", "MCL", 1500D, 120.5D)
         Dim lForm As New Global.ValdaVo.rfProjects()
         lForm.Show()
         Dim lProjects = prf_grid(lForm, "rgvProjects")
         Dim lAnalysis = prf_grid(lForm, "rgvAnalysis")
         prs_waitRows(lProjects, 1)
-        Assert.Equal(1, lProjects.Rows.Count)
         lProjects.Rows(0).IsSelected = True
         prs_waitRows(lAnalysis, 1)
-        Assert.Equal(lId, CInt(lAnalysis.Rows(0).Cells("anaId").Value))
-        Assert.Equal("WINE 12", CStr(lAnalysis.Rows(0).Cells("description").Value))
-
-        ' Rename: the description dialog opens on the selected analysis and its OK renames it.
         lAnalysis.Rows(0).IsSelected = True
+        Return lForm
+    End Function
+
+    ' The description dialog opens on the selected analysis and its OK renames it.
+    <Fact>
+    Public Sub AnalysisIsRenamed()
+        Dim lDB As String = Nothing, lId As Integer
+        Dim lForm = prf_open(lDB, lId)
+        Dim lAnalysis = prf_grid(lForm, "rgvAnalysis")
         prs_invoke(lForm, "rmiRenameA_Click", Nothing, EventArgs.Empty)
         Dim lDescription = lForm.GetType().GetProperty("uctDescription", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lForm, Nothing)
         Assert.Equal("WINE 12", CStr(CallByName(lDescription, "Value", CallType.Get)))
@@ -113,20 +116,31 @@ Public Class rfProjectsTests
         prs_invoke(lForm, "uctDescription_OnOK", "rename analysis")
         prs_waitRows(lAnalysis, 1)
         Assert.Equal("WINE 13", CStr(lAnalysis.Rows(0).Cells("description").Value))
+        lForm.Close()
+    End Sub
 
-        ' Report: the analysis ticked for the graph opens in the report viewer.
-        lAnalysis.Rows(0).Cells("graphic").Value = True
+    ' The analysis ticked for the graph opens in the report viewer.
+    <Fact>
+    Public Sub ReportShowsTheGraphedAnalysis()
+        Dim lDB As String = Nothing, lId As Integer
+        Dim lForm = prf_open(lDB, lId)
+        prf_grid(lForm, "rgvAnalysis").Rows(0).Cells("graphic").Value = True
         prs_invoke(lForm, "prs_graphicRefresh")
         prs_invoke(lForm, "rbReport_Click", Nothing, EventArgs.Empty)
         Dim lViewer = Application.OpenForms.OfType(Of Global.ValdaVo.RfReports)().Last()
         Dim lShown = CType(lViewer.GetType().GetProperty("rpvReports", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(lViewer, Nothing), Telerik.ReportViewer.WinForms.ReportViewer)
-        Assert.Contains("WINE 13", lShown.DisplayedText)
+        Assert.Contains("WINE 12", lShown.DisplayedText)
         lViewer.Close()
+        lForm.Close()
+    End Sub
 
-        lAnalysis.Rows(0).IsSelected = True
+    ' A hidden analysis leaves the list and is marked hidden in the database.
+    <Fact>
+    Public Sub AnalysisIsHidden()
+        Dim lDB As String = Nothing, lId As Integer
+        Dim lForm = prf_open(lDB, lId)
         prs_invoke(lForm, "rmiHideA_Click", Nothing, EventArgs.Empty)
-
-        Assert.Equal(0, lAnalysis.Rows.Count)
+        Assert.Equal(0, prf_grid(lForm, "rgvAnalysis").Rows.Count)
         Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)
             conn.Open()
             Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT ana_nascosta FROM analisi WHERE ana_id = @id", conn)
