@@ -161,7 +161,7 @@ Partial Public Class rfProjects
             If Not IO.Directory.Exists(pExportPath) Then IO.Directory.CreateDirectory(pExportPath)
             For i = 0 To udgGrafico.AnalysisIds.Count - 1
                 ' Each analysis in the graph is exported to its own file in the export folder.
-                SharedFunctions.CSVExport(pr_dbFunctions, pExportPath, "", udgGrafico.AnalysisIds(i), "", True, True, True, False)
+                SharedFunctions.CSVExport(New daDAQDBSFunctions With {.AreaEnabled = pr_dbFunctions.AreaEnabled}, pExportPath, "", udgGrafico.AnalysisIds(i), "", True, True, True, False)
             Next i
             Me.Cursor = Cursors.Default
 

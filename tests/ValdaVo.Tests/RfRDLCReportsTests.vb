@@ -8,13 +8,13 @@ Imports Xunit
 Public Class RfRDLCReportsTests
 
     ''' <summary>A simulated DIT analysis of the default sample type, rendered in pDisplayMode.</summary>
-    Private Shared Function prf_renderDIT(ByVal pDisplayMode As String) As String
+    Private Shared Function prf_renderDIT(ByVal pDisplayMode As String, Optional ByVal pSql As String = "") As String
         Dim lDB As String = TestDatabase.CreateDatabase()
         Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "TANK 3", "WINE DIT", "DIT", 1500D, 80D)
         ' A simulated analysis saved by a device: its device snapshot and the device itself.
         Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)
             conn.Open()
-            Using cmd As New Mono.Data.Sqlite.SqliteCommand("INSERT INTO istantanea (dev_matricola, dev_firmware, ist_modello, son_matricola, ist_usuraSonda, ist_sondaCalibrata, ist_dataCalibrazione, son_costanteCella, ist_scadenzaCalibrazione, ist_fattoreCorrezione) VALUES ('1A2D', '4.8.0', '6', '0B11', 10, 1, '2024-01-10 08:00:00', 1.05, '2025-01-10 08:00:00', 1); INSERT INTO device (dev_matricola, dev_nome) VALUES ('1A2D', 'LAB9'); UPDATE analisi SET ist_id = (SELECT max(ist_id) FROM istantanea), ana_simstabilab = 1, ana_duratatotale = 90 WHERE ana_id = @id", conn)
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand("INSERT INTO istantanea (dev_matricola, dev_firmware, ist_modello, son_matricola, ist_usuraSonda, ist_sondaCalibrata, ist_dataCalibrazione, son_costanteCella, ist_scadenzaCalibrazione, ist_fattoreCorrezione) VALUES ('1A2D', '4.8.0', '6', '0B11', 10, 1, '2024-01-10 08:00:00', 1.05, '2025-01-10 08:00:00', 1); INSERT INTO device (dev_matricola, dev_nome) VALUES ('1A2D', 'LAB9'); UPDATE analisi SET ist_id = (SELECT max(ist_id) FROM istantanea), ana_simstabilab = 1, ana_duratatotale = 90 WHERE ana_id = @id;" & pSql, conn)
                 cmd.Parameters.AddWithValue("@id", lId)
                 cmd.ExecuteNonQuery()
             End Using
@@ -57,10 +57,12 @@ Public Class RfRDLCReportsTests
         Assert.Contains("DSDatas", lText)
     End Sub
 
-    ' The relative view's chart takes its axis and band limits from the sample type's REL row.
+    ' The relative view's chart takes its axis and band limits from the sample type's REL row,
+    ' here as the set-graphic pop-up saves it with only levels 1 and 5 (empty levels and labels
+    ' are stored as NULL).
     <Fact>
-    Public Sub RelativeChartOfDefaultSampleTypeHasItsBands()
-        Dim lText As String = prf_renderDIT("REL")
+    Public Sub RelativeChartDrawsWithLevels2To4Empty()
+        Dim lText As String = prf_renderDIT("REL", "UPDATE tipologiaAnalisiParametri SET tip_YRif2 = NULL, tip_YRif3 = NULL, tip_YRif4 = NULL, tip_testoBanda1 = NULL, tip_testoBanda2 = NULL, tip_testoBanda3 = NULL, tip_testoBanda4 = NULL WHERE tip_visualizzazione = 'REL'")
 
         Assert.Contains("DSParameters", lText)
         Assert.Contains("DSDatas", lText)

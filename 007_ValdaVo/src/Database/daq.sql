@@ -304,8 +304,8 @@ INSERT INTO tipologiaAnalisiParametri (tip_id, tip_visualizzazione, ana_tipo, ti
   FROM (VALUES ('MCO'), ('REL'), ('SAT'), ('DIF'), ('REP')) v,
        (VALUES ('MCO'), ('MCL'), ('DIT'), ('SAT'), ('MCC'), ('FST'), ('IST')) a;
 -- The relative, repeat and differential views draw coloured bands (colours as blue*65536 + green*256 + red).
--- Relative and repeat: bands 2-4 start at the top of the axis (2000), so band 1 fills it.
-UPDATE tipologiaAnalisiParametri SET tip_YRif2 = 2000, tip_YRif3 = 2000, tip_YRif4 = 2000,
+-- Relative and repeat: the axis runs from -50 to 50 (uS / %) round the first reading, and band 1 fills it.
+UPDATE tipologiaAnalisiParametri SET tip_YRif1 = -50, tip_YRif5 = 50,
   tip_coloreBanda1 = 49152, tip_coloreBanda2 = 65535, tip_coloreBanda3 = 33023, tip_coloreBanda4 = 255,
   tip_testoBanda1 = '', tip_testoBanda2 = '', tip_testoBanda3 = '', tip_testoBanda4 = '' WHERE tip_visualizzazione IN ('REL', 'REP');
 UPDATE tipologiaAnalisiParametri SET tip_coloreBanda1 = 49152, tip_coloreBanda2 = 255, tip_testoBanda1 = '', tip_testoBanda2 = '' WHERE tip_visualizzazione = 'DIF';
