@@ -44,6 +44,29 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
+    ' OFF on a DRY, its probe at rest, switches it off; the link's last status, read by the
+    ' panel, is OFF, which the panel never drops, and the panel closes.
+    <Fact>
+    Public Sub OffOnADryClosesItsPanel()
+        TestDatabase.CreateDatabase()
+        Dim lIp As String = ""
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("9", lIp)
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = RfPanelAnalysisTests.prf_device(lPanel)
+            lInstrument.Device.Probe = "PAUSE"
+            Assert.True(RfPanelAnalysisTests.prf_wait(10, Function() lDevice.GetParameter("PROBEPOSITION", False) = "PAUSE"))
+            RfPanelAnalysisTests.prs_invoke(lPanel, "rbOFF_Click")
+            Assert.True(RfPanelAnalysisTests.prf_wait(15, Function() Not lInstrument.Device.IsOn), "the device is still on")
+            Assert.True(RfPanelAnalysisTests.prf_wait(15, Function() Not lMain.MdiChildren.Contains(lPanel)), "the panel stays open")
+            Assert.Equal("OFF", lDevice.Read().GetParameter("DAQCOMMSTATUS", False))
+        Finally
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' The calibrate button asks for the password; given, the probe calibration pop-up starts the
     ' calibration, whose end is saved as a valid calibration.
     <Fact>

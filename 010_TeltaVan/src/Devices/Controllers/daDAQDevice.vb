@@ -923,6 +923,8 @@ Namespace Devices.Controllers
 							End If
 
 							pr_isClosing = False
+							' The last status of the link is reported as OFF, which the panel never drops.
+							pStatus.SetParameter("DAQCOMMSTATUS", "OFF", False)
 						End If
 					Else
 						' The first OK status after Open completes the opening. Until pr_opened is
