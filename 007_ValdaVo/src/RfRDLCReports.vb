@@ -224,23 +224,25 @@ Public Class RfRDLCReports
         Else
             ' Band k runs from Measure(k) down to Measure(k+1); the fourth band runs from Measure4
             ' down to 0.
-            legenda(0) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Text1")), "", i_StabAnalysisIstParDV(0).Item("Text1"))
+            ' An empty level or label, as the set-graphic pop-up saves it, is read as the panel reads it.
+            Dim lItem = Function(pName As String, pEmpty As Object) If(IsDBNull(i_StabAnalysisIstParDV(0).Item(pName)), pEmpty, i_StabAnalysisIstParDV(0).Item(pName))
+            legenda(0) = lItem("Text1", "")
             max_values(0) = i_StabAnalysisIstParDV(0).Item("Measure1")
-            min_values(0) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Measure2")), 0, i_StabAnalysisIstParDV(0).Item("Measure2"))
+            min_values(0) = lItem("Measure2", 0)
             colors(0) = prf_getColor(i_StabAnalysisIstParDV(0).Item("Color1"))
 
-            legenda(1) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Text2")), "", i_StabAnalysisIstParDV(0).Item("Text2"))
-            max_values(1) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Measure2")), 0, i_StabAnalysisIstParDV(0).Item("Measure2"))
-            min_values(1) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Measure3")), 0, i_StabAnalysisIstParDV(0).Item("Measure3"))
+            legenda(1) = lItem("Text2", "")
+            max_values(1) = lItem("Measure2", 0)
+            min_values(1) = lItem("Measure3", 0)
             colors(1) = prf_getColor(i_StabAnalysisIstParDV(0).Item("Color2"))
 
-            legenda(2) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Text3")), "", i_StabAnalysisIstParDV(0).Item("Text3"))
-            max_values(2) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Measure3")), 0, i_StabAnalysisIstParDV(0).Item("Measure3"))
-            min_values(2) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Measure4")), 0, i_StabAnalysisIstParDV(0).Item("Measure4"))
+            legenda(2) = lItem("Text3", "")
+            max_values(2) = lItem("Measure3", 0)
+            min_values(2) = lItem("Measure4", 0)
             colors(2) = prf_getColor(i_StabAnalysisIstParDV(0).Item("Color3"))
 
-            legenda(3) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Text4")), "", i_StabAnalysisIstParDV(0).Item("Text4"))
-            max_values(3) = If(IsDBNull(i_StabAnalysisIstParDV(0).Item("Measure4")), 0, i_StabAnalysisIstParDV(0).Item("Measure4"))
+            legenda(3) = lItem("Text4", "")
+            max_values(3) = lItem("Measure4", 0)
             min_values(3) = 0
             colors(3) = prf_getColor(i_StabAnalysisIstParDV(0).Item("Color4"))
         End If
