@@ -112,27 +112,14 @@ Public Class rfProjectsCommandsTests
         Try
             Assert.True(IO.File.Exists(lFile), lFile)
             Assert.Contains(lName, IO.File.ReadAllText(lFile))
+            ' The export opens and closes a database object of its own: the window's stays open,
+            ' and Refresh lists the projects again.
+            prs_invoke(lForm, "rmiRefresh_Click", Nothing, EventArgs.Empty)
+            Assert.Equal(1, CType(prf_get(lForm, "rgvProjects"), Telerik.WinControls.UI.RadGridView).Rows.Count)
         Finally
             If IO.File.Exists(lFile) Then IO.File.Delete(lFile)
             lForm.Close()
         End Try
-    End Sub
-
-    ' The export opens and closes a database object of its own: the window's stays open, and
-    ' Refresh lists the projects again.
-    <Fact>
-    Public Sub RefreshAfterCsvExportListsTheProjects()
-        Dim lDB As String = TestDatabase.CreateDatabase()
-        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 9", "WINE CSV REFRESH", "MCL", 1500D, 120.5D)
-        Dim lForm = prf_open(1)
-        prs_graph(lForm, lId)
-        prs_invoke(lForm, "rbCSV_Click", Nothing, EventArgs.Empty)
-        prs_invoke(lForm, "daqAlertMessage_OnYES")
-        IO.File.Delete(IO.Path.Combine(Global.ValdaVo.RabInfo.GetExportPath(), "WINE CSV REFRESH_" & Format(lId, "00000") & "_" & Format(Now, "yyyy-MM-dd") & ".csv"))
-
-        prs_invoke(lForm, "rmiRefresh_Click", Nothing, EventArgs.Empty)
-        Assert.Equal(1, CType(prf_get(lForm, "rgvProjects"), Telerik.WinControls.UI.RadGridView).Rows.Count)
-        lForm.Close()
     End Sub
 
     <Fact>
