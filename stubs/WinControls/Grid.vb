@@ -224,14 +224,18 @@ Namespace Telerik.WinControls.UI
         Public Property EnableGrouping As Boolean = True
         Public Property ShowGroupedColumns As Boolean
 
+        ''' <summary>The row to type a new row into, on unless the designer turns it off, as the library's.</summary>
         Public Property AllowAddNewRow As Boolean
             Get
-                Return pr_grid.AllowUserToAddRows
+                Return pr_allowAddNewRow
             End Get
             Set(value As Boolean)
-                pr_grid.AllowUserToAddRows = value
+                pr_allowAddNewRow = value
+                RaiseEvent AllowAddNewRowChanged(Me, EventArgs.Empty)
             End Set
         End Property
+        Private pr_allowAddNewRow As Boolean = True
+        Friend Event AllowAddNewRowChanged As EventHandler
 
         Public Property AllowDeleteRow As Boolean
             Get
@@ -570,6 +574,47 @@ Namespace Telerik.WinControls.UI
             AddHandler pr_grid.DataBindingComplete, Sub(s, e) prs_ApplyDescriptors()
             AddHandler MasterTemplate.SortDescriptors.CollectionChanged, Sub(s, e) prs_ApplyDescriptors()
             AddHandler MasterTemplate.FilterDescriptors.CollectionChanged, Sub(s, e) prs_ApplyDescriptors()
+            Controls.Add(pr_newRow)
+            AddHandler MasterTemplate.AllowAddNewRowChanged, Sub(s, e) pr_newRow.Visible = MasterTemplate.AllowAddNewRow
+            AddHandler pr_grid.ColumnAdded, Sub(s, e) prs_LayoutNewRow()
+            AddHandler pr_grid.ColumnWidthChanged, Sub(s, e) prs_LayoutNewRow()
+        End Sub
+
+        ' The new row: a box a column under the rows, and Enter adds what they hold as one row. The
+        ' grid's own new row is left off: bound, Mono's ends the row at its first typed cell.
+        Private ReadOnly pr_newRow As New Panel With {.Dock = DockStyle.Bottom, .Height = 22}
+
+        Private Sub prs_LayoutNewRow()
+            Dim w_left As Integer = 0
+            For Each w_column As DataGridViewColumn In pr_grid.Columns
+                Dim w_box As TextBox = pr_newRow.Controls.OfType(Of TextBox)().FirstOrDefault(Function(b) b.Tag Is w_column)
+                If w_box Is Nothing Then
+                    w_box = New TextBox With {.Tag = w_column}
+                    AddHandler w_box.KeyDown, AddressOf prs_NewRowKeyDown
+                    pr_newRow.Controls.Add(w_box)
+                End If
+                w_box.SetBounds(w_left, 0, w_column.Width, pr_newRow.Height)
+                w_box.Visible = w_column.Visible
+                If w_column.Visible Then w_left += w_column.Width
+            Next
+        End Sub
+
+        Private Sub prs_NewRowKeyDown(sender As Object, e As KeyEventArgs)
+            If e.KeyCode <> Keys.Enter Then Return
+            e.SuppressKeyPress = True
+            Dim w_boxes As List(Of TextBox) = pr_newRow.Controls.OfType(Of TextBox)().Where(Function(b) b.Visible).ToList()
+            If w_boxes.All(Function(b) b.Text = "") Then Return
+            Dim w_values(pr_grid.Columns.Count - 1) As Object
+            For Each w_box As TextBox In w_boxes
+                If w_box.Text <> "" Then w_values(DirectCast(w_box.Tag, DataGridViewColumn).Index) = w_box.Text
+            Next
+            Try
+                prf_AddRow(w_values)
+            Catch ex As DataException
+                ' A value the table refuses (an empty or repeated key) stays typed, as the library keeps it.
+                Return
+            End Try
+            w_boxes.ForEach(Sub(b) b.Clear())
         End Sub
 
         Public ReadOnly Property Columns As GridViewColumnCollection
