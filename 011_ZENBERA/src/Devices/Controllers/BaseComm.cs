@@ -148,9 +148,8 @@ namespace DA.Devices.Controllers
             prs_threadInit();
             
 
-            // The result of activate is ignored; the loop runs whenever the link is active,
-            // including when it was already active.
-            activate();
+            // Open activates the link before starting this thread; the loop runs while the link
+            // is active and this thread is still the current receive thread.
             if (isActivated()) {
                 do {
                     // A fixed 500 ms pause between polls, which also bounds how long Close waits
@@ -158,7 +157,7 @@ namespace DA.Devices.Controllers
                     Thread.Sleep(500);  // for process interrupt
                     // A short wait, so a held lock skips this pass instead of stalling the loop.
                     if (pr_internalsem.WaitOne(10)) {
-                        if (pr_active && pr_opened) {
+                        if (pr_active && pr_opened && pr_thread == Thread.CurrentThread) {
                             
                             // prf_receive runs under pr_internalsem, the same lock Read takes, so
                             // reading and receiving never overlap.
@@ -198,7 +197,7 @@ namespace DA.Devices.Controllers
                         }
                     }
                 // while activated
-                } while (isActivated());
+                } while (isActivated() && pr_thread == Thread.CurrentThread);
             }
             addTrace(ICommTrace.TRC_EVENT_LEVEL_3, "ReceiveHandler", "stopped");
         }
@@ -507,6 +506,7 @@ namespace DA.Devices.Controllers
                 // The receive thread starts only after prf_open succeeds, and only once per open,
                 // because pr_opened is checked first.
                 if (!pr_opened && prf_open()) {
+                    activate();
                     Start();
                     pr_opened = true;
                     lDone = true;
