@@ -39,4 +39,21 @@ Public Class BroadcastCommTests
         Assert.Contains(ICommTrace.TRC_VIEW_LEVEL_4, lTraces)
         Assert.DoesNotContain(ICommTrace.TRC_DEBUG_LEVEL_7, lTraces)
     End Sub
+
+    <Fact>
+    Public Sub CloseRightAfterOpenStopsTheReceiveThread()
+        Environment.SetEnvironmentVariable("BROADCAST_ADDRESS", "127.0.0.1")
+        Dim lComm As New BroadcastComm
+        ' Holds the new receive thread at its start until Close has run.
+        AddHandler lComm.onCommTrace, Sub(pTrace, pSource, pMsg)
+                                          If pSource = "ReceiveHandler" AndAlso pMsg = "started" Then Thread.Sleep(300)
+                                      End Sub
+        lComm.trace = ICommTrace.TRC_EVENT_LEVEL_3
+        lComm.setParameter(ICommParameter.PAR_PORT, prf_freePort(), False)
+
+        lComm.Open()
+        lComm.Close()
+
+        Assert.False(lComm.isActivated())
+    End Sub
 End Class
