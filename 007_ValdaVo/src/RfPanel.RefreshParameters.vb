@@ -296,12 +296,9 @@ Partial Public Class RfPanel
                 rcbISTCDissolution.Visible = False
                 rcbStabilabSimulation.Visible = False
             Else
-                'GES-224
                 If pr_istcenabled Then
                     rcbISTCDissolution.Visible = True
-                    'GES-233
                     If pr_daqDevice.GetParameter("DEVICEMODEL") = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL") = "iDRY" Then
-                        'GES-254
                         If pr_daqDevice.GetParameter("ISERIESVER") >= "4.7.7" Then
                             ' On iLIFE and iDRY the simulation option needs I-series firmware
                             ' 4.7.7 or later. Other models show it whenever ISTC is enabled.
