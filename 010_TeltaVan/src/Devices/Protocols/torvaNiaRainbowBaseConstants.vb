@@ -37,8 +37,7 @@ Namespace Devices.Protocols
         Public Const CO_CMD1_STARTMCC As Integer = 524288
         Public Const CO_CMD1_STARTFST As Integer = 1048576
         ''' <summary>
-        ''' This bit also gates the global commands and the prefix group, where it is written as the
-        ''' literal 2097152.
+        ''' This bit also gates the global commands and the prefix group.
         ''' </summary>
         Public Const CO_CMD1_CHECKSTAB As Integer = 2097152
         Public Const CO_CMD1_STRDEF As Integer = 4194304
@@ -97,11 +96,10 @@ Namespace Devices.Protocols
             If pCommand.StartsWith("PRESETANALYSIS") OrElse pCommand.StartsWith("STARTANALYSIS") OrElse pCommand.StartsWith("READANALYSIS") OrElse _
                pCommand.StartsWith("LOCKWD") OrElse pCommand.StartsWith("UNLOCK") OrElse pCommand.StartsWith("CLOSEW") OrElse pCommand.StartsWith("CHKWND") OrElse _
                pCommand.StartsWith("HISTRY") OrElse pCommand.StartsWith("SYNCRO") OrElse pCommand.StartsWith("GETINF") OrElse pCommand.StartsWith("GETCOL") Then
-                ' 2097152 is the same bit as CO_CMD1_CHECKSTAB (2^21). This prefix test runs
-                ' before the Select, so any name starting with one of these prefixes is decided
+                ' This prefix test runs before the Select, so any name starting with one of these prefixes is decided
                 ' here alone. That includes exact names such as "LOCKWD" and longer names carrying
                 ' a suffix.
-                If (pFlags(0) And 2097152) > 0 Then
+                If (pFlags(0) And CO_CMD1_CHECKSTAB) > 0 Then
                     Return True
                 Else
                     Return False
@@ -118,7 +116,7 @@ Namespace Devices.Protocols
                      "SYNCRO", "GETCOL", "SETTIME", "SETDEV", "SETNET", "END-ON"
                     ' Same CHECKSTAB bit as the prefix test. These names have no flag of their
                     ' own, so the whole group is on or off together.
-                    If (pFlags(0) And 2097152) > 0 Then
+                    If (pFlags(0) And CO_CMD1_CHECKSTAB) > 0 Then
                         Return True
                     Else
                         Return False
