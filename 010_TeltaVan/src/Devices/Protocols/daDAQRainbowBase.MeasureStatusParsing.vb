@@ -514,10 +514,10 @@ Partial Public MustInherit Class daDAQRainbowBase
 
                         If CBool(deviceModel = "iDRY" Or deviceModel = "iLIFE") Then
                             If pr_data.GetParameter("ISERIESVER", False) >= "4.7.7" Then
-                                poutMeasure = poutMeasure * 0.5D
+                                poutMeasure = poutMeasure * torvaNiaRainbowBaseConstants.CO_FCSTABILAB
                             End If
                         Else
-                            poutMeasure = poutMeasure * 0.5D
+                            poutMeasure = poutMeasure * torvaNiaRainbowBaseConstants.CO_FCSTABILAB
                         End If
                     End If
                 End If
