@@ -67,7 +67,7 @@ Partial Public Class RfPanel
     ''' <summary>
     ''' Holds 121 entries, indices 0 to 120.
     ''' </summary>
-    Private pr_rxStatus(120) As TeltaVan.Devices.Data.daDAQCommStatus
+    Private pr_rxStatus(CO_MAX_RX_STATUS) As TeltaVan.Devices.Data.daDAQCommStatus
     Private pr_rxStatusCount As Integer = 0
 
     Private pr_rxStatusMutex As New System.Threading.Mutex()

@@ -51,7 +51,7 @@ Partial Public Class RfPanel2
     ''' <summary>
     ''' In VB the bound is the upper index, so this array holds 121 entries, 0 through 120.
     ''' </summary>
-    Private pr_rxStatus(120) As daDAQCommStatus
+    Private pr_rxStatus(CO_MAX_RX_STATUS) As daDAQCommStatus
     Private pr_rxStatusCount As Integer = 0
     Private pr_rxStatusMutex As New System.Threading.Mutex
     Private pr_alertWaiting As Boolean = False
