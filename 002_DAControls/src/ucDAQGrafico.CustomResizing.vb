@@ -10,14 +10,14 @@ Partial Public Class ucDAQGrafico
     ''' Each array has upper bound 16, so it holds 17 entries, indexes 0 to 16, one per sample
     ''' slot.
     ''' </summary>
-    Protected pr_analysisId(16) As Integer
-    Protected pr_analysisFilterPoints(16) As Integer
-    Protected pr_sampleCode(16) As String
-    Protected pr_title(16) As String
-    Protected pr_title2(16) As String
-    Protected pr_sampleTypeId(16) As Integer
-    Protected pr_analysisType(16) As String
-    Protected pr_analysisSamples(16) As DataTable
+    Protected pr_analysisId(CO_MAX_ANALYSIS) As Integer
+    Protected pr_analysisFilterPoints(CO_MAX_ANALYSIS) As Integer
+    Protected pr_sampleCode(CO_MAX_ANALYSIS) As String
+    Protected pr_title(CO_MAX_ANALYSIS) As String
+    Protected pr_title2(CO_MAX_ANALYSIS) As String
+    Protected pr_sampleTypeId(CO_MAX_ANALYSIS) As Integer
+    Protected pr_analysisType(CO_MAX_ANALYSIS) As String
+    Protected pr_analysisSamples(CO_MAX_ANALYSIS) As DataTable
     ''' <summary>
     ''' The starting step counts are 5. The first resize compares against these.
     ''' </summary>
