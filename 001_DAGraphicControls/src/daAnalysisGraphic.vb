@@ -1937,10 +1937,10 @@ Public Class daAnalysisGraphic
             ' the end goes one interval past the rounded-down maximum. Example: interval 10,
             ' AutoMinX 37 and AutoMaxX 152 give position 30 and end (15 + 1) * 10 = 160, so the
             ' size is 130.
-            TotInit = Int(CDec(pr_minAutoX) \ Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval)
-            TotInit = CDec(TotInit) * Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval
-            TotInt = Int(CDec(pr_maxAutoX) \ Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval)
-            TotInt = CDec(TotInt + 1) * Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval
+            TotInit = Int(pr_minAutoX \ Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval)
+            TotInit = TotInit * Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval
+            TotInt = Int(pr_maxAutoX \ Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval)
+            TotInt = (TotInt + 1) * Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval
             Me.crtGraphic.ChartAreas.Item(0).AxisX.ScaleView.Size = TotInt - TotInit
             Me.crtGraphic.ChartAreas.Item(0).AxisX.ScaleView.Position = TotInit
         Else
@@ -1951,10 +1951,10 @@ Public Class daAnalysisGraphic
             Dim TotInt, TotInit As Decimal
             ' Same widening on Y. Example in Minicontact mode: step 1000, AutoMinY 0 and AutoMaxY
             ' 12000 give position 0 and end (12 + 1) * 1000 = 13000, so the size is 13000.
-            TotInit = Int(CDec(pr_minAutoY) \ Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval)
-            TotInit = CDec(TotInit) * Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval
-            TotInt = Int(CDec(pr_maxAutoY) \ Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval)
-            TotInt = CDec(TotInt + 1) * Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval
+            TotInit = Int(pr_minAutoY \ Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval)
+            TotInit = TotInit * Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval
+            TotInt = Int(pr_maxAutoY \ Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval)
+            TotInt = (TotInt + 1) * Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval
             Me.crtGraphic.ChartAreas.Item(0).AxisY.ScaleView.Size = TotInt - TotInit
             Me.crtGraphic.ChartAreas.Item(0).AxisY.ScaleView.Position = TotInit
         Else
@@ -2028,7 +2028,7 @@ Public Class daAnalysisGraphic
             ReDim poutCustomLabelsSec(poutCustomCount - 1)
             poutLabelX = "t"
             For shCounter = 0 To poutCustomCount - 1
-                poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 3600))
+                poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 3600)
                 ' Seconds become clock text by adding them to midnight today. So 150 shows as
                 ' "00:02:30", and any value from 86400 on wraps past 00:00:00 again.
                 poutCustomLabels(shCounter) = Format(DateAdd(DateInterval.Second, CDbl(poutCustomLabelsSec(shCounter)), Today), "HH:mm:ss")
@@ -2044,7 +2044,7 @@ Public Class daAnalysisGraphic
             ReDim poutCustomLabelsSec(poutCustomCount - 1)
             poutLabelX = "t"
             For shCounter = 0 To poutCustomCount - 1
-                poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 1800))
+                poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 1800)
                 poutCustomLabels(shCounter) = Format(DateAdd(DateInterval.Second, CDbl(poutCustomLabelsSec(shCounter)), Today), "HH:mm:ss")
             Next
         ElseIf dblDifference > 1800 Then
@@ -2058,7 +2058,7 @@ Public Class daAnalysisGraphic
             ReDim poutCustomLabelsSec(poutCustomCount - 1)
             poutLabelX = "t"
             For shCounter = 0 To poutCustomCount - 1
-                poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 600))
+                poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 600)
                 poutCustomLabels(shCounter) = Format(DateAdd(DateInterval.Second, CDbl(poutCustomLabelsSec(shCounter)), Today), "HH:mm:ss")
             Next
         ElseIf dblDifference > 720 Then
@@ -2075,7 +2075,7 @@ Public Class daAnalysisGraphic
             ReDim poutCustomLabelsSec(poutCustomCount - 1)
             poutLabelX = "t"
             For shCounter = 0 To poutCustomCount - 1
-                poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 300))
+                poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 300)
                 poutCustomLabels(shCounter) = Format(DateAdd(DateInterval.Second, CDbl(poutCustomLabelsSec(shCounter)), Today), "HH:mm:ss")
             Next
         ElseIf dblDifference > 240 Then
@@ -2089,7 +2089,7 @@ Public Class daAnalysisGraphic
             ReDim poutCustomLabelsSec(poutCustomCount - 1)
             poutLabelX = "t"
             For shCounter = 0 To poutCustomCount - 1
-                poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 60))
+                poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 60)
                 poutCustomLabels(shCounter) = Format(DateAdd(DateInterval.Second, CDbl(poutCustomLabelsSec(shCounter)), Today), "HH:mm:ss")
             Next
         ElseIf dblDifference > 30 Then
@@ -2107,13 +2107,13 @@ Public Class daAnalysisGraphic
             If pScaleMax - pScaleMin >= 2 * 60 Then
                 poutLabelX = "t"
                 For shCounter = 0 To poutCustomCount - 1
-                    poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 10))
+                    poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 10)
                     poutCustomLabels(shCounter) = Format(DateAdd(DateInterval.Second, CDbl(poutCustomLabelsSec(shCounter)), Today), "HH:mm:ss")
                 Next
             Else
                 poutLabelX = "Sec"
                 For shCounter = 0 To poutCustomCount - 1
-                    poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 10))
+                    poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 10)
                     poutCustomLabels(shCounter) = poutCustomLabelsSec(shCounter)
                 Next
             End If
@@ -2130,13 +2130,13 @@ Public Class daAnalysisGraphic
             If pScaleMax - pScaleMin >= 2 * 60 Then
                 poutLabelX = "t"
                 For shCounter = 0 To poutCustomCount - 1
-                    poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 5))
+                    poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 5)
                     poutCustomLabels(shCounter) = Format(DateAdd(DateInterval.Second, CDbl(poutCustomLabelsSec(shCounter)), Today), "HH:mm:ss")
                 Next
             Else
                 poutLabelX = "Sec"
                 For shCounter = 0 To poutCustomCount - 1
-                    poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + (shCounter * 5))
+                    poutCustomLabelsSec(shCounter) = dblCustomStartSec + (shCounter * 5)
                     poutCustomLabels(shCounter) = poutCustomLabelsSec(shCounter)
                 Next
             End If
@@ -2152,13 +2152,13 @@ Public Class daAnalysisGraphic
             If pScaleMax - pScaleMin >= 2 * 60 Then
                 poutLabelX = "t"
                 For shCounter = 0 To poutCustomCount - 1
-                    poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + shCounter)
+                    poutCustomLabelsSec(shCounter) = dblCustomStartSec + shCounter
                     poutCustomLabels(shCounter) = Format(DateAdd(DateInterval.Second, CDbl(poutCustomLabelsSec(shCounter)), Today), "HH:mm:ss")
                 Next
             Else
                 poutLabelX = "Sec"
                 For shCounter = 0 To poutCustomCount - 1
-                    poutCustomLabelsSec(shCounter) = CDec(dblCustomStartSec + shCounter)
+                    poutCustomLabelsSec(shCounter) = dblCustomStartSec + shCounter
                     poutCustomLabels(shCounter) = poutCustomLabelsSec(shCounter)
                 Next
             End If
@@ -2187,7 +2187,7 @@ Public Class daAnalysisGraphic
             ReDim poutCustomLabelsTemp(poutCustomCount - 1)
             poutLabelX = "°C"
             For shCounter = 0 To poutCustomCount - 1
-                poutCustomLabelsTemp(shCounter) = CDec(dblCustomStartTemp + (shCounter * 5))
+                poutCustomLabelsTemp(shCounter) = dblCustomStartTemp + (shCounter * 5)
                 poutCustomLabels(shCounter) = Format(poutCustomLabelsTemp(shCounter), "##0")
             Next
         Else
@@ -2201,7 +2201,7 @@ Public Class daAnalysisGraphic
             ReDim poutCustomLabelsTemp(poutCustomCount - 1)
             poutLabelX = "°C"
             For shCounter = 0 To poutCustomCount - 1
-                poutCustomLabelsTemp(shCounter) = CDec(dblCustomStartTemp + (shCounter * 1))
+                poutCustomLabelsTemp(shCounter) = dblCustomStartTemp + (shCounter * 1)
                 poutCustomLabels(shCounter) = Format(poutCustomLabelsTemp(shCounter), "##0")
             Next
         End If
