@@ -269,7 +269,7 @@ Namespace Devices.Data
                             lgsProbeSerial = ""
                             pr_dbDriver.SelectSql(pr_dbConn, "SELECT son_matricola, son_dataInserimento FROM sonda WHERE dev_matricola = " & prf_getTextField(pData, "SERIAL") & " and son_dataSostituzione is null", Nothing, lgrDBRead)
                             If lgrDBRead.Read Then
-                                lgsProbeSerial = CType(lgrDBRead.GetString(0), String)
+                                lgsProbeSerial = lgrDBRead.GetString(0)
                                 ' The start time is re-formatted from the row just read, so the
                                 ' UPDATE key matches that row exactly.
                                 lgsProbeStartTime = pr_dbDriver.SQLDateTimeFormat(pr_dbDriver.GetDatetimeField(lgrDBRead, 1))
@@ -296,7 +296,7 @@ Namespace Devices.Data
                     If lgrDBRead.IsDBNull(0) Then
                         lgiProbeCalibrationId = 0
                     Else
-                        lgiProbeCalibrationId = CType(lgrDBRead.GetInt32(0), Integer)
+                        lgiProbeCalibrationId = lgrDBRead.GetInt32(0)
                     End If
                 Else
                     lgiProbeCalibrationId = 0
@@ -475,7 +475,7 @@ Namespace Devices.Data
                         If lgrDBRead.IsDBNull(0) Then
                             lgiIdIstSonda = 0
                         Else
-                            lgiIdIstSonda = CInt(lgrDBRead.GetInt32(0))
+                            lgiIdIstSonda = lgrDBRead.GetInt32(0)
                         End If
                     Else
                         lgiIdIstSonda = 0
@@ -617,7 +617,7 @@ Namespace Devices.Data
                     If lgrDBRead.IsDBNull(0) Then
                         lgiIdIstSonda = 0
                     Else
-                        lgiIdIstSonda = CInt(lgrDBRead.GetInt32(0))
+                        lgiIdIstSonda = lgrDBRead.GetInt32(0)
                     End If
                 Else
                     lgiIdIstSonda = 0

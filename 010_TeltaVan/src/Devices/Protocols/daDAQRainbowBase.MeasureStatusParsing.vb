@@ -505,14 +505,14 @@ Partial Public MustInherit Class daDAQRainbowBase
                 End If
 
                 '   1.16	Misura con sim silab
-                If CBool(pr_data.GetParameter("SIMSTABILAB", False)) AndAlso CBool(deviceCurrentStatus = "WORKING") Then
+                If CBool(pr_data.GetParameter("SIMSTABILAB", False)) AndAlso deviceCurrentStatus = "WORKING" Then
 
                     If deviceCurrentProcedure = "DIT" OrElse _
                        deviceCurrentProcedure = "IST" OrElse _
                        analysisCurrentType = "DIT" OrElse _
                        analysisCurrentType = "IST" Then
 
-                        If CBool(deviceModel = "iDRY" Or deviceModel = "iLIFE") Then
+                        If deviceModel = "iDRY" Or deviceModel = "iLIFE" Then
                             If pr_data.GetParameter("ISERIESVER", False) >= "4.7.7" Then
                                 poutMeasure = poutMeasure * torvaNiaRainbowBaseConstants.CO_FCSTABILAB
                             End If
