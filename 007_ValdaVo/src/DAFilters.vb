@@ -58,7 +58,7 @@ Public Class DAFilters
 			If Not vItem Is Nothing Then
 				If TypeOf vItem Is CompositeFilterDescriptor Then
 					Dim vFS As New daFilterSet
-					vFS.IsFilterEditor = CType(CType(vItem, FilterDescriptor), CompositeFilterDescriptor).IsFilterEditor
+					vFS.IsFilterEditor = CType(vItem, CompositeFilterDescriptor).IsFilterEditor
 					vFS.FOperator = CType(vItem, CompositeFilterDescriptor).LogicalOperator
 					With vFS
 						.Filters = GetFilters(CType(vItem, CompositeFilterDescriptor).FilterDescriptors.ToList)

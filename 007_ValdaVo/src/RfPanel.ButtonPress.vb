@@ -415,7 +415,7 @@ Partial Public Class RfPanel
         Dim mDB As String = SharedFunctions.GetDBPath()
         pr_daqDevice.SetParameter("ANALYSISNOTE", pNote, False)
         If pr_dbFunc.OpenDB(mDB, "", "", "", "") Then
-            pr_dbFunc.SaveAnalysisNote(CInt(pr_daqDevice.GetParameter("ANALYSISID", False)), CStr(pNote))
+            pr_dbFunc.SaveAnalysisNote(CInt(pr_daqDevice.GetParameter("ANALYSISID", False)), pNote)
             pr_dbFunc.CloseDB()
         End If
     End Sub

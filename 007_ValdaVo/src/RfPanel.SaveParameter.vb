@@ -31,7 +31,7 @@ Partial Public Class RfPanel
             Case "WORKINGTEMPERATURE"
                 ' If the protocol rejects SET&TMP, the function returns False without changing
                 ' rlParameters.
-                If Not (CType(pr_daqDevice, daDAQDevice).GetProtocol()).IsTxCmdEnabled("SET&TMP", rControlFlags) Then
+                If Not pr_daqDevice.GetProtocol().IsTxCmdEnabled("SET&TMP", rControlFlags) Then
                     prf_saveParameter = False
                     Exit Function
                 End If
@@ -40,7 +40,7 @@ Partial Public Class RfPanel
                     Exit Function
                 End If
             Case "BATHSPEED"
-                If Not (CType(pr_daqDevice, daDAQDevice).GetProtocol()).IsTxCmdEnabled("SET&VLX", rControlFlags) Then
+                If Not pr_daqDevice.GetProtocol().IsTxCmdEnabled("SET&VLX", rControlFlags) Then
                     prf_saveParameter = False
                     Exit Function
                 End If
@@ -49,7 +49,7 @@ Partial Public Class RfPanel
                     Exit Function
                 End If
             Case "CORRECTIONFACTOR"
-                If Not (CType(pr_daqDevice, daDAQDevice).GetProtocol()).IsTxCmdEnabled("SET&FCO", rControlFlags) Then
+                If Not pr_daqDevice.GetProtocol().IsTxCmdEnabled("SET&FCO", rControlFlags) Then
                     prf_saveParameter = False
                     Exit Function
                 End If
@@ -128,7 +128,7 @@ Partial Public Class RfPanel
                     Exit Function
                 End If
             Case "NTCOFFSET"
-                If Not (CType(pr_daqDevice, daDAQDevice).GetProtocol()).IsTxCmdEnabled("SET&OFA", rControlFlags) Then
+                If Not pr_daqDevice.GetProtocol().IsTxCmdEnabled("SET&OFA", rControlFlags) Then
                     prf_saveParameter = False
                     Exit Function
                 End If
@@ -177,11 +177,11 @@ Partial Public Class RfPanel
                         ' Each analysis counter is zeroed locally and then the matching clear
                         ' command is written, so the panel and the instrument start the new probe
                         ' at zero.
-                        Me.pr_daqDevice.SetParameter("PROBESATANALYSISNUMBER", CType(0, Integer), False)
+                        Me.pr_daqDevice.SetParameter("PROBESATANALYSISNUMBER", 0, False)
                         Me.pr_daqDevice.Write("SET&CST")
-                        Me.pr_daqDevice.SetParameter("PROBEMCOANALYSISNUMBER", CType(0, Integer), False)
+                        Me.pr_daqDevice.SetParameter("PROBEMCOANALYSISNUMBER", 0, False)
                         Me.pr_daqDevice.Write("SET&CMC")
-                        Me.pr_daqDevice.SetParameter("PROBEMCLANALYSISNUMBER", CType(0, Integer), False)
+                        Me.pr_daqDevice.SetParameter("PROBEMCLANALYSISNUMBER", 0, False)
                         Me.pr_daqDevice.Write("SET&CML")
 
                         Call Me.ResetProbeCalibration()

@@ -177,7 +177,7 @@ Partial Public Class RfPanel2
         ' entries already queued keep draining.
         If pr_rxStatusCount > 5 Then
             ' check ripetizione
-            lastStatus = CType(pr_rxStatus(pr_rxStatusCount - 1), daDAQCommStatus).GetParameter("DAQCOMMSTATUS")
+            lastStatus = pr_rxStatus(pr_rxStatusCount - 1).GetParameter("DAQCOMMSTATUS")
             If statusName = lastStatus Then
                 pr_rxStatusMutex.ReleaseMutex()
                 prs_startCheckRxStatus()

@@ -560,15 +560,15 @@ Public Class rabLanWizard
                     Try
                         ' Declaramos las variables necesarias utilizando los objetos ManagementBaseObject
                         Dim objMethodParams As ManagementBaseObject = Nothing, objMethodParams2 As ManagementBaseObject = Nothing, objOutParams As ManagementBaseObject = Nothing
-                        objMethodParams = CType(mo.GetMethodParameters("EnableStatic"), ManagementBaseObject)
-                        objMethodParams2 = CType(mo.GetMethodParameters("SetGateways"), ManagementBaseObject)
+                        objMethodParams = mo.GetMethodParameters("EnableStatic")
+                        objMethodParams2 = mo.GetMethodParameters("SetGateways")
                         objMethodParams2.Item("DefaultIPGateway") = New String() {pr_gateway} ' Definimos los parametros del método
                         objMethodParams2.Item("GatewayCostMetric") = New Integer() {1}
                         objMethodParams.Item("IPAddress") = New String() {pr_IPAddress}
                         objMethodParams.Item("SubnetMask") = New String() {pr_subnetMask}
 
-                        objOutParams = CType(mo.InvokeMethod("EnableStatic", objMethodParams, Nothing), ManagementBaseObject) ' Ejecutamos los métodos
-                        objOutParams = CType(mo.InvokeMethod("SetGateways", objMethodParams2, Nothing), ManagementBaseObject)
+                        objOutParams = mo.InvokeMethod("EnableStatic", objMethodParams, Nothing) ' Ejecutamos los métodos
+                        objOutParams = mo.InvokeMethod("SetGateways", objMethodParams2, Nothing)
 
                         ' ip3USB is set only when both WMI calls return without throwing. Their
                         ' return values are not read.
