@@ -21,12 +21,10 @@ Public Class daCheckStabMonitorClient
     End Sub
 
     Protected Overrides Function prf_getService(ByVal pServiceUrl As String) As DA.Services.Base.IBaseService
-        Dim vService As DA.Services.Interfaces.ICheckStabMonitorService
         ' The session id is a ten-digit month-day-hour-minute-second stamp with no year, taken
         ' each time a service channel is created.
         pr_sessionId = Format(Now, "MMddHHmmss")
-        vService = daChannels.GetNetTcpDAClient(pServiceUrl, pr_username, pr_password, 1, 1)
-        Return vService
+        Return daChannels.GetNetTcpDAClient(pServiceUrl, pr_username, pr_password, 1, 1)
     End Function
 
     Protected Overrides Sub prf_initService()

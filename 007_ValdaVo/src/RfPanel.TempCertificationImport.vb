@@ -169,13 +169,12 @@ Partial Public Class RfPanel
     ''' 13 and 16 are skipped, so any separator works. A string shorter than 19 characters throws.
     ''' </summary>
     Private Function prf_getTime(pTime As String) As DateTime
-        Dim lDate As New DateTime(CInt(pTime.Substring(0, 4)),
-                                  CInt(pTime.Substring(5, 2)),
-                                  CInt(pTime.Substring(8, 2)),
-                                  CInt(pTime.Substring(11, 2)),
-                                  CInt(pTime.Substring(14, 2)),
-                                  CInt(pTime.Substring(17, 2)))
-        Return lDate
+        Return New DateTime(CInt(pTime.Substring(0, 4)),
+                            CInt(pTime.Substring(5, 2)),
+                            CInt(pTime.Substring(8, 2)),
+                            CInt(pTime.Substring(11, 2)),
+                            CInt(pTime.Substring(14, 2)),
+                            CInt(pTime.Substring(17, 2)))
     End Function
 
 

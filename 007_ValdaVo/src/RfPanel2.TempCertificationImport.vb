@@ -147,13 +147,10 @@ Partial Public Class RfPanel2
     End Sub
 
     Private Function prf_getTime(ByVal pTime As String) As DateTime
-        Dim vTime As Date
-
         ' Reads fixed positions: year 0-3, month 5-6, day 8-9, hour 11-12, minute 14-15,
         ' second 17-18. Separator characters are ignored. A string shorter than 19 characters
         ' or with non-digits there throws.
-        vTime = New Date(CInt(pTime.Substring(0, 4)), CInt(pTime.Substring(5, 2)), CInt(pTime.Substring(8, 2)), CInt(pTime.Substring(11, 2)), CInt(pTime.Substring(14, 2)), CInt(pTime.Substring(17, 2)))
-        Return vTime
+        Return New Date(CInt(pTime.Substring(0, 4)), CInt(pTime.Substring(5, 2)), CInt(pTime.Substring(8, 2)), CInt(pTime.Substring(11, 2)), CInt(pTime.Substring(14, 2)), CInt(pTime.Substring(17, 2)))
 
 
     End Function

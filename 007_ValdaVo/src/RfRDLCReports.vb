@@ -670,15 +670,11 @@ Public Class RfRDLCReports
     ''' The public fields must be set first.
     ''' </summary>
     Public Function GetReport(pDocType As String) As Byte()
-        Dim reportBytes As Byte()
-
         prs_newReport()
 
         rvReport.RefreshReport()
 
-        reportBytes = rvReport.LocalReport.Render(pDocType)
-
-        Return reportBytes
+        Return rvReport.LocalReport.Render(pDocType)
     End Function
 
 

@@ -25,8 +25,7 @@ Public Class daTemp70Client
     Protected Overrides Function prf_getService(pServiceUrl As String) As IBaseService
         ' A new channel starts with no session id.
         pr_sessionId = ""
-        Dim lret As ITemp70Service = daChannels.GetNetTcpDAClient(pServiceUrl, 2, 2)
-        Return lret
+        Return daChannels.GetNetTcpDAClient(pServiceUrl, 2, 2)
     End Function
 
     Protected Overrides Sub prf_initService()

@@ -229,7 +229,7 @@ namespace DA.Devices.Controllers
         /// <summary>
         /// Returns a fresh instance; subclasses return their own type.
         /// </summary>
-        protected virtual IComm prf_newComm() { return (IComm)new BaseComm(); }
+        protected virtual IComm prf_newComm() { return new BaseComm(); }
         #endregion
 
         #region PUBLIC FUNCTIONS:        

@@ -189,9 +189,8 @@ namespace DA.Devices.Controllers {
                 addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "msg sent");
             } catch (Exception e) {
                 udpc.Close();
-                string str = e.Message;
                 addTrace(ICommTrace.TRC_ERROR_LEVEL_2, "prf_write", "sending error");
-                return str;
+                return e.Message;
             }
             udpc.Close();
             string l;
