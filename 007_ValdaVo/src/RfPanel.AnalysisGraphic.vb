@@ -18,7 +18,7 @@ Partial Public Class RfPanel
         Dim lId As Integer
         Dim lNote As String = ""
         Dim lAnalysisNote As String
-        Dim SatFout As String
+        Dim lIPTText As String
         Dim lANALYSISPRECIPITATION As Decimal
         Dim lSaturationTemperature As Decimal 'Temperatura di saturazione
         Dim lIPT As Decimal
@@ -36,7 +36,7 @@ Partial Public Class RfPanel
         Dim lDBPath As String
         Dim lAnalysisType As Object
         Dim lProject As String
-        Dim lFilterDistance As Decimal
+        Dim lStartMeasure As Decimal
         Dim lAnalysisDescription As String
         Dim lSampleType As String
         Dim lStabParam As String
@@ -80,7 +80,7 @@ Partial Public Class RfPanel
             lSaturationTemperature = pr_daqDevice.GetParameter("SATURATIONTEMPERATURE", False)
             lIPT = pr_daqDevice.GetParameter("IPT", False)
             lARE = pr_daqDevice.GetParameter("AREADIF", False)
-            lFilterDistance = pr_daqDevice.GetParameter("ANALYSISSTARTMEASURE", False)
+            lStartMeasure = pr_daqDevice.GetParameter("ANALYSISSTARTMEASURE", False)
             lId = pr_daqDevice.GetParameter("ANALYSISID", False)
             lAnalysisNote = pr_daqDevice.GetParameter("ANALYSISNOTE", False)
 
@@ -163,18 +163,18 @@ Partial Public Class RfPanel
 
                     ' With an IPT of zero or less the label gets no saturation part.
                     If lIPT <= 0 Then
-                        SatFout = ""
+                        lIPTText = ""
                         lNote = ""
 
                     Else
-                        SatFout = " / IPT SAT:" & Format(pr_dbFunc.GetIPTSaturation(lIPT), "###0.0") & " °C / " & pr_dbFunc.GetSaturationStability(lSaturationTemperature, lIPT, lNote)
+                        lIPTText = " / IPT SAT:" & Format(pr_dbFunc.GetIPTSaturation(lIPT), "###0.0") & " °C / " & pr_dbFunc.GetSaturationStability(lSaturationTemperature, lIPT, lNote)
                     End If
                     'Check ISS
                     If RabInfo.IsModuleEnabled("iss") Then
                         ' Only a positive area change other than 88888 adds the ISS check to the
                         ' label.
                         If lARE > 0 AndAlso lARE <> 88888 Then
-                            SatFout = SatFout & " / CHECK ISS:" & Format(lARE, "#####0.00")
+                            lIPTText = lIPTText & " / CHECK ISS:" & Format(lARE, "#####0.00")
                         End If
                     End If
                     ' When the precipitation is 88888 the curve is labelled with the type alone,
@@ -188,7 +188,7 @@ Partial Public Class RfPanel
                                           Format(lANALYSISPRECIPITATION, My.Resources.PI_daqGraphicGraphicAdd00) + _
                                           My.Resources.PI_daqGraphicGraphicSimb1 + _
                                           Format(lSaturationTemperature, My.Resources.PI_daqGraphicGraphicAdd00) + _
-                                          My.Resources.PI_daqGraphicGraphicSimb2 + SatFout, "", pr_dbFunc.GetSampleTypeId(lSampleType), _
+                                          My.Resources.PI_daqGraphicGraphicSimb2 + lIPTText, "", pr_dbFunc.GetSampleTypeId(lSampleType), _
                                           lAnalysisType, lAnalysisSampleDT, pr_filterPointsCount, False, 0)
 
                     End If
@@ -229,27 +229,27 @@ Partial Public Class RfPanel
                             lBanda = pr_daqDevice.GetParameter("ANALYSISPRECIPITATION4", False) 'banda a 4 ore
                             ' The bands are tried in the order 4 h, 24 h, instrument. Each must be
                             ' at least the value it follows (first the current drop) and below the
-                            ' filter distance. The first band that fails replaces the whole text
+                            ' start measure. The first band that fails replaces the whole text
                             ' with the invalid-forecast message, dropping any band text already
                             ' added. For example, drop 20, distance 200, 4 h band 30 gives 15.0%,
                             ' 24 h band 40 gives 20.0%, and an instrument band of 35 is below 40,
                             ' so it fails.
-                            If (lBanda >= lCOND) And (lFilterDistance > lBanda) Then
-                                lStab = Math.Abs(((lBanda * 100) / lFilterDistance))
+                            If (lBanda >= lCOND) And (lStartMeasure > lBanda) Then
+                                lStab = Math.Abs(((lBanda * 100) / lStartMeasure))
                                 lStabParam = lStabParam & " At 4h: " & _
                                                 Format(lBanda, lScala) & " µS " & _
                                                 Format(lStab, "#0.0") & "%"
                                 lCOND = lBanda
                                 lBanda = pr_daqDevice.GetParameter("ANALYSISPRECIPITATION24", False) 'banda a 24 ore
-                                If (lBanda >= lCOND) And (lFilterDistance > lBanda) Then
-                                    lStab = Math.Abs(((lBanda * 100) / lFilterDistance))
+                                If (lBanda >= lCOND) And (lStartMeasure > lBanda) Then
+                                    lStab = Math.Abs(((lBanda * 100) / lStartMeasure))
                                     lStabParam = lStabParam & " At 24h: " & _
                                                     Format(lBanda, lScala) & " µS " & _
                                                     Format(lStab, "#0.0") & "%"
                                     lCOND = lBanda
                                     lBanda = pr_daqDevice.GetParameter("ANALYSISPRECIPITATIONINF", False) 'banda strumentale
-                                    If (lBanda >= lCOND) And (lFilterDistance > lBanda) Then
-                                        lStab = Math.Abs(((lBanda * 100) / lFilterDistance))
+                                    If (lBanda >= lCOND) And (lStartMeasure > lBanda) Then
+                                        lStab = Math.Abs(((lBanda * 100) / lStartMeasure))
                                         lStabParam = lStabParam & " At INF: " & _
                                                         Format(lBanda, lScala) & " µS " & _
                                                         Format(lStab, "#0.0") & "%"
@@ -267,9 +267,9 @@ Partial Public Class RfPanel
                         End If
 
                         ' This overwrites the band percentage with the current drop over the
-                        ' filter distance, for example 20 over 200 gives 10.0%. A filter distance
+                        ' start measure, for example 20 over 200 gives 10.0%. A start measure
                         ' of 0 throws here, the catch swallows it, and no curve is added.
-                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lFilterDistance))
+                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lStartMeasure))
 
                         If udgGrafico.DisplayForecast Then
                             udgGrafico.GraphicAdd(lId, lAnalysisDescription, _
@@ -289,7 +289,7 @@ Partial Public Class RfPanel
                                                 lAnalysisType, lAnalysisSampleDT, pr_filterPointsCount, False, 0)
                         End If
                     ElseIf lAnalysisType = "FST" Then
-                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lFilterDistance))
+                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lStartMeasure))
                         If lANALYSISPRECIPITATION = 88888 Then
                             udgGrafico.GraphicAdd(CType(pr_daqDevice.GetParameter("ANALYSISID", False), Integer), lAnalysisDescription, lAnalysisType, "", pr_dbFunc.GetSampleTypeId(lSampleType), _
                                                   lAnalysisType, lAnalysisSampleDT, pr_filterPointsCount, False, 0)
@@ -307,7 +307,7 @@ Partial Public Class RfPanel
                             udgGrafico.GraphicType = "REL"
                         End If
                     ElseIf lAnalysisType = "MCC" Then
-                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lFilterDistance))
+                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lStartMeasure))
                         If lANALYSISPRECIPITATION = 88888 Then
                             udgGrafico.GraphicAdd(CType(pr_daqDevice.GetParameter("ANALYSISID", False), Integer), lAnalysisDescription, lAnalysisType, "", pr_dbFunc.GetSampleTypeId(lSampleType), _
                                                   lAnalysisType, lAnalysisSampleDT, pr_filterPointsCount, False, 0)
@@ -325,7 +325,7 @@ Partial Public Class RfPanel
                         End If
 
                     ElseIf lAnalysisType = "IST" Then
-                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lFilterDistance))
+                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lStartMeasure))
                         If lANALYSISPRECIPITATION = 88888 Then
                             udgGrafico.GraphicAdd(CType(pr_daqDevice.GetParameter("ANALYSISID", False), Integer), lAnalysisDescription, "ISTC", "", pr_dbFunc.GetSampleTypeId(lSampleType), _
                                                   lAnalysisType, lAnalysisSampleDT, pr_filterPointsCount, False, 0)
@@ -342,7 +342,7 @@ Partial Public Class RfPanel
                             udgGrafico.GraphicType = "REL"
                         End If
                     ElseIf lAnalysisType > "" Then
-                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lFilterDistance))
+                        lStab = Math.Abs(((lANALYSISPRECIPITATION * 100) / lStartMeasure))
                         If lANALYSISPRECIPITATION = 88888 Then
                             udgGrafico.GraphicAdd(CType(pr_daqDevice.GetParameter("ANALYSISID", False), Integer), lAnalysisDescription, lAnalysisType, "", pr_dbFunc.GetSampleTypeId(lSampleType), _
                                                   lAnalysisType, lAnalysisSampleDT, pr_filterPointsCount, False, 0)

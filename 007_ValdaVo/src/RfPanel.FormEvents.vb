@@ -125,7 +125,7 @@ Partial Public Class RfPanel
         Dim pp() As Object = New Object(2) {}
         Dim mR1 As DataRow
         Dim mR2 As DataRow
-        Dim mOffSetY As Decimal
+        Dim mTemperature As Decimal
         Dim mText1 As String
         Dim mText2 As String
         Dim mText3 As String
@@ -165,7 +165,7 @@ Partial Public Class RfPanel
         ' mR2 is the "REP" row of the same type. It only supplies the second set of measures.
         mR2 = Me.udgGrafico.SampleTypeParametersDT.Rows.Find(pp)
 
-        mOffSetY = -20
+        mTemperature = -20
 
         If Not mR1 Is Nothing Then
             mVerMin = mR1.Item("Measure1")
@@ -286,18 +286,18 @@ Partial Public Class RfPanel
             ' as 0 and unused texts as "".
             If IsDBNull(mR1.Item("Measure2")) Then
                 'grafico a 1 riga
-                Call daqPopUpSetGraphic.SetParameter(pSampleType, pReserved, pAnalysisType, pSampleTime, pSampleMemories, pMCLDuration, mAnalysisType, mStartX, mEndX, mVerMin, 0, 0, 0, mVerMax, mMeasure1, mMeasure2, mMeasure3, mMeasure4, mMeasure5, mText1, "", "", "", mBackColor1, mBackColor2, mBackColor3, mBackColor4, mOffSetY, pNew)
+                Call daqPopUpSetGraphic.SetParameter(pSampleType, pReserved, pAnalysisType, pSampleTime, pSampleMemories, pMCLDuration, mAnalysisType, mStartX, mEndX, mVerMin, 0, 0, 0, mVerMax, mMeasure1, mMeasure2, mMeasure3, mMeasure4, mMeasure5, mText1, "", "", "", mBackColor1, mBackColor2, mBackColor3, mBackColor4, mTemperature, pNew)
             Else
                 If IsDBNull(mR1.Item("Measure3")) Then
                     'grafico a 2 righe
-                    Call daqPopUpSetGraphic.SetParameter(pSampleType, pReserved, pAnalysisType, pSampleTime, pSampleMemories, pMCLDuration, mAnalysisType, mStartX, mEndX, mVerMin, mR1.Item("Measure2"), 0, 0, mVerMax, mMeasure1, mMeasure2, mMeasure3, mMeasure4, mMeasure5, mText1, mText2, "", "", mBackColor1, mBackColor2, mBackColor3, mBackColor4, mOffSetY, pNew)
+                    Call daqPopUpSetGraphic.SetParameter(pSampleType, pReserved, pAnalysisType, pSampleTime, pSampleMemories, pMCLDuration, mAnalysisType, mStartX, mEndX, mVerMin, mR1.Item("Measure2"), 0, 0, mVerMax, mMeasure1, mMeasure2, mMeasure3, mMeasure4, mMeasure5, mText1, mText2, "", "", mBackColor1, mBackColor2, mBackColor3, mBackColor4, mTemperature, pNew)
                 Else
                     If IsDBNull(mR1.Item("Measure4")) Then
                         'grafico a 3 righe
-                        Call daqPopUpSetGraphic.SetParameter(pSampleType, pReserved, pAnalysisType, pSampleTime, pSampleMemories, pMCLDuration, mAnalysisType, mStartX, mEndX, mVerMin, mR1.Item("Measure2"), mR1.Item("Measure3"), 0, mVerMax, mMeasure1, mMeasure2, mMeasure3, mMeasure4, mMeasure5, mText1, mText2, mText3, "", mBackColor1, mBackColor2, mBackColor3, mBackColor4, mOffSetY, pNew)
+                        Call daqPopUpSetGraphic.SetParameter(pSampleType, pReserved, pAnalysisType, pSampleTime, pSampleMemories, pMCLDuration, mAnalysisType, mStartX, mEndX, mVerMin, mR1.Item("Measure2"), mR1.Item("Measure3"), 0, mVerMax, mMeasure1, mMeasure2, mMeasure3, mMeasure4, mMeasure5, mText1, mText2, mText3, "", mBackColor1, mBackColor2, mBackColor3, mBackColor4, mTemperature, pNew)
                     Else
                         'grafico a 4 righe
-                        Call daqPopUpSetGraphic.SetParameter(pSampleType, pReserved, pAnalysisType, pSampleTime, pSampleMemories, pMCLDuration, mAnalysisType, mStartX, mEndX, mVerMin, mR1.Item("Measure2"), mR1.Item("Measure3"), mR1.Item("Measure4"), mVerMax, mMeasure1, mMeasure2, mMeasure3, mMeasure4, mMeasure5, mText1, mText2, mText3, mText4, mBackColor1, mBackColor2, mBackColor3, mBackColor4, mOffSetY, pNew)
+                        Call daqPopUpSetGraphic.SetParameter(pSampleType, pReserved, pAnalysisType, pSampleTime, pSampleMemories, pMCLDuration, mAnalysisType, mStartX, mEndX, mVerMin, mR1.Item("Measure2"), mR1.Item("Measure3"), mR1.Item("Measure4"), mVerMax, mMeasure1, mMeasure2, mMeasure3, mMeasure4, mMeasure5, mText1, mText2, mText3, mText4, mBackColor1, mBackColor2, mBackColor3, mBackColor4, mTemperature, pNew)
                     End If
                 End If
             End If

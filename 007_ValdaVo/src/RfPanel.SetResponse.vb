@@ -1404,15 +1404,15 @@ Partial Public Class RfPanel
                 End If
 
 
-                Dim sampleFrzPResetic = pr_daqDevice.GetParameter("FREEZERON")
+                Dim freezerON = pr_daqDevice.GetParameter("FREEZERON")
                 ' With the freezer on, both cooler icons are hidden. A missing COOLERON counts as
                 ' off.
-                If sampleFrzPResetic Is Nothing OrElse Not sampleFrzPResetic Then
-                    Dim insampleFrzPResetc = pr_daqDevice.GetParameter("COOLERON")
-                    If insampleFrzPResetc Is Nothing Then
+                If freezerON Is Nothing OrElse Not freezerON Then
+                    Dim coolerON = pr_daqDevice.GetParameter("COOLERON")
+                    If coolerON Is Nothing Then
                         pbCoolerOn.Visible = False
                         pbCoolerOff.Visible = True
-                    ElseIf insampleFrzPResetc Then
+                    ElseIf coolerON Then
                         pbCoolerOff.Visible = False
                         pbCoolerOn.Visible = True
                     Else
@@ -1424,11 +1424,11 @@ Partial Public Class RfPanel
                     pbCoolerOff.Visible = False
                 End If
 
-                Dim insampleHtr = pr_daqDevice.GetParameter("HEATERON")
-                If insampleHtr Is Nothing Then
+                Dim heaterON = pr_daqDevice.GetParameter("HEATERON")
+                If heaterON Is Nothing Then
                     pbHeaterOn.Visible = False
                     pbHeaterOff.Visible = True
-                ElseIf insampleHtr Then
+                ElseIf heaterON Then
                     pbHeaterOff.Visible = False
                     pbHeaterOn.Visible = True
                 Else
@@ -1586,7 +1586,7 @@ Partial Public Class RfPanel
                     ' is enabled. No header is ever written.
                     If pr_daqDevice.GetParameter("CSVENABLED") Then
                         Dim iss As Boolean = RabInfo.IsModuleEnabled("iss")
-                        Dim amvar7 As Decimal = pr_daqDevice.GetParameter("AREADIF")
+                        Dim dblAreaDif As Decimal = pr_daqDevice.GetParameter("AREADIF")
                         ' Quotes in the description are doubled, so He said "ok" is written as "He
                         ' said ""ok""".
                         Dim acVal As String = pr_daqDevice.GetParameter("ANALYSISID") & ",""" & Replace(pr_daqDevice.GetParameter("ANALYSISDESCRIPTION"), """", """""") & """,""" & pr_daqDevice.GetParameter("ANALYSISTYPE") & ""","
@@ -1608,8 +1608,8 @@ Partial Public Class RfPanel
                                 If iss Then
                                     acVal = acVal & ","
 
-                                    If amvar7 > 0 AndAlso amvar7 <> 88888 Then
-                                        acVal = acVal & Trim(Replace(Format(amvar7, "#####0.00"), ",", "."))
+                                    If dblAreaDif > 0 AndAlso dblAreaDif <> 88888 Then
+                                        acVal = acVal & Trim(Replace(Format(dblAreaDif, "#####0.00"), ",", "."))
                                     End If
                                 End If
                             ' DIT and MCL fields: an empty saturation-temperature field, then

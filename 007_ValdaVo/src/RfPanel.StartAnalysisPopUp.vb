@@ -16,23 +16,23 @@ Partial Public Class RfPanel
     ''' </summary>
     Private Sub prs_editSampleType(pAnalysisType As String, Optional pNew As Boolean = False)
 
-        Dim numScampioneIPT As String
-        Dim numCells As String
+        Dim mOSampleTime As String
+        Dim mOSampleMemories As String
 
         If pr_editMCO Then
             If (pr_editMCOSampleTime <> "" AndAlso IsNumeric(pr_editMCOSampleTime) AndAlso (CInt(pr_editMCOSampleTime) >= 1) AndAlso (CInt(pr_editMCOSampleTime) <= 99)) Then
-                numScampioneIPT = pr_editMCOSampleTime
+                mOSampleTime = pr_editMCOSampleTime
             Else
-                numScampioneIPT = pr_daqDevice.GetParameter("MCOSAMPLETIME", False)
+                mOSampleTime = pr_daqDevice.GetParameter("MCOSAMPLETIME", False)
             End If
             If (pr_editMCOSampleMemories <> "" AndAlso IsNumeric(pr_editMCOSampleMemories) AndAlso (CInt(pr_editMCOSampleMemories) >= 1) AndAlso (CInt(pr_editMCOSampleMemories) <= 240)) Then
-                numCells = pr_editMCOSampleMemories
+                mOSampleMemories = pr_editMCOSampleMemories
             Else
-                numCells = pr_daqDevice.GetParameter("MCOMEMORIES", False)
+                mOSampleMemories = pr_daqDevice.GetParameter("MCOMEMORIES", False)
             End If
             ' The start dialog comes back only when saving fails and the dialog was hidden by the
             ' sample-type flow.
-            If (Not prf_editSampleType(pr_editSampleType, pAnalysisType, numScampioneIPT, numCells, "", pNew)) Then
+            If (Not prf_editSampleType(pr_editSampleType, pAnalysisType, mOSampleTime, mOSampleMemories, "", pNew)) Then
                 If (pr_startVisible) Then
                     daqPopUpStartAnalysis.Visible = True
                 End If
@@ -252,8 +252,8 @@ Partial Public Class RfPanel
 
     Private Sub daqPopUpStartAnalysis_OnStart(pAnalysisType As String, pProjectCode As String, pSubProject As String, pSampleType As String, pSample As String, pIPT As String, pMCOSampleTime As String, pMCOSampleMemories As String, pMCLDuration As String, pNewSampleType As Boolean, pMCCTemperature As Decimal) Handles daqPopUpStartAnalysis.OnStart
 
-        Dim numScampioneIPT As String
-        Dim numCells As String
+        Dim mOSampleTime As String
+        Dim mOSampleMemories As String
         Dim durataMCL As String
         Dim eventType As String
         Dim pathDB As String = GetDBPath()
@@ -323,15 +323,15 @@ Partial Public Class RfPanel
         If (pNewSampleType) Then
 
             If (pMCOSampleTime <> "") AndAlso IsNumeric(pMCOSampleTime) AndAlso (CInt(pMCOSampleTime) >= 1) AndAlso (CInt(pMCOSampleTime) <= 99) Then
-                numScampioneIPT = pMCOSampleTime
+                mOSampleTime = pMCOSampleTime
             Else
-                numScampioneIPT = pr_daqDevice.GetParameter("MCOSAMPLETIME", False)
+                mOSampleTime = pr_daqDevice.GetParameter("MCOSAMPLETIME", False)
             End If
 
             If (pMCOSampleMemories <> "") AndAlso IsNumeric(pMCOSampleMemories) AndAlso (CInt(pMCOSampleMemories) >= 1) AndAlso (CInt(pMCOSampleMemories) <= 240) Then
-                numCells = pMCOSampleMemories
+                mOSampleMemories = pMCOSampleMemories
             Else
-                numCells = pr_daqDevice.GetParameter("MCOMEMORIES", False)
+                mOSampleMemories = pr_daqDevice.GetParameter("MCOMEMORIES", False)
             End If
 
             If (pMCLDuration <> "") AndAlso IsNumeric(pMCLDuration) AndAlso (CInt(pMCLDuration) >= 60) AndAlso (CInt(pMCLDuration) <= 14400) Then
@@ -342,7 +342,7 @@ Partial Public Class RfPanel
 
             ' When the new sample type is saved, the start is put off: the checked values are kept
             ' in pr_wait* and no device command is sent here.
-            If prf_editSampleType(pSampleType, pAnalysisType, numScampioneIPT, numCells, durataMCL, True) Then
+            If prf_editSampleType(pSampleType, pAnalysisType, mOSampleTime, mOSampleMemories, durataMCL, True) Then
                 pr_waitStart = True
                 pr_waitAnalysisType = pAnalysisType
                 pr_waitProjectCode = pProjectCode
@@ -350,8 +350,8 @@ Partial Public Class RfPanel
                 pr_waitSampleType = pSampleType
                 pr_waitSample = pSample
                 pr_waitIPT = pIPT
-                pr_waitMCOSampleTime = numScampioneIPT
-                pr_waitMCOSampleMemories = numCells
+                pr_waitMCOSampleTime = mOSampleTime
+                pr_waitMCOSampleMemories = mOSampleMemories
                 pr_waitMCLDuration = durataMCL
                 Return
             End If

@@ -99,7 +99,7 @@ Partial Public Class RfPanel2
         Dim deviceStatus As String
         Dim deviceCmds As Integer()
         Dim dataResult As Object
-        Dim dataInit As Decimal
+        Dim sampleTemp As Decimal
         Dim dataTmp As String
         Dim dataVersion As Short
         Dim dataRevision As Short
@@ -127,12 +127,12 @@ Partial Public Class RfPanel2
                 Me.ClosePanel()
             Case "NODISPENSER"
                 Me.prs_hideDialog(daqAlertMessage)
-                dataInit = pr_daqDevice.GetParameter("SAMPLETEMPERATURE")
+                sampleTemp = pr_daqDevice.GetParameter("SAMPLETEMPERATURE")
                 ' This starts a chain of questions. A sample temperature above 10 with a working
                 ' temperature below 1 offers FCO first. Otherwise the operator is asked directly
                 ' to start an analysis. Neither question is asked while probe calibration is
                 ' locked.
-                If dataInit > 10 AndAlso pr_daqDevice.GetParameter("WORKINGTEMPERATURE") < 1 AndAlso pr_startFCOChecked = False AndAlso pr_lockProbeCalibration = False Then
+                If sampleTemp > 10 AndAlso pr_daqDevice.GetParameter("WORKINGTEMPERATURE") < 1 AndAlso pr_startFCOChecked = False AndAlso pr_lockProbeCalibration = False Then
                     daqAlertMessage.AlertEnabled = False
                     daqAlertMessage.YesNo = True
                     daqAlertMessage.OnlyWait = False

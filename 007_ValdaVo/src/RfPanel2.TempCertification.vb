@@ -130,8 +130,8 @@ Partial Public Class RfPanel2
                 pr_primaryMeasureJoinPointCounter = -1
                 pr_primaryCertificationToSet = False
                 pr_primaryMeasureJoinPointSet = False
-                Dim pSelectedSerial As String = CStr(pr_daqDevice.GetParameter("DEVICEMODEL", False))
-                daqPopUpTemperatureCalibration.DeviceName = pSelectedSerial
+                Dim lDeviceModel As String = CStr(pr_daqDevice.GetParameter("DEVICEMODEL", False))
+                daqPopUpTemperatureCalibration.DeviceName = lDeviceModel
                 daqPopUpTemperatureCalibration.AutomaticCalibration = pLicOk
                 daqPopUpTemperatureCalibration.SharedCalibration = pManualSharedLicense
 
@@ -181,7 +181,7 @@ Partial Public Class RfPanel2
                 pr_daqDevice.Write("SET&TMP")
                 daqPopUpTemperatureCalibration.Reset()
                 daqPopUpTemperatureCalibration.StartCalibration()
-                SetTempCalibrationWindow(pSelectedSerial)
+                SetTempCalibrationWindow(lDeviceModel)
 
                 If daqPopUpTemperatureCalibration.AutomaticCalibration = True Then
                     ' This needs pr_adminUser to be set. prs_disableParameters clears it to
@@ -272,11 +272,11 @@ Partial Public Class RfPanel2
         If VerifyPassword(True, True) = False Then Exit Sub
         If pr_daqDevice.IsOpened() = True Then
             pr_daqDevice.SetParameter("ISTCUPENABLED", rcbISTCDissolution.IsChecked, False)
-            Dim pSelectedSerial As String = CStr(pr_daqDevice.GetParameter("DEVICEMODEL", False))
+            Dim lDeviceModel As String = CStr(pr_daqDevice.GetParameter("DEVICEMODEL", False))
             ' PAIST1 is sent only when ISERIESVER compares greater than "1.8.1". The parameter
             ' itself is stored on every toggle while the device is open.
             If pr_daqDevice.GetParameter("ISERIESVER", False) > "1.8.1" Then
-                prs_sendControlCommand(pSelectedSerial, "PAIST1", 0, 0)
+                prs_sendControlCommand(lDeviceModel, "PAIST1", 0, 0)
             End If
         End If
     End Sub

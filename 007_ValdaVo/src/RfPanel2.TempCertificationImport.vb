@@ -162,9 +162,9 @@ Partial Public Class RfPanel2
         Dim vDeviceFolder As String
         Dim vfun As New TeltaVan.Utilities.daFunctions
         Dim vData() As String = Nothing
-        Dim vPointCount As Integer
-        Dim vLogPoint As Integer
-        Dim vLogPointCount As Integer
+        Dim vPointField As Integer
+        Dim vStatusId As Integer
+        Dim vFirstPointField As Integer
         Dim amatbP As Boolean
 
 
@@ -215,13 +215,13 @@ Partial Public Class RfPanel2
                 If pr_daqDevice.IsParameter("HOST") AndAlso pr_daqDevice.GetParameter("HOST", False) > "" Then
                     ' The value returned here links the calibration record below to this saved
                     ' configuration.
-                    vLogPoint = pr_dbFunc.SaveConfiguration(pr_daqDevice, pr_daqDevice.GetParameter("DEVICETYPE", False),
+                    vStatusId = pr_dbFunc.SaveConfiguration(pr_daqDevice, pr_daqDevice.GetParameter("DEVICETYPE", False),
                                                             pr_daqDevice.GetParameter("DEVICECONNECTION", False),
                                                             pr_daqDevice.GetParameter("HOST", False),
                                                             pr_daqDevice.GetParameter("PORT", False),
                                                             pr_daqDevice.GetParameter("MAC", False))
                 Else
-                    vLogPoint = pr_dbFunc.SaveConfiguration(pr_daqDevice, pr_daqDevice.GetParameter("DEVICETYPE", False),
+                    vStatusId = pr_dbFunc.SaveConfiguration(pr_daqDevice, pr_daqDevice.GetParameter("DEVICETYPE", False),
                                                             pr_daqDevice.GetParameter("DEVICECONNECTION", False),
                                                             "",
                                                             pr_daqDevice.GetParameter("PORT", False),
@@ -230,14 +230,14 @@ Partial Public Class RfPanel2
 
                 pr_dbFunc.SaveTemperatureCalibration(vData(0), vData(1).Replace("^", vbCrLf), vData(2), vData(3), vData(4), vfun.GetCDec(vData(5)), vData(6),
                                                      vfun.GetCDec(vData(7)), vfun.GetCDec(vData(8)), vfun.GetCDec(vData(9)), prf_getTime(vData(10)),
-                                                     vfun.GetCDec(vData(11)), vfun.GetCDec(vData(12)), vfun.GetCDec(vData(13)), prf_getTime(vData(14)), vLogPoint,
+                                                     vfun.GetCDec(vData(11)), vfun.GetCDec(vData(12)), vfun.GetCDec(vData(13)), prf_getTime(vData(14)), vStatusId,
                                                      vData(15).Replace("^", vbCrLf))
 
-                vLogPointCount = 16
-                For vPointCount = vLogPointCount To vData.Length - 3 Step 11
-                    pr_dbFunc.SaveTemperatureCertifiedPoint(vData(0), prf_getTime(vData(vPointCount)), vfun.GetCDec(vData(vPointCount + 1)), vfun.GetCDec(vData(vPointCount + 2)),
-                                                             vfun.GetCDec(vData(vPointCount + 3)), vfun.GetCDec(vData(vPointCount + 4)), vfun.GetCDec(vData(vPointCount + 5)),
-                                                             vfun.GetCDec(vData(vPointCount + 6)), vfun.GetCDec(vData(vPointCount + 7)), 0, 0, True)
+                vFirstPointField = 16
+                For vPointField = vFirstPointField To vData.Length - 3 Step 11
+                    pr_dbFunc.SaveTemperatureCertifiedPoint(vData(0), prf_getTime(vData(vPointField)), vfun.GetCDec(vData(vPointField + 1)), vfun.GetCDec(vData(vPointField + 2)),
+                                                             vfun.GetCDec(vData(vPointField + 3)), vfun.GetCDec(vData(vPointField + 4)), vfun.GetCDec(vData(vPointField + 5)),
+                                                             vfun.GetCDec(vData(vPointField + 6)), vfun.GetCDec(vData(vPointField + 7)), 0, 0, True)
 
                 Next
 
