@@ -21,7 +21,7 @@ Partial Public Class rfProjects
         Dim a, r, g, b, mask As Integer
         Dim c1, c2, c3, c4 As Color
         Dim t As String
-        Dim x1, x2, Title As Decimal
+        Dim x1, x2, temperature As Decimal
         Dim args(2), args1(0) As Object
         Dim dr As DataRow
         Dim drG, drR As DataRow
@@ -108,7 +108,7 @@ Partial Public Class rfProjects
         End Select
 
         ' The same title value of -20 is passed to the popup in every branch.
-        Title = -20
+        temperature = -20
 
         ' No popup opens if the parameter row is missing, or if the display code is not one of the
         ' cases below.
@@ -124,7 +124,7 @@ Partial Public Class rfProjects
                         idle_Temperature = 0
                         idle_axFour = 0
                     End If
-                    daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, 0, 0, 0, x1, idle_Temperature, 0, 0, 0, idle_axFour, "", "", "", "", System.Drawing.Color.White, System.Drawing.Color.White, System.Drawing.Color.White, System.Drawing.Color.White, Title, False)
+                    daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, 0, 0, 0, x1, idle_Temperature, 0, 0, 0, idle_axFour, "", "", "", "", System.Drawing.Color.White, System.Drawing.Color.White, System.Drawing.Color.White, System.Drawing.Color.White, temperature, False)
                     prs_showDialog(daqPopUpSetGraphic)
                 Case "REL", "REP"
                     x2 = drR("Measure1")
@@ -225,13 +225,13 @@ Partial Public Class rfProjects
                     ' column in the absolute row. Later thresholds go as 0 and later labels as "".
                     ' All four colours are passed in every case.
                     If IsDBNull(drR("Measure2")) Then
-                        daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, 0, 0, 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, "", "", "", c1, c2, c3, c4, Title, False)
+                        daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, 0, 0, 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, "", "", "", c1, c2, c3, c4, temperature, False)
                     ElseIf IsDBNull(drR("Measure3")) Then
-                        daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, drR("Measure2"), 0, 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, ClasterText2, "", "", c1, c2, c3, c4, Title, False)
+                        daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, drR("Measure2"), 0, 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, ClasterText2, "", "", c1, c2, c3, c4, temperature, False)
                     ElseIf IsDBNull(drR("Measure4")) Then
-                        daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, drR("Measure2"), drR("Measure3"), 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, ClasterText2, ClasterText3, "", c1, c2, c3, c4, Title, False)
+                        daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, drR("Measure2"), drR("Measure3"), 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, ClasterText2, ClasterText3, "", c1, c2, c3, c4, temperature, False)
                     Else
-                        daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, drR("Measure2"), drR("Measure3"), drR("Measure4"), x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, ClasterText2, ClasterText3, ClasterText4, c1, c2, c3, c4, Title, False)
+                        daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", t, drR("StartX"), drR("EndX"), x2, drR("Measure2"), drR("Measure3"), drR("Measure4"), x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, ClasterText2, ClasterText3, ClasterText4, c1, c2, c3, c4, temperature, False)
                     End If
                     prs_showDialog(daqPopUpSetGraphic)
                 ' The percentage values stay at the zeros set at the start, and the bands are
@@ -239,7 +239,7 @@ Partial Public Class rfProjects
                 Case "SAT"
                     x2 = drR("Measure1")
                     x1 = drR("Measure5")
-                    daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", "SAT", drR("StartX"), drR("EndX"), x2, 0, 0, 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, "", "", "", "", System.Drawing.Color.White, System.Drawing.Color.White, System.Drawing.Color.White, System.Drawing.Color.White, Title, False)
+                    daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", "SAT", drR("StartX"), drR("EndX"), x2, 0, 0, 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, "", "", "", "", System.Drawing.Color.White, System.Drawing.Color.White, System.Drawing.Color.White, System.Drawing.Color.White, temperature, False)
                     prs_showDialog(daqPopUpSetGraphic)
                 ' DIF uses only two bands. The third and fourth colours are white.
                 Case "DIF"
@@ -271,7 +271,7 @@ Partial Public Class rfProjects
                     End If
                     c2 = System.Drawing.Color.FromArgb(a, r, g, b)
 
-                    daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", "DIF", drR("StartX"), drR("EndX"), x2, drR("Measure2"), 0, 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, ClasterText2, "", "", c1, c2, System.Drawing.Color.White, System.Drawing.Color.White, Title, False)
+                    daqPopUpSetGraphic.SetParameter(analysisText, analysisClasterize, "", "", "", "", "DIF", drR("StartX"), drR("EndX"), x2, drR("Measure2"), 0, 0, x1, idle_Temperature, idle_axOne, idle_axTwo, idle_axThree, idle_axFour, ClasterText1, ClasterText2, "", "", c1, c2, System.Drawing.Color.White, System.Drawing.Color.White, temperature, False)
                     prs_showDialog(daqPopUpSetGraphic)
             End Select
         End If

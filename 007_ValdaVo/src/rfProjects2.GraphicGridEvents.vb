@@ -118,10 +118,10 @@ Partial Public Class rfProjects2
                 pGraphicRow2 = Nothing
         End Select
 
-        Dim pLiquido As Decimal
+        Dim pTemperature As Decimal
         Dim pBag As Decimal
         ' Every dialog call below receives this same fixed value.
-        pLiquido = -20.0
+        pTemperature = -20.0
 
         ' If no parameter row matches, the click shows no dialog at all. The same happens for a
         ' mode that none of the cases below handles.
@@ -144,7 +144,7 @@ Partial Public Class rfProjects2
 
                     daqPopUpSetGraphic.SetParameter(pSampleTypeName, pFlagSimplified, "", "", "", "", pDisplayMode, _
                                                     pGraphicRow.Item("StartX"), pGraphicRow.Item("EndX"), pBag, 0, 0, 0, pMeasure5C, _
-                                                    pMeasure1L, 0, 0, 0, pMeasure5L, "", "", "", "", Drawing.Color.White, Drawing.Color.White, Drawing.Color.White, Drawing.Color.White, pLiquido, False)
+                                                    pMeasure1L, 0, 0, 0, pMeasure5L, "", "", "", "", Drawing.Color.White, Drawing.Color.White, Drawing.Color.White, Drawing.Color.White, pTemperature, False)
                     prs_showDialog(daqPopUpSetGraphic)
 
                 Case "REL", "REP"
@@ -257,28 +257,28 @@ Partial Public Class rfProjects2
                                                         0, 0, 0, pMeasure5C, _
                                                         pMeasure1L, pMeasure2L, pMeasure3L, pMeasure4L, pMeasure5L, _
                                                         pLeText1, "", "", "", pColor1, _
-                                                        pColor2, pColor3, pColor4, pLiquido, False)
+                                                        pColor2, pColor3, pColor4, pTemperature, False)
                     ElseIf IsDBNull(pGraphicRow.Item("Measure3")) Then
                         daqPopUpSetGraphic.SetParameter(pSampleTypeName, pFlagSimplified, "", "", "", "", pDisplayMode, _
                                                         pGraphicRow.Item("StartX"), pGraphicRow.Item("EndX"), pBag, _
                                                         pGraphicRow.Item("Measure2") / 1.92, 0, 0, pMeasure5C, _
                                                         pMeasure1L, pMeasure2L, pMeasure3L, pMeasure4L, pMeasure5L, _
                                                         pLeText1, pLeText2, "", "", pColor1, _
-                                                        pColor2, pColor3, pColor4, pLiquido, False)
+                                                        pColor2, pColor3, pColor4, pTemperature, False)
                     ElseIf IsDBNull(pGraphicRow.Item("Measure4")) Then
                         daqPopUpSetGraphic.SetParameter(pSampleTypeName, pFlagSimplified, "", "", "", "", pDisplayMode, _
                                                         pGraphicRow.Item("StartX"), pGraphicRow.Item("EndX"), pBag, _
                                                         pGraphicRow.Item("Measure2") / 1.92, pGraphicRow.Item("Measure3") / 1.92, 0, pMeasure5C, _
                                                         pMeasure1L, pMeasure2L, pMeasure3L, pMeasure4L, pMeasure5L, _
                                                         pLeText1, pLeText2, pLeText3, "", pColor1, _
-                                                        pColor2, pColor3, pColor4, pLiquido, False)
+                                                        pColor2, pColor3, pColor4, pTemperature, False)
                     Else
                         daqPopUpSetGraphic.SetParameter(pSampleTypeName, pFlagSimplified, "", "", "", "", pDisplayMode, _
                                                         pGraphicRow.Item("StartX"), pGraphicRow.Item("EndX"), pBag, _
                                                         pGraphicRow.Item("Measure2") / 1.92, pGraphicRow.Item("Measure3") / 1.92, pGraphicRow.Item("Measure4") / 1.92, pMeasure5C, _
                                                         pMeasure1L, pMeasure2L, pMeasure3L, pMeasure4L, pMeasure5L, _
                                                         pLeText1, pLeText2, pLeText3, pLeText4, pColor1, _
-                                                        pColor2, pColor3, pColor4, pLiquido, False)
+                                                        pColor2, pColor3, pColor4, pTemperature, False)
                     End If
                     prs_showDialog(daqPopUpSetGraphic)
 
@@ -290,7 +290,7 @@ Partial Public Class rfProjects2
 
                     daqPopUpSetGraphic.SetParameter(pSampleTypeName, pFlagSimplified, "", "", "", "", "SAT", _
                                                     pGraphicRow.Item("StartX"), pGraphicRow.Item("EndX"), pBag, 0, 0, 0, pMeasure5C, _
-                                                    pMeasure1L, pMeasure2L, pMeasure3L, pMeasure4L, pMeasure5L, "", "", "", "", Drawing.Color.White, Drawing.Color.White, Drawing.Color.White, Drawing.Color.White, pLiquido, False)
+                                                    pMeasure1L, pMeasure2L, pMeasure3L, pMeasure4L, pMeasure5L, "", "", "", "", Drawing.Color.White, Drawing.Color.White, Drawing.Color.White, Drawing.Color.White, pTemperature, False)
                     prs_showDialog(daqPopUpSetGraphic)
 
                 ' DIF uses two bands, with Measure2 unscaled, and only colour1 and colour2 are
@@ -331,7 +331,7 @@ Partial Public Class rfProjects2
 
                     daqPopUpSetGraphic.SetParameter(pSampleTypeName, pFlagSimplified, "", "", "", "", "DIF", _
                                                     pGraphicRow.Item("StartX"), pGraphicRow.Item("EndX"), pBag, pGraphicRow.Item("Measure2"), 0, 0, pMeasure5C, _
-                                                    pMeasure1L, pMeasure2L, pMeasure3L, pMeasure4L, pMeasure5L, pLeText1, pLeText2, "", "", pColor1, pColor2, Drawing.Color.White, Drawing.Color.White, pLiquido, False)
+                                                    pMeasure1L, pMeasure2L, pMeasure3L, pMeasure4L, pMeasure5L, pLeText1, pLeText2, "", "", pColor1, pColor2, Drawing.Color.White, Drawing.Color.White, pTemperature, False)
                     prs_showDialog(daqPopUpSetGraphic)
 
             End Select
