@@ -11,9 +11,9 @@ Partial Public Class daDAQDBSFunctions
         Dim mSQL, mStrValue, mStrProject As String
         Dim mAnalysisId, i, mProjectId, mTipID As Integer
         Dim mRS As IDataReader = Nothing
-        Dim mSTD As Short
+        Dim mSampleTime As Short
         Dim mMemories As Short
-        Dim mMaxDifferential As Integer
+        Dim mMclDuration As Integer
         Dim mTime As Integer = 0
         Dim mAreaDif As Decimal = 0
         Dim mTipFisso As Boolean = False
@@ -60,9 +60,9 @@ Partial Public Class daDAQDBSFunctions
         '
         ' Parametri digeri tipologia
         '
-        mSTD = pData.GetParameter("MCOSAMPLETIME", False)
+        mSampleTime = pData.GetParameter("MCOSAMPLETIME", False)
         mMemories = pData.GetParameter("MCOMEMORIES", False)
-        mMaxDifferential = pData.GetParameter("MCLDURATION", False)
+        mMclDuration = pData.GetParameter("MCLDURATION", False)
 
         '
         ' Cerca se il campione esiste già nella tabella
@@ -116,7 +116,7 @@ Partial Public Class daDAQDBSFunctions
                 ' This first attempt relies on the database generating tip_id. If it fails, the
                 ' fallback inserts an explicit id of max(tip_id) + 1, for example 42 when the
                 ' highest is 41. An empty table leaves mTipID at 0, which gives id 1.
-                pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaCampione (tip_descrizione,tip_codice,tip_tempoInserimento,tip_sampletime,tip_samplememories,tip_samplemaxmcl) VALUES(" & pr_dbDriver.SQLTextFormat(mStrValue) & "," & pr_dbDriver.SQLTextFormat(mStrValue) & "," & pr_dbDriver.GetFunction("NOW") & "," & mSTD & "," & mMemories & "," & mMaxDifferential & ")", mTran)
+                pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaCampione (tip_descrizione,tip_codice,tip_tempoInserimento,tip_sampletime,tip_samplememories,tip_samplemaxmcl) VALUES(" & pr_dbDriver.SQLTextFormat(mStrValue) & "," & pr_dbDriver.SQLTextFormat(mStrValue) & "," & pr_dbDriver.GetFunction("NOW") & "," & mSampleTime & "," & mMemories & "," & mMclDuration & ")", mTran)
             Catch e As Exception
                 Try
                     ' Per Access senza GUID
@@ -125,7 +125,7 @@ Partial Public Class daDAQDBSFunctions
                         mTipID = mRS.GetInt32(0)
                     End If
                     mRS.Close()
-                    pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaCampione (tip_id,tip_descrizione,tip_codice,tip_tempoInserimento,tip_sampletime,tip_samplememories,tip_samplemaxmcl) VALUES(" & mTipID + 1 & "," & pr_dbDriver.SQLTextFormat(mStrValue) & "," & pr_dbDriver.SQLTextFormat(mStrValue) & "," & pr_dbDriver.GetFunction("NOW") & "," & mSTD & "," & mMemories & "," & mMaxDifferential & ")", mTran)
+                    pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaCampione (tip_id,tip_descrizione,tip_codice,tip_tempoInserimento,tip_sampletime,tip_samplememories,tip_samplemaxmcl) VALUES(" & mTipID + 1 & "," & pr_dbDriver.SQLTextFormat(mStrValue) & "," & pr_dbDriver.SQLTextFormat(mStrValue) & "," & pr_dbDriver.GetFunction("NOW") & "," & mSampleTime & "," & mMemories & "," & mMclDuration & ")", mTran)
                 Catch ex As Exception
                     ' The message logged here comes from the first failed insert, not from the
                     ' fallback.
@@ -189,7 +189,7 @@ Partial Public Class daDAQDBSFunctions
                 pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaAnalisiParametri (tip_id,tip_visualizzazione,ana_tipo,tip_coloreBanda1,tip_coloreBanda2,tip_coloreBanda3,tip_coloreBanda4,tip_YRif1,tip_YRif2,tip_YRif3,tip_YRif4,tip_YRif5,tip_testoBanda1,tip_testoBanda2,tip_testoBanda3,tip_testoBanda4,tip_minX,tip_maxX,tip_sampletime,tip_samplememories) SELECT " & mTipID & ",tip_visualizzazione,ana_tipo,tip_coloreBanda1,tip_coloreBanda2,tip_coloreBanda3,tip_coloreBanda4,tip_YRif1,tip_YRif2,tip_YRif3,tip_YRif4,tip_YRif5,tip_testoBanda1,tip_testoBanda2,tip_testoBanda3,tip_testoBanda4,tip_minX,tip_maxX,tip_sampletime,tip_samplememories FROM tipologiaAnalisiParametri WHERE tip_id = 1", mTran)
                 ' Only the row for the current analysis type gets this run's sample time and
                 ' memory count. The other copied rows keep the values from tip_id 1.
-                pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaAnalisiParametri SET tip_sampletime = " & mSTD & ", tip_samplememories = " & mMemories & " WHERE tip_id = " & mTipID & " and ana_tipo = " & pr_dbDriver.SQLTextFormat(CStr(mAnalysisType)), Nothing)
+                pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaAnalisiParametri SET tip_sampletime = " & mSampleTime & ", tip_samplememories = " & mMemories & " WHERE tip_id = " & mTipID & " and ana_tipo = " & pr_dbDriver.SQLTextFormat(CStr(mAnalysisType)), Nothing)
             Catch e As Exception
                 WriteLog("EXCEPTION", "SaveAnalysis q10", e.Message)
                 Try
@@ -217,7 +217,7 @@ Partial Public Class daDAQDBSFunctions
                 ' Aggiorna i parametri std sul tm se richiesto
                 '
                 Try
-                    pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaAnalisiParametri SET tip_sampletime = " & mSTD & ", tip_samplememories = " & mMemories & " WHERE tip_id = " & mTipID & " and ana_tipo = " & pr_dbDriver.SQLTextFormat(CStr(mAnalysisType)), Nothing)
+                    pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaAnalisiParametri SET tip_sampletime = " & mSampleTime & ", tip_samplememories = " & mMemories & " WHERE tip_id = " & mTipID & " and ana_tipo = " & pr_dbDriver.SQLTextFormat(CStr(mAnalysisType)), Nothing)
                 Catch e As Exception
                     WriteLog("EXCEPTION", "SaveAnalysis q12", e.Message)
                     Return -1
@@ -228,7 +228,7 @@ Partial Public Class daDAQDBSFunctions
                 '
                 If mAnalysisType = "MCL" OrElse mAnalysisType = "DIT" Then
                     Try
-                        pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaCampione SET tip_samplemaxmcl = " & mMaxDifferential & " WHERE tip_riservato = 0 and tip_id = " & mTipID, Nothing)
+                        pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaCampione SET tip_samplemaxmcl = " & mMclDuration & " WHERE tip_riservato = 0 and tip_id = " & mTipID, Nothing)
                     Catch e As Exception
                         WriteLog("EXCEPTION", "SaveAnalysis q13", e.Message)
                         Return -1

@@ -20,10 +20,10 @@ Partial Public Class daDAQDBSFunctions
                                       ByVal pMove As Boolean, _
                                       ByRef pExist As Boolean) As Boolean
         Dim mType() As String
-        ' mFock receives the analysis's ist_id, and mCampioneId receives its snapshot's
+        ' mIstId receives the analysis's ist_id, and mCampioneId receives its snapshot's
         ' son_matricola. Both keep 0 or empty when the source value is null or missing, which
         ' skips the dependent steps.
-        Dim mFock As Integer
+        Dim mIstId As Integer
         Dim mSql As String
         Dim i As Integer
         Dim mReader As IDataReader
@@ -37,7 +37,7 @@ Partial Public Class daDAQDBSFunctions
         Dim mTrans As Object
         Dim mFromTrans As Object
 
-        mFock = 0
+        mIstId = 0
         mSprId = 0
         mReader = Nothing
         ' WHERE 1=2 returns no rows, so this query fails only when the column does not exist, and
@@ -234,8 +234,8 @@ Partial Public Class daDAQDBSFunctions
                                     mTipId = mReader.GetInt32(i)
                                     mSql &= mTipId & ","
                                 ElseIf i = 19 Then
-                                    mFock = mReader.GetInt32(i)
-                                    mSql &= mFock & ","
+                                    mIstId = mReader.GetInt32(i)
+                                    mSql &= mIstId & ","
                                 ElseIf i = 27 Then
                                     mSprId = mReader.GetInt32(i)
                                     mSql &= mSprId & ","
@@ -635,14 +635,14 @@ Partial Public Class daDAQDBSFunctions
                     ' The source snapshot row also supplies the device serial and the probe serial
                     ' used by the two steps after it. If the source has no such row, both serials
                     ' stay empty and those steps are skipped.
-                    If mFock > 0 Then
+                    If mIstId > 0 Then
                         Dim lDate As Date
                         Dim mDescription As String = ""
 
                         ' lDate keeps Now only when the source has no row for this ist_id.
                         lDate = Now
                         'prendo i dati dalla sorgente
-                        mSql = "SELECT ist_tempoInserimento, dev_matricola, son_matricola FROM istantanea WHERE ist_id = " & mFock
+                        mSql = "SELECT ist_tempoInserimento, dev_matricola, son_matricola FROM istantanea WHERE ist_id = " & mIstId
                         pFromDriver.SelectSql(pFromConn, mSql, Nothing, mReader)
                         If mReader.Read Then
                             lDate = mReader.GetDateTime(0)
@@ -656,17 +656,17 @@ Partial Public Class daDAQDBSFunctions
                             If lDate <> mReader.GetDateTime(0) And mDevice <> mReader.GetString(1) And mCampioneId <> mReader.GetString(2) Then
                                 mReader.Close()
                                 pToDriver.RollbackTransaction(mTrans)
-                                WriteLog("EXCEPTION", "prf_copyAnalysis", "Timed data with id " & mFock & " for analysis with id " & pAnaId & " already exist in the destination db with a different datas")
+                                WriteLog("EXCEPTION", "prf_copyAnalysis", "Timed data with id " & mIstId & " for analysis with id " & pAnaId & " already exist in the destination db with a different datas")
                                 Return False
                             Else
                                 ' A snapshot that already exists in the destination is not
                                 ' inserted again. mDevice and mCampioneId keep the serials read
                                 ' from the source, so the device and probe steps still run.
-                                mFock = 0
+                                mIstId = 0
                             End If
                         End If
                         mReader.Close()
-                        If mFock > 0 Then
+                        If mIstId > 0 Then
 
                             'ist_id@1,ist_tempoInserimento@2,
                             'dev_matricola@3,dev_meseCostruzione@4,dev_annoCostruzione@5,dev_firmware@6,dev_porta@7,dev_ip@8,dev_tipo@9,
@@ -768,7 +768,7 @@ Partial Public Class daDAQDBSFunctions
                                                     "istantanea.ist_istcuptemp, " & _
                                                     "istantanea.ist_istcdowntemp" & _
                                                 " FROM istantanea" & _
-                                               " WHERE ist_id = " & mFock
+                                               " WHERE ist_id = " & mIstId
 
                             'inserisco l'istantanea
                             pFromDriver.SelectSql(pFromConn, mSql, Nothing, mReader)
@@ -950,7 +950,7 @@ Partial Public Class daDAQDBSFunctions
 
 
                                 'aggiunger l'ist_id
-                                mSql &= mFock & ","
+                                mSql &= mIstId & ","
                                 For i = 1 To mReader.FieldCount - 1
                                     If mReader.IsDBNull(i) Then
                                         mSql &= "null,"

@@ -20,7 +20,7 @@ Partial Public Class daDAQDBSFunctions
             Dim samplePointer As Integer
             Dim dsize As Integer
             Dim fil As DataRow
-            Dim biom As ReportAnalysisSample
+            Dim aSample As ReportAnalysisSample
             Dim numberOfSamples As Integer
             Dim totalSamples As Integer
 
@@ -42,21 +42,21 @@ Partial Public Class daDAQDBSFunctions
                 ' non permetto codice uscita utilizzando anche flag totalRecord < RecordCount
                 If (samplePointer > lastPointer) OrElse (totalSamples >= pSamplesDT.Rows.Count) Then
                     lastPointer = samplePointer
-                    biom = New ReportAnalysisSample
+                    aSample = New ReportAnalysisSample
 
-                    biom.anaId = fil("anaId")
+                    aSample.anaId = fil("anaId")
                     ' This is the offset in minutes from the first row. In the example above it is
                     ' 7800 / 60 = 130.
-                    biom.Sequence = dsize / 60
-                    biom.MCMeasure = fil("MCMeasure")
-                    biom.Temperature = fil("MCTemperature")
-                    biom.MCTemperature = fil("MCTemperature")
+                    aSample.Sequence = dsize / 60
+                    aSample.MCMeasure = fil("MCMeasure")
+                    aSample.Temperature = fil("MCTemperature")
+                    aSample.MCTemperature = fil("MCTemperature")
                     ' This is the drop from pStartMeasure in percent, kept to two decimals. With a
                     ' start of 200 and a measure of 150.5: 100 - 75.25 = 24.75, then CInt(2475) /
                     ' 100 = 24.75. CInt rounds halves to even. A zero pStartMeasure makes this
                     ' step fail.
-                    biom.Percentage = CInt((100 - ((fil("MCMeasure") * 100) / pStartMeasure)) * 100) / 100
-                    samplesList.Add(biom)
+                    aSample.Percentage = CInt((100 - ((fil("MCMeasure") * 100) / pStartMeasure)) * 100) / 100
+                    samplesList.Add(aSample)
 
                 End If
             Next

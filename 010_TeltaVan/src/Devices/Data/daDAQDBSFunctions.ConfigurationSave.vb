@@ -33,7 +33,7 @@ Namespace Devices.Data
             Dim lgiProbeCalibrationId As Integer
             Dim lgdCalibrationDate As Date
 
-            Dim lgParamSerial = Nothing
+            Dim lgParamCalibrationDate = Nothing
             Dim lgTransaction As Object = Nothing
 
             ' This is read before the database check and is matched as exact text against "iDRY"
@@ -307,13 +307,13 @@ Namespace Devices.Data
                     ' below rely on these positions.
                     pr_dbDriver.SelectSql(pr_dbConn, "select cal_data, cal_valida, cal_scadenza from calibrazione where cal_id = " & lgiProbeCalibrationId, Nothing, lgrDBRead)
                     If lgrDBRead.Read Then
-                        lgParamSerial = pData.GetParameter("PROBECALIBRATIONDATETIME", False)
+                        lgParamCalibrationDate = pData.GetParameter("PROBECALIBRATIONDATETIME", False)
                         ' Values are applied only when both cal_data and cal_scadenza are present,
                         ' and only when pData has no calibration date or an older one. A newer
                         ' date already in pData is kept along with its end time and OK flag.
                         If lgrDBRead.IsDBNull(0) = False And lgrDBRead.IsDBNull(2) = False Then
                             lgdCalibrationDate = lgrDBRead.GetDateTime(0)
-                            If (lgParamSerial Is Nothing) Or (lgParamSerial < lgdCalibrationDate) Then
+                            If (lgParamCalibrationDate Is Nothing) Or (lgParamCalibrationDate < lgdCalibrationDate) Then
                                 pData.SetParameter("PROBECALIBRATIONDATETIME", lgdCalibrationDate, False)
                                 lgdCalibrationDate = lgrDBRead.GetDateTime(2)
                                 pData.SetParameter("PROBECALIBRATIONENDTIME", lgdCalibrationDate, False)
