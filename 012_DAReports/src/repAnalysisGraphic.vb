@@ -65,8 +65,8 @@ Partial Public Class repAnalysisGraphic
             Dim displayType As String
             Dim filterPointsCount As Integer
             Dim anaDT As DataTable
-            Dim ded As DataTable
-            Dim dar As DataRow
+            Dim anaSamplesDT As DataTable
+            Dim anaRow As DataRow
             Dim displayModeTypId As Integer
             Dim strWhere As String = ""
             Dim sampleDT As DataTable
@@ -113,27 +113,27 @@ Partial Public Class repAnalysisGraphic
                 ' Loops over the parameter ids rather than the query rows, so curves are added in
                 ' the order the ids were given. Ids with no matching row are skipped.
                 For iPar As Integer = 0 To params.Count - 1
-                    dar = Nothing
+                    anaRow = Nothing
                     For Each dat As Object In anaDT.Rows
                         If dat("anaId") = params(iPar) Then
-                            dar = dat
+                            anaRow = dat
                             Exit For
                         End If
                     Next
-                    If Not dar Is Nothing Then
+                    If Not anaRow Is Nothing Then
                         Dim precentageMCO, precentageSAT, startMeasure As Decimal
                         Dim saturationStability As String
                         sampleDT = Nothing
-                        ded = pr_dbFunctions.GetAnalysisSamples(CInt(dar("anaId")), sampleDT)
-                        startMeasure = dar("StartMeasure")
-                        precentageSAT = dar("precipitation")
+                        anaSamplesDT = pr_dbFunctions.GetAnalysisSamples(CInt(anaRow("anaId")), sampleDT)
+                        startMeasure = anaRow("StartMeasure")
+                        precentageSAT = anaRow("precipitation")
                         ' This is the percentage shown in every label. Example: precipitation -12
                         ' and startMeasure 240 give 5.0%. A zero startMeasure makes the Decimal
                         ' division throw.
                         precentageMCO = Math.Abs(precentageSAT * 100 / startMeasure)
-                        Select Case dar("Type")
+                        Select Case anaRow("Type")
                             Case "FST"
-                                pr_graphic.AnalysisAdd(dar("Description"), "W. SAT / " & Format(dar("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(dar("SaturationTemperature"), "###0.00") & " °C", dar("typId"), "FST", ded, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "W. SAT / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C", anaRow("typId"), "FST", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "MCC"
@@ -141,40 +141,40 @@ Partial Public Class repAnalysisGraphic
                                 ' analysis turns it off it stays off for every analysis added
                                 ' after it.
                                 pr_graphic.PercentageMode = False
-                                pr_graphic.AnalysisAdd(dar("Description"), "MCC / " & Format(dar("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(dar("SaturationTemperature"), "###0.00") & " °C", dar("typId"), "MCC", ded, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "MCC / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C", anaRow("typId"), "MCC", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "SAT"
                                 ' A null or non-positive Ipt leaves the IPT part out of the label.
-                                If IsDBNull(dar("Ipt")) OrElse dar("Ipt") <= 0 Then
+                                If IsDBNull(anaRow("Ipt")) OrElse anaRow("Ipt") <= 0 Then
                                     ipt = ""
                                     saturationStability = ""
                                 Else
                                     saturationStability = ""
-                                    ipt = " / IPT SAT:" & Format(pr_dbFunctions.GetIPTSaturation(dar("Ipt")), "###0.0") & " °C / " & pr_dbFunctions.GetSaturationStability(dar("SaturationTemperature"), dar("Ipt"), saturationStability)
+                                    ipt = " / IPT SAT:" & Format(pr_dbFunctions.GetIPTSaturation(anaRow("Ipt")), "###0.0") & " °C / " & pr_dbFunctions.GetSaturationStability(anaRow("SaturationTemperature"), anaRow("Ipt"), saturationStability)
                                 End If
-                                pr_graphic.AnalysisAdd(dar("Description"), "SAT / " & Format(dar("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(dar("SaturationTemperature"), "###0.00") & " °C" & ipt, dar("typId"), "SAT", ded, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "SAT / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C" & ipt, anaRow("typId"), "SAT", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "IST"
-                                pr_graphic.AnalysisAdd(dar("Description"), "IST / " & Format(dar("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "%", dar("typId"), "IST", ded, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "IST / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "%", anaRow("typId"), "IST", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "MCO"
-                                pr_graphic.AnalysisAdd(dar("Description"), "MCO / " & Format(dar("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "%", dar("typId"), "MCO", ded, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "MCO / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "%", anaRow("typId"), "MCO", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "MCL", "DIT"
                                 Dim precipitation4, precipitation, precipitation24, precipitationINF As Decimal
                                 Dim forecastingString As String
-                                precipitation = Math.Abs(dar("precipitation"))
+                                precipitation = Math.Abs(anaRow("precipitation"))
                                 forecastingString = ""
                                 ' Below 5 µS in absolute value no forecast is attempted, and this
                                 ' message becomes the label suffix.
                                 If precipitation < 5 Then
                                     forecastingString = "LOW PRECIPITATION - FORECASTING UNABLED"
                                 Else
-                                    precipitation4 = dar("precipitation4")
+                                    precipitation4 = anaRow("precipitation4")
                                     ' The forecasts must form a chain in which each stage is at
                                     ' least the previous value and still below startMeasure. Any
                                     ' break in the chain replaces all the text built so far with
@@ -185,12 +185,12 @@ Partial Public Class repAnalysisGraphic
                                         precentageMCO = Math.Abs(precipitation4 * 100 / startMeasure)
                                         forecastingString = forecastingString & " At 4h: " & Format(precipitation4, "###0.0") & " µS" & Format(precentageMCO, "#0.0") & "%"
                                         precipitation = precipitation4
-                                        precipitation24 = dar("precipitation24")
+                                        precipitation24 = anaRow("precipitation24")
                                         If precipitation <= precipitation24 And startMeasure > precipitation24 Then
                                             precentageMCO = Math.Abs(precipitation24 * 100 / startMeasure)
                                             forecastingString = forecastingString & " At 24h: " & Format(precipitation24, "###0.0") & " µS" & Format(precentageMCO, "#0.0") & "%"
                                             precipitation = precipitation24
-                                            precipitationINF = dar("precipitationINF")
+                                            precipitationINF = anaRow("precipitationINF")
                                             If precipitation <= precipitationINF And startMeasure > precipitationINF Then
                                                 precentageMCO = Math.Abs(precipitationINF * 100 / startMeasure)
                                                 forecastingString = forecastingString & " At INF: " & Format(precipitationINF, "###0.0") & " µS" & Format(precentageMCO, "#0.0") & "%"
@@ -206,18 +206,18 @@ Partial Public Class repAnalysisGraphic
                                 End If
                                 ' The forecast steps overwrote precentageMCO, so it is recomputed
                                 ' here from the measured precipitation before the label is built.
-                                precentageSAT = dar("precipitation")
+                                precentageSAT = anaRow("precipitation")
                                 precentageMCO = Math.Abs(precentageSAT * 100 / startMeasure)
                                 ' DisplayForecast is a string parameter ("true"). With Option
                                 ' Strict Off, VB converts it to Boolean here.
                                 If TryCast(sender, Telerik.Reporting.Processing.Report).Parameters("DisplayForecast").Value Then
-                                    pr_graphic.AnalysisAdd(dar("Description"), dar("Type") + " " + Format(Math.Abs(dar("Precipitation")), "###0.0") + " µS " + Format(precentageMCO, "#0.0") + "% " + forecastingString, dar("typId"), CStr(dar("Type")), ded, filterPointsCount)
+                                    pr_graphic.AnalysisAdd(anaRow("Description"), anaRow("Type") + " " + Format(Math.Abs(anaRow("Precipitation")), "###0.0") + " µS " + Format(precentageMCO, "#0.0") + "% " + forecastingString, anaRow("typId"), CStr(anaRow("Type")), anaSamplesDT, filterPointsCount)
                                     ' The forecast curve is built from sampleDT, which
                                     ' GetAnalysisSamples filled above, and it is passed a filter
                                     ' count of 1.
-                                    pr_graphic.AnalysisAdd("Forecast " + dar("Description"), dar("Type") + " " + Format(Math.Abs(dar("Precipitation")), "###0.0") + " µS " + forecastingString, dar("typId"), CStr(dar("Type")), DA.Devices.Controls.daDAQExtrapolation.Extrapolation(pr_dbFunctions, sampleDT, 14400), 1)
+                                    pr_graphic.AnalysisAdd("Forecast " + anaRow("Description"), anaRow("Type") + " " + Format(Math.Abs(anaRow("Precipitation")), "###0.0") + " µS " + forecastingString, anaRow("typId"), CStr(anaRow("Type")), DA.Devices.Controls.daDAQExtrapolation.Extrapolation(pr_dbFunctions, sampleDT, 14400), 1)
                                 Else
-                                    pr_graphic.AnalysisAdd(dar("Description"), dar("Type") + " " + Format(Math.Abs(dar("Precipitation")), "###0.0") + " µS " + Format(precentageMCO, "#0.0") + "% ", dar("typId"), CStr(dar("Type")), ded, filterPointsCount)
+                                    pr_graphic.AnalysisAdd(anaRow("Description"), anaRow("Type") + " " + Format(Math.Abs(anaRow("Precipitation")), "###0.0") + " µS " + Format(precentageMCO, "#0.0") + "% ", anaRow("typId"), CStr(anaRow("Type")), anaSamplesDT, filterPointsCount)
                                 End If
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType

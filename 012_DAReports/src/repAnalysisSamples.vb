@@ -91,13 +91,13 @@ End Sub
             
 
             ' Id defaults to -1 when the caller supplies no value.
-            Dim nIdChiusura As Integer = CInt(CType(sender, Telerik.Reporting.Processing.Report).Parameters("Id").Value)
-            Dim dtReportDefaultDetails As DataTable = Nothing
-            Dim dtCleanClosing As DataTable = Nothing
-            dtCleanClosing = pr_dbFunctions.GetAnalysisSamples(nIdChiusura, dtReportDefaultDetails)
+            Dim nAnalysisId As Integer = CInt(CType(sender, Telerik.Reporting.Processing.Report).Parameters("Id").Value)
+            Dim dtAllSamples As DataTable = Nothing
+            Dim dtSamples As DataTable = Nothing
+            dtSamples = pr_dbFunctions.GetAnalysisSamples(nAnalysisId, dtAllSamples)
 
             ' The rows go on the processing instance passed as sender, not on the definition.
-            CType(sender, Telerik.Reporting.Processing.Report).DataSource = dtCleanClosing
+            CType(sender, Telerik.Reporting.Processing.Report).DataSource = dtSamples
 
         End If
 

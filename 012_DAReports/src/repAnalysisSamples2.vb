@@ -84,15 +84,15 @@ Partial Public Class repAnalysisSamples2
                 Me.txtPerc.Visible = True
             End If
 
-            Dim tSamplesDataTable As DataTable, tTestMethodSample As DataTable
-            Dim tIdAnalysisTestMethod As Integer
+            Dim tSamplesDataTable As DataTable, tAllSamples As DataTable
+            Dim tAnalysisId As Integer
 
-            tTestMethodSample = Nothing
+            tAllSamples = Nothing
 
             ' When the caller never sets Id, the designer default of -1 is passed to the query.
-            tIdAnalysisTestMethod = CType((TryCast(sender, Telerik.Reporting.Processing.Report)).Parameters("Id").Value, Integer)
+            tAnalysisId = CType((TryCast(sender, Telerik.Reporting.Processing.Report)).Parameters("Id").Value, Integer)
 
-            tSamplesDataTable = pr_dbFunctions.GetAnalysisSamples(tIdAnalysisTestMethod, tTestMethodSample)
+            tSamplesDataTable = pr_dbFunctions.GetAnalysisSamples(tAnalysisId, tAllSamples)
             ' The data is bound to the processing instance in sender, not to this report
             ' definition.
             TryCast(sender, Telerik.Reporting.Processing.Report).DataSource = tSamplesDataTable
