@@ -46,9 +46,9 @@ namespace DA.Devices.Controllers {
         /// <summary>
         /// Destination address for every send; the default is the limited broadcast address.
         /// </summary>
-        protected string pr_red;
+        protected string pr_broadcastAddress;
         // if not null the local address the sends go out from (PAR_LOCALADDRESS)
-        protected IPAddress pr_remoteAddress;
+        protected IPAddress pr_localAddress;
         protected UdpClient pr_client;
         protected RingBuffer pr_received;
         
@@ -106,7 +106,7 @@ namespace DA.Devices.Controllers {
                 pr_resetOnErrorCount = Convert.ToInt32(pData);
                 return true;
             case ICommParameter.PAR_LOCALADDRESS:
-                pr_remoteAddress = (IPAddress)pData;
+                pr_localAddress = (IPAddress)pData;
                 return true;
             default:
                 return false;
@@ -161,14 +161,14 @@ namespace DA.Devices.Controllers {
             addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "start");
 
             try {
-                if (pr_remoteAddress==null) {
+                if (pr_localAddress==null) {
                     udpc = new UdpClient();
                 } else {
-                    // Binds the sending socket locally to pr_remoteAddress on pr_port.
+                    // Binds the sending socket locally to pr_localAddress on pr_port.
                     // Shares pr_port with the listening socket of prf_open.
                     udpc = new UdpClient();
                     udpc.Client.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, true);
-                    udpc.Client.Bind(new IPEndPoint(pr_remoteAddress, pr_port));
+                    udpc.Client.Bind(new IPEndPoint(pr_localAddress, pr_port));
                 }
             } catch (SocketException e) {
                 return e.Message;
@@ -185,7 +185,7 @@ namespace DA.Devices.Controllers {
                 // outside ASCII are sent as '?'.
                 SendBytes = Encoding.ASCII.GetBytes((string)pTxCommand);
                 addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "msg encoded");
-                sent = udpc.Send(SendBytes, SendBytes.Length, pr_red, pr_port);
+                sent = udpc.Send(SendBytes, SendBytes.Length, pr_broadcastAddress, pr_port);
                 addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "msg sent");
             } catch (Exception e) {
                 udpc.Close();
@@ -221,8 +221,8 @@ namespace DA.Devices.Controllers {
             
             pr_port = 51024;
             // BROADCAST_ADDRESS, when set, points the sends elsewhere (127.0.0.1 for runs and tests on this machine).
-            pr_red = Environment.GetEnvironmentVariable("BROADCAST_ADDRESS") ?? "255.255.255.255";
-            pr_remoteAddress = null;
+            pr_broadcastAddress = Environment.GetEnvironmentVariable("BROADCAST_ADDRESS") ?? "255.255.255.255";
+            pr_localAddress = null;
         }
     } //BroadcastComm
 } //DA.Devices.Controllers
