@@ -398,14 +398,8 @@ Namespace Telerik.Reporting.Charting.Styles
 
     Public Class StyleLabel
         Inherits StyleBase
-        Public ReadOnly Property ItemAppearance As New StyleLabel2()
         Public ReadOnly Property ItemMarkerAppearance As New StyleMarker()
         Public ReadOnly Property ItemTextAppearance As New StyleTextBlock()
-    End Class
-
-    ''' <summary>The look of a legend's items (a label without further item styles).</summary>
-    Public Class StyleLabel2
-        Inherits StyleBase
     End Class
 
     Public Class StyleAxis
