@@ -120,7 +120,7 @@ Namespace Telerik.Charting.Styles
         Public Property RoundSize As Integer
     End Class
 
-    Public Class StyleDimensions
+    Public Class Dimensions
         Public Property Margins As ChartMargins = New ChartMargins()
         Public Property Paddings As ChartPaddings = New ChartPaddings()
         Public Property Width As Unit
@@ -134,18 +134,18 @@ Namespace Telerik.Charting.Styles
         Public Property GammaCorrection As Boolean = True
     End Class
 
-    Public Class StyleLine
+    Public Class LineStyle
         Public Property Color As Color = Color.Black
         Public Property Width As Single = 1
         Public Property Visible As Boolean = True
     End Class
 
-    Public Class StyleTextProperties
+    Public Class TextProperties
         Public Property Font As Font = Control.DefaultFont
         Public Property Color As Color = Color.Black
     End Class
 
-    Public Class StylePosition
+    Public Class Position
         Public Property AlignedPosition As AlignedPositions
         Public Property Auto As Boolean = True
         Public Property X As Single
@@ -157,13 +157,13 @@ Namespace Telerik.Charting.Styles
         Private pr_itemText, pr_itemMarker, pr_item, pr_text, pr_label As ChartElementStyle
 
         Public Property Visible As Boolean = True
-        Public Property Dimensions As StyleDimensions = New StyleDimensions()
+        Public Property Dimensions As Dimensions = New Dimensions()
         Public Property Corners As Corners = New Corners()
         Public ReadOnly Property FillStyle As New FillStyle()
-        Public ReadOnly Property Border As New StyleLine()
-        Public ReadOnly Property Position As New StylePosition()
-        Public ReadOnly Property TextProperties As New StyleTextProperties()
-        Public ReadOnly Property MajorGridLines As New StyleLine()
+        Public ReadOnly Property Border As New LineStyle()
+        Public ReadOnly Property Position As New Position()
+        Public ReadOnly Property TextProperties As New TextProperties()
+        Public ReadOnly Property MajorGridLines As New LineStyle()
         Public Property Location As LabelLocation
         Public Property SeriesPalette As String = ""
 
