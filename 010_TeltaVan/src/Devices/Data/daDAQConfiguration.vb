@@ -547,7 +547,7 @@ Public Class daDAQConfiguration
                         pr_versioneCella = pr_versioneSoftware
                         pr_command = "SET&CML"
                         ratio = 1
-                    ElseIf pr_versioneCella >= "9.2.2.0" Then
+                    ElseIf VersionAtLeast(pr_versioneCella, "9.2.2.0") Then
                         ratio = 1
                     Else
                         ratio = 2
@@ -620,6 +620,16 @@ Public Class daDAQConfiguration
         End Select
         ' Reached only when no Case matched, because every Case returns.
         Throw New ApplicationException(DevCommType & "::: GetParameter ::: Parameter Name:" & pParameter)
+    End Function
+
+    ''' <summary>
+    ''' Compares two dotted version strings part by part as numbers; falls back to text comparison
+    ''' when either string is not a valid version.
+    ''' </summary>
+    Public Shared Function VersionAtLeast(ByVal pVersion As String, ByVal pMin As String) As Boolean
+        Dim vVer As System.Version = Nothing, vMin As System.Version = Nothing
+        If System.Version.TryParse(pVersion, vVer) AndAlso System.Version.TryParse(pMin, vMin) Then Return vVer >= vMin
+        Return pVersion >= pMin
     End Function
 
     Public Function IsParameter(ByVal pParameter As String) As Boolean Implements daStdDataCommInterface.IsParameter
