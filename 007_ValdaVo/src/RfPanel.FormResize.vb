@@ -94,13 +94,13 @@ Partial Public Class RfPanel
         rlBathTemperature.Width = pr_resize.GetWidth(rlBathTemperature.Name, pWidth, rlBathTemperature.Width)
         ' Font size is read-only, so a new Font is built. It keeps the family and style and
         ' changes only the size.
-        rlBathTemperature.Font = New Font(rlBathTemperature.Font.FontFamily, pr_resize.GetFontSize(rlBathTemperature.Name, pWidth, pHeight, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+        pr_resize.SetFontSize(rlBathTemperature, pr_resize.GetFontSize(rlBathTemperature.Name, pWidth, pHeight, rlBathTemperature.Font.SizeInPoints))
 
         rlBathUdm.Top = pr_resize.GetTop(rlBathUdm.Name, pHeight, rlBathUdm.Top)
         rlBathUdm.Left = pr_resize.GetLeft(rlBathUdm.Name, pWidth, rlBathUdm.Left)
         rlBathUdm.Height = pr_resize.GetHeight(rlBathUdm.Name, pHeight, rlBathUdm.Height)
         rlBathUdm.Width = pr_resize.GetWidth(rlBathUdm.Name, pWidth, rlBathUdm.Width)
-        rlBathUdm.Font = New Font(rlBathUdm.Font.FontFamily, pr_resize.GetFontSize(rlBathUdm.Name, pWidth, pHeight, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+        pr_resize.SetFontSize(rlBathUdm, pr_resize.GetFontSize(rlBathUdm.Name, pWidth, pHeight, rlBathUdm.Font.SizeInPoints))
 
     End Sub
 

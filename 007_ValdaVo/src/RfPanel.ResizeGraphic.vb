@@ -93,7 +93,7 @@ Partial Public Class RfPanel
         ' OverflowException. A 1920 x 1080 window converts unchanged; a width of 40000 would not.
         ' The Font constructor throws ArgumentException unless the size it receives is greater
         ' than zero.
-        rbStartStopClean.Font = New System.Drawing.Font(rbStartStopClean.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbStartStopClean.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbStartStopClean.Font.SizeInPoints, Decimal)), Single), rbStartStopClean.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbStartStopClean, CType(pr_resizeGraphic.GetFontSize(rbStartStopClean.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbStartStopClean.Font.SizeInPoints, Decimal)), Single))
 
         '-- rpSample Panel --'
         rpSample.Top = CType(pr_resizeGraphic.GetTop(rpSample.Name, Me.Height, rpSample.Top), Int32)
@@ -105,7 +105,7 @@ Partial Public Class RfPanel
         ' its own. So a child still inheriting from rpSample reports the new size when its own
         ' line below reads Font.SizeInPoints. Whether the panel's line runs before or after its
         ' children's lines decides which size those children start from.
-        rpSample.Font = New System.Drawing.Font(rpSample.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpSample.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpSample.Font.SizeInPoints, Decimal)), Single), rpSample.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpSample, CType(pr_resizeGraphic.GetFontSize(rpSample.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpSample.Font.SizeInPoints, Decimal)), Single))
 
         '-- pbSample Picture Box --'
         pbSample.Top = CType(pr_resizeGraphic.GetTop(pbSample.Name, Me.Height, pbSample.Top), Int32)
@@ -135,7 +135,7 @@ Partial Public Class RfPanel
         ' bounds calls get a single Integer dimension. SizeInPoints is a Single. Sizes such as
         ' 8.25 or 9.75 are exact binary fractions and come through the trip to Decimal and back to
         ' Single unchanged.
-        rlStabilab.Font = New System.Drawing.Font(rlStabilab.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlStabilab.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlStabilab.Font.SizeInPoints, Decimal)), Single), rlStabilab.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlStabilab, CType(pr_resizeGraphic.GetFontSize(rlStabilab.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlStabilab.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlSampleConductivity Label --'
         rlSampleConductivity.Top = CType(pr_resizeGraphic.GetTop(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Top), Int32)
@@ -143,7 +143,7 @@ Partial Public Class RfPanel
         rlSampleConductivity.Height = CType(pr_resizeGraphic.GetHeight(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Height), Int32)
         rlSampleConductivity.Width = CType(pr_resizeGraphic.GetWidth(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Width), Int32)
 
-        rlSampleConductivity.Font = New System.Drawing.Font(rlSampleConductivity.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlSampleConductivity.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleConductivity.Font.SizeInPoints, Decimal)), Single), rlSampleConductivity.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleConductivity, CType(pr_resizeGraphic.GetFontSize(rlSampleConductivity.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleConductivity.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlSampleConductivityL Label --'
         rlSampleConductivityL.Top = CType(pr_resizeGraphic.GetTop(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Top), Int32)
@@ -151,7 +151,7 @@ Partial Public Class RfPanel
         rlSampleConductivityL.Height = CType(pr_resizeGraphic.GetHeight(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Height), Int32)
         rlSampleConductivityL.Width = CType(pr_resizeGraphic.GetWidth(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Width), Int32)
 
-        rlSampleConductivityL.Font = New System.Drawing.Font(rlSampleConductivityL.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlSampleConductivityL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleConductivityL.Font.SizeInPoints, Decimal)), Single), rlSampleConductivityL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleConductivityL, CType(pr_resizeGraphic.GetFontSize(rlSampleConductivityL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleConductivityL.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlSampleConductivityL1 Label --'
         rlSampleConductivityL1.Top = CType(pr_resizeGraphic.GetTop(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Top), Int32)
@@ -159,7 +159,7 @@ Partial Public Class RfPanel
         rlSampleConductivityL1.Height = CType(pr_resizeGraphic.GetHeight(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Height), Int32)
         rlSampleConductivityL1.Width = CType(pr_resizeGraphic.GetWidth(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Width), Int32)
 
-        rlSampleConductivityL1.Font = New System.Drawing.Font(rlSampleConductivityL1.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlSampleConductivityL1.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleConductivityL1.Font.SizeInPoints, Decimal)), Single), rlSampleConductivityL1.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleConductivityL1, CType(pr_resizeGraphic.GetFontSize(rlSampleConductivityL1.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleConductivityL1.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlSampleConductivityL2 Label --'
         rlSampleConductivityL2.Top = CType(pr_resizeGraphic.GetTop(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Top), Int32)
@@ -167,7 +167,7 @@ Partial Public Class RfPanel
         rlSampleConductivityL2.Height = CType(pr_resizeGraphic.GetHeight(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Height), Int32)
         rlSampleConductivityL2.Width = CType(pr_resizeGraphic.GetWidth(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Width), Int32)
 
-        rlSampleConductivityL2.Font = New System.Drawing.Font(rlSampleConductivityL2.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlSampleConductivityL2.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleConductivityL2.Font.SizeInPoints, Decimal)), Single), rlSampleConductivityL2.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleConductivityL2, CType(pr_resizeGraphic.GetFontSize(rlSampleConductivityL2.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleConductivityL2.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlSampleTemperature Label --'
         rlSampleTemperature.Top = CType(pr_resizeGraphic.GetTop(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Top), Int32)
@@ -175,7 +175,7 @@ Partial Public Class RfPanel
         rlSampleTemperature.Height = CType(pr_resizeGraphic.GetHeight(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Height), Int32)
         rlSampleTemperature.Width = CType(pr_resizeGraphic.GetWidth(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Width), Int32)
 
-        rlSampleTemperature.Font = New System.Drawing.Font(rlSampleTemperature.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlSampleTemperature.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleTemperature.Font.SizeInPoints, Decimal)), Single), rlSampleTemperature.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleTemperature, CType(pr_resizeGraphic.GetFontSize(rlSampleTemperature.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleTemperature.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlSampleTemperatureL Label --'
         rlSampleTemperatureL.Top = CType(pr_resizeGraphic.GetTop(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Top), Int32)
@@ -183,7 +183,7 @@ Partial Public Class RfPanel
         rlSampleTemperatureL.Height = CType(pr_resizeGraphic.GetHeight(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Height), Int32)
         rlSampleTemperatureL.Width = CType(pr_resizeGraphic.GetWidth(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Width), Int32)
 
-        rlSampleTemperatureL.Font = New System.Drawing.Font(rlSampleTemperatureL.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlSampleTemperatureL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleTemperatureL.Font.SizeInPoints, Decimal)), Single), rlSampleTemperatureL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleTemperatureL, CType(pr_resizeGraphic.GetFontSize(rlSampleTemperatureL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlSampleTemperatureL.Font.SizeInPoints, Decimal)), Single))
 
         '-- labAdminUser Label --'
         labAdminUser.Top = CType(pr_resizeGraphic.GetTop(labAdminUser.Name, Me.Height, labAdminUser.Top), Int32)
@@ -191,7 +191,7 @@ Partial Public Class RfPanel
         labAdminUser.Height = CType(pr_resizeGraphic.GetHeight(labAdminUser.Name, Me.Height, labAdminUser.Height), Int32)
         labAdminUser.Width = CType(pr_resizeGraphic.GetWidth(labAdminUser.Name, Me.Width, labAdminUser.Width), Int32)
 
-        labAdminUser.Font = New System.Drawing.Font(labAdminUser.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(labAdminUser.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(labAdminUser.Font.SizeInPoints, Decimal)), Single), labAdminUser.Font.Style)
+        pr_resizeGraphic.SetFontSize(labAdminUser, CType(pr_resizeGraphic.GetFontSize(labAdminUser.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(labAdminUser.Font.SizeInPoints, Decimal)), Single))
 
         '== ISTC in Dissolution Combo Box ==
         rcbISTCDissolution.Top = CType(pr_resizeGraphic.GetTop(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Top), Int32)
@@ -199,7 +199,7 @@ Partial Public Class RfPanel
         rcbISTCDissolution.Height = CType(pr_resizeGraphic.GetHeight(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Height), Int32)
         rcbISTCDissolution.Width = CType(pr_resizeGraphic.GetWidth(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Width), Int32)
 
-        rcbISTCDissolution.Font = New System.Drawing.Font(rcbISTCDissolution.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbISTCDissolution.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbISTCDissolution.Font.SizeInPoints, Decimal)), Single), rcbISTCDissolution.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbISTCDissolution, CType(pr_resizeGraphic.GetFontSize(rcbISTCDissolution.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbISTCDissolution.Font.SizeInPoints, Decimal)), Single))
 
         '== Stabilab Simulation Combo Box ==
         rcbStabilabSimulation.Top = CType(pr_resizeGraphic.GetTop(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Top), Int32)
@@ -207,7 +207,7 @@ Partial Public Class RfPanel
         rcbStabilabSimulation.Height = CType(pr_resizeGraphic.GetHeight(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Height), Int32)
         rcbStabilabSimulation.Width = CType(pr_resizeGraphic.GetWidth(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Width), Int32)
 
-        rcbStabilabSimulation.Font = New System.Drawing.Font(rcbStabilabSimulation.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbStabilabSimulation.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbStabilabSimulation.Font.SizeInPoints, Decimal)), Single), rcbStabilabSimulation.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbStabilabSimulation, CType(pr_resizeGraphic.GetFontSize(rcbStabilabSimulation.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbStabilabSimulation.Font.SizeInPoints, Decimal)), Single))
 
         '-- Bath Panel --'
         rpBath.Top = CType(pr_resizeGraphic.GetTop(rpBath.Name, Me.Height, rpBath.Top), Int32)
@@ -215,7 +215,7 @@ Partial Public Class RfPanel
         rpBath.Height = CType(pr_resizeGraphic.GetHeight(rpBath.Name, Me.Height, rpBath.Height), Int32)
         rpBath.Width = CType(pr_resizeGraphic.GetWidth(rpBath.Name, Me.Width, rpBath.Width), Int32)
 
-        rpBath.Font = New System.Drawing.Font(rpBath.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpBath.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpBath.Font.SizeInPoints, Decimal)), Single), rpBath.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpBath, CType(pr_resizeGraphic.GetFontSize(rpBath.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpBath.Font.SizeInPoints, Decimal)), Single))
 
         '-- pbLevelOn Picture Box --'
         pbLevelOn.Top = CType(pr_resizeGraphic.GetTop(pbLevelOn.Name, Me.Height, pbLevelOn.Top), Int32)
@@ -259,7 +259,7 @@ Partial Public Class RfPanel
         rlBathTemperature.Height = CType(pr_resizeGraphic.GetHeight(rlBathTemperature.Name, Me.Height, rlBathTemperature.Height), Int32)
         rlBathTemperature.Width = CType(pr_resizeGraphic.GetWidth(rlBathTemperature.Name, Me.Width, rlBathTemperature.Width), Int32)
 
-        rlBathTemperature.Font = New System.Drawing.Font(rlBathTemperature.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlBathTemperature.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlBathTemperature.Font.SizeInPoints, Decimal)), Single), rlBathTemperature.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlBathTemperature, CType(pr_resizeGraphic.GetFontSize(rlBathTemperature.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlBathTemperature.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlBathUdm Label --'
         rlBathUdm.Top = CType(pr_resizeGraphic.GetTop(rlBathUdm.Name, Me.Height, rlBathUdm.Top), Int32)
@@ -267,7 +267,7 @@ Partial Public Class RfPanel
         rlBathUdm.Height = CType(pr_resizeGraphic.GetHeight(rlBathUdm.Name, Me.Height, rlBathUdm.Height), Int32)
         rlBathUdm.Width = CType(pr_resizeGraphic.GetWidth(rlBathUdm.Name, Me.Width, rlBathUdm.Width), Int32)
 
-        rlBathUdm.Font = New System.Drawing.Font(rlBathUdm.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlBathUdm.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlBathUdm.Font.SizeInPoints, Decimal)), Single), rlBathUdm.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlBathUdm, CType(pr_resizeGraphic.GetFontSize(rlBathUdm.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlBathUdm.Font.SizeInPoints, Decimal)), Single))
 
         '-- rpBattery Panel --'
         rpBattery.Top = CType(pr_resizeGraphic.GetTop(rpBattery.Name, Me.Height, rpBattery.Top), Int32)
@@ -275,7 +275,7 @@ Partial Public Class RfPanel
         rpBattery.Height = CType(pr_resizeGraphic.GetHeight(rpBattery.Name, Me.Height, rpBattery.Height), Int32)
         rpBattery.Width = CType(pr_resizeGraphic.GetWidth(rpBattery.Name, Me.Width, rpBattery.Width), Int32)
 
-        rpBattery.Font = New System.Drawing.Font(rpBattery.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpBattery.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpBattery.Font.SizeInPoints, Decimal)), Single), rpBattery.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpBattery, CType(pr_resizeGraphic.GetFontSize(rpBattery.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpBattery.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlBattery Label --'
         rlBattery.Top = CType(pr_resizeGraphic.GetTop(rlBattery.Name, Me.Height, rlBattery.Top), Int32)
@@ -283,7 +283,7 @@ Partial Public Class RfPanel
         rlBattery.Height = CType(pr_resizeGraphic.GetHeight(rlBattery.Name, Me.Height, rlBattery.Height), Int32)
         rlBattery.Width = CType(pr_resizeGraphic.GetWidth(rlBattery.Name, Me.Width, rlBattery.Width), Int32)
 
-        rlBattery.Font = New System.Drawing.Font(rlBattery.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlBattery.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlBattery.Font.SizeInPoints, Decimal)), Single), rlBattery.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlBattery, CType(pr_resizeGraphic.GetFontSize(rlBattery.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlBattery.Font.SizeInPoints, Decimal)), Single))
 
         '-- ubBattery UserBattery --'
         ubBattery.Top = CType(pr_resizeGraphic.GetTop(ubBattery.Name, Me.Height, ubBattery.Top), Int32)
@@ -298,7 +298,7 @@ Partial Public Class RfPanel
         rlVolt.Height = CType(pr_resizeGraphic.GetHeight(rlVolt.Name, Me.Height, rlVolt.Height), Int32)
         rlVolt.Width = CType(pr_resizeGraphic.GetWidth(rlVolt.Name, Me.Width, rlVolt.Width), Int32)
 
-        rlVolt.Font = New System.Drawing.Font(rlVolt.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlVolt.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlVolt.Font.SizeInPoints, Decimal)), Single), rlVolt.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlVolt, CType(pr_resizeGraphic.GetFontSize(rlVolt.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlVolt.Font.SizeInPoints, Decimal)), Single))
 
         '-- pbBluetooth Picture Box --'
         pbBluetooth.Top = CType(pr_resizeGraphic.GetTop(pbBluetooth.Name, Me.Height, pbBluetooth.Top), Int32)
@@ -314,7 +314,7 @@ Partial Public Class RfPanel
 
         ' rbCalibrate gets no Font of its own below. If it sits inside rpProbe and still inherits,
         ' this line is what resizes its text.
-        rpProbe.Font = New System.Drawing.Font(rpProbe.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpProbe.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpProbe.Font.SizeInPoints, Decimal)), Single), rpProbe.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpProbe, CType(pr_resizeGraphic.GetFontSize(rpProbe.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpProbe.Font.SizeInPoints, Decimal)), Single))
 
         '== Calibrate Button ==
         rbCalibrate.Top = CType(pr_resizeGraphic.GetTop(rbCalibrate.Name, Me.Height, rbCalibrate.Top), Int32)
@@ -328,7 +328,7 @@ Partial Public Class RfPanel
         rlCalibrationMsg.Height = CType(pr_resizeGraphic.GetHeight(rlCalibrationMsg.Name, Me.Height, rlCalibrationMsg.Height), Int32)
         rlCalibrationMsg.Width = CType(pr_resizeGraphic.GetWidth(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Width), Int32)
 
-        rlCalibrationMsg.Font = New System.Drawing.Font(rlCalibrationMsg.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlCalibrationMsg.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlCalibrationMsg.Font.SizeInPoints, Decimal)), Single), rlCalibrationMsg.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlCalibrationMsg, CType(pr_resizeGraphic.GetFontSize(rlCalibrationMsg.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlCalibrationMsg.Font.SizeInPoints, Decimal)), Single))
 
         '-- rpbProbeLife Panel --'
         rpbProbeLife.Top = CType(pr_resizeGraphic.GetTop(rpbProbeLife.Name, Me.Height, rpbProbeLife.Top), Int32)
@@ -336,7 +336,7 @@ Partial Public Class RfPanel
         rpbProbeLife.Height = CType(pr_resizeGraphic.GetHeight(rpbProbeLife.Name, Me.Height, rpbProbeLife.Height), Int32)
         rpbProbeLife.Width = CType(pr_resizeGraphic.GetWidth(rpbProbeLife.Name, Me.Width, rpbProbeLife.Width), Int32)
 
-        rpbProbeLife.Font = New System.Drawing.Font(rpbProbeLife.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpbProbeLife.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpbProbeLife.Font.SizeInPoints, Decimal)), Single), rpbProbeLife.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpbProbeLife, CType(pr_resizeGraphic.GetFontSize(rpbProbeLife.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpbProbeLife.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlProbeLife Label --'
         rlProbeLife.Top = CType(pr_resizeGraphic.GetTop(rlProbeLife.Name, Me.Height, rlProbeLife.Top), Int32)
@@ -344,7 +344,7 @@ Partial Public Class RfPanel
         rlProbeLife.Height = CType(pr_resizeGraphic.GetHeight(rlProbeLife.Name, Me.Height, rlProbeLife.Height), Int32)
         rlProbeLife.Width = CType(pr_resizeGraphic.GetWidth(rlProbeLife.Name, Me.Width, rlProbeLife.Width), Int32)
 
-        rlProbeLife.Font = New System.Drawing.Font(rlProbeLife.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlProbeLife.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlProbeLife.Font.SizeInPoints, Decimal)), Single), rlProbeLife.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlProbeLife, CType(pr_resizeGraphic.GetFontSize(rlProbeLife.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlProbeLife.Font.SizeInPoints, Decimal)), Single))
 
         '-- rpStatus Panel --'
         rpStatus.Top = CType(pr_resizeGraphic.GetTop(rpStatus.Name, Me.Height, rpStatus.Top), Int32)
@@ -352,7 +352,7 @@ Partial Public Class RfPanel
         rpStatus.Height = CType(pr_resizeGraphic.GetHeight(rpStatus.Name, Me.Height, rpStatus.Height), Int32)
         rpStatus.Width = CType(pr_resizeGraphic.GetWidth(rpStatus.Name, Me.Width, rpStatus.Width), Int32)
 
-        rpStatus.Font = New System.Drawing.Font(rpStatus.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpStatus.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpStatus.Font.SizeInPoints, Decimal)), Single), rpStatus.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpStatus, CType(pr_resizeGraphic.GetFontSize(rpStatus.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpStatus.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlDeviceStatus Label --'
         rlDeviceStatus.Top = CType(pr_resizeGraphic.GetTop(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Top), Int32)
@@ -360,7 +360,7 @@ Partial Public Class RfPanel
         rlDeviceStatus.Height = CType(pr_resizeGraphic.GetHeight(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Height), Int32)
         rlDeviceStatus.Width = CType(pr_resizeGraphic.GetWidth(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Width), Int32)
 
-        rlDeviceStatus.Font = New System.Drawing.Font(rlDeviceStatus.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlDeviceStatus.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlDeviceStatus.Font.SizeInPoints, Decimal)), Single), rlDeviceStatus.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlDeviceStatus, CType(pr_resizeGraphic.GetFontSize(rlDeviceStatus.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlDeviceStatus.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlDeviceStatusL Label --'
         rlDeviceStatusL.Top = CType(pr_resizeGraphic.GetTop(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Top), Int32)
@@ -368,7 +368,7 @@ Partial Public Class RfPanel
         rlDeviceStatusL.Height = CType(pr_resizeGraphic.GetHeight(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Height), Int32)
         rlDeviceStatusL.Width = CType(pr_resizeGraphic.GetWidth(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Width), Int32)
 
-        rlDeviceStatusL.Font = New System.Drawing.Font(rlDeviceStatusL.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlDeviceStatusL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlDeviceStatusL.Font.SizeInPoints, Decimal)), Single), rlDeviceStatusL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlDeviceStatusL, CType(pr_resizeGraphic.GetFontSize(rlDeviceStatusL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlDeviceStatusL.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlCommandStatus Label --'
         rlCommandStatus.Top = CType(pr_resizeGraphic.GetTop(rlCommandStatus.Name, Me.Height, rlCommandStatus.Top), Int32)
@@ -376,7 +376,7 @@ Partial Public Class RfPanel
         rlCommandStatus.Height = CType(pr_resizeGraphic.GetHeight(rlCommandStatus.Name, Me.Height, rlCommandStatus.Height), Int32)
         rlCommandStatus.Width = CType(pr_resizeGraphic.GetWidth(rlCommandStatus.Name, Me.Width, rlCommandStatus.Width), Int32)
 
-        rlCommandStatus.Font = New System.Drawing.Font(rlCommandStatus.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlCommandStatus.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlCommandStatus.Font.SizeInPoints, Decimal)), Single), rlCommandStatus.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlCommandStatus, CType(pr_resizeGraphic.GetFontSize(rlCommandStatus.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlCommandStatus.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlCommandStatusL Label --'
         rlCommandStatusL.Top = CType(pr_resizeGraphic.GetTop(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Top), Int32)
@@ -384,7 +384,7 @@ Partial Public Class RfPanel
         rlCommandStatusL.Height = CType(pr_resizeGraphic.GetHeight(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Height), Int32)
         rlCommandStatusL.Width = CType(pr_resizeGraphic.GetWidth(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Width), Int32)
 
-        rlCommandStatusL.Font = New System.Drawing.Font(rlCommandStatusL.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlCommandStatusL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlCommandStatusL.Font.SizeInPoints, Decimal)), Single), rlCommandStatusL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlCommandStatusL, CType(pr_resizeGraphic.GetFontSize(rlCommandStatusL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlCommandStatusL.Font.SizeInPoints, Decimal)), Single))
 
         '== rlPrecipitationL Label ==
         rlPrecipitationL.Top = CType(pr_resizeGraphic.GetTop(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Top), Int32)
@@ -392,7 +392,7 @@ Partial Public Class RfPanel
         rlPrecipitationL.Height = CType(pr_resizeGraphic.GetHeight(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Height), Int32)
         rlPrecipitationL.Width = CType(pr_resizeGraphic.GetWidth(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Width), Int32)
 
-        rlPrecipitationL.Font = New System.Drawing.Font(rlPrecipitationL.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlPrecipitationL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitationL.Font.SizeInPoints, Decimal)), Single), rlPrecipitationL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitationL, CType(pr_resizeGraphic.GetFontSize(rlPrecipitationL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitationL.Font.SizeInPoints, Decimal)), Single))
 
         '== rlPrecipitation Label ==
         rlPrecipitation.Top = CType(pr_resizeGraphic.GetTop(rlPrecipitation.Name, Me.Height, rlPrecipitation.Top), Int32)
@@ -400,7 +400,7 @@ Partial Public Class RfPanel
         rlPrecipitation.Height = CType(pr_resizeGraphic.GetHeight(rlPrecipitation.Name, Me.Height, rlPrecipitation.Height), Int32)
         rlPrecipitation.Width = CType(pr_resizeGraphic.GetWidth(rlPrecipitation.Name, Me.Width, rlPrecipitation.Width), Int32)
 
-        rlPrecipitation.Font = New System.Drawing.Font(rlPrecipitation.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation.Font.SizeInPoints, Decimal)), Single), rlPrecipitation.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation.Font.SizeInPoints, Decimal)), Single))
 
         '== rlPrecipitation4L Label ==
         rlPrecipitation4L.Top = CType(pr_resizeGraphic.GetTop(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Top), Int32)
@@ -408,7 +408,7 @@ Partial Public Class RfPanel
         rlPrecipitation4L.Height = CType(pr_resizeGraphic.GetHeight(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Height), Int32)
         rlPrecipitation4L.Width = CType(pr_resizeGraphic.GetWidth(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Width), Int32)
 
-        rlPrecipitation4L.Font = New System.Drawing.Font(rlPrecipitation4L.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation4L.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation4L.Font.SizeInPoints, Decimal)), Single), rlPrecipitation4L.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation4L, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation4L.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation4L.Font.SizeInPoints, Decimal)), Single))
 
         '== rlPrecipitation4 Label ==
         rlPrecipitation4.Top = CType(pr_resizeGraphic.GetTop(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Top), Int32)
@@ -416,7 +416,7 @@ Partial Public Class RfPanel
         rlPrecipitation4.Height = CType(pr_resizeGraphic.GetHeight(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Height), Int32)
         rlPrecipitation4.Width = CType(pr_resizeGraphic.GetWidth(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Width), Int32)
 
-        rlPrecipitation4.Font = New System.Drawing.Font(rlPrecipitation4.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation4.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation4.Font.SizeInPoints, Decimal)), Single), rlPrecipitation4.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation4, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation4.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation4.Font.SizeInPoints, Decimal)), Single))
 
         '== rlPrecipitation24 Label ==
         rlPrecipitation24.Top = CType(pr_resizeGraphic.GetTop(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Top), Int32)
@@ -424,7 +424,7 @@ Partial Public Class RfPanel
         rlPrecipitation24.Height = CType(pr_resizeGraphic.GetHeight(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Height), Int32)
         rlPrecipitation24.Width = CType(pr_resizeGraphic.GetWidth(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Width), Int32)
 
-        rlPrecipitation24.Font = New System.Drawing.Font(rlPrecipitation24.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation24.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation24.Font.SizeInPoints, Decimal)), Single), rlPrecipitation24.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation24, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation24.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation24.Font.SizeInPoints, Decimal)), Single))
 
         '== rlPrecipitation24L Label ==
         rlPrecipitation24L.Top = CType(pr_resizeGraphic.GetTop(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Top), Int32)
@@ -432,7 +432,7 @@ Partial Public Class RfPanel
         rlPrecipitation24L.Height = CType(pr_resizeGraphic.GetHeight(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Height), Int32)
         rlPrecipitation24L.Width = CType(pr_resizeGraphic.GetWidth(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Width), Int32)
 
-        rlPrecipitation24L.Font = New System.Drawing.Font(rlPrecipitation24L.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation24L.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation24L.Font.SizeInPoints, Decimal)), Single), rlPrecipitation24L.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation24L, CType(pr_resizeGraphic.GetFontSize(rlPrecipitation24L.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitation24L.Font.SizeInPoints, Decimal)), Single))
 
         '== rlPrecipitationINFL Label ==
         rlPrecipitationINFL.Top = CType(pr_resizeGraphic.GetTop(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Top), Int32)
@@ -440,7 +440,7 @@ Partial Public Class RfPanel
         rlPrecipitationINFL.Height = CType(pr_resizeGraphic.GetHeight(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Height), Int32)
         rlPrecipitationINFL.Width = CType(pr_resizeGraphic.GetWidth(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Width), Int32)
 
-        rlPrecipitationINFL.Font = New System.Drawing.Font(rlPrecipitationINFL.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlPrecipitationINFL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitationINFL.Font.SizeInPoints, Decimal)), Single), rlPrecipitationINFL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitationINFL, CType(pr_resizeGraphic.GetFontSize(rlPrecipitationINFL.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitationINFL.Font.SizeInPoints, Decimal)), Single))
 
         '== rlPrecipitationINF Label ==
         rlPrecipitationINF.Top = CType(pr_resizeGraphic.GetTop(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Top), Int32)
@@ -448,7 +448,7 @@ Partial Public Class RfPanel
         rlPrecipitationINF.Height = CType(pr_resizeGraphic.GetHeight(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Height), Int32)
         rlPrecipitationINF.Width = CType(pr_resizeGraphic.GetWidth(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Width), Int32)
 
-        rlPrecipitationINF.Font = New System.Drawing.Font(rlPrecipitationINF.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlPrecipitationINF.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitationINF.Font.SizeInPoints, Decimal)), Single), rlPrecipitationINF.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitationINF, CType(pr_resizeGraphic.GetFontSize(rlPrecipitationINF.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlPrecipitationINF.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlStatusStep Label --'
         rlStatusStep.Top = CType(pr_resizeGraphic.GetTop(rlStatusStep.Name, Me.Height, rlStatusStep.Top), Int32)
@@ -456,7 +456,7 @@ Partial Public Class RfPanel
         rlStatusStep.Height = CType(pr_resizeGraphic.GetHeight(rlStatusStep.Name, Me.Height, rlStatusStep.Height), Int32)
         rlStatusStep.Width = CType(pr_resizeGraphic.GetWidth(rlStatusStep.Name, Me.Width, rlStatusStep.Width), Int32)
 
-        rlStatusStep.Font = New System.Drawing.Font(rlStatusStep.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlStatusStep.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlStatusStep.Font.SizeInPoints, Decimal)), Single), rlStatusStep.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlStatusStep, CType(pr_resizeGraphic.GetFontSize(rlStatusStep.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlStatusStep.Font.SizeInPoints, Decimal)), Single))
 
         '-- udgGrafico UserChart --'
         udgGrafico.Top = CType(pr_resizeGraphic.GetTop(udgGrafico.Name, Me.Height, udgGrafico.Top), Int32)
@@ -471,7 +471,7 @@ Partial Public Class RfPanel
         rpStatusBar.Height = CType(pr_resizeGraphic.GetHeight(rpStatusBar.Name, Me.Height, rpStatusBar.Height), Int32)
         rpStatusBar.Width = CType(pr_resizeGraphic.GetWidth(rpStatusBar.Name, Me.Width, rpStatusBar.Width), Int32)
 
-        rpStatusBar.Font = New System.Drawing.Font(rpStatusBar.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpStatusBar.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpStatusBar.Font.SizeInPoints, Decimal)), Single), rpStatusBar.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpStatusBar, CType(pr_resizeGraphic.GetFontSize(rpStatusBar.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpStatusBar.Font.SizeInPoints, Decimal)), Single))
 
         '-- utlCommunication UserCommunicationTemp --'
         utlCommunication.Top = CType(pr_resizeGraphic.GetTop(utlCommunication.Name, Me.Height, utlCommunication.Top), Int32)
@@ -485,7 +485,7 @@ Partial Public Class RfPanel
         rlTimeWaited.Height = CType(pr_resizeGraphic.GetHeight(rlTimeWaited.Name, Me.Height, rlTimeWaited.Height), Int32)
         rlTimeWaited.Width = CType(pr_resizeGraphic.GetWidth(rlTimeWaited.Name, Me.Width, rlTimeWaited.Width), Int32)
 
-        rlTimeWaited.Font = New System.Drawing.Font(rlTimeWaited.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlTimeWaited.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlTimeWaited.Font.SizeInPoints, Decimal)), Single), rlTimeWaited.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlTimeWaited, CType(pr_resizeGraphic.GetFontSize(rlTimeWaited.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlTimeWaited.Font.SizeInPoints, Decimal)), Single))
 
         '== rpbProgress Panel ==
         rpbProgress.Top = CType(pr_resizeGraphic.GetTop(rpbProgress.Name, Me.Height, rpbProgress.Top), Int32)
@@ -493,7 +493,7 @@ Partial Public Class RfPanel
         rpbProgress.Height = CType(pr_resizeGraphic.GetHeight(rpbProgress.Name, Me.Height, rpbProgress.Height), Int32)
         rpbProgress.Width = CType(pr_resizeGraphic.GetWidth(rpbProgress.Name, Me.Width, rpbProgress.Width), Int32)
 
-        rpbProgress.Font = New System.Drawing.Font(rpbProgress.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpbProgress.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpbProgress.Font.SizeInPoints, Decimal)), Single), rpbProgress.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpbProgress, CType(pr_resizeGraphic.GetFontSize(rpbProgress.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpbProgress.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Graphic Set ==
         rbGraphicSet.Top = CType(pr_resizeGraphic.GetTop(rbGraphicSet.Name, Me.Height, rbGraphicSet.Top), Int32)
@@ -519,7 +519,7 @@ Partial Public Class RfPanel
         rpParameters.Height = CType(pr_resizeGraphic.GetHeight(rpParameters.Name, Me.Height, rpParameters.Height), Int32)
         rpParameters.Width = CType(pr_resizeGraphic.GetWidth(rpParameters.Name, Me.Width, rpParameters.Width), Int32)
 
-        rpParameters.Font = New System.Drawing.Font(rpParameters.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpParameters.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpParameters.Font.SizeInPoints, Decimal)), Single), rpParameters.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpParameters, CType(pr_resizeGraphic.GetFontSize(rpParameters.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpParameters.Font.SizeInPoints, Decimal)), Single))
 
         '-- lvParameters ListView --'
         lvParameters.Top = CType(pr_resizeGraphic.GetTop(lvParameters.Name, Me.Height, lvParameters.Top), Int32)
@@ -527,7 +527,7 @@ Partial Public Class RfPanel
         lvParameters.Height = CType(pr_resizeGraphic.GetHeight(lvParameters.Name, Me.Height, lvParameters.Height), Int32)
         lvParameters.Width = CType(pr_resizeGraphic.GetWidth(lvParameters.Name, Me.Width, lvParameters.Width), Int32)
 
-        lvParameters.Font = New System.Drawing.Font(lvParameters.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(lvParameters.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(lvParameters.Font.SizeInPoints, Decimal)), Single), lvParameters.Font.Style)
+        pr_resizeGraphic.SetFontSize(lvParameters, CType(pr_resizeGraphic.GetFontSize(lvParameters.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(lvParameters.Font.SizeInPoints, Decimal)), Single))
 
         '-- rlParameters Label --'
         rlParameters.Top = CType(pr_resizeGraphic.GetTop(rlParameters.Name, Me.Height, rlParameters.Top), Int32)
@@ -535,7 +535,7 @@ Partial Public Class RfPanel
         rlParameters.Height = CType(pr_resizeGraphic.GetHeight(rlParameters.Name, Me.Height, rlParameters.Height), Int32)
         rlParameters.Width = CType(pr_resizeGraphic.GetWidth(rlParameters.Name, Me.Width, rlParameters.Width), Int32)
 
-        rlParameters.Font = New System.Drawing.Font(rlParameters.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlParameters.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlParameters.Font.SizeInPoints, Decimal)), Single), rlParameters.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlParameters, CType(pr_resizeGraphic.GetFontSize(rlParameters.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlParameters.Font.SizeInPoints, Decimal)), Single))
 
         '-- lvReadOnlyPars ListView --'
         lvReadOnlyPars.Top = CType(pr_resizeGraphic.GetTop(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Top), Int32)
@@ -543,7 +543,7 @@ Partial Public Class RfPanel
         lvReadOnlyPars.Height = CType(pr_resizeGraphic.GetHeight(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Height), Int32)
         lvReadOnlyPars.Width = CType(pr_resizeGraphic.GetWidth(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Width), Int32)
 
-        lvReadOnlyPars.Font = New System.Drawing.Font(lvReadOnlyPars.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(lvReadOnlyPars.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(lvReadOnlyPars.Font.SizeInPoints, Decimal)), Single), lvReadOnlyPars.Font.Style)
+        pr_resizeGraphic.SetFontSize(lvReadOnlyPars, CType(pr_resizeGraphic.GetFontSize(lvReadOnlyPars.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(lvReadOnlyPars.Font.SizeInPoints, Decimal)), Single))
 
         '== Au20 in Beker Closed Combo Box ==
         rcbBekerClosed.Top = CType(pr_resizeGraphic.GetTop(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Top), Int32)
@@ -551,7 +551,7 @@ Partial Public Class RfPanel
         rcbBekerClosed.Height = CType(pr_resizeGraphic.GetHeight(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Height), Int32)
         rcbBekerClosed.Width = CType(pr_resizeGraphic.GetWidth(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Width), Int32)
 
-        rcbBekerClosed.Font = New System.Drawing.Font(rcbBekerClosed.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbBekerClosed.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbBekerClosed.Font.SizeInPoints, Decimal)), Single), rcbBekerClosed.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbBekerClosed, CType(pr_resizeGraphic.GetFontSize(rcbBekerClosed.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbBekerClosed.Font.SizeInPoints, Decimal)), Single))
 
         '== Freezer ON Combo Box ==
         rcbFreezerON.Top = CType(pr_resizeGraphic.GetTop(rcbFreezerON.Name, Me.Height, rcbFreezerON.Top), Int32)
@@ -559,7 +559,7 @@ Partial Public Class RfPanel
         rcbFreezerON.Height = CType(pr_resizeGraphic.GetHeight(rcbFreezerON.Name, Me.Height, rcbFreezerON.Height), Int32)
         rcbFreezerON.Width = CType(pr_resizeGraphic.GetWidth(rcbFreezerON.Name, Me.Width, rcbFreezerON.Width), Int32)
 
-        rcbFreezerON.Font = New System.Drawing.Font(rcbFreezerON.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbFreezerON.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbFreezerON.Font.SizeInPoints, Decimal)), Single), rcbFreezerON.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbFreezerON, CType(pr_resizeGraphic.GetFontSize(rcbFreezerON.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbFreezerON.Font.SizeInPoints, Decimal)), Single))
 
         '== Accept FC Combo Box ==
         rcbAcceptFC.Top = CType(pr_resizeGraphic.GetTop(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Top), Int32)
@@ -567,7 +567,7 @@ Partial Public Class RfPanel
         rcbAcceptFC.Height = CType(pr_resizeGraphic.GetHeight(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Height), Int32)
         rcbAcceptFC.Width = CType(pr_resizeGraphic.GetWidth(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Width), Int32)
 
-        rcbAcceptFC.Font = New System.Drawing.Font(rcbAcceptFC.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbAcceptFC.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbAcceptFC.Font.SizeInPoints, Decimal)), Single), rcbAcceptFC.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbAcceptFC, CType(pr_resizeGraphic.GetFontSize(rcbAcceptFC.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbAcceptFC.Font.SizeInPoints, Decimal)), Single))
 
         '== Automatic Out ON Combo Box ==
         rcbAutomaticOutON.Top = CType(pr_resizeGraphic.GetTop(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Top), Int32)
@@ -575,7 +575,7 @@ Partial Public Class RfPanel
         rcbAutomaticOutON.Height = CType(pr_resizeGraphic.GetHeight(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Height), Int32)
         rcbAutomaticOutON.Width = CType(pr_resizeGraphic.GetWidth(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Width), Int32)
 
-        rcbAutomaticOutON.Font = New System.Drawing.Font(rcbAutomaticOutON.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbAutomaticOutON.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbAutomaticOutON.Font.SizeInPoints, Decimal)), Single), rcbAutomaticOutON.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbAutomaticOutON, CType(pr_resizeGraphic.GetFontSize(rcbAutomaticOutON.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbAutomaticOutON.Font.SizeInPoints, Decimal)), Single))
 
         '== MCL FC Combo Box ==
         rcbMCLFC.Top = CType(pr_resizeGraphic.GetTop(rcbMCLFC.Name, Me.Height, rcbMCLFC.Top), Int32)
@@ -583,7 +583,7 @@ Partial Public Class RfPanel
         rcbMCLFC.Height = CType(pr_resizeGraphic.GetHeight(rcbMCLFC.Name, Me.Height, rcbMCLFC.Height), Int32)
         rcbMCLFC.Width = CType(pr_resizeGraphic.GetWidth(rcbMCLFC.Name, Me.Width, rcbMCLFC.Width), Int32)
 
-        rcbMCLFC.Font = New System.Drawing.Font(rcbMCLFC.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbMCLFC.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbMCLFC.Font.SizeInPoints, Decimal)), Single), rcbMCLFC.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbMCLFC, CType(pr_resizeGraphic.GetFontSize(rcbMCLFC.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbMCLFC.Font.SizeInPoints, Decimal)), Single))
 
         '== MCL Auto Scale Combo Box ==
         rcbMCLAutoScale.Top = CType(pr_resizeGraphic.GetTop(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Top), Int32)
@@ -591,7 +591,7 @@ Partial Public Class RfPanel
         rcbMCLAutoScale.Height = CType(pr_resizeGraphic.GetHeight(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Height), Int32)
         rcbMCLAutoScale.Width = CType(pr_resizeGraphic.GetWidth(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Width), Int32)
 
-        rcbMCLAutoScale.Font = New System.Drawing.Font(rcbMCLAutoScale.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbMCLAutoScale.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbMCLAutoScale.Font.SizeInPoints, Decimal)), Single), rcbMCLAutoScale.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbMCLAutoScale, CType(pr_resizeGraphic.GetFontSize(rcbMCLAutoScale.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbMCLAutoScale.Font.SizeInPoints, Decimal)), Single))
 
         '== Export ON Combo Box ==
         rcbExportON.Top = CType(pr_resizeGraphic.GetTop(rcbExportON.Name, Me.Height, rcbExportON.Top), Int32)
@@ -599,7 +599,7 @@ Partial Public Class RfPanel
         rcbExportON.Height = CType(pr_resizeGraphic.GetHeight(rcbExportON.Name, Me.Height, rcbExportON.Height), Int32)
         rcbExportON.Width = CType(pr_resizeGraphic.GetWidth(rcbExportON.Name, Me.Width, rcbExportON.Width), Int32)
 
-        rcbExportON.Font = New System.Drawing.Font(rcbExportON.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbExportON.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbExportON.Font.SizeInPoints, Decimal)), Single), rcbExportON.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbExportON, CType(pr_resizeGraphic.GetFontSize(rcbExportON.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbExportON.Font.SizeInPoints, Decimal)), Single))
 
         '== CSV ON Combo Box ==
         rcbCSVON.Top = CType(pr_resizeGraphic.GetTop(rcbCSVON.Name, Me.Height, rcbCSVON.Top), Int32)
@@ -607,7 +607,7 @@ Partial Public Class RfPanel
         rcbCSVON.Height = CType(pr_resizeGraphic.GetHeight(rcbCSVON.Name, Me.Height, rcbCSVON.Height), Int32)
         rcbCSVON.Width = CType(pr_resizeGraphic.GetWidth(rcbCSVON.Name, Me.Width, rcbCSVON.Width), Int32)
 
-        rcbCSVON.Font = New System.Drawing.Font(rcbCSVON.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbCSVON.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbCSVON.Font.SizeInPoints, Decimal)), Single), rcbCSVON.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbCSVON, CType(pr_resizeGraphic.GetFontSize(rcbCSVON.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbCSVON.Font.SizeInPoints, Decimal)), Single))
 
         '-- rpSaturationMode Panel --'
         rpSaturationMode.Top = CType(pr_resizeGraphic.GetTop(rpSaturationMode.Name, Me.Height, rpSaturationMode.Top), Int32)
@@ -615,7 +615,7 @@ Partial Public Class RfPanel
         rpSaturationMode.Height = CType(pr_resizeGraphic.GetHeight(rpSaturationMode.Name, Me.Height, rpSaturationMode.Height), Int32)
         rpSaturationMode.Width = CType(pr_resizeGraphic.GetWidth(rpSaturationMode.Name, Me.Width, rpSaturationMode.Width), Int32)
 
-        rpSaturationMode.Font = New System.Drawing.Font(rpSaturationMode.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpSaturationMode.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpSaturationMode.Font.SizeInPoints, Decimal)), Single), rpSaturationMode.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpSaturationMode, CType(pr_resizeGraphic.GetFontSize(rpSaturationMode.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpSaturationMode.Font.SizeInPoints, Decimal)), Single))
 
         '-- cbSatMode Combo Box --'
         cbSatMode.Top = CType(pr_resizeGraphic.GetTop(cbSatMode.Name, Me.Height, cbSatMode.Top), Int32)
@@ -623,7 +623,7 @@ Partial Public Class RfPanel
         cbSatMode.Height = CType(pr_resizeGraphic.GetHeight(cbSatMode.Name, Me.Height, cbSatMode.Height), Int32)
         cbSatMode.Width = CType(pr_resizeGraphic.GetWidth(cbSatMode.Name, Me.Width, cbSatMode.Width), Int32)
 
-        cbSatMode.Font = New System.Drawing.Font(cbSatMode.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(cbSatMode.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(cbSatMode.Font.SizeInPoints, Decimal)), Single), cbSatMode.Font.Style)
+        pr_resizeGraphic.SetFontSize(cbSatMode, CType(pr_resizeGraphic.GetFontSize(cbSatMode.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(cbSatMode.Font.SizeInPoints, Decimal)), Single))
 
         '-- rpReports Panel --'
         rpReports.Top = CType(pr_resizeGraphic.GetTop(rpReports.Name, Me.Height, rpReports.Top), Int32)
@@ -633,7 +633,7 @@ Partial Public Class RfPanel
 
         ' rbReportSelect, rbPasswd and rbChangeRepPar get bounds only further down. If they still
         ' inherit from rpReports, their text size follows this line.
-        rpReports.Font = New System.Drawing.Font(rpReports.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpReports.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpReports.Font.SizeInPoints, Decimal)), Single), rpReports.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpReports, CType(pr_resizeGraphic.GetFontSize(rpReports.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpReports.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Cells' History ==
         rrbCellsHistory.Top = CType(pr_resizeGraphic.GetTop(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Top), Int32)
@@ -641,7 +641,7 @@ Partial Public Class RfPanel
         rrbCellsHistory.Height = CType(pr_resizeGraphic.GetHeight(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Height), Int32)
         rrbCellsHistory.Width = CType(pr_resizeGraphic.GetWidth(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Width), Int32)
 
-        rrbCellsHistory.Font = New System.Drawing.Font(rrbCellsHistory.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rrbCellsHistory.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rrbCellsHistory.Font.SizeInPoints, Decimal)), Single), rrbCellsHistory.Font.Style)
+        pr_resizeGraphic.SetFontSize(rrbCellsHistory, CType(pr_resizeGraphic.GetFontSize(rrbCellsHistory.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rrbCellsHistory.Font.SizeInPoints, Decimal)), Single))
 
         '== Button CALIBRATIONS ==
         rrbCalibrations.Top = CType(pr_resizeGraphic.GetTop(rrbCalibrations.Name, Me.Height, rrbCalibrations.Top), Int32)
@@ -649,7 +649,7 @@ Partial Public Class RfPanel
         rrbCalibrations.Height = CType(pr_resizeGraphic.GetHeight(rrbCalibrations.Name, Me.Height, rrbCalibrations.Height), Int32)
         rrbCalibrations.Width = CType(pr_resizeGraphic.GetWidth(rrbCalibrations.Name, Me.Width, rrbCalibrations.Width), Int32)
 
-        rrbCalibrations.Font = New System.Drawing.Font(rrbCalibrations.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rrbCalibrations.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rrbCalibrations.Font.SizeInPoints, Decimal)), Single), rrbCalibrations.Font.Style)
+        pr_resizeGraphic.SetFontSize(rrbCalibrations, CType(pr_resizeGraphic.GetFontSize(rrbCalibrations.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rrbCalibrations.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Read Analysis ==
         rbReadAnalysis.Top = CType(pr_resizeGraphic.GetTop(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Top), Int32)
@@ -657,7 +657,7 @@ Partial Public Class RfPanel
         rbReadAnalysis.Height = CType(pr_resizeGraphic.GetHeight(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Height), Int32)
         rbReadAnalysis.Width = CType(pr_resizeGraphic.GetWidth(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Width), Int32)
 
-        rbReadAnalysis.Font = New System.Drawing.Font(rbReadAnalysis.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbReadAnalysis.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbReadAnalysis.Font.SizeInPoints, Decimal)), Single), rbReadAnalysis.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbReadAnalysis, CType(pr_resizeGraphic.GetFontSize(rbReadAnalysis.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbReadAnalysis.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Upgrade ==
         rbUpgrade.Top = CType(pr_resizeGraphic.GetTop(rbUpgrade.Name, Me.Height, rbUpgrade.Top), Int32)
@@ -665,7 +665,7 @@ Partial Public Class RfPanel
         rbUpgrade.Height = CType(pr_resizeGraphic.GetHeight(rbUpgrade.Name, Me.Height, rbUpgrade.Height), Int32)
         rbUpgrade.Width = CType(pr_resizeGraphic.GetWidth(rbUpgrade.Name, Me.Width, rbUpgrade.Width), Int32)
 
-        rbUpgrade.Font = New System.Drawing.Font(rbUpgrade.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbUpgrade.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbUpgrade.Font.SizeInPoints, Decimal)), Single), rbUpgrade.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbUpgrade, CType(pr_resizeGraphic.GetFontSize(rbUpgrade.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbUpgrade.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Report Select ==
         rbReportSelect.Top = CType(pr_resizeGraphic.GetTop(rbReportSelect.Name, Me.Height, rbReportSelect.Top), Int32)
@@ -691,7 +691,7 @@ Partial Public Class RfPanel
         rpSettings.Height = CType(pr_resizeGraphic.GetHeight(rpSettings.Name, Me.Height, rpSettings.Height), Int32)
         rpSettings.Width = CType(pr_resizeGraphic.GetWidth(rpSettings.Name, Me.Width, rpSettings.Width), Int32)
 
-        rpSettings.Font = New System.Drawing.Font(rpSettings.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rpSettings.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpSettings.Font.SizeInPoints, Decimal)), Single), rpSettings.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpSettings, CType(pr_resizeGraphic.GetFontSize(rpSettings.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rpSettings.Font.SizeInPoints, Decimal)), Single))
 
         '-- lvConfiguration ListView --'
         lvConfiguration.Top = CType(pr_resizeGraphic.GetTop(lvConfiguration.Name, Me.Height, lvConfiguration.Top), Int32)
@@ -699,7 +699,7 @@ Partial Public Class RfPanel
         lvConfiguration.Height = CType(pr_resizeGraphic.GetHeight(lvConfiguration.Name, Me.Height, lvConfiguration.Height), Int32)
         lvConfiguration.Width = CType(pr_resizeGraphic.GetWidth(lvConfiguration.Name, Me.Width, lvConfiguration.Width), Int32)
 
-        lvConfiguration.Font = New System.Drawing.Font(lvConfiguration.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(lvConfiguration.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(lvConfiguration.Font.SizeInPoints, Decimal)), Single), lvConfiguration.Font.Style)
+        pr_resizeGraphic.SetFontSize(lvConfiguration, CType(pr_resizeGraphic.GetFontSize(lvConfiguration.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(lvConfiguration.Font.SizeInPoints, Decimal)), Single))
 
         '== rlConfiguration Label ==
         rlConfiguration.Top = CType(pr_resizeGraphic.GetTop(rlConfiguration.Name, Me.Height, rlConfiguration.Top), Int32)
@@ -707,7 +707,7 @@ Partial Public Class RfPanel
         rlConfiguration.Height = CType(pr_resizeGraphic.GetHeight(rlConfiguration.Name, Me.Height, rlConfiguration.Height), Int32)
         rlConfiguration.Width = CType(pr_resizeGraphic.GetWidth(rlConfiguration.Name, Me.Width, rlConfiguration.Width), Int32)
 
-        rlConfiguration.Font = New System.Drawing.Font(rlConfiguration.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rlConfiguration.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlConfiguration.Font.SizeInPoints, Decimal)), Single), rlConfiguration.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlConfiguration, CType(pr_resizeGraphic.GetFontSize(rlConfiguration.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rlConfiguration.Font.SizeInPoints, Decimal)), Single))
 
         '== Combo Dispenser Configuration ==
         rcbDispenser.Top = CType(pr_resizeGraphic.GetTop(rcbDispenser.Name, Me.Height, rcbDispenser.Top), Int32)
@@ -715,7 +715,7 @@ Partial Public Class RfPanel
         rcbDispenser.Height = CType(pr_resizeGraphic.GetHeight(rcbDispenser.Name, Me.Height, rcbDispenser.Height), Int32)
         rcbDispenser.Width = CType(pr_resizeGraphic.GetWidth(rcbDispenser.Name, Me.Width, rcbDispenser.Width), Int32)
 
-        rcbDispenser.Font = New System.Drawing.Font(rcbDispenser.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbDispenser.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbDispenser.Font.SizeInPoints, Decimal)), Single), rcbDispenser.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbDispenser, CType(pr_resizeGraphic.GetFontSize(rcbDispenser.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbDispenser.Font.SizeInPoints, Decimal)), Single))
 
         '== Combo Dosatore2 Configuration ==
         rcbDosatore2.Top = CType(pr_resizeGraphic.GetTop(rcbDosatore2.Name, Me.Height, rcbDosatore2.Top), Int32)
@@ -723,7 +723,7 @@ Partial Public Class RfPanel
         rcbDosatore2.Height = CType(pr_resizeGraphic.GetHeight(rcbDosatore2.Name, Me.Height, rcbDosatore2.Height), Int32)
         rcbDosatore2.Width = CType(pr_resizeGraphic.GetWidth(rcbDosatore2.Name, Me.Width, rcbDosatore2.Width), Int32)
 
-        rcbDosatore2.Font = New System.Drawing.Font(rcbDosatore2.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rcbDosatore2.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbDosatore2.Font.SizeInPoints, Decimal)), Single), rcbDosatore2.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbDosatore2, CType(pr_resizeGraphic.GetFontSize(rcbDosatore2.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rcbDosatore2.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Temperature Calibration ==
         rbTemperatureCalibration.Top = CType(pr_resizeGraphic.GetTop(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Top), Int32)
@@ -731,7 +731,7 @@ Partial Public Class RfPanel
         rbTemperatureCalibration.Height = CType(pr_resizeGraphic.GetHeight(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Height), Int32)
         rbTemperatureCalibration.Width = CType(pr_resizeGraphic.GetWidth(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Width), Int32)
 
-        rbTemperatureCalibration.Font = New System.Drawing.Font(rbTemperatureCalibration.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbTemperatureCalibration.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbTemperatureCalibration.Font.SizeInPoints, Decimal)), Single), rbTemperatureCalibration.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbTemperatureCalibration, CType(pr_resizeGraphic.GetFontSize(rbTemperatureCalibration.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbTemperatureCalibration.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Counter Reset ==
         rbCounterReset.Top = CType(pr_resizeGraphic.GetTop(rbCounterReset.Name, Me.Height, rbCounterReset.Top), Int32)
@@ -739,7 +739,7 @@ Partial Public Class RfPanel
         rbCounterReset.Height = CType(pr_resizeGraphic.GetHeight(rbCounterReset.Name, Me.Height, rbCounterReset.Height), Int32)
         rbCounterReset.Width = CType(pr_resizeGraphic.GetWidth(rbCounterReset.Name, Me.Width, rbCounterReset.Width), Int32)
 
-        rbCounterReset.Font = New System.Drawing.Font(rbCounterReset.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbCounterReset.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbCounterReset.Font.SizeInPoints, Decimal)), Single), rbCounterReset.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbCounterReset, CType(pr_resizeGraphic.GetFontSize(rbCounterReset.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbCounterReset.Font.SizeInPoints, Decimal)), Single))
 
         '-- labAbilitazioni Label --'
         labAbilitazioni.Top = CType(pr_resizeGraphic.GetTop(labAbilitazioni.Name, Me.Height, labAbilitazioni.Top), Int32)
@@ -747,7 +747,7 @@ Partial Public Class RfPanel
         labAbilitazioni.Height = CType(pr_resizeGraphic.GetHeight(labAbilitazioni.Name, Me.Height, labAbilitazioni.Height), Int32)
         labAbilitazioni.Width = CType(pr_resizeGraphic.GetWidth(labAbilitazioni.Name, Me.Width, labAbilitazioni.Width), Int32)
 
-        labAbilitazioni.Font = New System.Drawing.Font(labAbilitazioni.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(labAbilitazioni.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(labAbilitazioni.Font.SizeInPoints, Decimal)), Single), labAbilitazioni.Font.Style)
+        pr_resizeGraphic.SetFontSize(labAbilitazioni, CType(pr_resizeGraphic.GetFontSize(labAbilitazioni.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(labAbilitazioni.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Temperature Certification ==
         rbTemperatureCertification.Top = CType(pr_resizeGraphic.GetTop(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Top), Int32)
@@ -755,7 +755,7 @@ Partial Public Class RfPanel
         rbTemperatureCertification.Height = CType(pr_resizeGraphic.GetHeight(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Height), Int32)
         rbTemperatureCertification.Width = CType(pr_resizeGraphic.GetWidth(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Width), Int32)
 
-        rbTemperatureCertification.Font = New System.Drawing.Font(rbTemperatureCertification.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbTemperatureCertification.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbTemperatureCertification.Font.SizeInPoints, Decimal)), Single), rbTemperatureCertification.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbTemperatureCertification, CType(pr_resizeGraphic.GetFontSize(rbTemperatureCertification.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbTemperatureCertification.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Import Temperature Certificate ==
         rbImportTempCertification.Top = CType(pr_resizeGraphic.GetTop(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Top), Int32)
@@ -763,7 +763,7 @@ Partial Public Class RfPanel
         rbImportTempCertification.Height = CType(pr_resizeGraphic.GetHeight(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Height), Int32)
         rbImportTempCertification.Width = CType(pr_resizeGraphic.GetWidth(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Width), Int32)
 
-        rbImportTempCertification.Font = New System.Drawing.Font(rbImportTempCertification.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbImportTempCertification.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbImportTempCertification.Font.SizeInPoints, Decimal)), Single), rbImportTempCertification.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbImportTempCertification, CType(pr_resizeGraphic.GetFontSize(rbImportTempCertification.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbImportTempCertification.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Check Service ==
         rbCheckService.Top = CType(pr_resizeGraphic.GetTop(rbCheckService.Name, Me.Height, rbCheckService.Top), Int32)
@@ -771,7 +771,7 @@ Partial Public Class RfPanel
         rbCheckService.Height = CType(pr_resizeGraphic.GetHeight(rbCheckService.Name, Me.Height, rbCheckService.Height), Int32)
         rbCheckService.Width = CType(pr_resizeGraphic.GetWidth(rbCheckService.Name, Me.Width, rbCheckService.Width), Int32)
 
-        rbCheckService.Font = New System.Drawing.Font(rbCheckService.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbCheckService.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbCheckService.Font.SizeInPoints, Decimal)), Single), rbCheckService.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbCheckService, CType(pr_resizeGraphic.GetFontSize(rbCheckService.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbCheckService.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Update Temperature Certificate ==
         rbUpdateTempCertificate.Top = CType(pr_resizeGraphic.GetTop(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Top), Int32)
@@ -779,7 +779,7 @@ Partial Public Class RfPanel
         rbUpdateTempCertificate.Height = CType(pr_resizeGraphic.GetHeight(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Height), Int32)
         rbUpdateTempCertificate.Width = CType(pr_resizeGraphic.GetWidth(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Width), Int32)
 
-        rbUpdateTempCertificate.Font = New System.Drawing.Font(rbUpdateTempCertificate.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbUpdateTempCertificate.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbUpdateTempCertificate.Font.SizeInPoints, Decimal)), Single), rbUpdateTempCertificate.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbUpdateTempCertificate, CType(pr_resizeGraphic.GetFontSize(rbUpdateTempCertificate.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbUpdateTempCertificate.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Default ==
         rbDefault.Top = CType(pr_resizeGraphic.GetTop(rbDefault.Name, Me.Height, rbDefault.Top), Int32)
@@ -787,7 +787,7 @@ Partial Public Class RfPanel
         rbDefault.Height = CType(pr_resizeGraphic.GetHeight(rbDefault.Name, Me.Height, rbDefault.Height), Int32)
         rbDefault.Width = CType(pr_resizeGraphic.GetWidth(rbDefault.Name, Me.Width, rbDefault.Width), Int32)
 
-        rbDefault.Font = New System.Drawing.Font(rbDefault.Font.FontFamily, CType(pr_resizeGraphic.GetFontSize(rbDefault.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbDefault.Font.SizeInPoints, Decimal)), Single), rbDefault.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbDefault, CType(pr_resizeGraphic.GetFontSize(rbDefault.Name, CType(Me.Width, Int16), CType(Me.Height, Int16), CType(rbDefault.Font.SizeInPoints, Decimal)), Single))
 
         '== Button Password (Settings) ==
         rbPasswdC.Top = CType(pr_resizeGraphic.GetTop(rbPasswdC.Name, Me.Height, rbPasswdC.Top), Int32)

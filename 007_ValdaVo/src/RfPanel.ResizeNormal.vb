@@ -93,7 +93,7 @@ Partial Public Class RfPanel
         ' the first pass. Passing SizeInPoints keeps the size given to GetFontSize in that same
         ' unit. The constructor does not carry over GdiCharSet or GdiVerticalFont from the old
         ' font. Convert.ToSingle gives the Single size the constructor requires.
-        rbStartStopClean.Font = New System.Drawing.Font(rbStartStopClean.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints)), rbStartStopClean.Font.Style)
+        pr_resize.SetFontSize(rbStartStopClean, Convert.ToSingle(pr_resize.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints)))
 
         rpSample.Top = pr_resize.GetTop(rpSample.Name, Me.Height, rpSample.Top)
         rpSample.Left = pr_resize.GetLeft(rpSample.Name, Me.Width, rpSample.Left)
@@ -104,7 +104,7 @@ Partial Public Class RfPanel
         ' down reads Font.SizeInPoints after this assignment. For a child that still inherits its
         ' font, the size passed in is therefore the container's new size, not the child's earlier
         ' one.
-        rpSample.Font = New System.Drawing.Font(rpSample.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints)), rpSample.Font.Style)
+        pr_resize.SetFontSize(rpSample, Convert.ToSingle(pr_resize.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints)))
 
         'picture sample
         pbSample.Top = pr_resize.GetTop(pbSample.Name, Me.Height, pbSample.Top)
@@ -135,66 +135,66 @@ Partial Public Class RfPanel
         rlStabilab.Left = pr_resize.GetLeft(rlStabilab.Name, Me.Width, rlStabilab.Left)
         rlStabilab.Height = pr_resize.GetHeight(rlStabilab.Name, Me.Height, rlStabilab.Height)
         rlStabilab.Width = pr_resize.GetWidth(rlStabilab.Name, Me.Width, rlStabilab.Width)
-        rlStabilab.Font = New System.Drawing.Font(rlStabilab.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlStabilab.Name, Me.Width, Me.Height, rlStabilab.Font.SizeInPoints)), rlStabilab.Font.Style)
+        pr_resize.SetFontSize(rlStabilab, Convert.ToSingle(pr_resize.GetFontSize(rlStabilab.Name, Me.Width, Me.Height, rlStabilab.Font.SizeInPoints)))
 
         'label Output
         rlSampleConductivity.Top = pr_resize.GetTop(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Top)
         rlSampleConductivity.Left = pr_resize.GetLeft(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Left)
         rlSampleConductivity.Height = pr_resize.GetHeight(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Height)
         rlSampleConductivity.Width = pr_resize.GetWidth(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Width)
-        rlSampleConductivity.Font = New System.Drawing.Font(rlSampleConductivity.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints)), rlSampleConductivity.Font.Style)
+        pr_resize.SetFontSize(rlSampleConductivity, Convert.ToSingle(pr_resize.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints)))
 
         rlSampleConductivityL.Top = pr_resize.GetTop(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Top)
         rlSampleConductivityL.Left = pr_resize.GetLeft(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Left)
         rlSampleConductivityL.Height = pr_resize.GetHeight(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Height)
         rlSampleConductivityL.Width = pr_resize.GetWidth(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Width)
-        rlSampleConductivityL.Font = New System.Drawing.Font(rlSampleConductivityL.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints)), rlSampleConductivityL.Font.Style)
+        pr_resize.SetFontSize(rlSampleConductivityL, Convert.ToSingle(pr_resize.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints)))
 
         rlSampleConductivityL1.Top = pr_resize.GetTop(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Top)
         rlSampleConductivityL1.Left = pr_resize.GetLeft(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Left)
         rlSampleConductivityL1.Height = pr_resize.GetHeight(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Height)
         rlSampleConductivityL1.Width = pr_resize.GetWidth(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Width)
-        rlSampleConductivityL1.Font = New System.Drawing.Font(rlSampleConductivityL1.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints)), rlSampleConductivityL1.Font.Style)
+        pr_resize.SetFontSize(rlSampleConductivityL1, Convert.ToSingle(pr_resize.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints)))
 
         rlSampleConductivityL2.Top = pr_resize.GetTop(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Top)
         rlSampleConductivityL2.Left = pr_resize.GetLeft(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Left)
         rlSampleConductivityL2.Height = pr_resize.GetHeight(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Height)
         rlSampleConductivityL2.Width = pr_resize.GetWidth(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Width)
-        rlSampleConductivityL2.Font = New System.Drawing.Font(rlSampleConductivityL2.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints)), rlSampleConductivityL2.Font.Style)
+        pr_resize.SetFontSize(rlSampleConductivityL2, Convert.ToSingle(pr_resize.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints)))
 
 
         rlSampleTemperature.Top = pr_resize.GetTop(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Top)
         rlSampleTemperature.Left = pr_resize.GetLeft(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Left)
         rlSampleTemperature.Height = pr_resize.GetHeight(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Height)
         rlSampleTemperature.Width = pr_resize.GetWidth(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Width)
-        rlSampleTemperature.Font = New System.Drawing.Font(rlSampleTemperature.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints)), rlSampleTemperature.Font.Style)
+        pr_resize.SetFontSize(rlSampleTemperature, Convert.ToSingle(pr_resize.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints)))
 
         rlSampleTemperatureL.Top = pr_resize.GetTop(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Top)
         rlSampleTemperatureL.Left = pr_resize.GetLeft(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Left)
         rlSampleTemperatureL.Height = pr_resize.GetHeight(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Height)
         rlSampleTemperatureL.Width = pr_resize.GetWidth(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Width)
-        rlSampleTemperatureL.Font = New System.Drawing.Font(rlSampleTemperatureL.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints)), rlSampleTemperatureL.Font.Style)
+        pr_resize.SetFontSize(rlSampleTemperatureL, Convert.ToSingle(pr_resize.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints)))
 
         'checkbox dissoluzione/diluizione stabilab
         rcbISTCDissolution.Top = pr_resize.GetTop(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Top)
         rcbISTCDissolution.Left = pr_resize.GetLeft(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Left)
         rcbISTCDissolution.Height = pr_resize.GetHeight(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Height)
         rcbISTCDissolution.Width = pr_resize.GetWidth(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Width)
-        rcbISTCDissolution.Font = New System.Drawing.Font(rcbISTCDissolution.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints)), rcbISTCDissolution.Font.Style)
+        pr_resize.SetFontSize(rcbISTCDissolution, Convert.ToSingle(pr_resize.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints)))
 
         'check box simulazione stabilab
         rcbStabilabSimulation.Top = pr_resize.GetTop(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Top)
         rcbStabilabSimulation.Left = pr_resize.GetLeft(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Left)
         rcbStabilabSimulation.Height = pr_resize.GetHeight(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Height)
         rcbStabilabSimulation.Width = pr_resize.GetWidth(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Width)
-        rcbStabilabSimulation.Font = New System.Drawing.Font(rcbStabilabSimulation.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints)), rcbStabilabSimulation.Font.Style)
+        pr_resize.SetFontSize(rcbStabilabSimulation, Convert.ToSingle(pr_resize.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints)))
 
         'label username
         labAdminUser.Top = pr_resize.GetTop(labAdminUser.Name, Me.Height, labAdminUser.Top)
         labAdminUser.Left = pr_resize.GetLeft(labAdminUser.Name, Me.Width, labAdminUser.Left)
         labAdminUser.Height = pr_resize.GetHeight(labAdminUser.Name, Me.Height, labAdminUser.Height)
         labAdminUser.Width = pr_resize.GetWidth(labAdminUser.Name, Me.Width, labAdminUser.Width)
-        labAdminUser.Font = New System.Drawing.Font(labAdminUser.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints)), labAdminUser.Font.Style)
+        pr_resize.SetFontSize(labAdminUser, Convert.ToSingle(pr_resize.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints)))
 
         'pannello bagno
         If pr_deviceModel = "Bath" OrElse pr_deviceModel = "iBATH" Then
@@ -211,7 +211,7 @@ Partial Public Class RfPanel
             ' The bath panel's font is set before the labels inside the same branch. Any of those
             ' labels that still inherits its font therefore passes the panel's new size, not its
             ' own earlier size, to GetFontSize.
-            rpBath.Font = New System.Drawing.Font(rpBath.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints)), rpBath.Font.Style)
+            pr_resize.SetFontSize(rpBath, Convert.ToSingle(pr_resize.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints)))
 
             ' The level, heater and cooler pictures take the same "BATH" prefix as their panel. A
             ' key added for the panel without matching keys for these pictures would move only
@@ -252,13 +252,13 @@ Partial Public Class RfPanel
             rlBathTemperature.Left = pr_resize.GetLeft("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
             rlBathTemperature.Height = pr_resize.GetHeight("BATH" & rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
             rlBathTemperature.Width = pr_resize.GetWidth("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-            rlBathTemperature.Font = New System.Drawing.Font(rlBathTemperature.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints)), rlBathTemperature.Font.Style)
+            pr_resize.SetFontSize(rlBathTemperature, Convert.ToSingle(pr_resize.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints)))
 
             rlBathUdm.Top = pr_resize.GetTop("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Top)
             rlBathUdm.Left = pr_resize.GetLeft("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Left)
             rlBathUdm.Height = pr_resize.GetHeight("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Height)
             rlBathUdm.Width = pr_resize.GetWidth("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-            rlBathUdm.Font = New System.Drawing.Font(rlBathUdm.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints)), rlBathUdm.Font.Style)
+            pr_resize.SetFontSize(rlBathUdm, Convert.ToSingle(pr_resize.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints)))
 
 
         Else
@@ -269,7 +269,7 @@ Partial Public Class RfPanel
             rpBath.Left = pr_resize.GetLeft(rpBath.Name, Me.Width, rpBath.Left)
             rpBath.Height = pr_resize.GetHeight(rpBath.Name, Me.Height, rpBath.Height)
             rpBath.Width = pr_resize.GetWidth(rpBath.Name, Me.Width, rpBath.Width)
-            rpBath.Font = New System.Drawing.Font(rpBath.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints)), rpBath.Font.Style)
+            pr_resize.SetFontSize(rpBath, Convert.ToSingle(pr_resize.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints)))
 
             pbLevelOn.Top = pr_resize.GetTop(pbLevelOn.Name, Me.Height, pbLevelOn.Top)
             pbLevelOn.Left = pr_resize.GetLeft(pbLevelOn.Name, Me.Width, pbLevelOn.Left)
@@ -305,13 +305,13 @@ Partial Public Class RfPanel
             rlBathTemperature.Left = pr_resize.GetLeft(rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
             rlBathTemperature.Height = pr_resize.GetHeight(rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
             rlBathTemperature.Width = pr_resize.GetWidth(rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-            rlBathTemperature.Font = New System.Drawing.Font(rlBathTemperature.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints)), rlBathTemperature.Font.Style)
+            pr_resize.SetFontSize(rlBathTemperature, Convert.ToSingle(pr_resize.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints)))
 
             rlBathUdm.Top = pr_resize.GetTop(rlBathUdm.Name, Me.Height, rlBathUdm.Top)
             rlBathUdm.Left = pr_resize.GetLeft(rlBathUdm.Name, Me.Width, rlBathUdm.Left)
             rlBathUdm.Height = pr_resize.GetHeight(rlBathUdm.Name, Me.Height, rlBathUdm.Height)
             rlBathUdm.Width = pr_resize.GetWidth(rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-            rlBathUdm.Font = New System.Drawing.Font(rlBathUdm.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints)), rlBathUdm.Font.Style)
+            pr_resize.SetFontSize(rlBathUdm, Convert.ToSingle(pr_resize.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints)))
 
         End If
 
@@ -320,13 +320,13 @@ Partial Public Class RfPanel
         rpBattery.Left = pr_resize.GetLeft(rpBattery.Name, Me.Width, rpBattery.Left)
         rpBattery.Height = pr_resize.GetHeight(rpBattery.Name, Me.Height, rpBattery.Height)
         rpBattery.Width = pr_resize.GetWidth(rpBattery.Name, Me.Width, rpBattery.Width)
-        rpBattery.Font = New System.Drawing.Font(rpBattery.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints)), rpBattery.Font.Style)
+        pr_resize.SetFontSize(rpBattery, Convert.ToSingle(pr_resize.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints)))
 
         rlBattery.Top = pr_resize.GetTop(rlBattery.Name, Me.Height, rlBattery.Top)
         rlBattery.Left = pr_resize.GetLeft(rlBattery.Name, Me.Width, rlBattery.Left)
         rlBattery.Height = pr_resize.GetHeight(rlBattery.Name, Me.Height, rlBattery.Height)
         rlBattery.Width = pr_resize.GetWidth(rlBattery.Name, Me.Width, rlBattery.Width)
-        rlBattery.Font = New System.Drawing.Font(rlBattery.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints)), rlBattery.Font.Style)
+        pr_resize.SetFontSize(rlBattery, Convert.ToSingle(pr_resize.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints)))
 
         ' The battery indicator gets no font line; only rlBattery and rlVolt in this panel have
         ' their text size rescaled.
@@ -339,7 +339,7 @@ Partial Public Class RfPanel
         rlVolt.Left = pr_resize.GetLeft(rlVolt.Name, Me.Width, rlVolt.Left)
         rlVolt.Height = pr_resize.GetHeight(rlVolt.Name, Me.Height, rlVolt.Height)
         rlVolt.Width = pr_resize.GetWidth(rlVolt.Name, Me.Width, rlVolt.Width)
-        rlVolt.Font = New System.Drawing.Font(rlVolt.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints)), rlVolt.Font.Style)
+        pr_resize.SetFontSize(rlVolt, Convert.ToSingle(pr_resize.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints)))
 
         'pulsante bluetooth
         pbBluetooth.Top = pr_resize.GetTop(pbBluetooth.Name, Me.Height, pbBluetooth.Top)
@@ -353,7 +353,7 @@ Partial Public Class RfPanel
         rpProbe.Left = pr_resize.GetLeft(rpProbe.Name, Me.Width, rpProbe.Left)
         rpProbe.Height = pr_resize.GetHeight(rpProbe.Name, Me.Height, rpProbe.Height)
         rpProbe.Width = pr_resize.GetWidth(rpProbe.Name, Me.Width, rpProbe.Width)
-        rpProbe.Font = New System.Drawing.Font(rpProbe.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints)), rpProbe.Font.Style)
+        pr_resize.SetFontSize(rpProbe, Convert.ToSingle(pr_resize.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints)))
 
         'pictures calibration
         rbCalibrate.Top = pr_resize.GetTop(rbCalibrate.Name, Me.Height, rbCalibrate.Top)
@@ -367,7 +367,7 @@ Partial Public Class RfPanel
         rlCalibrationMsg.Left = pr_resize.GetLeft(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Left)
         rlCalibrationMsg.Height = pr_resize.GetHeight(rlCalibrationMsg.Name, Me.Height, rlCalibrationMsg.Height)
         rlCalibrationMsg.Width = pr_resize.GetWidth(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Width)
-        rlCalibrationMsg.Font = New System.Drawing.Font(rlCalibrationMsg.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints)), rlCalibrationMsg.Font.Style)
+        pr_resize.SetFontSize(rlCalibrationMsg, Convert.ToSingle(pr_resize.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints)))
 
 
         'pannello vita sensore
@@ -375,67 +375,67 @@ Partial Public Class RfPanel
         rpbProbeLife.Left = pr_resize.GetLeft(rpbProbeLife.Name, Me.Width, rpbProbeLife.Left)
         rpbProbeLife.Height = pr_resize.GetHeight(rpbProbeLife.Name, Me.Height, rpbProbeLife.Height)
         rpbProbeLife.Width = pr_resize.GetWidth(rpbProbeLife.Name, Me.Width, rpbProbeLife.Width)
-        rpbProbeLife.Font = New System.Drawing.Font(rpbProbeLife.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints)), rpbProbeLife.Font.Style)
+        pr_resize.SetFontSize(rpbProbeLife, Convert.ToSingle(pr_resize.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints)))
 
         rlProbeLife.Top = pr_resize.GetTop(rlProbeLife.Name, Me.Height, rlProbeLife.Top)
         rlProbeLife.Left = pr_resize.GetLeft(rlProbeLife.Name, Me.Width, rlProbeLife.Left)
         rlProbeLife.Height = pr_resize.GetHeight(rlProbeLife.Name, Me.Height, rlProbeLife.Height)
         rlProbeLife.Width = pr_resize.GetWidth(rlProbeLife.Name, Me.Width, rlProbeLife.Width)
-        rlProbeLife.Font = New System.Drawing.Font(rlProbeLife.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints)), rlProbeLife.Font.Style)
+        pr_resize.SetFontSize(rlProbeLife, Convert.ToSingle(pr_resize.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints)))
 
         'panel status
         rpStatus.Top = pr_resize.GetTop(rpStatus.Name, Me.Height, rpStatus.Top)
         rpStatus.Left = pr_resize.GetLeft(rpStatus.Name, Me.Width, rpStatus.Left)
         rpStatus.Height = pr_resize.GetHeight(rpStatus.Name, Me.Height, rpStatus.Height)
         rpStatus.Width = pr_resize.GetWidth(rpStatus.Name, Me.Width, rpStatus.Width)
-        rpStatus.Font = New System.Drawing.Font(rpStatus.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints)), rpStatus.Font.Style)
+        pr_resize.SetFontSize(rpStatus, Convert.ToSingle(pr_resize.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints)))
 
         rlDeviceStatus.Top = pr_resize.GetTop(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Top)
         rlDeviceStatus.Left = pr_resize.GetLeft(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Left)
         rlDeviceStatus.Height = pr_resize.GetHeight(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Height)
         rlDeviceStatus.Width = pr_resize.GetWidth(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Width)
-        rlDeviceStatus.Font = New System.Drawing.Font(rlDeviceStatus.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints)), rlDeviceStatus.Font.Style)
+        pr_resize.SetFontSize(rlDeviceStatus, Convert.ToSingle(pr_resize.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints)))
         rlDeviceStatusL.Top = pr_resize.GetTop(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Top)
         rlDeviceStatusL.Left = pr_resize.GetLeft(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Left)
         rlDeviceStatusL.Height = pr_resize.GetHeight(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Height)
         rlDeviceStatusL.Width = pr_resize.GetWidth(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Width)
-        rlDeviceStatusL.Font = New System.Drawing.Font(rlDeviceStatusL.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints)), rlDeviceStatusL.Font.Style)
+        pr_resize.SetFontSize(rlDeviceStatusL, Convert.ToSingle(pr_resize.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints)))
 
         rlCommandStatus.Top = pr_resize.GetTop(rlCommandStatus.Name, Me.Height, rlCommandStatus.Top)
         rlCommandStatus.Left = pr_resize.GetLeft(rlCommandStatus.Name, Me.Width, rlCommandStatus.Left)
         rlCommandStatus.Height = pr_resize.GetHeight(rlCommandStatus.Name, Me.Height, rlCommandStatus.Height)
         rlCommandStatus.Width = pr_resize.GetWidth(rlCommandStatus.Name, Me.Width, rlCommandStatus.Width)
-        rlCommandStatus.Font = New System.Drawing.Font(rlCommandStatus.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints)), rlCommandStatus.Font.Style)
+        pr_resize.SetFontSize(rlCommandStatus, Convert.ToSingle(pr_resize.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints)))
         rlCommandStatusL.Top = pr_resize.GetTop(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Top)
         rlCommandStatusL.Left = pr_resize.GetLeft(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Left)
         rlCommandStatusL.Height = pr_resize.GetHeight(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Height)
         rlCommandStatusL.Width = pr_resize.GetWidth(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Width)
-        rlCommandStatusL.Font = New System.Drawing.Font(rlCommandStatusL.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints)), rlCommandStatusL.Font.Style)
+        pr_resize.SetFontSize(rlCommandStatusL, Convert.ToSingle(pr_resize.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints)))
 
 
         rlPrecipitationL.Top = pr_resize.GetTop(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Top)
         rlPrecipitationL.Left = pr_resize.GetLeft(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Left)
         rlPrecipitationL.Height = pr_resize.GetHeight(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Height)
         rlPrecipitationL.Width = pr_resize.GetWidth(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Width)
-        rlPrecipitationL.Font = New System.Drawing.Font(rlPrecipitationL.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints)), rlPrecipitationL.Font.Style)
+        pr_resize.SetFontSize(rlPrecipitationL, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints)))
 
         rlPrecipitation.Top = pr_resize.GetTop(rlPrecipitation.Name, Me.Height, rlPrecipitation.Top)
         rlPrecipitation.Left = pr_resize.GetLeft(rlPrecipitation.Name, Me.Width, rlPrecipitation.Left)
         rlPrecipitation.Height = pr_resize.GetHeight(rlPrecipitation.Name, Me.Height, rlPrecipitation.Height)
         rlPrecipitation.Width = pr_resize.GetWidth(rlPrecipitation.Name, Me.Width, rlPrecipitation.Width)
-        rlPrecipitation.Font = New System.Drawing.Font(rlPrecipitation.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints)), rlPrecipitation.Font.Style)
+        pr_resize.SetFontSize(rlPrecipitation, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints)))
 
         rlPrecipitation4L.Top = pr_resize.GetTop(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Top)
         rlPrecipitation4L.Left = pr_resize.GetLeft(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Left)
         rlPrecipitation4L.Height = pr_resize.GetHeight(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Height)
         rlPrecipitation4L.Width = pr_resize.GetWidth(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Width)
-        rlPrecipitation4L.Font = New System.Drawing.Font(rlPrecipitation4L.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints)), rlPrecipitation4L.Font.Style)
+        pr_resize.SetFontSize(rlPrecipitation4L, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints)))
 
         rlPrecipitation4.Top = pr_resize.GetTop(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Top)
         rlPrecipitation4.Left = pr_resize.GetLeft(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Left)
         rlPrecipitation4.Height = pr_resize.GetHeight(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Height)
         rlPrecipitation4.Width = pr_resize.GetWidth(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Width)
-        rlPrecipitation4.Font = New System.Drawing.Font(rlPrecipitation4.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints)), rlPrecipitation4.Font.Style)
+        pr_resize.SetFontSize(rlPrecipitation4, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints)))
 
         rlPrecipitation24.Top = pr_resize.GetTop(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Top)
         rlPrecipitation24.Left = pr_resize.GetLeft(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Left)
@@ -457,19 +457,19 @@ Partial Public Class RfPanel
         rlPrecipitationINFL.Left = pr_resize.GetLeft(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Left)
         rlPrecipitationINFL.Height = pr_resize.GetHeight(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Height)
         rlPrecipitationINFL.Width = pr_resize.GetWidth(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Width)
-        rlPrecipitationINFL.Font = New System.Drawing.Font(rlPrecipitationINFL.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints)), rlPrecipitationINFL.Font.Style)
+        pr_resize.SetFontSize(rlPrecipitationINFL, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints)))
 
         rlPrecipitationINF.Top = pr_resize.GetTop(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Top)
         rlPrecipitationINF.Left = pr_resize.GetLeft(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Left)
         rlPrecipitationINF.Height = pr_resize.GetHeight(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Height)
         rlPrecipitationINF.Width = pr_resize.GetWidth(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Width)
-        rlPrecipitationINF.Font = New System.Drawing.Font(rlPrecipitationINF.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints)), rlPrecipitationINF.Font.Style)
+        pr_resize.SetFontSize(rlPrecipitationINF, Convert.ToSingle(pr_resize.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints)))
 
         rlStatusStep.Top = pr_resize.GetTop(rlStatusStep.Name, Me.Height, rlStatusStep.Top)
         rlStatusStep.Left = pr_resize.GetLeft(rlStatusStep.Name, Me.Width, rlStatusStep.Left)
         rlStatusStep.Height = pr_resize.GetHeight(rlStatusStep.Name, Me.Height, rlStatusStep.Height)
         rlStatusStep.Width = pr_resize.GetWidth(rlStatusStep.Name, Me.Width, rlStatusStep.Width)
-        rlStatusStep.Font = New System.Drawing.Font(rlStatusStep.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints)), rlStatusStep.Font.Style)
+        pr_resize.SetFontSize(rlStatusStep, Convert.ToSingle(pr_resize.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints)))
 
         'grafico
         udgGrafico.Top = pr_resize.GetTop(udgGrafico.Name, Me.Height, udgGrafico.Top)
@@ -485,7 +485,7 @@ Partial Public Class RfPanel
         rpStatusBar.Left = pr_resize.GetLeft(rpStatusBar.Name, Me.Width, rpStatusBar.Left)
         rpStatusBar.Height = pr_resize.GetHeight(rpStatusBar.Name, Me.Height, rpStatusBar.Height)
         rpStatusBar.Width = pr_resize.GetWidth(rpStatusBar.Name, Me.Width, rpStatusBar.Width)
-        rpStatusBar.Font = New System.Drawing.Font(rpStatusBar.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints)), rpStatusBar.Font.Style)
+        pr_resize.SetFontSize(rpStatusBar, Convert.ToSingle(pr_resize.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints)))
 
         'gauge
         utlCommunication.Top = pr_resize.GetTop(utlCommunication.Name, Me.Height, utlCommunication.Top)
@@ -499,14 +499,14 @@ Partial Public Class RfPanel
         rlTimeWaited.Left = pr_resize.GetLeft(rlTimeWaited.Name, Me.Width, rlTimeWaited.Left)
         rlTimeWaited.Height = pr_resize.GetHeight(rlTimeWaited.Name, Me.Height, rlTimeWaited.Height)
         rlTimeWaited.Width = pr_resize.GetWidth(rlTimeWaited.Name, Me.Width, rlTimeWaited.Width)
-        rlTimeWaited.Font = New System.Drawing.Font(rlTimeWaited.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints)), rlTimeWaited.Font.Style)
+        pr_resize.SetFontSize(rlTimeWaited, Convert.ToSingle(pr_resize.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints)))
 
         'progress bar
         rpbProgress.Top = pr_resize.GetTop(rpbProgress.Name, Me.Height, rpbProgress.Top)
         rpbProgress.Left = pr_resize.GetLeft(rpbProgress.Name, Me.Width, rpbProgress.Left)
         rpbProgress.Height = pr_resize.GetHeight(rpbProgress.Name, Me.Height, rpbProgress.Height)
         rpbProgress.Width = pr_resize.GetWidth(rpbProgress.Name, Me.Width, rpbProgress.Width)
-        rpbProgress.Font = New System.Drawing.Font(rpbProgress.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints)), rpbProgress.Font.Style)
+        pr_resize.SetFontSize(rpbProgress, Convert.ToSingle(pr_resize.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints)))
 
 
         rbGraphicSet.Top = pr_resize.GetTop(rbGraphicSet.Name, Me.Height, rbGraphicSet.Top)
@@ -532,55 +532,55 @@ Partial Public Class RfPanel
         rpParameters.Left = pr_resize.GetLeft(rpParameters.Name, Me.Width, rpParameters.Left)
         rpParameters.Height = pr_resize.GetHeight(rpParameters.Name, Me.Height, rpParameters.Height)
         rpParameters.Width = pr_resize.GetWidth(rpParameters.Name, Me.Width, rpParameters.Width)
-        rpParameters.Font = New System.Drawing.Font(rpParameters.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints)), rpParameters.Font.Style)
+        pr_resize.SetFontSize(rpParameters, Convert.ToSingle(pr_resize.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints)))
 
         lvParameters.Top = pr_resize.GetTop(lvParameters.Name, Me.Height, lvParameters.Top)
         lvParameters.Left = pr_resize.GetLeft(lvParameters.Name, Me.Width, lvParameters.Left)
         lvParameters.Height = pr_resize.GetHeight(lvParameters.Name, Me.Height, lvParameters.Height)
         lvParameters.Width = pr_resize.GetWidth(lvParameters.Name, Me.Width, lvParameters.Width)
-        lvParameters.Font = New System.Drawing.Font(lvParameters.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints)), lvParameters.Font.Style)
+        pr_resize.SetFontSize(lvParameters, Convert.ToSingle(pr_resize.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints)))
 
         rlParameters.Top = pr_resize.GetTop(rlParameters.Name, Me.Height, rlParameters.Top)
         rlParameters.Left = pr_resize.GetLeft(rlParameters.Name, Me.Width, rlParameters.Left)
         rlParameters.Height = pr_resize.GetHeight(rlParameters.Name, Me.Height, rlParameters.Height)
         rlParameters.Width = pr_resize.GetWidth(rlParameters.Name, Me.Width, rlParameters.Width)
-        rlParameters.Font = New System.Drawing.Font(rlParameters.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints)), rlParameters.Font.Style)
+        pr_resize.SetFontSize(rlParameters, Convert.ToSingle(pr_resize.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints)))
 
         lvReadOnlyPars.Top = pr_resize.GetTop(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Top)
         lvReadOnlyPars.Left = pr_resize.GetLeft(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Left)
         lvReadOnlyPars.Height = pr_resize.GetHeight(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Height)
         lvReadOnlyPars.Width = pr_resize.GetWidth(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Width)
-        lvReadOnlyPars.Font = New System.Drawing.Font(lvReadOnlyPars.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints)), lvReadOnlyPars.Font.Style)
+        pr_resize.SetFontSize(lvReadOnlyPars, Convert.ToSingle(pr_resize.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints)))
 
         rcbBekerClosed.Top = pr_resize.GetTop(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Top)
         rcbBekerClosed.Left = pr_resize.GetLeft(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Left)
         rcbBekerClosed.Height = pr_resize.GetHeight(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Height)
         rcbBekerClosed.Width = pr_resize.GetWidth(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Width)
-        rcbBekerClosed.Font = New System.Drawing.Font(rcbBekerClosed.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints)), rcbBekerClosed.Font.Style)
+        pr_resize.SetFontSize(rcbBekerClosed, Convert.ToSingle(pr_resize.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints)))
 
         rcbFreezerON.Top = pr_resize.GetTop(rcbFreezerON.Name, Me.Height, rcbFreezerON.Top)
         rcbFreezerON.Left = pr_resize.GetLeft(rcbFreezerON.Name, Me.Width, rcbFreezerON.Left)
         rcbFreezerON.Height = pr_resize.GetHeight(rcbFreezerON.Name, Me.Height, rcbFreezerON.Height)
         rcbFreezerON.Width = pr_resize.GetWidth(rcbFreezerON.Name, Me.Width, rcbFreezerON.Width)
-        rcbFreezerON.Font = New System.Drawing.Font(rcbFreezerON.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints)), rcbFreezerON.Font.Style)
+        pr_resize.SetFontSize(rcbFreezerON, Convert.ToSingle(pr_resize.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints)))
 
         rcbAcceptFC.Top = pr_resize.GetTop(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Top)
         rcbAcceptFC.Left = pr_resize.GetLeft(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Left)
         rcbAcceptFC.Height = pr_resize.GetHeight(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Height)
         rcbAcceptFC.Width = pr_resize.GetWidth(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Width)
-        rcbAcceptFC.Font = New System.Drawing.Font(rcbAcceptFC.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints)), rcbAcceptFC.Font.Style)
+        pr_resize.SetFontSize(rcbAcceptFC, Convert.ToSingle(pr_resize.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints)))
 
         rcbAutomaticOutON.Top = pr_resize.GetTop(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Top)
         rcbAutomaticOutON.Left = pr_resize.GetLeft(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Left)
         rcbAutomaticOutON.Height = pr_resize.GetHeight(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Height)
         rcbAutomaticOutON.Width = pr_resize.GetWidth(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Width)
-        rcbAutomaticOutON.Font = New System.Drawing.Font(rcbAutomaticOutON.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints)), rcbAutomaticOutON.Font.Style)
+        pr_resize.SetFontSize(rcbAutomaticOutON, Convert.ToSingle(pr_resize.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints)))
 
         rcbMCLFC.Top = pr_resize.GetTop(rcbMCLFC.Name, Me.Height, rcbMCLFC.Top)
         rcbMCLFC.Left = pr_resize.GetLeft(rcbMCLFC.Name, Me.Width, rcbMCLFC.Left)
         rcbMCLFC.Height = pr_resize.GetHeight(rcbMCLFC.Name, Me.Height, rcbMCLFC.Height)
         rcbMCLFC.Width = pr_resize.GetWidth(rcbMCLFC.Name, Me.Width, rcbMCLFC.Width)
-        rcbMCLFC.Font = New System.Drawing.Font(rcbMCLFC.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints)), rcbMCLFC.Font.Style)
+        pr_resize.SetFontSize(rcbMCLFC, Convert.ToSingle(pr_resize.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints)))
 
 
         rcbMCLAutoScale.Top = pr_resize.GetTop(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Top)
@@ -588,67 +588,67 @@ Partial Public Class RfPanel
         rcbMCLAutoScale.Height = pr_resize.GetHeight(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Height)
         rcbMCLAutoScale.Width = pr_resize.GetWidth(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Width)
         ' Me.rcbMCLAutoScale is the same control as rcbMCLAutoScale elsewhere in this line.
-        rcbMCLAutoScale.Font = New System.Drawing.Font(rcbMCLAutoScale.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, Me.rcbMCLAutoScale.Font.SizeInPoints)), rcbMCLAutoScale.Font.Style)
+        pr_resize.SetFontSize(rcbMCLAutoScale, Convert.ToSingle(pr_resize.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, Me.rcbMCLAutoScale.Font.SizeInPoints)))
 
         rcbExportON.Top = pr_resize.GetTop(rcbExportON.Name, Me.Height, rcbExportON.Top)
         rcbExportON.Left = pr_resize.GetLeft(rcbExportON.Name, Me.Width, rcbExportON.Left)
         rcbExportON.Height = pr_resize.GetHeight(rcbExportON.Name, Me.Height, rcbExportON.Height)
         rcbExportON.Width = pr_resize.GetWidth(rcbExportON.Name, Me.Width, rcbExportON.Width)
-        rcbExportON.Font = New System.Drawing.Font(rcbExportON.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints)), rcbExportON.Font.Style)
+        pr_resize.SetFontSize(rcbExportON, Convert.ToSingle(pr_resize.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints)))
 
         rcbCSVON.Top = pr_resize.GetTop(rcbCSVON.Name, Me.Height, rcbCSVON.Top)
         rcbCSVON.Left = pr_resize.GetLeft(rcbCSVON.Name, Me.Width, rcbCSVON.Left)
         rcbCSVON.Height = pr_resize.GetHeight(rcbCSVON.Name, Me.Height, rcbCSVON.Height)
         rcbCSVON.Width = pr_resize.GetWidth(rcbCSVON.Name, Me.Width, rcbCSVON.Width)
-        rcbCSVON.Font = New System.Drawing.Font(rcbCSVON.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints)), rcbCSVON.Font.Style)
+        pr_resize.SetFontSize(rcbCSVON, Convert.ToSingle(pr_resize.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints)))
 
         'pagina satform
         rpSaturationMode.Top = pr_resize.GetTop(rpSaturationMode.Name, Me.Height, rpSaturationMode.Top)
         rpSaturationMode.Left = pr_resize.GetLeft(rpSaturationMode.Name, Me.Width, rpSaturationMode.Left)
         rpSaturationMode.Height = pr_resize.GetHeight(rpSaturationMode.Name, Me.Height, rpSaturationMode.Height)
         rpSaturationMode.Width = pr_resize.GetWidth(rpSaturationMode.Name, Me.Width, rpSaturationMode.Width)
-        rpSaturationMode.Font = New System.Drawing.Font(rpSaturationMode.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints)), rpSaturationMode.Font.Style)
+        pr_resize.SetFontSize(rpSaturationMode, Convert.ToSingle(pr_resize.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints)))
 
 
         cbSatMode.Top = pr_resize.GetTop(cbSatMode.Name, Me.Height, cbSatMode.Top)
         cbSatMode.Left = pr_resize.GetLeft(cbSatMode.Name, Me.Width, cbSatMode.Left)
         cbSatMode.Height = pr_resize.GetHeight(cbSatMode.Name, Me.Height, cbSatMode.Height)
         cbSatMode.Width = pr_resize.GetWidth(cbSatMode.Name, Me.Width, cbSatMode.Width)
-        cbSatMode.Font = New System.Drawing.Font(cbSatMode.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints)), cbSatMode.Font.Style)
+        pr_resize.SetFontSize(cbSatMode, Convert.ToSingle(pr_resize.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints)))
 
         'pagina reports
         rpReports.Top = pr_resize.GetTop(rpReports.Name, Me.Height, rpReports.Top)
         rpReports.Left = pr_resize.GetLeft(rpReports.Name, Me.Width, rpReports.Left)
         rpReports.Height = pr_resize.GetHeight(rpReports.Name, Me.Height, rpReports.Height)
         rpReports.Width = pr_resize.GetWidth(rpReports.Name, Me.Width, rpReports.Width)
-        rpReports.Font = New System.Drawing.Font(rpReports.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints)), rpReports.Font.Style)
+        pr_resize.SetFontSize(rpReports, Convert.ToSingle(pr_resize.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints)))
 
 
         rrbCellsHistory.Top = pr_resize.GetTop(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Top)
         rrbCellsHistory.Left = pr_resize.GetLeft(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Left)
         rrbCellsHistory.Height = pr_resize.GetHeight(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Height)
         rrbCellsHistory.Width = pr_resize.GetWidth(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Width)
-        rrbCellsHistory.Font = New System.Drawing.Font(rrbCellsHistory.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints)), rrbCellsHistory.Font.Style)
+        pr_resize.SetFontSize(rrbCellsHistory, Convert.ToSingle(pr_resize.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints)))
 
 
         rrbCalibrations.Top = pr_resize.GetTop(rrbCalibrations.Name, Me.Height, rrbCalibrations.Top)
         rrbCalibrations.Left = pr_resize.GetLeft(rrbCalibrations.Name, Me.Width, rrbCalibrations.Left)
         rrbCalibrations.Height = pr_resize.GetHeight(rrbCalibrations.Name, Me.Height, rrbCalibrations.Height)
         rrbCalibrations.Width = pr_resize.GetWidth(rrbCalibrations.Name, Me.Width, rrbCalibrations.Width)
-        rrbCalibrations.Font = New System.Drawing.Font(rrbCalibrations.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints)), rrbCalibrations.Font.Style)
+        pr_resize.SetFontSize(rrbCalibrations, Convert.ToSingle(pr_resize.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints)))
 
         rbReadAnalysis.Top = pr_resize.GetTop(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Top)
         rbReadAnalysis.Left = pr_resize.GetLeft(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Left)
         rbReadAnalysis.Height = pr_resize.GetHeight(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Height)
         rbReadAnalysis.Width = pr_resize.GetWidth(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Width)
-        rbReadAnalysis.Font = New System.Drawing.Font(rbReadAnalysis.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints)), rbReadAnalysis.Font.Style)
+        pr_resize.SetFontSize(rbReadAnalysis, Convert.ToSingle(pr_resize.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints)))
 
 
         rbUpgrade.Top = pr_resize.GetTop(rbUpgrade.Name, Me.Height, rbUpgrade.Top)
         rbUpgrade.Left = pr_resize.GetLeft(rbUpgrade.Name, Me.Width, rbUpgrade.Left)
         rbUpgrade.Height = pr_resize.GetHeight(rbUpgrade.Name, Me.Height, rbUpgrade.Height)
         rbUpgrade.Width = pr_resize.GetWidth(rbUpgrade.Name, Me.Width, rbUpgrade.Width)
-        rbUpgrade.Font = New System.Drawing.Font(rbUpgrade.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints)), rbUpgrade.Font.Style)
+        pr_resize.SetFontSize(rbUpgrade, Convert.ToSingle(pr_resize.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints)))
 
         rbReportSelect.Top = pr_resize.GetTop(rbReportSelect.Name, Me.Height, rbReportSelect.Top)
         ' The report-select, password and report-parameter buttons get geometry only, with no font
@@ -672,81 +672,81 @@ Partial Public Class RfPanel
         rpSettings.Left = pr_resize.GetLeft(rpSettings.Name, Me.Width, rpSettings.Left)
         rpSettings.Height = pr_resize.GetHeight(rpSettings.Name, Me.Height, rpSettings.Height)
         rpSettings.Width = pr_resize.GetWidth(rpSettings.Name, Me.Width, rpSettings.Width)
-        rpSettings.Font = New System.Drawing.Font(rpSettings.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints)), rpSettings.Font.Style)
+        pr_resize.SetFontSize(rpSettings, Convert.ToSingle(pr_resize.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints)))
 
         lvConfiguration.Top = pr_resize.GetTop(lvConfiguration.Name, Me.Height, lvConfiguration.Top)
         lvConfiguration.Left = pr_resize.GetLeft(lvConfiguration.Name, Me.Width, lvConfiguration.Left)
         lvConfiguration.Height = pr_resize.GetHeight(lvConfiguration.Name, Me.Height, lvConfiguration.Height)
         lvConfiguration.Width = pr_resize.GetWidth(lvConfiguration.Name, Me.Width, lvConfiguration.Width)
-        lvConfiguration.Font = New System.Drawing.Font(lvConfiguration.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints)), lvConfiguration.Font.Style)
+        pr_resize.SetFontSize(lvConfiguration, Convert.ToSingle(pr_resize.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints)))
 
         rlConfiguration.Top = pr_resize.GetTop(rlConfiguration.Name, Me.Height, rlConfiguration.Top)
         rlConfiguration.Left = pr_resize.GetLeft(rlConfiguration.Name, Me.Width, rlConfiguration.Left)
         rlConfiguration.Height = pr_resize.GetHeight(rlConfiguration.Name, Me.Height, rlConfiguration.Height)
         rlConfiguration.Width = pr_resize.GetWidth(rlConfiguration.Name, Me.Width, rlConfiguration.Width)
-        rlConfiguration.Font = New System.Drawing.Font(rlConfiguration.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints)), rlConfiguration.Font.Style)
+        pr_resize.SetFontSize(rlConfiguration, Convert.ToSingle(pr_resize.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints)))
 
 
         rcbDispenser.Top = pr_resize.GetTop(rcbDispenser.Name, Me.Height, rcbDispenser.Top)
         rcbDispenser.Left = pr_resize.GetLeft(rcbDispenser.Name, Me.Width, rcbDispenser.Left)
         rcbDispenser.Height = pr_resize.GetHeight(rcbDispenser.Name, Me.Height, rcbDispenser.Height)
         rcbDispenser.Width = pr_resize.GetWidth(rcbDispenser.Name, Me.Width, rcbDispenser.Width)
-        rcbDispenser.Font = New System.Drawing.Font(rcbDispenser.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints)), rcbDispenser.Font.Style)
+        pr_resize.SetFontSize(rcbDispenser, Convert.ToSingle(pr_resize.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints)))
 
         rcbDosatore2.Top = pr_resize.GetTop(rcbDosatore2.Name, Me.Height, rcbDosatore2.Top)
         rcbDosatore2.Left = pr_resize.GetLeft(rcbDosatore2.Name, Me.Width, rcbDosatore2.Left)
         rcbDosatore2.Height = pr_resize.GetHeight(rcbDosatore2.Name, Me.Height, rcbDosatore2.Height)
         rcbDosatore2.Width = pr_resize.GetWidth(rcbDosatore2.Name, Me.Width, rcbDosatore2.Width)
-        rcbDosatore2.Font = New System.Drawing.Font(rcbDosatore2.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints)), rcbDosatore2.Font.Style)
+        pr_resize.SetFontSize(rcbDosatore2, Convert.ToSingle(pr_resize.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints)))
 
 
         rbTemperatureCalibration.Top = pr_resize.GetTop(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Top)
         rbTemperatureCalibration.Left = pr_resize.GetLeft(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Left)
         rbTemperatureCalibration.Height = pr_resize.GetHeight(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Height)
         rbTemperatureCalibration.Width = pr_resize.GetWidth(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Width)
-        rbTemperatureCalibration.Font = New System.Drawing.Font(rbTemperatureCalibration.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints)), rbTemperatureCalibration.Font.Style)
+        pr_resize.SetFontSize(rbTemperatureCalibration, Convert.ToSingle(pr_resize.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints)))
 
         rbCounterReset.Top = pr_resize.GetTop(rbCounterReset.Name, Me.Height, rbCounterReset.Top)
         rbCounterReset.Left = pr_resize.GetLeft(rbCounterReset.Name, Me.Width, rbCounterReset.Left)
         rbCounterReset.Height = pr_resize.GetHeight(rbCounterReset.Name, Me.Height, rbCounterReset.Height)
         rbCounterReset.Width = pr_resize.GetWidth(rbCounterReset.Name, Me.Width, rbCounterReset.Width)
-        rbCounterReset.Font = New System.Drawing.Font(rbCounterReset.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints)), rbCounterReset.Font.Style)
+        pr_resize.SetFontSize(rbCounterReset, Convert.ToSingle(pr_resize.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints)))
 
         rbTemperatureCertification.Top = pr_resize.GetTop(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Top)
         rbTemperatureCertification.Left = pr_resize.GetLeft(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Left)
         rbTemperatureCertification.Height = pr_resize.GetHeight(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Height)
         rbTemperatureCertification.Width = pr_resize.GetWidth(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Width)
-        rbTemperatureCertification.Font = New System.Drawing.Font(rbTemperatureCertification.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints)), rbTemperatureCertification.Font.Style)
+        pr_resize.SetFontSize(rbTemperatureCertification, Convert.ToSingle(pr_resize.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints)))
 
         rbImportTempCertification.Top = pr_resize.GetTop(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Top)
         rbImportTempCertification.Left = pr_resize.GetLeft(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Left)
         rbImportTempCertification.Height = pr_resize.GetHeight(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Height)
         rbImportTempCertification.Width = pr_resize.GetWidth(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Width)
-        rbImportTempCertification.Font = New System.Drawing.Font(rbImportTempCertification.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints)), rbImportTempCertification.Font.Style)
+        pr_resize.SetFontSize(rbImportTempCertification, Convert.ToSingle(pr_resize.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints)))
 
         rbCheckService.Top = pr_resize.GetTop(rbCheckService.Name, Me.Height, rbCheckService.Top)
         rbCheckService.Left = pr_resize.GetLeft(rbCheckService.Name, Me.Width, rbCheckService.Left)
         rbCheckService.Height = pr_resize.GetHeight(rbCheckService.Name, Me.Height, rbCheckService.Height)
         rbCheckService.Width = pr_resize.GetWidth(rbCheckService.Name, Me.Width, rbCheckService.Width)
-        rbCheckService.Font = New System.Drawing.Font(rbCheckService.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints)), rbCheckService.Font.Style)
+        pr_resize.SetFontSize(rbCheckService, Convert.ToSingle(pr_resize.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints)))
 
         rbUpdateTempCertificate.Top = pr_resize.GetTop(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Top)
         rbUpdateTempCertificate.Left = pr_resize.GetLeft(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Left)
         rbUpdateTempCertificate.Height = pr_resize.GetHeight(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Height)
         rbUpdateTempCertificate.Width = pr_resize.GetWidth(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Width)
-        rbUpdateTempCertificate.Font = New System.Drawing.Font(rbUpdateTempCertificate.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints)), rbUpdateTempCertificate.Font.Style)
+        pr_resize.SetFontSize(rbUpdateTempCertificate, Convert.ToSingle(pr_resize.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints)))
 
         labAbilitazioni.Top = pr_resize.GetTop(labAbilitazioni.Name, Me.Height, labAbilitazioni.Top)
         labAbilitazioni.Left = pr_resize.GetLeft(labAbilitazioni.Name, Me.Width, labAbilitazioni.Left)
         labAbilitazioni.Height = pr_resize.GetHeight(labAbilitazioni.Name, Me.Height, labAbilitazioni.Height)
         labAbilitazioni.Width = pr_resize.GetWidth(labAbilitazioni.Name, Me.Width, labAbilitazioni.Width)
-        labAbilitazioni.Font = New System.Drawing.Font(labAbilitazioni.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints)), labAbilitazioni.Font.Style)
+        pr_resize.SetFontSize(labAbilitazioni, Convert.ToSingle(pr_resize.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints)))
 
         rbDefault.Top = pr_resize.GetTop(rbDefault.Name, Me.Height, rbDefault.Top)
         rbDefault.Left = pr_resize.GetLeft(rbDefault.Name, Me.Width, rbDefault.Left)
         rbDefault.Height = pr_resize.GetHeight(rbDefault.Name, Me.Height, rbDefault.Height)
         rbDefault.Width = pr_resize.GetWidth(rbDefault.Name, Me.Width, rbDefault.Width)
-        rbDefault.Font = New System.Drawing.Font(rbDefault.Font.FontFamily, Convert.ToSingle(pr_resize.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints)), rbDefault.Font.Style)
+        pr_resize.SetFontSize(rbDefault, Convert.ToSingle(pr_resize.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints)))
 
 
         rbPasswdC.Top = pr_resize.GetTop(rbPasswdC.Name, Me.Height, rbPasswdC.Top)

@@ -103,7 +103,7 @@ Partial Public Class RfPanel
         ' 12 px font at 96 DPI has SizeInPoints 9 and is rebuilt at 9 pt, whereas passing Size
         ' would give 12 pt. GetFontSize must return a positive finite number, or the Font
         ' constructor throws ArgumentException and none of the lines after it run.
-        rbStartStopClean.Font = New Drawing.Font(rbStartStopClean.Font.FontFamily, pr_resizeParameters.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints), rbStartStopClean.Font.Style)
+        pr_resizeParameters.SetFontSize(rbStartStopClean, pr_resizeParameters.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints))
 
 
 
@@ -115,7 +115,7 @@ Partial Public Class RfPanel
         ' Replacing a container's Font also changes the text of any child whose own Font was never
         ' set, because WinForms fonts are inherited from the parent. A panel font line can
         ' therefore change child text size even for children with no font line of their own.
-        rpSample.Font = New Drawing.Font(rpSample.Font.FontFamily, pr_resizeParameters.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints), rpSample.Font.Style)
+        pr_resizeParameters.SetFontSize(rpSample, pr_resizeParameters.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints))
 
         ' Image and scale controls in this group get bounds only.
         pbSample.Top = pr_resizeParameters.GetTop(pbSample.Name, Me.Height, pbSample.Top)
@@ -139,7 +139,7 @@ Partial Public Class RfPanel
         rlStabilab.Width = pr_resizeParameters.GetWidth(rlStabilab.Name, Me.Width, rlStabilab.Width)
         ' The font size is the one lookup that takes both Me.Width and Me.Height. Each bounds
         ' value uses only one axis, so a change in either dimension can change the text size.
-        rlStabilab.Font = New Drawing.Font(rlStabilab.Font.FontFamily, pr_resizeParameters.GetFontSize(rlStabilab.Name, Me.Width, Me.Height, rlStabilab.Font.SizeInPoints), rlStabilab.Font.Style)
+        pr_resizeParameters.SetFontSize(rlStabilab, pr_resizeParameters.GetFontSize(rlStabilab.Name, Me.Width, Me.Height, rlStabilab.Font.SizeInPoints))
 
         rlSampleConductivity.Top = pr_resizeParameters.GetTop(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Top)
         rlSampleConductivity.Left = pr_resizeParameters.GetLeft(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Left)
@@ -148,48 +148,48 @@ Partial Public Class RfPanel
         ' The value label and its L, L1 and L2 companions are separate controls under separate
         ' keys. Moving one in the table does not move the others, so their alignment depends on
         ' the table entries for all four.
-        rlSampleConductivity.Font = New Drawing.Font(rlSampleConductivity.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints), rlSampleConductivity.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleConductivity, pr_resizeParameters.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints))
 
         rlSampleConductivityL.Top = pr_resizeParameters.GetTop(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Top)
         rlSampleConductivityL.Left = pr_resizeParameters.GetLeft(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Left)
         rlSampleConductivityL.Height = pr_resizeParameters.GetHeight(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Height)
         rlSampleConductivityL.Width = pr_resizeParameters.GetWidth(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Width)
-        rlSampleConductivityL.Font = New Drawing.Font(rlSampleConductivityL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints), rlSampleConductivityL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleConductivityL, pr_resizeParameters.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints))
 
         rlSampleConductivityL1.Top = pr_resizeParameters.GetTop(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Top)
         rlSampleConductivityL1.Left = pr_resizeParameters.GetLeft(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Left)
         rlSampleConductivityL1.Height = pr_resizeParameters.GetHeight(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Height)
         rlSampleConductivityL1.Width = pr_resizeParameters.GetWidth(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Width)
-        rlSampleConductivityL1.Font = New Drawing.Font(rlSampleConductivityL1.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints), rlSampleConductivityL1.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleConductivityL1, pr_resizeParameters.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints))
 
         rlSampleConductivityL2.Top = pr_resizeParameters.GetTop(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Top)
         rlSampleConductivityL2.Left = pr_resizeParameters.GetLeft(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Left)
         rlSampleConductivityL2.Height = pr_resizeParameters.GetHeight(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Height)
         rlSampleConductivityL2.Width = pr_resizeParameters.GetWidth(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Width)
-        rlSampleConductivityL2.Font = New Drawing.Font(rlSampleConductivityL2.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints), rlSampleConductivityL2.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleConductivityL2, pr_resizeParameters.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints))
 
         rlSampleTemperature.Top = pr_resizeParameters.GetTop(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Top)
         rlSampleTemperature.Left = pr_resizeParameters.GetLeft(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Left)
         rlSampleTemperature.Height = pr_resizeParameters.GetHeight(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Height)
         rlSampleTemperature.Width = pr_resizeParameters.GetWidth(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Width)
-        rlSampleTemperature.Font = New Drawing.Font(rlSampleTemperature.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints), rlSampleTemperature.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleTemperature, pr_resizeParameters.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints))
         rlSampleTemperatureL.Top = pr_resizeParameters.GetTop(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Top)
         rlSampleTemperatureL.Left = pr_resizeParameters.GetLeft(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Left)
         rlSampleTemperatureL.Height = pr_resizeParameters.GetHeight(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Height)
         rlSampleTemperatureL.Width = pr_resizeParameters.GetWidth(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Width)
-        rlSampleTemperatureL.Font = New Drawing.Font(rlSampleTemperatureL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints), rlSampleTemperatureL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleTemperatureL, pr_resizeParameters.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints))
 
         rcbISTCDissolution.Top = pr_resizeParameters.GetTop(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Top)
         rcbISTCDissolution.Left = pr_resizeParameters.GetLeft(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Left)
         rcbISTCDissolution.Height = pr_resizeParameters.GetHeight(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Height)
         rcbISTCDissolution.Width = pr_resizeParameters.GetWidth(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Width)
-        rcbISTCDissolution.Font = New Drawing.Font(rcbISTCDissolution.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints), rcbISTCDissolution.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbISTCDissolution, pr_resizeParameters.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints))
 
         rcbStabilabSimulation.Top = pr_resizeParameters.GetTop(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Top)
         rcbStabilabSimulation.Left = pr_resizeParameters.GetLeft(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Left)
         rcbStabilabSimulation.Height = pr_resizeParameters.GetHeight(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Height)
         rcbStabilabSimulation.Width = pr_resizeParameters.GetWidth(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Width)
-        rcbStabilabSimulation.Font = New Drawing.Font(rcbStabilabSimulation.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints), rcbStabilabSimulation.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbStabilabSimulation, pr_resizeParameters.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints))
         '3000'
         'resizeUser'
         labAdminUser.Top = pr_resizeParameters.GetTop(labAdminUser.Name, Me.Height, labAdminUser.Top)
@@ -198,7 +198,7 @@ Partial Public Class RfPanel
         labAdminUser.Left = pr_resizeParameters.GetLeft(labAdminUser.Name, Me.Width, labAdminUser.Left)
         labAdminUser.Height = pr_resizeParameters.GetHeight(labAdminUser.Name, Me.Height, labAdminUser.Height)
         labAdminUser.Width = pr_resizeParameters.GetWidth(labAdminUser.Name, Me.Width, labAdminUser.Width)
-        labAdminUser.Font = New Drawing.Font(labAdminUser.Font.FontFamily, pr_resizeParameters.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints), labAdminUser.Font.Style)
+        pr_resizeParameters.SetFontSize(labAdminUser, pr_resizeParameters.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints))
 
         '4000'
         'resizeBath'
@@ -213,7 +213,7 @@ Partial Public Class RfPanel
             rpBath.Width = pr_resizeParameters.GetWidth("BATH" & rpBath.Name, Me.Width, rpBath.Width)
             ' The font lookup uses the same prefixed key as the bounds, so a bath layout entry has
             ' to cover the font size too.
-            rpBath.Font = New Drawing.Font(rpBath.Font.FontFamily, pr_resizeParameters.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+            pr_resizeParameters.SetFontSize(rpBath, pr_resizeParameters.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints))
 
             ' Both the On and the Off picture of each pair are sized on every call, whichever is
             ' shown. Switching between them later needs no further resizing.
@@ -251,13 +251,13 @@ Partial Public Class RfPanel
             rlBathTemperature.Left = pr_resizeParameters.GetLeft("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
             rlBathTemperature.Height = pr_resizeParameters.GetHeight("BATH" & rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
             rlBathTemperature.Width = pr_resizeParameters.GetWidth("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-            rlBathTemperature.Font = New Drawing.Font(rlBathTemperature.Font.FontFamily, pr_resizeParameters.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+            pr_resizeParameters.SetFontSize(rlBathTemperature, pr_resizeParameters.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints))
 
             rlBathUdm.Top = pr_resizeParameters.GetTop("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Top)
             rlBathUdm.Left = pr_resizeParameters.GetLeft("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Left)
             rlBathUdm.Height = pr_resizeParameters.GetHeight("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Height)
             rlBathUdm.Width = pr_resizeParameters.GetWidth("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-            rlBathUdm.Font = New Drawing.Font(rlBathUdm.Font.FontFamily, pr_resizeParameters.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+            pr_resizeParameters.SetFontSize(rlBathUdm, pr_resizeParameters.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints))
         Else
             ' Same controls in the same order, keyed by plain name. A control added to the bath
             ' group must be added to both branches, or it is resized for only one kind of model.
@@ -265,7 +265,7 @@ Partial Public Class RfPanel
             rpBath.Left = pr_resizeParameters.GetLeft(rpBath.Name, Me.Width, rpBath.Left)
             rpBath.Height = pr_resizeParameters.GetHeight(rpBath.Name, Me.Height, rpBath.Height)
             rpBath.Width = pr_resizeParameters.GetWidth(rpBath.Name, Me.Width, rpBath.Width)
-            rpBath.Font = New Drawing.Font(rpBath.Font.FontFamily, pr_resizeParameters.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+            pr_resizeParameters.SetFontSize(rpBath, pr_resizeParameters.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints))
 
             pbLevelOn.Top = pr_resizeParameters.GetTop(pbLevelOn.Name, Me.Height, pbLevelOn.Top)
             pbLevelOn.Left = pr_resizeParameters.GetLeft(pbLevelOn.Name, Me.Width, pbLevelOn.Left)
@@ -301,13 +301,13 @@ Partial Public Class RfPanel
             rlBathTemperature.Left = pr_resizeParameters.GetLeft(rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
             rlBathTemperature.Height = pr_resizeParameters.GetHeight(rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
             rlBathTemperature.Width = pr_resizeParameters.GetWidth(rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-            rlBathTemperature.Font = New Drawing.Font(rlBathTemperature.Font.FontFamily, pr_resizeParameters.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+            pr_resizeParameters.SetFontSize(rlBathTemperature, pr_resizeParameters.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints))
 
             rlBathUdm.Top = pr_resizeParameters.GetTop(rlBathUdm.Name, Me.Height, rlBathUdm.Top)
             rlBathUdm.Left = pr_resizeParameters.GetLeft(rlBathUdm.Name, Me.Width, rlBathUdm.Left)
             rlBathUdm.Height = pr_resizeParameters.GetHeight(rlBathUdm.Name, Me.Height, rlBathUdm.Height)
             rlBathUdm.Width = pr_resizeParameters.GetWidth(rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-            rlBathUdm.Font = New Drawing.Font(rlBathUdm.Font.FontFamily, pr_resizeParameters.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+            pr_resizeParameters.SetFontSize(rlBathUdm, pr_resizeParameters.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints))
         End If
 
         'resizeBattery'
@@ -317,13 +317,13 @@ Partial Public Class RfPanel
         rpBattery.Left = pr_resizeParameters.GetLeft(rpBattery.Name, Me.Width, rpBattery.Left)
         rpBattery.Height = pr_resizeParameters.GetHeight(rpBattery.Name, Me.Height, rpBattery.Height)
         rpBattery.Width = pr_resizeParameters.GetWidth(rpBattery.Name, Me.Width, rpBattery.Width)
-        rpBattery.Font = New Drawing.Font(rpBattery.Font.FontFamily, pr_resizeParameters.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints), rpBattery.Font.Style)
+        pr_resizeParameters.SetFontSize(rpBattery, pr_resizeParameters.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints))
 
         rlBattery.Top = pr_resizeParameters.GetTop(rlBattery.Name, Me.Height, rlBattery.Top)
         rlBattery.Left = pr_resizeParameters.GetLeft(rlBattery.Name, Me.Width, rlBattery.Left)
         rlBattery.Height = pr_resizeParameters.GetHeight(rlBattery.Name, Me.Height, rlBattery.Height)
         rlBattery.Width = pr_resizeParameters.GetWidth(rlBattery.Name, Me.Width, rlBattery.Width)
-        rlBattery.Font = New Drawing.Font(rlBattery.Font.FontFamily, pr_resizeParameters.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints), rlBattery.Font.Style)
+        pr_resizeParameters.SetFontSize(rlBattery, pr_resizeParameters.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints))
 
 
         ' Bounds only. This control's font is not rescaled.
@@ -336,7 +336,7 @@ Partial Public Class RfPanel
         rlVolt.Left = pr_resizeParameters.GetLeft(rlVolt.Name, Me.Width, rlVolt.Left)
         rlVolt.Height = pr_resizeParameters.GetHeight(rlVolt.Name, Me.Height, rlVolt.Height)
         rlVolt.Width = pr_resizeParameters.GetWidth(rlVolt.Name, Me.Width, rlVolt.Width)
-        rlVolt.Font = New Drawing.Font(rlVolt.Font.FontFamily, pr_resizeParameters.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints), rlVolt.Font.Style)
+        pr_resizeParameters.SetFontSize(rlVolt, pr_resizeParameters.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints))
 
         pbBluetooth.Top = pr_resizeParameters.GetTop(pbBluetooth.Name, Me.Height, pbBluetooth.Top)
         pbBluetooth.Left = pr_resizeParameters.GetLeft(pbBluetooth.Name, Me.Width, pbBluetooth.Left)
@@ -347,7 +347,7 @@ Partial Public Class RfPanel
         rpProbe.Left = pr_resizeParameters.GetLeft(rpProbe.Name, Me.Width, rpProbe.Left)
         rpProbe.Height = pr_resizeParameters.GetHeight(rpProbe.Name, Me.Height, rpProbe.Height)
         rpProbe.Width = pr_resizeParameters.GetWidth(rpProbe.Name, Me.Width, rpProbe.Width)
-        rpProbe.Font = New Drawing.Font(rpProbe.Font.FontFamily, pr_resizeParameters.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints), rpProbe.Font.Style)
+        pr_resizeParameters.SetFontSize(rpProbe, pr_resizeParameters.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints))
 
         ' rbCalibrate gets bounds only, while the calibration message, probe life bar and its
         ' label below also get a rescaled font.
@@ -360,50 +360,50 @@ Partial Public Class RfPanel
         rlCalibrationMsg.Left = pr_resizeParameters.GetLeft(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Left)
         rlCalibrationMsg.Height = pr_resizeParameters.GetHeight(rlCalibrationMsg.Name, Me.Height, rlCalibrationMsg.Height)
         rlCalibrationMsg.Width = pr_resizeParameters.GetWidth(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Width)
-        rlCalibrationMsg.Font = New Drawing.Font(rlCalibrationMsg.Font.FontFamily, pr_resizeParameters.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints), rlCalibrationMsg.Font.Style)
+        pr_resizeParameters.SetFontSize(rlCalibrationMsg, pr_resizeParameters.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints))
 
         ' The progress bar's font is rescaled like a label's, from its current size.
         rpbProbeLife.Top = pr_resizeParameters.GetTop(rpbProbeLife.Name, Me.Height, rpbProbeLife.Top)
         rpbProbeLife.Left = pr_resizeParameters.GetLeft(rpbProbeLife.Name, Me.Width, rpbProbeLife.Left)
         rpbProbeLife.Height = pr_resizeParameters.GetHeight(rpbProbeLife.Name, Me.Height, rpbProbeLife.Height)
         rpbProbeLife.Width = pr_resizeParameters.GetWidth(rpbProbeLife.Name, Me.Width, rpbProbeLife.Width)
-        rpbProbeLife.Font = New Drawing.Font(rpbProbeLife.Font.FontFamily, pr_resizeParameters.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints), rpbProbeLife.Font.Style)
+        pr_resizeParameters.SetFontSize(rpbProbeLife, pr_resizeParameters.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints))
 
         rlProbeLife.Top = pr_resizeParameters.GetTop(rlProbeLife.Name, Me.Height, rlProbeLife.Top)
         rlProbeLife.Left = pr_resizeParameters.GetLeft(rlProbeLife.Name, Me.Width, rlProbeLife.Left)
         rlProbeLife.Height = pr_resizeParameters.GetHeight(rlProbeLife.Name, Me.Height, rlProbeLife.Height)
         rlProbeLife.Width = pr_resizeParameters.GetWidth(rlProbeLife.Name, Me.Width, rlProbeLife.Width)
-        rlProbeLife.Font = New Drawing.Font(rlProbeLife.Font.FontFamily, pr_resizeParameters.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints), rlProbeLife.Font.Style)
+        pr_resizeParameters.SetFontSize(rlProbeLife, pr_resizeParameters.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints))
 
         rpStatus.Top = pr_resizeParameters.GetTop(rpStatus.Name, Me.Height, rpStatus.Top)
         rpStatus.Left = pr_resizeParameters.GetLeft(rpStatus.Name, Me.Width, rpStatus.Left)
         rpStatus.Height = pr_resizeParameters.GetHeight(rpStatus.Name, Me.Height, rpStatus.Height)
         rpStatus.Width = pr_resizeParameters.GetWidth(rpStatus.Name, Me.Width, rpStatus.Width)
-        rpStatus.Font = New Drawing.Font(rpStatus.Font.FontFamily, pr_resizeParameters.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints), rpStatus.Font.Style)
+        pr_resizeParameters.SetFontSize(rpStatus, pr_resizeParameters.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints))
 
         rlDeviceStatus.Top = pr_resizeParameters.GetTop(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Top)
         rlDeviceStatus.Left = pr_resizeParameters.GetLeft(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Left)
         rlDeviceStatus.Height = pr_resizeParameters.GetHeight(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Height)
         rlDeviceStatus.Width = pr_resizeParameters.GetWidth(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Width)
-        rlDeviceStatus.Font = New Drawing.Font(rlDeviceStatus.Font.FontFamily, pr_resizeParameters.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints), rlDeviceStatus.Font.Style)
+        pr_resizeParameters.SetFontSize(rlDeviceStatus, pr_resizeParameters.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints))
 
         rlDeviceStatusL.Top = pr_resizeParameters.GetTop(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Top)
         rlDeviceStatusL.Left = pr_resizeParameters.GetLeft(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Left)
         rlDeviceStatusL.Height = pr_resizeParameters.GetHeight(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Height)
         rlDeviceStatusL.Width = pr_resizeParameters.GetWidth(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Width)
-        rlDeviceStatusL.Font = New Drawing.Font(rlDeviceStatusL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints), rlDeviceStatusL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlDeviceStatusL, pr_resizeParameters.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints))
 
         rlCommandStatus.Top = pr_resizeParameters.GetTop(rlCommandStatus.Name, Me.Height, rlCommandStatus.Top)
         rlCommandStatus.Left = pr_resizeParameters.GetLeft(rlCommandStatus.Name, Me.Width, rlCommandStatus.Left)
         rlCommandStatus.Height = pr_resizeParameters.GetHeight(rlCommandStatus.Name, Me.Height, rlCommandStatus.Height)
         rlCommandStatus.Width = pr_resizeParameters.GetWidth(rlCommandStatus.Name, Me.Width, rlCommandStatus.Width)
-        rlCommandStatus.Font = New Drawing.Font(rlCommandStatus.Font.FontFamily, pr_resizeParameters.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints), rlCommandStatus.Font.Style)
+        pr_resizeParameters.SetFontSize(rlCommandStatus, pr_resizeParameters.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints))
 
         rlCommandStatusL.Top = pr_resizeParameters.GetTop(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Top)
         rlCommandStatusL.Left = pr_resizeParameters.GetLeft(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Left)
         rlCommandStatusL.Height = pr_resizeParameters.GetHeight(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Height)
         rlCommandStatusL.Width = pr_resizeParameters.GetWidth(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Width)
-        rlCommandStatusL.Font = New Drawing.Font(rlCommandStatusL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints), rlCommandStatusL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlCommandStatusL, pr_resizeParameters.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints))
 
         ' Each precipitation value and its L label are looked up separately. The 4, 24 and INF
         ' pairs each follow the same rule.
@@ -411,52 +411,52 @@ Partial Public Class RfPanel
         rlPrecipitationL.Left = pr_resizeParameters.GetLeft(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Left)
         rlPrecipitationL.Height = pr_resizeParameters.GetHeight(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Height)
         rlPrecipitationL.Width = pr_resizeParameters.GetWidth(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Width)
-        rlPrecipitationL.Font = New Drawing.Font(rlPrecipitationL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints), rlPrecipitationL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitationL, pr_resizeParameters.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints))
         rlPrecipitation.Top = pr_resizeParameters.GetTop(rlPrecipitation.Name, Me.Height, rlPrecipitation.Top)
         rlPrecipitation.Left = pr_resizeParameters.GetLeft(rlPrecipitation.Name, Me.Width, rlPrecipitation.Left)
         rlPrecipitation.Height = pr_resizeParameters.GetHeight(rlPrecipitation.Name, Me.Height, rlPrecipitation.Height)
         rlPrecipitation.Width = pr_resizeParameters.GetWidth(rlPrecipitation.Name, Me.Width, rlPrecipitation.Width)
-        rlPrecipitation.Font = New Drawing.Font(rlPrecipitation.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints), rlPrecipitation.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation, pr_resizeParameters.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints))
 
         rlPrecipitation4L.Top = pr_resizeParameters.GetTop(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Top)
         rlPrecipitation4L.Left = pr_resizeParameters.GetLeft(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Left)
         rlPrecipitation4L.Height = pr_resizeParameters.GetHeight(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Height)
         rlPrecipitation4L.Width = pr_resizeParameters.GetWidth(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Width)
-        rlPrecipitation4L.Font = New Drawing.Font(rlPrecipitation4L.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints), rlPrecipitation4L.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation4L, pr_resizeParameters.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints))
         rlPrecipitation4.Top = pr_resizeParameters.GetTop(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Top)
         rlPrecipitation4.Left = pr_resizeParameters.GetLeft(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Left)
         rlPrecipitation4.Height = pr_resizeParameters.GetHeight(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Height)
         rlPrecipitation4.Width = pr_resizeParameters.GetWidth(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Width)
-        rlPrecipitation4.Font = New Drawing.Font(rlPrecipitation4.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints), rlPrecipitation4.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation4, pr_resizeParameters.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints))
 
         rlPrecipitation24.Top = pr_resizeParameters.GetTop(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Top)
         rlPrecipitation24.Left = pr_resizeParameters.GetLeft(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Left)
         rlPrecipitation24.Height = pr_resizeParameters.GetHeight(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Height)
         rlPrecipitation24.Width = pr_resizeParameters.GetWidth(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Width)
-        rlPrecipitation24.Font = New Drawing.Font(rlPrecipitation24.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints), rlPrecipitation24.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation24, pr_resizeParameters.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints))
         rlPrecipitation24L.Top = pr_resizeParameters.GetTop(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Top)
         rlPrecipitation24L.Left = pr_resizeParameters.GetLeft(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Left)
         rlPrecipitation24L.Height = pr_resizeParameters.GetHeight(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Height)
         rlPrecipitation24L.Width = pr_resizeParameters.GetWidth(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Width)
-        rlPrecipitation24L.Font = New Drawing.Font(rlPrecipitation24L.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints), rlPrecipitation24L.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation24L, pr_resizeParameters.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints))
 
         rlPrecipitationINFL.Top = pr_resizeParameters.GetTop(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Top)
         rlPrecipitationINFL.Left = pr_resizeParameters.GetLeft(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Left)
         rlPrecipitationINFL.Height = pr_resizeParameters.GetHeight(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Height)
         rlPrecipitationINFL.Width = pr_resizeParameters.GetWidth(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Width)
-        rlPrecipitationINFL.Font = New Drawing.Font(rlPrecipitationINFL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints), rlPrecipitationINFL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitationINFL, pr_resizeParameters.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints))
         rlPrecipitationINF.Top = pr_resizeParameters.GetTop(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Top)
         rlPrecipitationINF.Left = pr_resizeParameters.GetLeft(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Left)
         rlPrecipitationINF.Height = pr_resizeParameters.GetHeight(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Height)
         rlPrecipitationINF.Width = pr_resizeParameters.GetWidth(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Width)
-        rlPrecipitationINF.Font = New Drawing.Font(rlPrecipitationINF.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints), rlPrecipitationINF.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitationINF, pr_resizeParameters.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints))
 
 
         rlStatusStep.Top = pr_resizeParameters.GetTop(rlStatusStep.Name, Me.Height, rlStatusStep.Top)
         rlStatusStep.Left = pr_resizeParameters.GetLeft(rlStatusStep.Name, Me.Width, rlStatusStep.Left)
         rlStatusStep.Height = pr_resizeParameters.GetHeight(rlStatusStep.Name, Me.Height, rlStatusStep.Height)
         rlStatusStep.Width = pr_resizeParameters.GetWidth(rlStatusStep.Name, Me.Width, rlStatusStep.Width)
-        rlStatusStep.Font = New Drawing.Font(rlStatusStep.Font.FontFamily, pr_resizeParameters.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints), rlStatusStep.Font.Style)
+        pr_resizeParameters.SetFontSize(rlStatusStep, pr_resizeParameters.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints))
 
         ' Bounds only. No font is set for udgGrafico here.
         udgGrafico.Top = pr_resizeParameters.GetTop(udgGrafico.Name, Me.Height, udgGrafico.Top)
@@ -469,7 +469,7 @@ Partial Public Class RfPanel
         rpStatusBar.Left = pr_resizeParameters.GetLeft(rpStatusBar.Name, Me.Width, rpStatusBar.Left)
         rpStatusBar.Height = pr_resizeParameters.GetHeight(rpStatusBar.Name, Me.Height, rpStatusBar.Height)
         rpStatusBar.Width = pr_resizeParameters.GetWidth(rpStatusBar.Name, Me.Width, rpStatusBar.Width)
-        rpStatusBar.Font = New Drawing.Font(rpStatusBar.Font.FontFamily, pr_resizeParameters.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints), rpStatusBar.Font.Style)
+        pr_resizeParameters.SetFontSize(rpStatusBar, pr_resizeParameters.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints))
 
         ' Bounds only, like the other non-text controls in the status bar. The label and progress
         ' bar after it also get a font.
@@ -482,13 +482,13 @@ Partial Public Class RfPanel
         rlTimeWaited.Left = pr_resizeParameters.GetLeft(rlTimeWaited.Name, Me.Width, rlTimeWaited.Left)
         rlTimeWaited.Height = pr_resizeParameters.GetHeight(rlTimeWaited.Name, Me.Height, rlTimeWaited.Height)
         rlTimeWaited.Width = pr_resizeParameters.GetWidth(rlTimeWaited.Name, Me.Width, rlTimeWaited.Width)
-        rlTimeWaited.Font = New Drawing.Font(rlTimeWaited.Font.FontFamily, pr_resizeParameters.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints), rlTimeWaited.Font.Style)
+        pr_resizeParameters.SetFontSize(rlTimeWaited, pr_resizeParameters.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints))
 
         rpbProgress.Top = pr_resizeParameters.GetTop(rpbProgress.Name, Me.Height, rpbProgress.Top)
         rpbProgress.Left = pr_resizeParameters.GetLeft(rpbProgress.Name, Me.Width, rpbProgress.Left)
         rpbProgress.Height = pr_resizeParameters.GetHeight(rpbProgress.Name, Me.Height, rpbProgress.Height)
         rpbProgress.Width = pr_resizeParameters.GetWidth(rpbProgress.Name, Me.Width, rpbProgress.Width)
-        rpbProgress.Font = New Drawing.Font(rpbProgress.Font.FontFamily, pr_resizeParameters.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints), rpbProgress.Font.Style)
+        pr_resizeParameters.SetFontSize(rpbProgress, pr_resizeParameters.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints))
         '---------------------------------------------------------------------------------------------'
 
         '5000'
@@ -515,7 +515,7 @@ Partial Public Class RfPanel
         rpParameters.Left = pr_resizeParameters.GetLeft(rpParameters.Name, Me.Width, rpParameters.Left)
         rpParameters.Height = pr_resizeParameters.GetHeight(rpParameters.Name, Me.Height, rpParameters.Height)
         rpParameters.Width = pr_resizeParameters.GetWidth(rpParameters.Name, Me.Width, rpParameters.Width)
-        rpParameters.Font = New Drawing.Font(rpParameters.Font.FontFamily, pr_resizeParameters.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints), rpParameters.Font.Style)
+        pr_resizeParameters.SetFontSize(rpParameters, pr_resizeParameters.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints))
 
         ' Both list views take a new font from their current size. Any rows or columns they hold
         ' are not resized by this method.
@@ -523,110 +523,110 @@ Partial Public Class RfPanel
         lvParameters.Left = pr_resizeParameters.GetLeft(lvParameters.Name, Me.Width, lvParameters.Left)
         lvParameters.Height = pr_resizeParameters.GetHeight(lvParameters.Name, Me.Height, lvParameters.Height)
         lvParameters.Width = pr_resizeParameters.GetWidth(lvParameters.Name, Me.Width, lvParameters.Width)
-        lvParameters.Font = New Drawing.Font(lvParameters.Font.FontFamily, pr_resizeParameters.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints), lvParameters.Font.Style)
+        pr_resizeParameters.SetFontSize(lvParameters, pr_resizeParameters.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints))
 
         rlParameters.Top = pr_resizeParameters.GetTop(rlParameters.Name, Me.Height, rlParameters.Top)
         rlParameters.Left = pr_resizeParameters.GetLeft(rlParameters.Name, Me.Width, rlParameters.Left)
         rlParameters.Height = pr_resizeParameters.GetHeight(rlParameters.Name, Me.Height, rlParameters.Height)
         rlParameters.Width = pr_resizeParameters.GetWidth(rlParameters.Name, Me.Width, rlParameters.Width)
-        rlParameters.Font = New Drawing.Font(rlParameters.Font.FontFamily, pr_resizeParameters.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints), rlParameters.Font.Style)
+        pr_resizeParameters.SetFontSize(rlParameters, pr_resizeParameters.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints))
 
         lvReadOnlyPars.Top = pr_resizeParameters.GetTop(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Top)
         lvReadOnlyPars.Left = pr_resizeParameters.GetLeft(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Left)
         lvReadOnlyPars.Height = pr_resizeParameters.GetHeight(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Height)
         lvReadOnlyPars.Width = pr_resizeParameters.GetWidth(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Width)
-        lvReadOnlyPars.Font = New Drawing.Font(lvReadOnlyPars.Font.FontFamily, pr_resizeParameters.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints), lvReadOnlyPars.Font.Style)
+        pr_resizeParameters.SetFontSize(lvReadOnlyPars, pr_resizeParameters.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints))
         rcbBekerClosed.Top = pr_resizeParameters.GetTop(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Top)
         rcbBekerClosed.Left = pr_resizeParameters.GetLeft(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Left)
         rcbBekerClosed.Height = pr_resizeParameters.GetHeight(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Height)
         rcbBekerClosed.Width = pr_resizeParameters.GetWidth(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Width)
-        rcbBekerClosed.Font = New Drawing.Font(rcbBekerClosed.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints), rcbBekerClosed.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbBekerClosed, pr_resizeParameters.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints))
 
         rcbFreezerON.Top = pr_resizeParameters.GetTop(rcbFreezerON.Name, Me.Height, rcbFreezerON.Top)
         rcbFreezerON.Left = pr_resizeParameters.GetLeft(rcbFreezerON.Name, Me.Width, rcbFreezerON.Left)
         rcbFreezerON.Height = pr_resizeParameters.GetHeight(rcbFreezerON.Name, Me.Height, rcbFreezerON.Height)
         rcbFreezerON.Width = pr_resizeParameters.GetWidth(rcbFreezerON.Name, Me.Width, rcbFreezerON.Width)
-        rcbFreezerON.Font = New Drawing.Font(rcbFreezerON.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints), rcbFreezerON.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbFreezerON, pr_resizeParameters.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints))
 
         rcbAcceptFC.Top = pr_resizeParameters.GetTop(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Top)
         rcbAcceptFC.Left = pr_resizeParameters.GetLeft(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Left)
         rcbAcceptFC.Height = pr_resizeParameters.GetHeight(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Height)
         rcbAcceptFC.Width = pr_resizeParameters.GetWidth(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Width)
-        rcbAcceptFC.Font = New Drawing.Font(rcbAcceptFC.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints), rcbAcceptFC.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbAcceptFC, pr_resizeParameters.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints))
 
         rcbAutomaticOutON.Top = pr_resizeParameters.GetTop(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Top)
         rcbAutomaticOutON.Left = pr_resizeParameters.GetLeft(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Left)
         rcbAutomaticOutON.Height = pr_resizeParameters.GetHeight(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Height)
         rcbAutomaticOutON.Width = pr_resizeParameters.GetWidth(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Width)
-        rcbAutomaticOutON.Font = New Drawing.Font(rcbAutomaticOutON.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints), rcbAutomaticOutON.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbAutomaticOutON, pr_resizeParameters.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints))
 
         rcbMCLFC.Top = pr_resizeParameters.GetTop(rcbMCLFC.Name, Me.Height, rcbMCLFC.Top)
         rcbMCLFC.Left = pr_resizeParameters.GetLeft(rcbMCLFC.Name, Me.Width, rcbMCLFC.Left)
         rcbMCLFC.Height = pr_resizeParameters.GetHeight(rcbMCLFC.Name, Me.Height, rcbMCLFC.Height)
         rcbMCLFC.Width = pr_resizeParameters.GetWidth(rcbMCLFC.Name, Me.Width, rcbMCLFC.Width)
-        rcbMCLFC.Font = New Drawing.Font(rcbMCLFC.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints), rcbMCLFC.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbMCLFC, pr_resizeParameters.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints))
 
         rcbMCLAutoScale.Top = pr_resizeParameters.GetTop(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Top)
         rcbMCLAutoScale.Left = pr_resizeParameters.GetLeft(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Left)
         rcbMCLAutoScale.Height = pr_resizeParameters.GetHeight(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Height)
         rcbMCLAutoScale.Width = pr_resizeParameters.GetWidth(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Width)
-        rcbMCLAutoScale.Font = New Drawing.Font(rcbMCLAutoScale.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints), rcbMCLAutoScale.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbMCLAutoScale, pr_resizeParameters.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints))
 
 
         rcbExportON.Top = pr_resizeParameters.GetTop(rcbExportON.Name, Me.Height, rcbExportON.Top)
         rcbExportON.Left = pr_resizeParameters.GetLeft(rcbExportON.Name, Me.Width, rcbExportON.Left)
         rcbExportON.Height = pr_resizeParameters.GetHeight(rcbExportON.Name, Me.Height, rcbExportON.Height)
         rcbExportON.Width = pr_resizeParameters.GetWidth(rcbExportON.Name, Me.Width, rcbExportON.Width)
-        rcbExportON.Font = New Drawing.Font(rcbExportON.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints), rcbExportON.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbExportON, pr_resizeParameters.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints))
 
         rcbCSVON.Top = pr_resizeParameters.GetTop(rcbCSVON.Name, Me.Height, rcbCSVON.Top)
         rcbCSVON.Left = pr_resizeParameters.GetLeft(rcbCSVON.Name, Me.Width, rcbCSVON.Left)
         rcbCSVON.Height = pr_resizeParameters.GetHeight(rcbCSVON.Name, Me.Height, rcbCSVON.Height)
         rcbCSVON.Width = pr_resizeParameters.GetWidth(rcbCSVON.Name, Me.Width, rcbCSVON.Width)
-        rcbCSVON.Font = New Drawing.Font(rcbCSVON.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints), rcbCSVON.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbCSVON, pr_resizeParameters.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints))
 
         rpSaturationMode.Top = pr_resizeParameters.GetTop(rpSaturationMode.Name, Me.Height, rpSaturationMode.Top)
         rpSaturationMode.Left = pr_resizeParameters.GetLeft(rpSaturationMode.Name, Me.Width, rpSaturationMode.Left)
         rpSaturationMode.Height = pr_resizeParameters.GetHeight(rpSaturationMode.Name, Me.Height, rpSaturationMode.Height)
         rpSaturationMode.Width = pr_resizeParameters.GetWidth(rpSaturationMode.Name, Me.Width, rpSaturationMode.Width)
-        rpSaturationMode.Font = New Drawing.Font(rpSaturationMode.Font.FontFamily, pr_resizeParameters.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints), rpSaturationMode.Font.Style)
+        pr_resizeParameters.SetFontSize(rpSaturationMode, pr_resizeParameters.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints))
 
         cbSatMode.Top = pr_resizeParameters.GetTop(cbSatMode.Name, Me.Height, cbSatMode.Top)
         cbSatMode.Left = pr_resizeParameters.GetLeft(cbSatMode.Name, Me.Width, cbSatMode.Left)
         cbSatMode.Height = pr_resizeParameters.GetHeight(cbSatMode.Name, Me.Height, cbSatMode.Height)
         cbSatMode.Width = pr_resizeParameters.GetWidth(cbSatMode.Name, Me.Width, cbSatMode.Width)
-        cbSatMode.Font = New Drawing.Font(cbSatMode.Font.FontFamily, pr_resizeParameters.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints), cbSatMode.Font.Style)
+        pr_resizeParameters.SetFontSize(cbSatMode, pr_resizeParameters.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints))
 
         'ReportPanel'
         rpReports.Top = pr_resizeParameters.GetTop(rpReports.Name, Me.Height, rpReports.Top)
         rpReports.Left = pr_resizeParameters.GetLeft(rpReports.Name, Me.Width, rpReports.Left)
         rpReports.Height = pr_resizeParameters.GetHeight(rpReports.Name, Me.Height, rpReports.Height)
         rpReports.Width = pr_resizeParameters.GetWidth(rpReports.Name, Me.Width, rpReports.Width)
-        rpReports.Font = New Drawing.Font(rpReports.Font.FontFamily, pr_resizeParameters.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints), rpReports.Font.Style)
+        pr_resizeParameters.SetFontSize(rpReports, pr_resizeParameters.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints))
 
         rrbCellsHistory.Top = pr_resizeParameters.GetTop(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Top)
         rrbCellsHistory.Left = pr_resizeParameters.GetLeft(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Left)
         rrbCellsHistory.Height = pr_resizeParameters.GetHeight(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Height)
         rrbCellsHistory.Width = pr_resizeParameters.GetWidth(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Width)
-        rrbCellsHistory.Font = New Drawing.Font(rrbCellsHistory.Font.FontFamily, pr_resizeParameters.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints), rrbCellsHistory.Font.Style)
+        pr_resizeParameters.SetFontSize(rrbCellsHistory, pr_resizeParameters.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints))
 
         rrbCalibrations.Top = pr_resizeParameters.GetTop(rrbCalibrations.Name, Me.Height, rrbCalibrations.Top)
         rrbCalibrations.Left = pr_resizeParameters.GetLeft(rrbCalibrations.Name, Me.Width, rrbCalibrations.Left)
         rrbCalibrations.Height = pr_resizeParameters.GetHeight(rrbCalibrations.Name, Me.Height, rrbCalibrations.Height)
         rrbCalibrations.Width = pr_resizeParameters.GetWidth(rrbCalibrations.Name, Me.Width, rrbCalibrations.Width)
-        rrbCalibrations.Font = New Drawing.Font(rrbCalibrations.Font.FontFamily, pr_resizeParameters.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints), rrbCalibrations.Font.Style)
+        pr_resizeParameters.SetFontSize(rrbCalibrations, pr_resizeParameters.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints))
 
         rbReadAnalysis.Top = pr_resizeParameters.GetTop(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Top)
         rbReadAnalysis.Left = pr_resizeParameters.GetLeft(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Left)
         rbReadAnalysis.Height = pr_resizeParameters.GetHeight(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Height)
         rbReadAnalysis.Width = pr_resizeParameters.GetWidth(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Width)
-        rbReadAnalysis.Font = New Drawing.Font(rbReadAnalysis.Font.FontFamily, pr_resizeParameters.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints), rbReadAnalysis.Font.Style)
+        pr_resizeParameters.SetFontSize(rbReadAnalysis, pr_resizeParameters.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints))
 
         rbUpgrade.Top = pr_resizeParameters.GetTop(rbUpgrade.Name, Me.Height, rbUpgrade.Top)
         rbUpgrade.Left = pr_resizeParameters.GetLeft(rbUpgrade.Name, Me.Width, rbUpgrade.Left)
         rbUpgrade.Height = pr_resizeParameters.GetHeight(rbUpgrade.Name, Me.Height, rbUpgrade.Height)
         rbUpgrade.Width = pr_resizeParameters.GetWidth(rbUpgrade.Name, Me.Width, rbUpgrade.Width)
-        rbUpgrade.Font = New Drawing.Font(rbUpgrade.Font.FontFamily, pr_resizeParameters.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints), rbUpgrade.Font.Style)
+        pr_resizeParameters.SetFontSize(rbUpgrade, pr_resizeParameters.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints))
 
         'REPORT'
         rbReportSelect.Top = pr_resizeParameters.GetTop(rbReportSelect.Name, Me.Height, rbReportSelect.Top)
@@ -650,74 +650,74 @@ Partial Public Class RfPanel
         rpSettings.Left = pr_resizeParameters.GetLeft(rpSettings.Name, Me.Width, rpSettings.Left)
         rpSettings.Height = pr_resizeParameters.GetHeight(rpSettings.Name, Me.Height, rpSettings.Height)
         rpSettings.Width = pr_resizeParameters.GetWidth(rpSettings.Name, Me.Width, rpSettings.Width)
-        rpSettings.Font = New Drawing.Font(rpSettings.Font.FontFamily, pr_resizeParameters.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints), rpSettings.Font.Style)
+        pr_resizeParameters.SetFontSize(rpSettings, pr_resizeParameters.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints))
 
         lvConfiguration.Top = pr_resizeParameters.GetTop(lvConfiguration.Name, Me.Height, lvConfiguration.Top)
         lvConfiguration.Left = pr_resizeParameters.GetLeft(lvConfiguration.Name, Me.Width, lvConfiguration.Left)
         lvConfiguration.Height = pr_resizeParameters.GetHeight(lvConfiguration.Name, Me.Height, lvConfiguration.Height)
         lvConfiguration.Width = pr_resizeParameters.GetWidth(lvConfiguration.Name, Me.Width, lvConfiguration.Width)
-        lvConfiguration.Font = New Drawing.Font(lvConfiguration.Font.FontFamily, pr_resizeParameters.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints), lvConfiguration.Font.Style)
+        pr_resizeParameters.SetFontSize(lvConfiguration, pr_resizeParameters.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints))
 
         rlConfiguration.Top = pr_resizeParameters.GetTop(rlConfiguration.Name, Me.Height, rlConfiguration.Top)
         rlConfiguration.Left = pr_resizeParameters.GetLeft(rlConfiguration.Name, Me.Width, rlConfiguration.Left)
         rlConfiguration.Height = pr_resizeParameters.GetHeight(rlConfiguration.Name, Me.Height, rlConfiguration.Height)
         rlConfiguration.Width = pr_resizeParameters.GetWidth(rlConfiguration.Name, Me.Width, rlConfiguration.Width)
-        rlConfiguration.Font = New Drawing.Font(rlConfiguration.Font.FontFamily, pr_resizeParameters.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints), rlConfiguration.Font.Style)
+        pr_resizeParameters.SetFontSize(rlConfiguration, pr_resizeParameters.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints))
 
         rcbDispenser.Top = pr_resizeParameters.GetTop(rcbDispenser.Name, Me.Height, rcbDispenser.Top)
         rcbDispenser.Left = pr_resizeParameters.GetLeft(rcbDispenser.Name, Me.Width, rcbDispenser.Left)
         rcbDispenser.Height = pr_resizeParameters.GetHeight(rcbDispenser.Name, Me.Height, rcbDispenser.Height)
         rcbDispenser.Width = pr_resizeParameters.GetWidth(rcbDispenser.Name, Me.Width, rcbDispenser.Width)
-        rcbDispenser.Font = New Drawing.Font(rcbDispenser.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints), rcbDispenser.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbDispenser, pr_resizeParameters.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints))
 
         rcbDosatore2.Top = pr_resizeParameters.GetTop(rcbDosatore2.Name, Me.Height, rcbDosatore2.Top)
         rcbDosatore2.Left = pr_resizeParameters.GetLeft(rcbDosatore2.Name, Me.Width, rcbDosatore2.Left)
         rcbDosatore2.Height = pr_resizeParameters.GetHeight(rcbDosatore2.Name, Me.Height, rcbDosatore2.Height)
         rcbDosatore2.Width = pr_resizeParameters.GetWidth(rcbDosatore2.Name, Me.Width, rcbDosatore2.Width)
-        rcbDosatore2.Font = New Drawing.Font(rcbDosatore2.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints), rcbDosatore2.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbDosatore2, pr_resizeParameters.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints))
 
         rbTemperatureCalibration.Top = pr_resizeParameters.GetTop(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Top)
         rbTemperatureCalibration.Left = pr_resizeParameters.GetLeft(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Left)
         rbTemperatureCalibration.Height = pr_resizeParameters.GetHeight(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Height)
         rbTemperatureCalibration.Width = pr_resizeParameters.GetWidth(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Width)
-        rbTemperatureCalibration.Font = New Drawing.Font(rbTemperatureCalibration.Font.FontFamily, pr_resizeParameters.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints), rbTemperatureCalibration.Font.Style)
+        pr_resizeParameters.SetFontSize(rbTemperatureCalibration, pr_resizeParameters.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints))
 
         rbCounterReset.Top = pr_resizeParameters.GetTop(rbCounterReset.Name, Me.Height, rbCounterReset.Top)
         rbCounterReset.Left = pr_resizeParameters.GetLeft(rbCounterReset.Name, Me.Width, rbCounterReset.Left)
         rbCounterReset.Height = pr_resizeParameters.GetHeight(rbCounterReset.Name, Me.Height, rbCounterReset.Height)
         rbCounterReset.Width = pr_resizeParameters.GetWidth(rbCounterReset.Name, Me.Width, rbCounterReset.Width)
-        rbCounterReset.Font = New Drawing.Font(rbCounterReset.Font.FontFamily, pr_resizeParameters.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints), rbCounterReset.Font.Style)
+        pr_resizeParameters.SetFontSize(rbCounterReset, pr_resizeParameters.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints))
 
         rbTemperatureCertification.Top = pr_resizeParameters.GetTop(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Top)
         rbTemperatureCertification.Left = pr_resizeParameters.GetLeft(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Left)
         rbTemperatureCertification.Height = pr_resizeParameters.GetHeight(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Height)
         rbTemperatureCertification.Width = pr_resizeParameters.GetWidth(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Width)
-        rbTemperatureCertification.Font = New Drawing.Font(rbTemperatureCertification.Font.FontFamily, pr_resizeParameters.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints), rbTemperatureCertification.Font.Style)
+        pr_resizeParameters.SetFontSize(rbTemperatureCertification, pr_resizeParameters.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints))
 
         rbImportTempCertification.Top = pr_resizeParameters.GetTop(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Top)
         rbImportTempCertification.Left = pr_resizeParameters.GetLeft(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Left)
         rbImportTempCertification.Height = pr_resizeParameters.GetHeight(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Height)
         rbImportTempCertification.Width = pr_resizeParameters.GetWidth(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Width)
-        rbImportTempCertification.Font = New Drawing.Font(rbImportTempCertification.Font.FontFamily, pr_resizeParameters.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints), rbImportTempCertification.Font.Style)
+        pr_resizeParameters.SetFontSize(rbImportTempCertification, pr_resizeParameters.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints))
 
         rbCheckService.Top = pr_resizeParameters.GetTop(rbCheckService.Name, Me.Height, rbCheckService.Top)
         rbCheckService.Left = pr_resizeParameters.GetLeft(rbCheckService.Name, Me.Width, rbCheckService.Left)
         rbCheckService.Height = pr_resizeParameters.GetHeight(rbCheckService.Name, Me.Height, rbCheckService.Height)
         rbCheckService.Width = pr_resizeParameters.GetWidth(rbCheckService.Name, Me.Width, rbCheckService.Width)
-        rbCheckService.Font = New Drawing.Font(rbCheckService.Font.FontFamily, pr_resizeParameters.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints), rbCheckService.Font.Style)
+        pr_resizeParameters.SetFontSize(rbCheckService, pr_resizeParameters.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints))
 
         rbUpdateTempCertificate.Top = pr_resizeParameters.GetTop(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Top)
         rbUpdateTempCertificate.Left = pr_resizeParameters.GetLeft(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Left)
         rbUpdateTempCertificate.Height = pr_resizeParameters.GetHeight(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Height)
         rbUpdateTempCertificate.Width = pr_resizeParameters.GetWidth(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Width)
-        rbUpdateTempCertificate.Font = New Drawing.Font(rbUpdateTempCertificate.Font.FontFamily, pr_resizeParameters.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints), rbUpdateTempCertificate.Font.Style)
+        pr_resizeParameters.SetFontSize(rbUpdateTempCertificate, pr_resizeParameters.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints))
 
         'resizeAbilitations'
         labAbilitazioni.Top = pr_resizeParameters.GetTop(labAbilitazioni.Name, Me.Height, labAbilitazioni.Top)
         labAbilitazioni.Left = pr_resizeParameters.GetLeft(labAbilitazioni.Name, Me.Width, labAbilitazioni.Left)
         labAbilitazioni.Height = pr_resizeParameters.GetHeight(labAbilitazioni.Name, Me.Height, labAbilitazioni.Height)
         labAbilitazioni.Width = pr_resizeParameters.GetWidth(labAbilitazioni.Name, Me.Width, labAbilitazioni.Width)
-        labAbilitazioni.Font = New Drawing.Font(labAbilitazioni.Font.FontFamily, pr_resizeParameters.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints), labAbilitazioni.Font.Style)
+        pr_resizeParameters.SetFontSize(labAbilitazioni, pr_resizeParameters.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints))
 
         '---------------------------------------------------------------------------------------------'
 
@@ -726,7 +726,7 @@ Partial Public Class RfPanel
         rbDefault.Left = pr_resizeParameters.GetLeft(rbDefault.Name, Me.Width, rbDefault.Left)
         rbDefault.Height = pr_resizeParameters.GetHeight(rbDefault.Name, Me.Height, rbDefault.Height)
         rbDefault.Width = pr_resizeParameters.GetWidth(rbDefault.Name, Me.Width, rbDefault.Width)
-        rbDefault.Font = New Drawing.Font(rbDefault.Font.FontFamily, pr_resizeParameters.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints), rbDefault.Font.Style)
+        pr_resizeParameters.SetFontSize(rbDefault, pr_resizeParameters.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints))
 
         rbPasswdC.Top = pr_resizeParameters.GetTop(rbPasswdC.Name, Me.Height, rbPasswdC.Top)
         rbPasswdC.Left = pr_resizeParameters.GetLeft(rbPasswdC.Name, Me.Width, rbPasswdC.Left)

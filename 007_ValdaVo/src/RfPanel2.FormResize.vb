@@ -104,13 +104,13 @@ Partial Public Class RfPanel2
         Me.rlBathTemperature.Width = pr_resize.GetWidth(Me.rlBathTemperature.Name, pWidth, Me.rlBathTemperature.Width)
         ' Font size cannot be changed in place, so a new Font is built with the same family and
         ' style.
-        Me.rlBathTemperature.Font = New Font(Me.rlBathTemperature.Font.FontFamily, pr_resize.GetFontSize(Me.rlBathTemperature.Name, pWidth, pHeight, Me.rlBathTemperature.Font.SizeInPoints), Me.rlBathTemperature.Font.Style)
+        pr_resize.SetFontSize(Me.rlBathTemperature, pr_resize.GetFontSize(Me.rlBathTemperature.Name, pWidth, pHeight, Me.rlBathTemperature.Font.SizeInPoints))
 
         Me.rlBathUdm.Top = pr_resize.GetTop(Me.rlBathUdm.Name, pHeight, Me.rlBathUdm.Top)
         Me.rlBathUdm.Left = pr_resize.GetLeft(Me.rlBathUdm.Name, pWidth, Me.rlBathUdm.Left)
         Me.rlBathUdm.Height = pr_resize.GetHeight(Me.rlBathUdm.Name, pHeight, Me.rlBathUdm.Height)
         Me.rlBathUdm.Width = pr_resize.GetWidth(Me.rlBathUdm.Name, pWidth, Me.rlBathUdm.Width)
-        Me.rlBathUdm.Font = New Font(Me.rlBathUdm.Font.FontFamily, pr_resize.GetFontSize(Me.rlBathUdm.Name, pWidth, pHeight, Me.rlBathUdm.Font.SizeInPoints), Me.rlBathUdm.Font.Style)
+        pr_resize.SetFontSize(Me.rlBathUdm, pr_resize.GetFontSize(Me.rlBathUdm.Name, pWidth, pHeight, Me.rlBathUdm.Font.SizeInPoints))
     End Sub
 
     Private Sub RfPanel_ResizeBegin(sender As Object, e As EventArgs) Handles Me.ResizeBegin

@@ -88,7 +88,7 @@ Partial Public Class RfPanel2
         ' dimensions, unlike the bounds calls. The Font constructor throws ArgumentException for a
         ' size that is zero, negative or not finite. GetFontSize therefore has to return a
         ' positive finite number for every name passed to it.
-        rbStartStopClean.Font = New Font(rbStartStopClean.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints), rbStartStopClean.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbStartStopClean, pr_resizeGraphic.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints))
 
         ' Like the bounds, the font size read here is the current one, so each run scales from the
         ' size left by the previous run.
@@ -100,7 +100,7 @@ Partial Public Class RfPanel2
         ' control sits inside this panel and inherits its font, that control reports the
         ' already-scaled size in its own Font line below, and its size is scaled a second time.
         ' Once such a control is assigned a Font, it no longer follows the panel.
-        rpSample.Font = New Font(rpSample.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints), rpSample.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpSample, pr_resizeGraphic.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints))
 
         ' A picture box: only its bounds are scaled.
         pbSample.Top = pr_resizeGraphic.GetTop(pbSample.Name, Me.Height, pbSample.Top)
@@ -126,55 +126,55 @@ Partial Public Class RfPanel2
         ' From here on most labels and check boxes also get their font scaled, each by its own
         ' name. A label and its neighbour stay in proportion only if the helper returns matching
         ' factors for both names.
-        rlSampleConductivity.Font = New Font(rlSampleConductivity.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints), rlSampleConductivity.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleConductivity, pr_resizeGraphic.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints))
 
         rlSampleConductivityL.Top = pr_resizeGraphic.GetTop(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Top)
         rlSampleConductivityL.Left = pr_resizeGraphic.GetLeft(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Left)
         rlSampleConductivityL.Height = pr_resizeGraphic.GetHeight(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Height)
         rlSampleConductivityL.Width = pr_resizeGraphic.GetWidth(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Width)
-        rlSampleConductivityL.Font = New Font(rlSampleConductivityL.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints), rlSampleConductivityL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleConductivityL, pr_resizeGraphic.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints))
 
         rlSampleConductivityL1.Top = pr_resizeGraphic.GetTop(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Top)
         rlSampleConductivityL1.Left = pr_resizeGraphic.GetLeft(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Left)
         rlSampleConductivityL1.Height = pr_resizeGraphic.GetHeight(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Height)
         rlSampleConductivityL1.Width = pr_resizeGraphic.GetWidth(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Width)
-        rlSampleConductivityL1.Font = New Font(rlSampleConductivityL1.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints), rlSampleConductivityL1.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleConductivityL1, pr_resizeGraphic.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints))
 
         rlSampleConductivityL2.Top = pr_resizeGraphic.GetTop(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Top)
         rlSampleConductivityL2.Left = pr_resizeGraphic.GetLeft(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Left)
         rlSampleConductivityL2.Height = pr_resizeGraphic.GetHeight(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Height)
         rlSampleConductivityL2.Width = pr_resizeGraphic.GetWidth(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Width)
-        rlSampleConductivityL2.Font = New Font(rlSampleConductivityL2.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints), rlSampleConductivityL2.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleConductivityL2, pr_resizeGraphic.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints))
 
         rlSampleTemperature.Top = pr_resizeGraphic.GetTop(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Top)
         rlSampleTemperature.Left = pr_resizeGraphic.GetLeft(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Left)
         rlSampleTemperature.Height = pr_resizeGraphic.GetHeight(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Height)
         rlSampleTemperature.Width = pr_resizeGraphic.GetWidth(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Width)
-        rlSampleTemperature.Font = New Font(rlSampleTemperature.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints), rlSampleTemperature.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleTemperature, pr_resizeGraphic.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints))
 
         rlSampleTemperatureL.Top = pr_resizeGraphic.GetTop(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Top)
         rlSampleTemperatureL.Left = pr_resizeGraphic.GetLeft(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Left)
         rlSampleTemperatureL.Height = pr_resizeGraphic.GetHeight(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Height)
         rlSampleTemperatureL.Width = pr_resizeGraphic.GetWidth(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Width)
-        rlSampleTemperatureL.Font = New Font(rlSampleTemperatureL.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints), rlSampleTemperatureL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlSampleTemperatureL, pr_resizeGraphic.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints))
 
         labAdminUser.Top = pr_resizeGraphic.GetTop(labAdminUser.Name, Me.Height, labAdminUser.Top)
         labAdminUser.Left = pr_resizeGraphic.GetLeft(labAdminUser.Name, Me.Width, labAdminUser.Left)
         labAdminUser.Height = pr_resizeGraphic.GetHeight(labAdminUser.Name, Me.Height, labAdminUser.Height)
         labAdminUser.Width = pr_resizeGraphic.GetWidth(labAdminUser.Name, Me.Width, labAdminUser.Width)
-        labAdminUser.Font = New Font(labAdminUser.Font.FontFamily, pr_resizeGraphic.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints), labAdminUser.Font.Style)
+        pr_resizeGraphic.SetFontSize(labAdminUser, pr_resizeGraphic.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints))
 
         rcbISTCDissolution.Top = pr_resizeGraphic.GetTop(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Top)
         rcbISTCDissolution.Left = pr_resizeGraphic.GetLeft(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Left)
         rcbISTCDissolution.Height = pr_resizeGraphic.GetHeight(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Height)
         rcbISTCDissolution.Width = pr_resizeGraphic.GetWidth(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Width)
-        rcbISTCDissolution.Font = New Font(rcbISTCDissolution.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints), rcbISTCDissolution.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbISTCDissolution, pr_resizeGraphic.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints))
 
         rcbStabilabSimulation.Top = pr_resizeGraphic.GetTop(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Top)
         rcbStabilabSimulation.Left = pr_resizeGraphic.GetLeft(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Left)
         rcbStabilabSimulation.Height = pr_resizeGraphic.GetHeight(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Height)
         rcbStabilabSimulation.Width = pr_resizeGraphic.GetWidth(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Width)
-        rcbStabilabSimulation.Font = New Font(rcbStabilabSimulation.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints), rcbStabilabSimulation.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbStabilabSimulation, pr_resizeGraphic.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints))
 
         ' rpBath is a panel with its own Font line. The inherited-font rule noted at rpSample
         ' applies to anything placed inside it.
@@ -182,7 +182,7 @@ Partial Public Class RfPanel2
         rpBath.Left = pr_resizeGraphic.GetLeft(rpBath.Name, Me.Width, rpBath.Left)
         rpBath.Height = pr_resizeGraphic.GetHeight(rpBath.Name, Me.Height, rpBath.Height)
         rpBath.Width = pr_resizeGraphic.GetWidth(rpBath.Name, Me.Width, rpBath.Width)
-        rpBath.Font = New Font(rpBath.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpBath, pr_resizeGraphic.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints))
 
         ' The level, heater and cooler pictures come in On/Off pairs, each scaled under its own
         ' name. The two of a pair keep the same bounds only if the helper returns the same values
@@ -221,13 +221,13 @@ Partial Public Class RfPanel2
         rlBathTemperature.Left = pr_resizeGraphic.GetLeft(rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
         rlBathTemperature.Height = pr_resizeGraphic.GetHeight(rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
         rlBathTemperature.Width = pr_resizeGraphic.GetWidth(rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-        rlBathTemperature.Font = New Font(rlBathTemperature.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlBathTemperature, pr_resizeGraphic.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints))
 
         rlBathUdm.Top = pr_resizeGraphic.GetTop(rlBathUdm.Name, Me.Height, rlBathUdm.Top)
         rlBathUdm.Left = pr_resizeGraphic.GetLeft(rlBathUdm.Name, Me.Width, rlBathUdm.Left)
         rlBathUdm.Height = pr_resizeGraphic.GetHeight(rlBathUdm.Name, Me.Height, rlBathUdm.Height)
         rlBathUdm.Width = pr_resizeGraphic.GetWidth(rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-        rlBathUdm.Font = New Font(rlBathUdm.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlBathUdm, pr_resizeGraphic.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints))
 
         ' rpBattery, like the other panels with a Font line, changes the size inherited by any
         ' child without its own font.
@@ -235,13 +235,13 @@ Partial Public Class RfPanel2
         rpBattery.Left = pr_resizeGraphic.GetLeft(rpBattery.Name, Me.Width, rpBattery.Left)
         rpBattery.Height = pr_resizeGraphic.GetHeight(rpBattery.Name, Me.Height, rpBattery.Height)
         rpBattery.Width = pr_resizeGraphic.GetWidth(rpBattery.Name, Me.Width, rpBattery.Width)
-        rpBattery.Font = New Font(rpBattery.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints), rpBattery.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpBattery, pr_resizeGraphic.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints))
 
         rlBattery.Top = pr_resizeGraphic.GetTop(rlBattery.Name, Me.Height, rlBattery.Top)
         rlBattery.Left = pr_resizeGraphic.GetLeft(rlBattery.Name, Me.Width, rlBattery.Left)
         rlBattery.Height = pr_resizeGraphic.GetHeight(rlBattery.Name, Me.Height, rlBattery.Height)
         rlBattery.Width = pr_resizeGraphic.GetWidth(rlBattery.Name, Me.Width, rlBattery.Width)
-        rlBattery.Font = New Font(rlBattery.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints), rlBattery.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlBattery, pr_resizeGraphic.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints))
 
         ' ubBattery gets new bounds only.
         ubBattery.Top = pr_resizeGraphic.GetTop(ubBattery.Name, Me.Height, ubBattery.Top)
@@ -253,7 +253,7 @@ Partial Public Class RfPanel2
         rlVolt.Left = pr_resizeGraphic.GetLeft(rlVolt.Name, Me.Width, rlVolt.Left)
         rlVolt.Height = pr_resizeGraphic.GetHeight(rlVolt.Name, Me.Height, rlVolt.Height)
         rlVolt.Width = pr_resizeGraphic.GetWidth(rlVolt.Name, Me.Width, rlVolt.Width)
-        rlVolt.Font = New Font(rlVolt.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints), rlVolt.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlVolt, pr_resizeGraphic.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints))
 
         ' pbBluetooth gets new bounds only.
         pbBluetooth.Top = pr_resizeGraphic.GetTop(pbBluetooth.Name, Me.Height, pbBluetooth.Top)
@@ -266,7 +266,7 @@ Partial Public Class RfPanel2
         rpProbe.Left = pr_resizeGraphic.GetLeft(rpProbe.Name, Me.Width, rpProbe.Left)
         rpProbe.Height = pr_resizeGraphic.GetHeight(rpProbe.Name, Me.Height, rpProbe.Height)
         rpProbe.Width = pr_resizeGraphic.GetWidth(rpProbe.Name, Me.Width, rpProbe.Width)
-        rpProbe.Font = New Font(rpProbe.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints), rpProbe.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpProbe, pr_resizeGraphic.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints))
 
         ' rbCalibrate gets new bounds only, while the message label below also gets a new font
         ' size.
@@ -279,20 +279,20 @@ Partial Public Class RfPanel2
         rlCalibrationMsg.Left = pr_resizeGraphic.GetLeft(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Left)
         rlCalibrationMsg.Height = pr_resizeGraphic.GetHeight(rlCalibrationMsg.Name, Me.Height, rlCalibrationMsg.Height)
         rlCalibrationMsg.Width = pr_resizeGraphic.GetWidth(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Width)
-        rlCalibrationMsg.Font = New Font(rlCalibrationMsg.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints), rlCalibrationMsg.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlCalibrationMsg, pr_resizeGraphic.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints))
 
         ' The probe-life bar gets a font too, so any text it draws follows the window size.
         rpbProbeLife.Top = pr_resizeGraphic.GetTop(rpbProbeLife.Name, Me.Height, rpbProbeLife.Top)
         rpbProbeLife.Left = pr_resizeGraphic.GetLeft(rpbProbeLife.Name, Me.Width, rpbProbeLife.Left)
         rpbProbeLife.Height = pr_resizeGraphic.GetHeight(rpbProbeLife.Name, Me.Height, rpbProbeLife.Height)
         rpbProbeLife.Width = pr_resizeGraphic.GetWidth(rpbProbeLife.Name, Me.Width, rpbProbeLife.Width)
-        rpbProbeLife.Font = New Font(rpbProbeLife.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints), rpbProbeLife.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpbProbeLife, pr_resizeGraphic.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints))
 
         rlProbeLife.Top = pr_resizeGraphic.GetTop(rlProbeLife.Name, Me.Height, rlProbeLife.Top)
         rlProbeLife.Left = pr_resizeGraphic.GetLeft(rlProbeLife.Name, Me.Width, rlProbeLife.Left)
         rlProbeLife.Height = pr_resizeGraphic.GetHeight(rlProbeLife.Name, Me.Height, rlProbeLife.Height)
         rlProbeLife.Width = pr_resizeGraphic.GetWidth(rlProbeLife.Name, Me.Width, rlProbeLife.Width)
-        rlProbeLife.Font = New Font(rlProbeLife.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints), rlProbeLife.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlProbeLife, pr_resizeGraphic.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints))
 
         ' rpStatus is a panel with a Font line. A status label inside it that inherits its font
         ' already reports the scaled size when its own line runs.
@@ -300,43 +300,43 @@ Partial Public Class RfPanel2
         rpStatus.Left = pr_resizeGraphic.GetLeft(rpStatus.Name, Me.Width, rpStatus.Left)
         rpStatus.Height = pr_resizeGraphic.GetHeight(rpStatus.Name, Me.Height, rpStatus.Height)
         rpStatus.Width = pr_resizeGraphic.GetWidth(rpStatus.Name, Me.Width, rpStatus.Width)
-        rpStatus.Font = New Font(rpStatus.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints), rpStatus.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpStatus, pr_resizeGraphic.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints))
 
         rlDeviceStatus.Top = pr_resizeGraphic.GetTop(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Top)
         rlDeviceStatus.Left = pr_resizeGraphic.GetLeft(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Left)
         rlDeviceStatus.Height = pr_resizeGraphic.GetHeight(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Height)
         rlDeviceStatus.Width = pr_resizeGraphic.GetWidth(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Width)
-        rlDeviceStatus.Font = New Font(rlDeviceStatus.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints), rlDeviceStatus.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlDeviceStatus, pr_resizeGraphic.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints))
 
         rlDeviceStatusL.Top = pr_resizeGraphic.GetTop(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Top)
         rlDeviceStatusL.Left = pr_resizeGraphic.GetLeft(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Left)
         rlDeviceStatusL.Height = pr_resizeGraphic.GetHeight(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Height)
         rlDeviceStatusL.Width = pr_resizeGraphic.GetWidth(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Width)
-        rlDeviceStatusL.Font = New Font(rlDeviceStatusL.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints), rlDeviceStatusL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlDeviceStatusL, pr_resizeGraphic.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints))
 
         rlCommandStatus.Top = pr_resizeGraphic.GetTop(rlCommandStatus.Name, Me.Height, rlCommandStatus.Top)
         rlCommandStatus.Left = pr_resizeGraphic.GetLeft(rlCommandStatus.Name, Me.Width, rlCommandStatus.Left)
         rlCommandStatus.Height = pr_resizeGraphic.GetHeight(rlCommandStatus.Name, Me.Height, rlCommandStatus.Height)
         rlCommandStatus.Width = pr_resizeGraphic.GetWidth(rlCommandStatus.Name, Me.Width, rlCommandStatus.Width)
-        rlCommandStatus.Font = New Font(rlCommandStatus.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints), rlCommandStatus.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlCommandStatus, pr_resizeGraphic.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints))
 
         rlCommandStatusL.Top = pr_resizeGraphic.GetTop(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Top)
         rlCommandStatusL.Left = pr_resizeGraphic.GetLeft(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Left)
         rlCommandStatusL.Height = pr_resizeGraphic.GetHeight(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Height)
         rlCommandStatusL.Width = pr_resizeGraphic.GetWidth(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Width)
-        rlCommandStatusL.Font = New Font(rlCommandStatusL.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints), rlCommandStatusL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlCommandStatusL, pr_resizeGraphic.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints))
 
         rlPrecipitationL.Top = pr_resizeGraphic.GetTop(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Top)
         rlPrecipitationL.Left = pr_resizeGraphic.GetLeft(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Left)
         rlPrecipitationL.Height = pr_resizeGraphic.GetHeight(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Height)
         rlPrecipitationL.Width = pr_resizeGraphic.GetWidth(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Width)
-        rlPrecipitationL.Font = New Font(rlPrecipitationL.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints), rlPrecipitationL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitationL, pr_resizeGraphic.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints))
 
         rlPrecipitation.Top = pr_resizeGraphic.GetTop(rlPrecipitation.Name, Me.Height, rlPrecipitation.Top)
         rlPrecipitation.Left = pr_resizeGraphic.GetLeft(rlPrecipitation.Name, Me.Width, rlPrecipitation.Left)
         rlPrecipitation.Height = pr_resizeGraphic.GetHeight(rlPrecipitation.Name, Me.Height, rlPrecipitation.Height)
         rlPrecipitation.Width = pr_resizeGraphic.GetWidth(rlPrecipitation.Name, Me.Width, rlPrecipitation.Width)
-        rlPrecipitation.Font = New Font(rlPrecipitation.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints), rlPrecipitation.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation, pr_resizeGraphic.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints))
 
         ' Each precipitation value label and its "L" partner are separate controls with separate
         ' names and separate font scaling.
@@ -344,43 +344,43 @@ Partial Public Class RfPanel2
         rlPrecipitation4L.Left = pr_resizeGraphic.GetLeft(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Left)
         rlPrecipitation4L.Height = pr_resizeGraphic.GetHeight(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Height)
         rlPrecipitation4L.Width = pr_resizeGraphic.GetWidth(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Width)
-        rlPrecipitation4L.Font = New Font(rlPrecipitation4L.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints), rlPrecipitation4L.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation4L, pr_resizeGraphic.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints))
 
         rlPrecipitation4.Top = pr_resizeGraphic.GetTop(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Top)
         rlPrecipitation4.Left = pr_resizeGraphic.GetLeft(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Left)
         rlPrecipitation4.Height = pr_resizeGraphic.GetHeight(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Height)
         rlPrecipitation4.Width = pr_resizeGraphic.GetWidth(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Width)
-        rlPrecipitation4.Font = New Font(rlPrecipitation4.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints), rlPrecipitation4.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation4, pr_resizeGraphic.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints))
 
         rlPrecipitation24.Top = pr_resizeGraphic.GetTop(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Top)
         rlPrecipitation24.Left = pr_resizeGraphic.GetLeft(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Left)
         rlPrecipitation24.Height = pr_resizeGraphic.GetHeight(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Height)
         rlPrecipitation24.Width = pr_resizeGraphic.GetWidth(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Width)
-        rlPrecipitation24.Font = New Font(rlPrecipitation24.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints), rlPrecipitation24.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation24, pr_resizeGraphic.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints))
 
         rlPrecipitation24L.Top = pr_resizeGraphic.GetTop(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Top)
         rlPrecipitation24L.Left = pr_resizeGraphic.GetLeft(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Left)
         rlPrecipitation24L.Height = pr_resizeGraphic.GetHeight(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Height)
         rlPrecipitation24L.Width = pr_resizeGraphic.GetWidth(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Width)
-        rlPrecipitation24L.Font = New Font(rlPrecipitation24L.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints), rlPrecipitation24L.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitation24L, pr_resizeGraphic.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints))
 
         rlPrecipitationINFL.Top = pr_resizeGraphic.GetTop(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Top)
         rlPrecipitationINFL.Left = pr_resizeGraphic.GetLeft(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Left)
         rlPrecipitationINFL.Height = pr_resizeGraphic.GetHeight(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Height)
         rlPrecipitationINFL.Width = pr_resizeGraphic.GetWidth(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Width)
-        rlPrecipitationINFL.Font = New Font(rlPrecipitationINFL.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints), rlPrecipitationINFL.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitationINFL, pr_resizeGraphic.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints))
 
         rlPrecipitationINF.Top = pr_resizeGraphic.GetTop(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Top)
         rlPrecipitationINF.Left = pr_resizeGraphic.GetLeft(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Left)
         rlPrecipitationINF.Height = pr_resizeGraphic.GetHeight(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Height)
         rlPrecipitationINF.Width = pr_resizeGraphic.GetWidth(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Width)
-        rlPrecipitationINF.Font = New Font(rlPrecipitationINF.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints), rlPrecipitationINF.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlPrecipitationINF, pr_resizeGraphic.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints))
 
         rlStatusStep.Top = pr_resizeGraphic.GetTop(rlStatusStep.Name, Me.Height, rlStatusStep.Top)
         rlStatusStep.Left = pr_resizeGraphic.GetLeft(rlStatusStep.Name, Me.Width, rlStatusStep.Left)
         rlStatusStep.Height = pr_resizeGraphic.GetHeight(rlStatusStep.Name, Me.Height, rlStatusStep.Height)
         rlStatusStep.Width = pr_resizeGraphic.GetWidth(rlStatusStep.Name, Me.Width, rlStatusStep.Width)
-        rlStatusStep.Font = New Font(rlStatusStep.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints), rlStatusStep.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlStatusStep, pr_resizeGraphic.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints))
 
         ' dagGraphic gets new bounds only. The next control, dhcGraphic, also has its font scaled.
         dagGraphic.Top = pr_resizeGraphic.GetTop(dagGraphic.Name, Me.Height, dagGraphic.Top)
@@ -394,7 +394,7 @@ Partial Public Class RfPanel2
         dhcGraphic.Width = pr_resizeGraphic.GetWidth(dhcGraphic.Name, Me.Width, dhcGraphic.Width)
         ' Only dhcGraphic's own Font changes here. How the content it draws reacts to the new size
         ' depends on that control.
-        dhcGraphic.Font = New Font(dhcGraphic.Font.FontFamily, pr_resizeGraphic.GetFontSize(dhcGraphic.Name, Me.Width, Me.Height, dhcGraphic.Font.SizeInPoints), dhcGraphic.Font.Style)
+        pr_resizeGraphic.SetFontSize(dhcGraphic, pr_resizeGraphic.GetFontSize(dhcGraphic.Name, Me.Width, Me.Height, dhcGraphic.Font.SizeInPoints))
 
         ' rpStatusBar is a panel with a Font line. It follows the same inherited-font rule as the
         ' other panels.
@@ -402,7 +402,7 @@ Partial Public Class RfPanel2
         rpStatusBar.Left = pr_resizeGraphic.GetLeft(rpStatusBar.Name, Me.Width, rpStatusBar.Left)
         rpStatusBar.Height = pr_resizeGraphic.GetHeight(rpStatusBar.Name, Me.Height, rpStatusBar.Height)
         rpStatusBar.Width = pr_resizeGraphic.GetWidth(rpStatusBar.Name, Me.Width, rpStatusBar.Width)
-        rpStatusBar.Font = New Font(rpStatusBar.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints), rpStatusBar.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpStatusBar, pr_resizeGraphic.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints))
 
         ' utlCommunication gets new bounds only.
         utlCommunication.Top = pr_resizeGraphic.GetTop(utlCommunication.Name, Me.Height, utlCommunication.Top)
@@ -414,14 +414,14 @@ Partial Public Class RfPanel2
         rlTimeWaited.Left = pr_resizeGraphic.GetLeft(rlTimeWaited.Name, Me.Width, rlTimeWaited.Left)
         rlTimeWaited.Height = pr_resizeGraphic.GetHeight(rlTimeWaited.Name, Me.Height, rlTimeWaited.Height)
         rlTimeWaited.Width = pr_resizeGraphic.GetWidth(rlTimeWaited.Name, Me.Width, rlTimeWaited.Width)
-        rlTimeWaited.Font = New Font(rlTimeWaited.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints), rlTimeWaited.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlTimeWaited, pr_resizeGraphic.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints))
 
         ' The progress bar's font is scaled, so any text it shows follows the window size.
         rpbProgress.Top = pr_resizeGraphic.GetTop(rpbProgress.Name, Me.Height, rpbProgress.Top)
         rpbProgress.Left = pr_resizeGraphic.GetLeft(rpbProgress.Name, Me.Width, rpbProgress.Left)
         rpbProgress.Height = pr_resizeGraphic.GetHeight(rpbProgress.Name, Me.Height, rpbProgress.Height)
         rpbProgress.Width = pr_resizeGraphic.GetWidth(rpbProgress.Name, Me.Width, rpbProgress.Width)
-        rpbProgress.Font = New Font(rpbProgress.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints), rpbProgress.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpbProgress, pr_resizeGraphic.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints))
 
         ' rbGraphicSet, rbNotes and rbReport get new bounds only, and their text keeps its size.
         rbGraphicSet.Top = pr_resizeGraphic.GetTop(rbGraphicSet.Name, Me.Height, rbGraphicSet.Top)
@@ -445,7 +445,7 @@ Partial Public Class RfPanel2
         rpParameters.Left = pr_resizeGraphic.GetLeft(rpParameters.Name, Me.Width, rpParameters.Left)
         rpParameters.Height = pr_resizeGraphic.GetHeight(rpParameters.Name, Me.Height, rpParameters.Height)
         rpParameters.Width = pr_resizeGraphic.GetWidth(rpParameters.Name, Me.Width, rpParameters.Width)
-        rpParameters.Font = New Font(rpParameters.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints), rpParameters.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpParameters, pr_resizeGraphic.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints))
 
         lvParameters.Top = pr_resizeGraphic.GetTop(lvParameters.Name, Me.Height, lvParameters.Top)
         lvParameters.Left = pr_resizeGraphic.GetLeft(lvParameters.Name, Me.Width, lvParameters.Left)
@@ -453,68 +453,68 @@ Partial Public Class RfPanel2
         lvParameters.Width = pr_resizeGraphic.GetWidth(lvParameters.Name, Me.Width, lvParameters.Width)
         ' This list's font is replaced as a whole. Per-item fonts it may hold are not touched by
         ' this line.
-        lvParameters.Font = New Font(lvParameters.Font.FontFamily, pr_resizeGraphic.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints), lvParameters.Font.Style)
+        pr_resizeGraphic.SetFontSize(lvParameters, pr_resizeGraphic.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints))
 
         rlParameters.Top = pr_resizeGraphic.GetTop(rlParameters.Name, Me.Height, rlParameters.Top)
         rlParameters.Left = pr_resizeGraphic.GetLeft(rlParameters.Name, Me.Width, rlParameters.Left)
         rlParameters.Height = pr_resizeGraphic.GetHeight(rlParameters.Name, Me.Height, rlParameters.Height)
         rlParameters.Width = pr_resizeGraphic.GetWidth(rlParameters.Name, Me.Width, rlParameters.Width)
-        rlParameters.Font = New Font(rlParameters.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints), rlParameters.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlParameters, pr_resizeGraphic.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints))
 
         lvReadOnlyPars.Top = pr_resizeGraphic.GetTop(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Top)
         lvReadOnlyPars.Left = pr_resizeGraphic.GetLeft(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Left)
         lvReadOnlyPars.Height = pr_resizeGraphic.GetHeight(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Height)
         lvReadOnlyPars.Width = pr_resizeGraphic.GetWidth(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Width)
-        lvReadOnlyPars.Font = New Font(lvReadOnlyPars.Font.FontFamily, pr_resizeGraphic.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints), lvReadOnlyPars.Font.Style)
+        pr_resizeGraphic.SetFontSize(lvReadOnlyPars, pr_resizeGraphic.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints))
 
         ' The check boxes from here to rcbCSVON each get bounds and font, in the order listed.
         rcbBekerClosed.Top = pr_resizeGraphic.GetTop(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Top)
         rcbBekerClosed.Left = pr_resizeGraphic.GetLeft(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Left)
         rcbBekerClosed.Height = pr_resizeGraphic.GetHeight(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Height)
         rcbBekerClosed.Width = pr_resizeGraphic.GetWidth(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Width)
-        rcbBekerClosed.Font = New Font(rcbBekerClosed.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints), rcbBekerClosed.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbBekerClosed, pr_resizeGraphic.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints))
 
         rcbFreezerON.Top = pr_resizeGraphic.GetTop(rcbFreezerON.Name, Me.Height, rcbFreezerON.Top)
         rcbFreezerON.Left = pr_resizeGraphic.GetLeft(rcbFreezerON.Name, Me.Width, rcbFreezerON.Left)
         rcbFreezerON.Height = pr_resizeGraphic.GetHeight(rcbFreezerON.Name, Me.Height, rcbFreezerON.Height)
         rcbFreezerON.Width = pr_resizeGraphic.GetWidth(rcbFreezerON.Name, Me.Width, rcbFreezerON.Width)
-        rcbFreezerON.Font = New Font(rcbFreezerON.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints), rcbFreezerON.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbFreezerON, pr_resizeGraphic.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints))
 
         rcbAcceptFC.Top = pr_resizeGraphic.GetTop(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Top)
         rcbAcceptFC.Left = pr_resizeGraphic.GetLeft(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Left)
         rcbAcceptFC.Height = pr_resizeGraphic.GetHeight(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Height)
         rcbAcceptFC.Width = pr_resizeGraphic.GetWidth(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Width)
-        rcbAcceptFC.Font = New Font(rcbAcceptFC.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints), rcbAcceptFC.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbAcceptFC, pr_resizeGraphic.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints))
 
         rcbAutomaticOutON.Top = pr_resizeGraphic.GetTop(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Top)
         rcbAutomaticOutON.Left = pr_resizeGraphic.GetLeft(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Left)
         rcbAutomaticOutON.Height = pr_resizeGraphic.GetHeight(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Height)
         rcbAutomaticOutON.Width = pr_resizeGraphic.GetWidth(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Width)
-        rcbAutomaticOutON.Font = New Font(rcbAutomaticOutON.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints), rcbAutomaticOutON.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbAutomaticOutON, pr_resizeGraphic.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints))
 
         rcbMCLFC.Top = pr_resizeGraphic.GetTop(rcbMCLFC.Name, Me.Height, rcbMCLFC.Top)
         rcbMCLFC.Left = pr_resizeGraphic.GetLeft(rcbMCLFC.Name, Me.Width, rcbMCLFC.Left)
         rcbMCLFC.Height = pr_resizeGraphic.GetHeight(rcbMCLFC.Name, Me.Height, rcbMCLFC.Height)
         rcbMCLFC.Width = pr_resizeGraphic.GetWidth(rcbMCLFC.Name, Me.Width, rcbMCLFC.Width)
-        rcbMCLFC.Font = New Font(rcbMCLFC.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints), rcbMCLFC.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbMCLFC, pr_resizeGraphic.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints))
 
         rcbMCLAutoScale.Top = pr_resizeGraphic.GetTop(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Top)
         rcbMCLAutoScale.Left = pr_resizeGraphic.GetLeft(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Left)
         rcbMCLAutoScale.Height = pr_resizeGraphic.GetHeight(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Height)
         rcbMCLAutoScale.Width = pr_resizeGraphic.GetWidth(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Width)
-        rcbMCLAutoScale.Font = New Font(rcbMCLAutoScale.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints), rcbMCLAutoScale.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbMCLAutoScale, pr_resizeGraphic.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints))
 
         rcbExportON.Top = pr_resizeGraphic.GetTop(rcbExportON.Name, Me.Height, rcbExportON.Top)
         rcbExportON.Left = pr_resizeGraphic.GetLeft(rcbExportON.Name, Me.Width, rcbExportON.Left)
         rcbExportON.Height = pr_resizeGraphic.GetHeight(rcbExportON.Name, Me.Height, rcbExportON.Height)
         rcbExportON.Width = pr_resizeGraphic.GetWidth(rcbExportON.Name, Me.Width, rcbExportON.Width)
-        rcbExportON.Font = New Font(rcbExportON.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints), rcbExportON.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbExportON, pr_resizeGraphic.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints))
 
         rcbCSVON.Top = pr_resizeGraphic.GetTop(rcbCSVON.Name, Me.Height, rcbCSVON.Top)
         rcbCSVON.Left = pr_resizeGraphic.GetLeft(rcbCSVON.Name, Me.Width, rcbCSVON.Left)
         rcbCSVON.Height = pr_resizeGraphic.GetHeight(rcbCSVON.Name, Me.Height, rcbCSVON.Height)
         rcbCSVON.Width = pr_resizeGraphic.GetWidth(rcbCSVON.Name, Me.Width, rcbCSVON.Width)
-        rcbCSVON.Font = New Font(rcbCSVON.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints), rcbCSVON.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbCSVON, pr_resizeGraphic.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints))
 
         ' rpSaturationMode has a Font line. cbSatMode follows it and reads its own font
         ' afterwards.
@@ -522,44 +522,44 @@ Partial Public Class RfPanel2
         rpSaturationMode.Left = pr_resizeGraphic.GetLeft(rpSaturationMode.Name, Me.Width, rpSaturationMode.Left)
         rpSaturationMode.Height = pr_resizeGraphic.GetHeight(rpSaturationMode.Name, Me.Height, rpSaturationMode.Height)
         rpSaturationMode.Width = pr_resizeGraphic.GetWidth(rpSaturationMode.Name, Me.Width, rpSaturationMode.Width)
-        rpSaturationMode.Font = New Font(rpSaturationMode.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints), rpSaturationMode.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpSaturationMode, pr_resizeGraphic.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints))
 
         cbSatMode.Top = pr_resizeGraphic.GetTop(cbSatMode.Name, Me.Height, cbSatMode.Top)
         cbSatMode.Left = pr_resizeGraphic.GetLeft(cbSatMode.Name, Me.Width, cbSatMode.Left)
         cbSatMode.Height = pr_resizeGraphic.GetHeight(cbSatMode.Name, Me.Height, cbSatMode.Height)
         cbSatMode.Width = pr_resizeGraphic.GetWidth(cbSatMode.Name, Me.Width, cbSatMode.Width)
-        cbSatMode.Font = New Font(cbSatMode.Font.FontFamily, pr_resizeGraphic.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints), cbSatMode.Font.Style)
+        pr_resizeGraphic.SetFontSize(cbSatMode, pr_resizeGraphic.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints))
 
         ' rpReports has a Font line, and the report buttons below read their fonts after it.
         rpReports.Top = pr_resizeGraphic.GetTop(rpReports.Name, Me.Height, rpReports.Top)
         rpReports.Left = pr_resizeGraphic.GetLeft(rpReports.Name, Me.Width, rpReports.Left)
         rpReports.Height = pr_resizeGraphic.GetHeight(rpReports.Name, Me.Height, rpReports.Height)
         rpReports.Width = pr_resizeGraphic.GetWidth(rpReports.Name, Me.Width, rpReports.Width)
-        rpReports.Font = New Font(rpReports.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints), rpReports.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpReports, pr_resizeGraphic.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints))
 
         rrbCellsHistory.Top = pr_resizeGraphic.GetTop(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Top)
         rrbCellsHistory.Left = pr_resizeGraphic.GetLeft(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Left)
         rrbCellsHistory.Height = pr_resizeGraphic.GetHeight(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Height)
         rrbCellsHistory.Width = pr_resizeGraphic.GetWidth(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Width)
-        rrbCellsHistory.Font = New Font(rrbCellsHistory.Font.FontFamily, pr_resizeGraphic.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints), rrbCellsHistory.Font.Style)
+        pr_resizeGraphic.SetFontSize(rrbCellsHistory, pr_resizeGraphic.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints))
 
         rrbCalibrations.Top = pr_resizeGraphic.GetTop(rrbCalibrations.Name, Me.Height, rrbCalibrations.Top)
         rrbCalibrations.Left = pr_resizeGraphic.GetLeft(rrbCalibrations.Name, Me.Width, rrbCalibrations.Left)
         rrbCalibrations.Height = pr_resizeGraphic.GetHeight(rrbCalibrations.Name, Me.Height, rrbCalibrations.Height)
         rrbCalibrations.Width = pr_resizeGraphic.GetWidth(rrbCalibrations.Name, Me.Width, rrbCalibrations.Width)
-        rrbCalibrations.Font = New Font(rrbCalibrations.Font.FontFamily, pr_resizeGraphic.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints), rrbCalibrations.Font.Style)
+        pr_resizeGraphic.SetFontSize(rrbCalibrations, pr_resizeGraphic.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints))
 
         rbReadAnalysis.Top = pr_resizeGraphic.GetTop(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Top)
         rbReadAnalysis.Left = pr_resizeGraphic.GetLeft(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Left)
         rbReadAnalysis.Height = pr_resizeGraphic.GetHeight(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Height)
         rbReadAnalysis.Width = pr_resizeGraphic.GetWidth(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Width)
-        rbReadAnalysis.Font = New Font(rbReadAnalysis.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints), rbReadAnalysis.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbReadAnalysis, pr_resizeGraphic.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints))
 
         rbUpgrade.Top = pr_resizeGraphic.GetTop(rbUpgrade.Name, Me.Height, rbUpgrade.Top)
         rbUpgrade.Left = pr_resizeGraphic.GetLeft(rbUpgrade.Name, Me.Width, rbUpgrade.Left)
         rbUpgrade.Height = pr_resizeGraphic.GetHeight(rbUpgrade.Name, Me.Height, rbUpgrade.Height)
         rbUpgrade.Width = pr_resizeGraphic.GetWidth(rbUpgrade.Name, Me.Width, rbUpgrade.Width)
-        rbUpgrade.Font = New Font(rbUpgrade.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints), rbUpgrade.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbUpgrade, pr_resizeGraphic.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints))
 
         ' rbReportSelect, rbPasswd and rbChangeRepPar get new bounds only, unlike the report
         ' buttons just above them.
@@ -584,79 +584,79 @@ Partial Public Class RfPanel2
         rpSettings.Left = pr_resizeGraphic.GetLeft(rpSettings.Name, Me.Width, rpSettings.Left)
         rpSettings.Height = pr_resizeGraphic.GetHeight(rpSettings.Name, Me.Height, rpSettings.Height)
         rpSettings.Width = pr_resizeGraphic.GetWidth(rpSettings.Name, Me.Width, rpSettings.Width)
-        rpSettings.Font = New Font(rpSettings.Font.FontFamily, pr_resizeGraphic.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints), rpSettings.Font.Style)
+        pr_resizeGraphic.SetFontSize(rpSettings, pr_resizeGraphic.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints))
 
         lvConfiguration.Top = pr_resizeGraphic.GetTop(lvConfiguration.Name, Me.Height, lvConfiguration.Top)
         lvConfiguration.Left = pr_resizeGraphic.GetLeft(lvConfiguration.Name, Me.Width, lvConfiguration.Left)
         lvConfiguration.Height = pr_resizeGraphic.GetHeight(lvConfiguration.Name, Me.Height, lvConfiguration.Height)
         lvConfiguration.Width = pr_resizeGraphic.GetWidth(lvConfiguration.Name, Me.Width, lvConfiguration.Width)
-        lvConfiguration.Font = New Font(lvConfiguration.Font.FontFamily, pr_resizeGraphic.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints), lvConfiguration.Font.Style)
+        pr_resizeGraphic.SetFontSize(lvConfiguration, pr_resizeGraphic.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints))
 
         rlConfiguration.Top = pr_resizeGraphic.GetTop(rlConfiguration.Name, Me.Height, rlConfiguration.Top)
         rlConfiguration.Left = pr_resizeGraphic.GetLeft(rlConfiguration.Name, Me.Width, rlConfiguration.Left)
         rlConfiguration.Height = pr_resizeGraphic.GetHeight(rlConfiguration.Name, Me.Height, rlConfiguration.Height)
         rlConfiguration.Width = pr_resizeGraphic.GetWidth(rlConfiguration.Name, Me.Width, rlConfiguration.Width)
-        rlConfiguration.Font = New Font(rlConfiguration.Font.FontFamily, pr_resizeGraphic.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints), rlConfiguration.Font.Style)
+        pr_resizeGraphic.SetFontSize(rlConfiguration, pr_resizeGraphic.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints))
 
         rcbDispenser.Top = pr_resizeGraphic.GetTop(rcbDispenser.Name, Me.Height, rcbDispenser.Top)
         rcbDispenser.Left = pr_resizeGraphic.GetLeft(rcbDispenser.Name, Me.Width, rcbDispenser.Left)
         rcbDispenser.Height = pr_resizeGraphic.GetHeight(rcbDispenser.Name, Me.Height, rcbDispenser.Height)
         rcbDispenser.Width = pr_resizeGraphic.GetWidth(rcbDispenser.Name, Me.Width, rcbDispenser.Width)
-        rcbDispenser.Font = New Font(rcbDispenser.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints), rcbDispenser.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbDispenser, pr_resizeGraphic.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints))
 
         rcbDosatore2.Top = pr_resizeGraphic.GetTop(rcbDosatore2.Name, Me.Height, rcbDosatore2.Top)
         rcbDosatore2.Left = pr_resizeGraphic.GetLeft(rcbDosatore2.Name, Me.Width, rcbDosatore2.Left)
         rcbDosatore2.Height = pr_resizeGraphic.GetHeight(rcbDosatore2.Name, Me.Height, rcbDosatore2.Height)
         rcbDosatore2.Width = pr_resizeGraphic.GetWidth(rcbDosatore2.Name, Me.Width, rcbDosatore2.Width)
-        rcbDosatore2.Font = New Font(rcbDosatore2.Font.FontFamily, pr_resizeGraphic.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints), rcbDosatore2.Font.Style)
+        pr_resizeGraphic.SetFontSize(rcbDosatore2, pr_resizeGraphic.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints))
 
         rbTemperatureCalibration.Top = pr_resizeGraphic.GetTop(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Top)
         rbTemperatureCalibration.Left = pr_resizeGraphic.GetLeft(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Left)
         rbTemperatureCalibration.Height = pr_resizeGraphic.GetHeight(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Height)
         rbTemperatureCalibration.Width = pr_resizeGraphic.GetWidth(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Width)
-        rbTemperatureCalibration.Font = New Font(rbTemperatureCalibration.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints), rbTemperatureCalibration.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbTemperatureCalibration, pr_resizeGraphic.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints))
 
         rbCounterReset.Top = pr_resizeGraphic.GetTop(rbCounterReset.Name, Me.Height, rbCounterReset.Top)
         rbCounterReset.Left = pr_resizeGraphic.GetLeft(rbCounterReset.Name, Me.Width, rbCounterReset.Left)
         rbCounterReset.Height = pr_resizeGraphic.GetHeight(rbCounterReset.Name, Me.Height, rbCounterReset.Height)
         rbCounterReset.Width = pr_resizeGraphic.GetWidth(rbCounterReset.Name, Me.Width, rbCounterReset.Width)
-        rbCounterReset.Font = New Font(rbCounterReset.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints), rbCounterReset.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbCounterReset, pr_resizeGraphic.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints))
 
         labAbilitazioni.Top = pr_resizeGraphic.GetTop(labAbilitazioni.Name, Me.Height, labAbilitazioni.Top)
         labAbilitazioni.Left = pr_resizeGraphic.GetLeft(labAbilitazioni.Name, Me.Width, labAbilitazioni.Left)
         labAbilitazioni.Height = pr_resizeGraphic.GetHeight(labAbilitazioni.Name, Me.Height, labAbilitazioni.Height)
         labAbilitazioni.Width = pr_resizeGraphic.GetWidth(labAbilitazioni.Name, Me.Width, labAbilitazioni.Width)
-        labAbilitazioni.Font = New Font(labAbilitazioni.Font.FontFamily, pr_resizeGraphic.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints), labAbilitazioni.Font.Style)
+        pr_resizeGraphic.SetFontSize(labAbilitazioni, pr_resizeGraphic.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints))
 
         rbTemperatureCertification.Top = pr_resizeGraphic.GetTop(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Top)
         rbTemperatureCertification.Left = pr_resizeGraphic.GetLeft(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Left)
         rbTemperatureCertification.Height = pr_resizeGraphic.GetHeight(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Height)
         rbTemperatureCertification.Width = pr_resizeGraphic.GetWidth(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Width)
-        rbTemperatureCertification.Font = New Font(rbTemperatureCertification.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints), rbTemperatureCertification.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbTemperatureCertification, pr_resizeGraphic.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints))
 
         rbImportTempCertification.Top = pr_resizeGraphic.GetTop(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Top)
         rbImportTempCertification.Left = pr_resizeGraphic.GetLeft(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Left)
         rbImportTempCertification.Height = pr_resizeGraphic.GetHeight(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Height)
         rbImportTempCertification.Width = pr_resizeGraphic.GetWidth(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Width)
-        rbImportTempCertification.Font = New Font(rbImportTempCertification.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints), rbImportTempCertification.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbImportTempCertification, pr_resizeGraphic.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints))
 
         rbCheckService.Top = pr_resizeGraphic.GetTop(rbCheckService.Name, Me.Height, rbCheckService.Top)
         rbCheckService.Left = pr_resizeGraphic.GetLeft(rbCheckService.Name, Me.Width, rbCheckService.Left)
         rbCheckService.Height = pr_resizeGraphic.GetHeight(rbCheckService.Name, Me.Height, rbCheckService.Height)
         rbCheckService.Width = pr_resizeGraphic.GetWidth(rbCheckService.Name, Me.Width, rbCheckService.Width)
-        rbCheckService.Font = New Font(rbCheckService.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints), rbCheckService.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbCheckService, pr_resizeGraphic.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints))
 
         rbUpdateTempCertificate.Top = pr_resizeGraphic.GetTop(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Top)
         rbUpdateTempCertificate.Left = pr_resizeGraphic.GetLeft(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Left)
         rbUpdateTempCertificate.Height = pr_resizeGraphic.GetHeight(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Height)
         rbUpdateTempCertificate.Width = pr_resizeGraphic.GetWidth(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Width)
-        rbUpdateTempCertificate.Font = New Font(rbUpdateTempCertificate.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints), rbUpdateTempCertificate.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbUpdateTempCertificate, pr_resizeGraphic.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints))
 
         rbDefault.Top = pr_resizeGraphic.GetTop(rbDefault.Name, Me.Height, rbDefault.Top)
         rbDefault.Left = pr_resizeGraphic.GetLeft(rbDefault.Name, Me.Width, rbDefault.Left)
         rbDefault.Height = pr_resizeGraphic.GetHeight(rbDefault.Name, Me.Height, rbDefault.Height)
         rbDefault.Width = pr_resizeGraphic.GetWidth(rbDefault.Name, Me.Width, rbDefault.Width)
-        rbDefault.Font = New Font(rbDefault.Font.FontFamily, pr_resizeGraphic.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints), rbDefault.Font.Style)
+        pr_resizeGraphic.SetFontSize(rbDefault, pr_resizeGraphic.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints))
 
         ' rbPasswdC gets new bounds only.
         rbPasswdC.Top = pr_resizeGraphic.GetTop(rbPasswdC.Name, Me.Height, rbPasswdC.Top)

@@ -93,7 +93,7 @@ Partial Public Class RfPanel2
         ' carried over, so only the size changes. If GetFontSize returns zero, a negative number
         ' or a non-finite value, the constructor throws ArgumentException. In that case every
         ' control after this line is left unresized for this call.
-        rbStartStopClean.Font = New System.Drawing.Font(rbStartStopClean.Font.FontFamily, pr_resizeParameters.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints), rbStartStopClean.Font.Style)
+        pr_resizeParameters.SetFontSize(rbStartStopClean, pr_resizeParameters.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints))
 
         rpSample.Top = pr_resizeParameters.GetTop(rpSample.Name, Me.Height, rpSample.Top)
         rpSample.Left = pr_resizeParameters.GetLeft(rpSample.Name, Me.Width, rpSample.Left)
@@ -103,7 +103,7 @@ Partial Public Class RfPanel2
         ' own font line below then reads the new size as its current size. Changing the panel's
         ' Width or Height can also move or stretch anchored or docked children before their own
         ' lines run. Their lines then receive those moved values as input.
-        rpSample.Font = New System.Drawing.Font(rpSample.Font.FontFamily, pr_resizeParameters.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints), rpSample.Font.Style)
+        pr_resizeParameters.SetFontSize(rpSample, pr_resizeParameters.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints))
 
         ' pbSample, rbScaleUp and rbScaleDown get bounds only. Their fonts, if any, are left as
         ' they are.
@@ -129,7 +129,7 @@ Partial Public Class RfPanel2
         rlSampleConductivity.Left = pr_resizeParameters.GetLeft(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Left)
         rlSampleConductivity.Height = pr_resizeParameters.GetHeight(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Height)
         rlSampleConductivity.Width = pr_resizeParameters.GetWidth(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Width)
-        rlSampleConductivity.Font = New System.Drawing.Font(rlSampleConductivity.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints), rlSampleConductivity.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleConductivity, pr_resizeParameters.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints))
 
         ' The L, L1 and L2 labels each have their own key and their own font size. Scaling one of
         ' them does not change the others.
@@ -137,31 +137,31 @@ Partial Public Class RfPanel2
         rlSampleConductivityL.Left = pr_resizeParameters.GetLeft(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Left)
         rlSampleConductivityL.Height = pr_resizeParameters.GetHeight(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Height)
         rlSampleConductivityL.Width = pr_resizeParameters.GetWidth(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Width)
-        rlSampleConductivityL.Font = New System.Drawing.Font(rlSampleConductivityL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints), rlSampleConductivityL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleConductivityL, pr_resizeParameters.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints))
 
         rlSampleConductivityL1.Top = pr_resizeParameters.GetTop(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Top)
         rlSampleConductivityL1.Left = pr_resizeParameters.GetLeft(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Left)
         rlSampleConductivityL1.Height = pr_resizeParameters.GetHeight(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Height)
         rlSampleConductivityL1.Width = pr_resizeParameters.GetWidth(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Width)
-        rlSampleConductivityL1.Font = New System.Drawing.Font(rlSampleConductivityL1.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints), rlSampleConductivityL1.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleConductivityL1, pr_resizeParameters.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints))
 
         rlSampleConductivityL2.Top = pr_resizeParameters.GetTop(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Top)
         rlSampleConductivityL2.Left = pr_resizeParameters.GetLeft(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Left)
         rlSampleConductivityL2.Height = pr_resizeParameters.GetHeight(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Height)
         rlSampleConductivityL2.Width = pr_resizeParameters.GetWidth(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Width)
-        rlSampleConductivityL2.Font = New System.Drawing.Font(rlSampleConductivityL2.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints), rlSampleConductivityL2.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleConductivityL2, pr_resizeParameters.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints))
 
         rlSampleTemperature.Top = pr_resizeParameters.GetTop(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Top)
         rlSampleTemperature.Left = pr_resizeParameters.GetLeft(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Left)
         rlSampleTemperature.Height = pr_resizeParameters.GetHeight(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Height)
         rlSampleTemperature.Width = pr_resizeParameters.GetWidth(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Width)
-        rlSampleTemperature.Font = New System.Drawing.Font(rlSampleTemperature.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints), rlSampleTemperature.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleTemperature, pr_resizeParameters.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints))
 
         rlSampleTemperatureL.Top = pr_resizeParameters.GetTop(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Top)
         rlSampleTemperatureL.Left = pr_resizeParameters.GetLeft(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Left)
         rlSampleTemperatureL.Height = pr_resizeParameters.GetHeight(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Height)
         rlSampleTemperatureL.Width = pr_resizeParameters.GetWidth(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Width)
-        rlSampleTemperatureL.Font = New System.Drawing.Font(rlSampleTemperatureL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints), rlSampleTemperatureL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlSampleTemperatureL, pr_resizeParameters.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints))
 
         ' The check boxes get a computed Height as well as a computed font size. The two come from
         ' separate lookups, and neither is derived from the other here.
@@ -169,13 +169,13 @@ Partial Public Class RfPanel2
         rcbISTCDissolution.Left = pr_resizeParameters.GetLeft(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Left)
         rcbISTCDissolution.Height = pr_resizeParameters.GetHeight(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Height)
         rcbISTCDissolution.Width = pr_resizeParameters.GetWidth(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Width)
-        rcbISTCDissolution.Font = New System.Drawing.Font(rcbISTCDissolution.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints), rcbISTCDissolution.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbISTCDissolution, pr_resizeParameters.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints))
 
         rcbStabilabSimulation.Top = pr_resizeParameters.GetTop(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Top)
         rcbStabilabSimulation.Left = pr_resizeParameters.GetLeft(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Left)
         rcbStabilabSimulation.Height = pr_resizeParameters.GetHeight(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Height)
         rcbStabilabSimulation.Width = pr_resizeParameters.GetWidth(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Width)
-        rcbStabilabSimulation.Font = New System.Drawing.Font(rcbStabilabSimulation.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints), rcbStabilabSimulation.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbStabilabSimulation, pr_resizeParameters.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints))
 
         ' labAdminUser is positioned and its font is rescaled like the sample controls. It uses
         ' its plain Name as the key whatever the device model.
@@ -183,7 +183,7 @@ Partial Public Class RfPanel2
         labAdminUser.Left = pr_resizeParameters.GetLeft(labAdminUser.Name, Me.Width, labAdminUser.Left)
         labAdminUser.Height = pr_resizeParameters.GetHeight(labAdminUser.Name, Me.Height, labAdminUser.Height)
         labAdminUser.Width = pr_resizeParameters.GetWidth(labAdminUser.Name, Me.Width, labAdminUser.Width)
-        labAdminUser.Font = New System.Drawing.Font(labAdminUser.Font.FontFamily, pr_resizeParameters.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints), labAdminUser.Font.Style)
+        pr_resizeParameters.SetFontSize(labAdminUser, pr_resizeParameters.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints))
 
         ' Bath devices are chosen only when pr_deviceModel is exactly "Bath" or "iBATH". Any other
         ' value takes the Else branch and looks up the plain control names. That includes other
@@ -199,7 +199,7 @@ Partial Public Class RfPanel2
             rpBath.Left = pr_resizeParameters.GetLeft("BATH" & rpBath.Name, Me.Width, rpBath.Left)
             rpBath.Height = pr_resizeParameters.GetHeight("BATH" & rpBath.Name, Me.Height, rpBath.Height)
             rpBath.Width = pr_resizeParameters.GetWidth("BATH" & rpBath.Name, Me.Width, rpBath.Width)
-            rpBath.Font = New System.Drawing.Font(rpBath.Font.FontFamily, pr_resizeParameters.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+            pr_resizeParameters.SetFontSize(rpBath, pr_resizeParameters.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints))
 
             pbLevelOn.Top = pr_resizeParameters.GetTop("BATH" & pbLevelOn.Name, Me.Height, pbLevelOn.Top)
             pbLevelOn.Left = pr_resizeParameters.GetLeft("BATH" & pbLevelOn.Name, Me.Width, pbLevelOn.Left)
@@ -235,13 +235,13 @@ Partial Public Class RfPanel2
             rlBathTemperature.Left = pr_resizeParameters.GetLeft("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
             rlBathTemperature.Height = pr_resizeParameters.GetHeight("BATH" & rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
             rlBathTemperature.Width = pr_resizeParameters.GetWidth("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-            rlBathTemperature.Font = New System.Drawing.Font(rlBathTemperature.Font.FontFamily, pr_resizeParameters.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+            pr_resizeParameters.SetFontSize(rlBathTemperature, pr_resizeParameters.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints))
 
             rlBathUdm.Top = pr_resizeParameters.GetTop("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Top)
             rlBathUdm.Left = pr_resizeParameters.GetLeft("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Left)
             rlBathUdm.Height = pr_resizeParameters.GetHeight("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Height)
             rlBathUdm.Width = pr_resizeParameters.GetWidth("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-            rlBathUdm.Font = New System.Drawing.Font(rlBathUdm.Font.FontFamily, pr_resizeParameters.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+            pr_resizeParameters.SetFontSize(rlBathUdm, pr_resizeParameters.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints))
         Else
             ' This branch must list the same eight controls as the bath branch, with the same font
             ' lines. A control added to only one branch is repositioned only for that device type
@@ -250,7 +250,7 @@ Partial Public Class RfPanel2
             rpBath.Left = pr_resizeParameters.GetLeft(rpBath.Name, Me.Width, rpBath.Left)
             rpBath.Height = pr_resizeParameters.GetHeight(rpBath.Name, Me.Height, rpBath.Height)
             rpBath.Width = pr_resizeParameters.GetWidth(rpBath.Name, Me.Width, rpBath.Width)
-            rpBath.Font = New System.Drawing.Font(rpBath.Font.FontFamily, pr_resizeParameters.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+            pr_resizeParameters.SetFontSize(rpBath, pr_resizeParameters.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints))
 
             pbLevelOn.Top = pr_resizeParameters.GetTop(pbLevelOn.Name, Me.Height, pbLevelOn.Top)
             pbLevelOn.Left = pr_resizeParameters.GetLeft(pbLevelOn.Name, Me.Width, pbLevelOn.Left)
@@ -286,13 +286,13 @@ Partial Public Class RfPanel2
             rlBathTemperature.Left = pr_resizeParameters.GetLeft(rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
             rlBathTemperature.Height = pr_resizeParameters.GetHeight(rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
             rlBathTemperature.Width = pr_resizeParameters.GetWidth(rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-            rlBathTemperature.Font = New System.Drawing.Font(rlBathTemperature.Font.FontFamily, pr_resizeParameters.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+            pr_resizeParameters.SetFontSize(rlBathTemperature, pr_resizeParameters.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints))
 
             rlBathUdm.Top = pr_resizeParameters.GetTop(rlBathUdm.Name, Me.Height, rlBathUdm.Top)
             rlBathUdm.Left = pr_resizeParameters.GetLeft(rlBathUdm.Name, Me.Width, rlBathUdm.Left)
             rlBathUdm.Height = pr_resizeParameters.GetHeight(rlBathUdm.Name, Me.Height, rlBathUdm.Height)
             rlBathUdm.Width = pr_resizeParameters.GetWidth(rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-            rlBathUdm.Font = New System.Drawing.Font(rlBathUdm.Font.FontFamily, pr_resizeParameters.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+            pr_resizeParameters.SetFontSize(rlBathUdm, pr_resizeParameters.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints))
         End If
 
         ' The battery group is laid out with plain keys for every device model. Only the eight
@@ -301,13 +301,13 @@ Partial Public Class RfPanel2
         rpBattery.Left = pr_resizeParameters.GetLeft(rpBattery.Name, Me.Width, rpBattery.Left)
         rpBattery.Height = pr_resizeParameters.GetHeight(rpBattery.Name, Me.Height, rpBattery.Height)
         rpBattery.Width = pr_resizeParameters.GetWidth(rpBattery.Name, Me.Width, rpBattery.Width)
-        rpBattery.Font = New System.Drawing.Font(rpBattery.Font.FontFamily, pr_resizeParameters.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints), rpBattery.Font.Style)
+        pr_resizeParameters.SetFontSize(rpBattery, pr_resizeParameters.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints))
 
         rlBattery.Top = pr_resizeParameters.GetTop(rlBattery.Name, Me.Height, rlBattery.Top)
         rlBattery.Left = pr_resizeParameters.GetLeft(rlBattery.Name, Me.Width, rlBattery.Left)
         rlBattery.Height = pr_resizeParameters.GetHeight(rlBattery.Name, Me.Height, rlBattery.Height)
         rlBattery.Width = pr_resizeParameters.GetWidth(rlBattery.Name, Me.Width, rlBattery.Width)
-        rlBattery.Font = New System.Drawing.Font(rlBattery.Font.FontFamily, pr_resizeParameters.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints), rlBattery.Font.Style)
+        pr_resizeParameters.SetFontSize(rlBattery, pr_resizeParameters.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints))
 
         ' ubBattery and pbBluetooth get bounds only. Their fonts are not touched.
         ubBattery.Top = pr_resizeParameters.GetTop(ubBattery.Name, Me.Height, ubBattery.Top)
@@ -319,7 +319,7 @@ Partial Public Class RfPanel2
         rlVolt.Left = pr_resizeParameters.GetLeft(rlVolt.Name, Me.Width, rlVolt.Left)
         rlVolt.Height = pr_resizeParameters.GetHeight(rlVolt.Name, Me.Height, rlVolt.Height)
         rlVolt.Width = pr_resizeParameters.GetWidth(rlVolt.Name, Me.Width, rlVolt.Width)
-        rlVolt.Font = New System.Drawing.Font(rlVolt.Font.FontFamily, pr_resizeParameters.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints), rlVolt.Font.Style)
+        pr_resizeParameters.SetFontSize(rlVolt, pr_resizeParameters.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints))
 
         pbBluetooth.Top = pr_resizeParameters.GetTop(pbBluetooth.Name, Me.Height, pbBluetooth.Top)
         pbBluetooth.Left = pr_resizeParameters.GetLeft(pbBluetooth.Name, Me.Width, pbBluetooth.Left)
@@ -332,7 +332,7 @@ Partial Public Class RfPanel2
         rpProbe.Left = pr_resizeParameters.GetLeft(rpProbe.Name, Me.Width, rpProbe.Left)
         rpProbe.Height = pr_resizeParameters.GetHeight(rpProbe.Name, Me.Height, rpProbe.Height)
         rpProbe.Width = pr_resizeParameters.GetWidth(rpProbe.Name, Me.Width, rpProbe.Width)
-        rpProbe.Font = New System.Drawing.Font(rpProbe.Font.FontFamily, pr_resizeParameters.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints), rpProbe.Font.Style)
+        pr_resizeParameters.SetFontSize(rpProbe, pr_resizeParameters.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints))
 
         ' rbCalibrate gets bounds only. Its neighbours rlCalibrationMsg, rpbProbeLife and
         ' rlProbeLife also have their fonts rescaled.
@@ -345,7 +345,7 @@ Partial Public Class RfPanel2
         rlCalibrationMsg.Left = pr_resizeParameters.GetLeft(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Left)
         rlCalibrationMsg.Height = pr_resizeParameters.GetHeight(rlCalibrationMsg.Name, Me.Height, rlCalibrationMsg.Height)
         rlCalibrationMsg.Width = pr_resizeParameters.GetWidth(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Width)
-        rlCalibrationMsg.Font = New System.Drawing.Font(rlCalibrationMsg.Font.FontFamily, pr_resizeParameters.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints), rlCalibrationMsg.Font.Style)
+        pr_resizeParameters.SetFontSize(rlCalibrationMsg, pr_resizeParameters.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints))
 
         ' rpbProbeLife gets both new bounds and a new font. Any text it draws follows the computed
         ' size.
@@ -353,13 +353,13 @@ Partial Public Class RfPanel2
         rpbProbeLife.Left = pr_resizeParameters.GetLeft(rpbProbeLife.Name, Me.Width, rpbProbeLife.Left)
         rpbProbeLife.Height = pr_resizeParameters.GetHeight(rpbProbeLife.Name, Me.Height, rpbProbeLife.Height)
         rpbProbeLife.Width = pr_resizeParameters.GetWidth(rpbProbeLife.Name, Me.Width, rpbProbeLife.Width)
-        rpbProbeLife.Font = New System.Drawing.Font(rpbProbeLife.Font.FontFamily, pr_resizeParameters.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints), rpbProbeLife.Font.Style)
+        pr_resizeParameters.SetFontSize(rpbProbeLife, pr_resizeParameters.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints))
 
         rlProbeLife.Top = pr_resizeParameters.GetTop(rlProbeLife.Name, Me.Height, rlProbeLife.Top)
         rlProbeLife.Left = pr_resizeParameters.GetLeft(rlProbeLife.Name, Me.Width, rlProbeLife.Left)
         rlProbeLife.Height = pr_resizeParameters.GetHeight(rlProbeLife.Name, Me.Height, rlProbeLife.Height)
         rlProbeLife.Width = pr_resizeParameters.GetWidth(rlProbeLife.Name, Me.Width, rlProbeLife.Width)
-        rlProbeLife.Font = New System.Drawing.Font(rlProbeLife.Font.FontFamily, pr_resizeParameters.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints), rlProbeLife.Font.Style)
+        pr_resizeParameters.SetFontSize(rlProbeLife, pr_resizeParameters.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints))
 
         ' The status panel's font is set before the labels listed after it. This order matters for
         ' any label that inherits its font from rpStatus.
@@ -367,31 +367,31 @@ Partial Public Class RfPanel2
         rpStatus.Left = pr_resizeParameters.GetLeft(rpStatus.Name, Me.Width, rpStatus.Left)
         rpStatus.Height = pr_resizeParameters.GetHeight(rpStatus.Name, Me.Height, rpStatus.Height)
         rpStatus.Width = pr_resizeParameters.GetWidth(rpStatus.Name, Me.Width, rpStatus.Width)
-        rpStatus.Font = New System.Drawing.Font(rpStatus.Font.FontFamily, pr_resizeParameters.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints), rpStatus.Font.Style)
+        pr_resizeParameters.SetFontSize(rpStatus, pr_resizeParameters.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints))
 
         rlDeviceStatus.Top = pr_resizeParameters.GetTop(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Top)
         rlDeviceStatus.Left = pr_resizeParameters.GetLeft(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Left)
         rlDeviceStatus.Height = pr_resizeParameters.GetHeight(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Height)
         rlDeviceStatus.Width = pr_resizeParameters.GetWidth(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Width)
-        rlDeviceStatus.Font = New System.Drawing.Font(rlDeviceStatus.Font.FontFamily, pr_resizeParameters.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints), rlDeviceStatus.Font.Style)
+        pr_resizeParameters.SetFontSize(rlDeviceStatus, pr_resizeParameters.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints))
 
         rlDeviceStatusL.Top = pr_resizeParameters.GetTop(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Top)
         rlDeviceStatusL.Left = pr_resizeParameters.GetLeft(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Left)
         rlDeviceStatusL.Height = pr_resizeParameters.GetHeight(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Height)
         rlDeviceStatusL.Width = pr_resizeParameters.GetWidth(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Width)
-        rlDeviceStatusL.Font = New System.Drawing.Font(rlDeviceStatusL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints), rlDeviceStatusL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlDeviceStatusL, pr_resizeParameters.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints))
 
         rlCommandStatus.Top = pr_resizeParameters.GetTop(rlCommandStatus.Name, Me.Height, rlCommandStatus.Top)
         rlCommandStatus.Left = pr_resizeParameters.GetLeft(rlCommandStatus.Name, Me.Width, rlCommandStatus.Left)
         rlCommandStatus.Height = pr_resizeParameters.GetHeight(rlCommandStatus.Name, Me.Height, rlCommandStatus.Height)
         rlCommandStatus.Width = pr_resizeParameters.GetWidth(rlCommandStatus.Name, Me.Width, rlCommandStatus.Width)
-        rlCommandStatus.Font = New System.Drawing.Font(rlCommandStatus.Font.FontFamily, pr_resizeParameters.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints), rlCommandStatus.Font.Style)
+        pr_resizeParameters.SetFontSize(rlCommandStatus, pr_resizeParameters.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints))
 
         rlCommandStatusL.Top = pr_resizeParameters.GetTop(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Top)
         rlCommandStatusL.Left = pr_resizeParameters.GetLeft(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Left)
         rlCommandStatusL.Height = pr_resizeParameters.GetHeight(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Height)
         rlCommandStatusL.Width = pr_resizeParameters.GetWidth(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Width)
-        rlCommandStatusL.Font = New System.Drawing.Font(rlCommandStatusL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints), rlCommandStatusL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlCommandStatusL, pr_resizeParameters.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints))
 
         ' Each precipitation value label and its L caption are looked up separately. The order in
         ' which the pairs appear here does not affect the result, because no line reads another
@@ -400,55 +400,55 @@ Partial Public Class RfPanel2
         rlPrecipitationL.Left = pr_resizeParameters.GetLeft(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Left)
         rlPrecipitationL.Height = pr_resizeParameters.GetHeight(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Height)
         rlPrecipitationL.Width = pr_resizeParameters.GetWidth(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Width)
-        rlPrecipitationL.Font = New System.Drawing.Font(rlPrecipitationL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints), rlPrecipitationL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitationL, pr_resizeParameters.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints))
 
         rlPrecipitation.Top = pr_resizeParameters.GetTop(rlPrecipitation.Name, Me.Height, rlPrecipitation.Top)
         rlPrecipitation.Left = pr_resizeParameters.GetLeft(rlPrecipitation.Name, Me.Width, rlPrecipitation.Left)
         rlPrecipitation.Height = pr_resizeParameters.GetHeight(rlPrecipitation.Name, Me.Height, rlPrecipitation.Height)
         rlPrecipitation.Width = pr_resizeParameters.GetWidth(rlPrecipitation.Name, Me.Width, rlPrecipitation.Width)
-        rlPrecipitation.Font = New System.Drawing.Font(rlPrecipitation.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints), rlPrecipitation.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation, pr_resizeParameters.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints))
 
         rlPrecipitation4L.Top = pr_resizeParameters.GetTop(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Top)
         rlPrecipitation4L.Left = pr_resizeParameters.GetLeft(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Left)
         rlPrecipitation4L.Height = pr_resizeParameters.GetHeight(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Height)
         rlPrecipitation4L.Width = pr_resizeParameters.GetWidth(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Width)
-        rlPrecipitation4L.Font = New System.Drawing.Font(rlPrecipitation4L.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints), rlPrecipitation4L.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation4L, pr_resizeParameters.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints))
 
         rlPrecipitation4.Top = pr_resizeParameters.GetTop(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Top)
         rlPrecipitation4.Left = pr_resizeParameters.GetLeft(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Left)
         rlPrecipitation4.Height = pr_resizeParameters.GetHeight(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Height)
         rlPrecipitation4.Width = pr_resizeParameters.GetWidth(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Width)
-        rlPrecipitation4.Font = New System.Drawing.Font(rlPrecipitation4.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints), rlPrecipitation4.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation4, pr_resizeParameters.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints))
 
         rlPrecipitation24.Top = pr_resizeParameters.GetTop(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Top)
         rlPrecipitation24.Left = pr_resizeParameters.GetLeft(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Left)
         rlPrecipitation24.Height = pr_resizeParameters.GetHeight(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Height)
         rlPrecipitation24.Width = pr_resizeParameters.GetWidth(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Width)
-        rlPrecipitation24.Font = New System.Drawing.Font(rlPrecipitation24.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints), rlPrecipitation24.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation24, pr_resizeParameters.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints))
 
         rlPrecipitation24L.Top = pr_resizeParameters.GetTop(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Top)
         rlPrecipitation24L.Left = pr_resizeParameters.GetLeft(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Left)
         rlPrecipitation24L.Height = pr_resizeParameters.GetHeight(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Height)
         rlPrecipitation24L.Width = pr_resizeParameters.GetWidth(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Width)
-        rlPrecipitation24L.Font = New System.Drawing.Font(rlPrecipitation24L.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints), rlPrecipitation24L.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitation24L, pr_resizeParameters.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints))
 
         rlPrecipitationINFL.Top = pr_resizeParameters.GetTop(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Top)
         rlPrecipitationINFL.Left = pr_resizeParameters.GetLeft(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Left)
         rlPrecipitationINFL.Height = pr_resizeParameters.GetHeight(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Height)
         rlPrecipitationINFL.Width = pr_resizeParameters.GetWidth(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Width)
-        rlPrecipitationINFL.Font = New System.Drawing.Font(rlPrecipitationINFL.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints), rlPrecipitationINFL.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitationINFL, pr_resizeParameters.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints))
 
         rlPrecipitationINF.Top = pr_resizeParameters.GetTop(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Top)
         rlPrecipitationINF.Left = pr_resizeParameters.GetLeft(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Left)
         rlPrecipitationINF.Height = pr_resizeParameters.GetHeight(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Height)
         rlPrecipitationINF.Width = pr_resizeParameters.GetWidth(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Width)
-        rlPrecipitationINF.Font = New System.Drawing.Font(rlPrecipitationINF.Font.FontFamily, pr_resizeParameters.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints), rlPrecipitationINF.Font.Style)
+        pr_resizeParameters.SetFontSize(rlPrecipitationINF, pr_resizeParameters.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints))
 
         rlStatusStep.Top = pr_resizeParameters.GetTop(rlStatusStep.Name, Me.Height, rlStatusStep.Top)
         rlStatusStep.Left = pr_resizeParameters.GetLeft(rlStatusStep.Name, Me.Width, rlStatusStep.Left)
         rlStatusStep.Height = pr_resizeParameters.GetHeight(rlStatusStep.Name, Me.Height, rlStatusStep.Height)
         rlStatusStep.Width = pr_resizeParameters.GetWidth(rlStatusStep.Name, Me.Width, rlStatusStep.Width)
-        rlStatusStep.Font = New System.Drawing.Font(rlStatusStep.Font.FontFamily, pr_resizeParameters.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints), rlStatusStep.Font.Style)
+        pr_resizeParameters.SetFontSize(rlStatusStep, pr_resizeParameters.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints))
 
         ' dagGraphic gets bounds only. dhcGraphic, set next, is the graph control whose font is
         ' rescaled.
@@ -463,7 +463,7 @@ Partial Public Class RfPanel2
         dhcGraphic.Left = pr_resizeParameters.GetLeft(dhcGraphic.Name, Me.Width, dhcGraphic.Left)
         dhcGraphic.Height = pr_resizeParameters.GetHeight(dhcGraphic.Name, Me.Height, dhcGraphic.Height)
         dhcGraphic.Width = pr_resizeParameters.GetWidth(dhcGraphic.Name, Me.Width, dhcGraphic.Width)
-        dhcGraphic.Font = New System.Drawing.Font(dhcGraphic.Font.FontFamily, pr_resizeParameters.GetFontSize(dhcGraphic.Name, Me.Width, Me.Height, dhcGraphic.Font.SizeInPoints), dhcGraphic.Font.Style)
+        pr_resizeParameters.SetFontSize(dhcGraphic, pr_resizeParameters.GetFontSize(dhcGraphic.Name, Me.Width, Me.Height, dhcGraphic.Font.SizeInPoints))
 
         ' The status bar panel's font is set before utlCommunication, rlTimeWaited and
         ' rpbProgress. Any of these that inherit it see the new size first.
@@ -471,7 +471,7 @@ Partial Public Class RfPanel2
         rpStatusBar.Left = pr_resizeParameters.GetLeft(rpStatusBar.Name, Me.Width, rpStatusBar.Left)
         rpStatusBar.Height = pr_resizeParameters.GetHeight(rpStatusBar.Name, Me.Height, rpStatusBar.Height)
         rpStatusBar.Width = pr_resizeParameters.GetWidth(rpStatusBar.Name, Me.Width, rpStatusBar.Width)
-        rpStatusBar.Font = New System.Drawing.Font(rpStatusBar.Font.FontFamily, pr_resizeParameters.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints), rpStatusBar.Font.Style)
+        pr_resizeParameters.SetFontSize(rpStatusBar, pr_resizeParameters.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints))
 
         ' utlCommunication gets bounds only. Its font is not changed here.
         utlCommunication.Top = pr_resizeParameters.GetTop(utlCommunication.Name, Me.Height, utlCommunication.Top)
@@ -483,13 +483,13 @@ Partial Public Class RfPanel2
         rlTimeWaited.Left = pr_resizeParameters.GetLeft(rlTimeWaited.Name, Me.Width, rlTimeWaited.Left)
         rlTimeWaited.Height = pr_resizeParameters.GetHeight(rlTimeWaited.Name, Me.Height, rlTimeWaited.Height)
         rlTimeWaited.Width = pr_resizeParameters.GetWidth(rlTimeWaited.Name, Me.Width, rlTimeWaited.Width)
-        rlTimeWaited.Font = New System.Drawing.Font(rlTimeWaited.Font.FontFamily, pr_resizeParameters.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints), rlTimeWaited.Font.Style)
+        pr_resizeParameters.SetFontSize(rlTimeWaited, pr_resizeParameters.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints))
 
         rpbProgress.Top = pr_resizeParameters.GetTop(rpbProgress.Name, Me.Height, rpbProgress.Top)
         rpbProgress.Left = pr_resizeParameters.GetLeft(rpbProgress.Name, Me.Width, rpbProgress.Left)
         rpbProgress.Height = pr_resizeParameters.GetHeight(rpbProgress.Name, Me.Height, rpbProgress.Height)
         rpbProgress.Width = pr_resizeParameters.GetWidth(rpbProgress.Name, Me.Width, rpbProgress.Width)
-        rpbProgress.Font = New System.Drawing.Font(rpbProgress.Font.FontFamily, pr_resizeParameters.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints), rpbProgress.Font.Style)
+        pr_resizeParameters.SetFontSize(rpbProgress, pr_resizeParameters.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints))
 
         ' rbGraphicSet, rbNotes and rbReport get bounds only. Their fonts keep their current size.
         rbGraphicSet.Top = pr_resizeParameters.GetTop(rbGraphicSet.Name, Me.Height, rbGraphicSet.Top)
@@ -513,7 +513,7 @@ Partial Public Class RfPanel2
         rpParameters.Left = pr_resizeParameters.GetLeft(rpParameters.Name, Me.Width, rpParameters.Left)
         rpParameters.Height = pr_resizeParameters.GetHeight(rpParameters.Name, Me.Height, rpParameters.Height)
         rpParameters.Width = pr_resizeParameters.GetWidth(rpParameters.Name, Me.Width, rpParameters.Width)
-        rpParameters.Font = New System.Drawing.Font(rpParameters.Font.FontFamily, pr_resizeParameters.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints), rpParameters.Font.Style)
+        pr_resizeParameters.SetFontSize(rpParameters, pr_resizeParameters.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints))
 
         ' The lists get a computed font as well as computed bounds. Their Height comes from its
         ' own lookup and is not derived from the new font size.
@@ -521,19 +521,19 @@ Partial Public Class RfPanel2
         lvParameters.Left = pr_resizeParameters.GetLeft(lvParameters.Name, Me.Width, lvParameters.Left)
         lvParameters.Height = pr_resizeParameters.GetHeight(lvParameters.Name, Me.Height, lvParameters.Height)
         lvParameters.Width = pr_resizeParameters.GetWidth(lvParameters.Name, Me.Width, lvParameters.Width)
-        lvParameters.Font = New System.Drawing.Font(lvParameters.Font.FontFamily, pr_resizeParameters.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints), lvParameters.Font.Style)
+        pr_resizeParameters.SetFontSize(lvParameters, pr_resizeParameters.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints))
 
         rlParameters.Top = pr_resizeParameters.GetTop(rlParameters.Name, Me.Height, rlParameters.Top)
         rlParameters.Left = pr_resizeParameters.GetLeft(rlParameters.Name, Me.Width, rlParameters.Left)
         rlParameters.Height = pr_resizeParameters.GetHeight(rlParameters.Name, Me.Height, rlParameters.Height)
         rlParameters.Width = pr_resizeParameters.GetWidth(rlParameters.Name, Me.Width, rlParameters.Width)
-        rlParameters.Font = New System.Drawing.Font(rlParameters.Font.FontFamily, pr_resizeParameters.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints), rlParameters.Font.Style)
+        pr_resizeParameters.SetFontSize(rlParameters, pr_resizeParameters.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints))
 
         lvReadOnlyPars.Top = pr_resizeParameters.GetTop(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Top)
         lvReadOnlyPars.Left = pr_resizeParameters.GetLeft(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Left)
         lvReadOnlyPars.Height = pr_resizeParameters.GetHeight(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Height)
         lvReadOnlyPars.Width = pr_resizeParameters.GetWidth(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Width)
-        lvReadOnlyPars.Font = New System.Drawing.Font(lvReadOnlyPars.Font.FontFamily, pr_resizeParameters.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints), lvReadOnlyPars.Font.Style)
+        pr_resizeParameters.SetFontSize(lvReadOnlyPars, pr_resizeParameters.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints))
 
         ' The option check boxes from rcbBekerClosed to rcbCSVON each have their own key. Adding a
         ' new option here needs its own entries for Top, Left, Height, Width and font size.
@@ -541,50 +541,50 @@ Partial Public Class RfPanel2
         rcbBekerClosed.Left = pr_resizeParameters.GetLeft(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Left)
         rcbBekerClosed.Height = pr_resizeParameters.GetHeight(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Height)
         rcbBekerClosed.Width = pr_resizeParameters.GetWidth(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Width)
-        rcbBekerClosed.Font = New System.Drawing.Font(rcbBekerClosed.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints), rcbBekerClosed.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbBekerClosed, pr_resizeParameters.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints))
 
         rcbFreezerON.Top = pr_resizeParameters.GetTop(rcbFreezerON.Name, Me.Height, rcbFreezerON.Top)
         rcbFreezerON.Left = pr_resizeParameters.GetLeft(rcbFreezerON.Name, Me.Width, rcbFreezerON.Left)
         rcbFreezerON.Height = pr_resizeParameters.GetHeight(rcbFreezerON.Name, Me.Height, rcbFreezerON.Height)
         rcbFreezerON.Width = pr_resizeParameters.GetWidth(rcbFreezerON.Name, Me.Width, rcbFreezerON.Width)
-        rcbFreezerON.Font = New System.Drawing.Font(rcbFreezerON.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints), rcbFreezerON.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbFreezerON, pr_resizeParameters.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints))
 
 
         rcbAcceptFC.Top = pr_resizeParameters.GetTop(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Top)
         rcbAcceptFC.Left = pr_resizeParameters.GetLeft(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Left)
         rcbAcceptFC.Height = pr_resizeParameters.GetHeight(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Height)
         rcbAcceptFC.Width = pr_resizeParameters.GetWidth(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Width)
-        rcbAcceptFC.Font = New System.Drawing.Font(rcbAcceptFC.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints), rcbAcceptFC.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbAcceptFC, pr_resizeParameters.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints))
 
         rcbAutomaticOutON.Top = pr_resizeParameters.GetTop(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Top)
         rcbAutomaticOutON.Left = pr_resizeParameters.GetLeft(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Left)
         rcbAutomaticOutON.Height = pr_resizeParameters.GetHeight(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Height)
         rcbAutomaticOutON.Width = pr_resizeParameters.GetWidth(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Width)
-        rcbAutomaticOutON.Font = New System.Drawing.Font(rcbAutomaticOutON.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints), rcbAutomaticOutON.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbAutomaticOutON, pr_resizeParameters.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints))
 
         rcbMCLFC.Top = pr_resizeParameters.GetTop(rcbMCLFC.Name, Me.Height, rcbMCLFC.Top)
         rcbMCLFC.Left = pr_resizeParameters.GetLeft(rcbMCLFC.Name, Me.Width, rcbMCLFC.Left)
         rcbMCLFC.Height = pr_resizeParameters.GetHeight(rcbMCLFC.Name, Me.Height, rcbMCLFC.Height)
         rcbMCLFC.Width = pr_resizeParameters.GetWidth(rcbMCLFC.Name, Me.Width, rcbMCLFC.Width)
-        rcbMCLFC.Font = New System.Drawing.Font(rcbMCLFC.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints), rcbMCLFC.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbMCLFC, pr_resizeParameters.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints))
 
         rcbMCLAutoScale.Top = pr_resizeParameters.GetTop(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Top)
         rcbMCLAutoScale.Left = pr_resizeParameters.GetLeft(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Left)
         rcbMCLAutoScale.Height = pr_resizeParameters.GetHeight(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Height)
         rcbMCLAutoScale.Width = pr_resizeParameters.GetWidth(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Width)
-        rcbMCLAutoScale.Font = New System.Drawing.Font(rcbMCLAutoScale.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints), rcbMCLAutoScale.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbMCLAutoScale, pr_resizeParameters.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints))
 
         rcbExportON.Top = pr_resizeParameters.GetTop(rcbExportON.Name, Me.Height, rcbExportON.Top)
         rcbExportON.Left = pr_resizeParameters.GetLeft(rcbExportON.Name, Me.Width, rcbExportON.Left)
         rcbExportON.Height = pr_resizeParameters.GetHeight(rcbExportON.Name, Me.Height, rcbExportON.Height)
         rcbExportON.Width = pr_resizeParameters.GetWidth(rcbExportON.Name, Me.Width, rcbExportON.Width)
-        rcbExportON.Font = New System.Drawing.Font(rcbExportON.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints), rcbExportON.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbExportON, pr_resizeParameters.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints))
 
         rcbCSVON.Top = pr_resizeParameters.GetTop(rcbCSVON.Name, Me.Height, rcbCSVON.Top)
         rcbCSVON.Left = pr_resizeParameters.GetLeft(rcbCSVON.Name, Me.Width, rcbCSVON.Left)
         rcbCSVON.Height = pr_resizeParameters.GetHeight(rcbCSVON.Name, Me.Height, rcbCSVON.Height)
         rcbCSVON.Width = pr_resizeParameters.GetWidth(rcbCSVON.Name, Me.Width, rcbCSVON.Width)
-        rcbCSVON.Font = New System.Drawing.Font(rcbCSVON.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints), rcbCSVON.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbCSVON, pr_resizeParameters.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints))
 
         ' The saturation mode panel is rescaled before cbSatMode. cbSatMode reads its own font
         ' size after the panel's font has been replaced.
@@ -592,13 +592,13 @@ Partial Public Class RfPanel2
         rpSaturationMode.Left = pr_resizeParameters.GetLeft(rpSaturationMode.Name, Me.Width, rpSaturationMode.Left)
         rpSaturationMode.Height = pr_resizeParameters.GetHeight(rpSaturationMode.Name, Me.Height, rpSaturationMode.Height)
         rpSaturationMode.Width = pr_resizeParameters.GetWidth(rpSaturationMode.Name, Me.Width, rpSaturationMode.Width)
-        rpSaturationMode.Font = New System.Drawing.Font(rpSaturationMode.Font.FontFamily, pr_resizeParameters.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints), rpSaturationMode.Font.Style)
+        pr_resizeParameters.SetFontSize(rpSaturationMode, pr_resizeParameters.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints))
 
         cbSatMode.Top = pr_resizeParameters.GetTop(cbSatMode.Name, Me.Height, cbSatMode.Top)
         cbSatMode.Left = pr_resizeParameters.GetLeft(cbSatMode.Name, Me.Width, cbSatMode.Left)
         cbSatMode.Height = pr_resizeParameters.GetHeight(cbSatMode.Name, Me.Height, cbSatMode.Height)
         cbSatMode.Width = pr_resizeParameters.GetWidth(cbSatMode.Name, Me.Width, cbSatMode.Width)
-        cbSatMode.Font = New System.Drawing.Font(cbSatMode.Font.FontFamily, pr_resizeParameters.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints), cbSatMode.Font.Style)
+        pr_resizeParameters.SetFontSize(cbSatMode, pr_resizeParameters.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints))
 
         ' The reports panel's font is set before the report buttons listed after it.
         ' rbReportSelect, rbPasswd and rbChangeRepPar get bounds only, while the other buttons
@@ -607,32 +607,32 @@ Partial Public Class RfPanel2
         rpReports.Left = pr_resizeParameters.GetLeft(rpReports.Name, Me.Width, rpReports.Left)
         rpReports.Height = pr_resizeParameters.GetHeight(rpReports.Name, Me.Height, rpReports.Height)
         rpReports.Width = pr_resizeParameters.GetWidth(rpReports.Name, Me.Width, rpReports.Width)
-        rpReports.Font = New System.Drawing.Font(rpReports.Font.FontFamily, pr_resizeParameters.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints), rpReports.Font.Style)
+        pr_resizeParameters.SetFontSize(rpReports, pr_resizeParameters.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints))
 
         rrbCellsHistory.Top = pr_resizeParameters.GetTop(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Top)
         rrbCellsHistory.Left = pr_resizeParameters.GetLeft(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Left)
         rrbCellsHistory.Height = pr_resizeParameters.GetHeight(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Height)
         rrbCellsHistory.Width = pr_resizeParameters.GetWidth(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Width)
-        rrbCellsHistory.Font = New System.Drawing.Font(rrbCellsHistory.Font.FontFamily, pr_resizeParameters.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints), rrbCellsHistory.Font.Style)
+        pr_resizeParameters.SetFontSize(rrbCellsHistory, pr_resizeParameters.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints))
 
 
         rrbCalibrations.Top = pr_resizeParameters.GetTop(rrbCalibrations.Name, Me.Height, rrbCalibrations.Top)
         rrbCalibrations.Left = pr_resizeParameters.GetLeft(rrbCalibrations.Name, Me.Width, rrbCalibrations.Left)
         rrbCalibrations.Height = pr_resizeParameters.GetHeight(rrbCalibrations.Name, Me.Height, rrbCalibrations.Height)
         rrbCalibrations.Width = pr_resizeParameters.GetWidth(rrbCalibrations.Name, Me.Width, rrbCalibrations.Width)
-        rrbCalibrations.Font = New System.Drawing.Font(rrbCalibrations.Font.FontFamily, pr_resizeParameters.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints), rrbCalibrations.Font.Style)
+        pr_resizeParameters.SetFontSize(rrbCalibrations, pr_resizeParameters.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints))
 
         rbReadAnalysis.Top = pr_resizeParameters.GetTop(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Top)
         rbReadAnalysis.Left = pr_resizeParameters.GetLeft(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Left)
         rbReadAnalysis.Height = pr_resizeParameters.GetHeight(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Height)
         rbReadAnalysis.Width = pr_resizeParameters.GetWidth(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Width)
-        rbReadAnalysis.Font = New System.Drawing.Font(rbReadAnalysis.Font.FontFamily, pr_resizeParameters.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints), rbReadAnalysis.Font.Style)
+        pr_resizeParameters.SetFontSize(rbReadAnalysis, pr_resizeParameters.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints))
 
         rbUpgrade.Top = pr_resizeParameters.GetTop(rbUpgrade.Name, Me.Height, rbUpgrade.Top)
         rbUpgrade.Left = pr_resizeParameters.GetLeft(rbUpgrade.Name, Me.Width, rbUpgrade.Left)
         rbUpgrade.Height = pr_resizeParameters.GetHeight(rbUpgrade.Name, Me.Height, rbUpgrade.Height)
         rbUpgrade.Width = pr_resizeParameters.GetWidth(rbUpgrade.Name, Me.Width, rbUpgrade.Width)
-        rbUpgrade.Font = New System.Drawing.Font(rbUpgrade.Font.FontFamily, pr_resizeParameters.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints), rbUpgrade.Font.Style)
+        pr_resizeParameters.SetFontSize(rbUpgrade, pr_resizeParameters.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints))
 
         ' rbReportSelect, rbPasswd and rbChangeRepPar have no font line. Their text keeps its size
         ' while the neighbouring buttons' text changes.
@@ -657,7 +657,7 @@ Partial Public Class RfPanel2
         rpSettings.Left = pr_resizeParameters.GetLeft(rpSettings.Name, Me.Width, rpSettings.Left)
         rpSettings.Height = pr_resizeParameters.GetHeight(rpSettings.Name, Me.Height, rpSettings.Height)
         rpSettings.Width = pr_resizeParameters.GetWidth(rpSettings.Name, Me.Width, rpSettings.Width)
-        rpSettings.Font = New System.Drawing.Font(rpSettings.Font.FontFamily, pr_resizeParameters.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints), rpSettings.Font.Style)
+        pr_resizeParameters.SetFontSize(rpSettings, pr_resizeParameters.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints))
 
         ' lvConfiguration and rlConfiguration have their fonts rescaled like the parameter lists.
         ' The list's Height comes from its own lookup.
@@ -665,13 +665,13 @@ Partial Public Class RfPanel2
         lvConfiguration.Left = pr_resizeParameters.GetLeft(lvConfiguration.Name, Me.Width, lvConfiguration.Left)
         lvConfiguration.Height = pr_resizeParameters.GetHeight(lvConfiguration.Name, Me.Height, lvConfiguration.Height)
         lvConfiguration.Width = pr_resizeParameters.GetWidth(lvConfiguration.Name, Me.Width, lvConfiguration.Width)
-        lvConfiguration.Font = New System.Drawing.Font(lvConfiguration.Font.FontFamily, pr_resizeParameters.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints), lvConfiguration.Font.Style)
+        pr_resizeParameters.SetFontSize(lvConfiguration, pr_resizeParameters.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints))
 
         rlConfiguration.Top = pr_resizeParameters.GetTop(rlConfiguration.Name, Me.Height, rlConfiguration.Top)
         rlConfiguration.Left = pr_resizeParameters.GetLeft(rlConfiguration.Name, Me.Width, rlConfiguration.Left)
         rlConfiguration.Height = pr_resizeParameters.GetHeight(rlConfiguration.Name, Me.Height, rlConfiguration.Height)
         rlConfiguration.Width = pr_resizeParameters.GetWidth(rlConfiguration.Name, Me.Width, rlConfiguration.Width)
-        rlConfiguration.Font = New System.Drawing.Font(rlConfiguration.Font.FontFamily, pr_resizeParameters.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints), rlConfiguration.Font.Style)
+        pr_resizeParameters.SetFontSize(rlConfiguration, pr_resizeParameters.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints))
 
         ' rcbDispenser and rcbDosatore2 are looked up under their Names exactly as written. Their
         ' keys are the control names, not their captions.
@@ -679,13 +679,13 @@ Partial Public Class RfPanel2
         rcbDispenser.Left = pr_resizeParameters.GetLeft(rcbDispenser.Name, Me.Width, rcbDispenser.Left)
         rcbDispenser.Height = pr_resizeParameters.GetHeight(rcbDispenser.Name, Me.Height, rcbDispenser.Height)
         rcbDispenser.Width = pr_resizeParameters.GetWidth(rcbDispenser.Name, Me.Width, rcbDispenser.Width)
-        rcbDispenser.Font = New System.Drawing.Font(rcbDispenser.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints), rcbDispenser.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbDispenser, pr_resizeParameters.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints))
 
         rcbDosatore2.Top = pr_resizeParameters.GetTop(rcbDosatore2.Name, Me.Height, rcbDosatore2.Top)
         rcbDosatore2.Left = pr_resizeParameters.GetLeft(rcbDosatore2.Name, Me.Width, rcbDosatore2.Left)
         rcbDosatore2.Height = pr_resizeParameters.GetHeight(rcbDosatore2.Name, Me.Height, rcbDosatore2.Height)
         rcbDosatore2.Width = pr_resizeParameters.GetWidth(rcbDosatore2.Name, Me.Width, rcbDosatore2.Width)
-        rcbDosatore2.Font = New System.Drawing.Font(rcbDosatore2.Font.FontFamily, pr_resizeParameters.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints), rcbDosatore2.Font.Style)
+        pr_resizeParameters.SetFontSize(rcbDosatore2, pr_resizeParameters.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints))
 
         ' The certification and calibration buttons from rbTemperatureCalibration to
         ' rbUpdateTempCertificate all get new fonts. Each needs its own font size entry.
@@ -693,37 +693,37 @@ Partial Public Class RfPanel2
         rbTemperatureCalibration.Left = pr_resizeParameters.GetLeft(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Left)
         rbTemperatureCalibration.Height = pr_resizeParameters.GetHeight(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Height)
         rbTemperatureCalibration.Width = pr_resizeParameters.GetWidth(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Width)
-        rbTemperatureCalibration.Font = New System.Drawing.Font(rbTemperatureCalibration.Font.FontFamily, pr_resizeParameters.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints), rbTemperatureCalibration.Font.Style)
+        pr_resizeParameters.SetFontSize(rbTemperatureCalibration, pr_resizeParameters.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints))
 
         rbCounterReset.Top = pr_resizeParameters.GetTop(rbCounterReset.Name, Me.Height, rbCounterReset.Top)
         rbCounterReset.Left = pr_resizeParameters.GetLeft(rbCounterReset.Name, Me.Width, rbCounterReset.Left)
         rbCounterReset.Height = pr_resizeParameters.GetHeight(rbCounterReset.Name, Me.Height, rbCounterReset.Height)
         rbCounterReset.Width = pr_resizeParameters.GetWidth(rbCounterReset.Name, Me.Width, rbCounterReset.Width)
-        rbCounterReset.Font = New System.Drawing.Font(rbCounterReset.Font.FontFamily, pr_resizeParameters.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints), rbCounterReset.Font.Style)
+        pr_resizeParameters.SetFontSize(rbCounterReset, pr_resizeParameters.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints))
 
         rbTemperatureCertification.Top = pr_resizeParameters.GetTop(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Top)
         rbTemperatureCertification.Left = pr_resizeParameters.GetLeft(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Left)
         rbTemperatureCertification.Height = pr_resizeParameters.GetHeight(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Height)
         rbTemperatureCertification.Width = pr_resizeParameters.GetWidth(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Width)
-        rbTemperatureCertification.Font = New System.Drawing.Font(rbTemperatureCertification.Font.FontFamily, pr_resizeParameters.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints), rbTemperatureCertification.Font.Style)
+        pr_resizeParameters.SetFontSize(rbTemperatureCertification, pr_resizeParameters.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints))
 
         rbImportTempCertification.Top = pr_resizeParameters.GetTop(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Top)
         rbImportTempCertification.Left = pr_resizeParameters.GetLeft(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Left)
         rbImportTempCertification.Height = pr_resizeParameters.GetHeight(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Height)
         rbImportTempCertification.Width = pr_resizeParameters.GetWidth(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Width)
-        rbImportTempCertification.Font = New System.Drawing.Font(rbImportTempCertification.Font.FontFamily, pr_resizeParameters.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints), rbImportTempCertification.Font.Style)
+        pr_resizeParameters.SetFontSize(rbImportTempCertification, pr_resizeParameters.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints))
 
         rbCheckService.Top = pr_resizeParameters.GetTop(rbCheckService.Name, Me.Height, rbCheckService.Top)
         rbCheckService.Left = pr_resizeParameters.GetLeft(rbCheckService.Name, Me.Width, rbCheckService.Left)
         rbCheckService.Height = pr_resizeParameters.GetHeight(rbCheckService.Name, Me.Height, rbCheckService.Height)
         rbCheckService.Width = pr_resizeParameters.GetWidth(rbCheckService.Name, Me.Width, rbCheckService.Width)
-        rbCheckService.Font = New System.Drawing.Font(rbCheckService.Font.FontFamily, pr_resizeParameters.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints), rbCheckService.Font.Style)
+        pr_resizeParameters.SetFontSize(rbCheckService, pr_resizeParameters.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints))
 
         rbUpdateTempCertificate.Top = pr_resizeParameters.GetTop(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Top)
         rbUpdateTempCertificate.Left = pr_resizeParameters.GetLeft(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Left)
         rbUpdateTempCertificate.Height = pr_resizeParameters.GetHeight(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Height)
         rbUpdateTempCertificate.Width = pr_resizeParameters.GetWidth(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Width)
-        rbUpdateTempCertificate.Font = New System.Drawing.Font(rbUpdateTempCertificate.Font.FontFamily, pr_resizeParameters.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints), rbUpdateTempCertificate.Font.Style)
+        pr_resizeParameters.SetFontSize(rbUpdateTempCertificate, pr_resizeParameters.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints))
 
         ' labAbilitazioni is looked up under its Name as written, like every other control in this
         ' method.
@@ -731,7 +731,7 @@ Partial Public Class RfPanel2
         labAbilitazioni.Left = pr_resizeParameters.GetLeft(labAbilitazioni.Name, Me.Width, labAbilitazioni.Left)
         labAbilitazioni.Height = pr_resizeParameters.GetHeight(labAbilitazioni.Name, Me.Height, labAbilitazioni.Height)
         labAbilitazioni.Width = pr_resizeParameters.GetWidth(labAbilitazioni.Name, Me.Width, labAbilitazioni.Width)
-        labAbilitazioni.Font = New System.Drawing.Font(labAbilitazioni.Font.FontFamily, pr_resizeParameters.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints), labAbilitazioni.Font.Style)
+        pr_resizeParameters.SetFontSize(labAbilitazioni, pr_resizeParameters.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints))
 
 
         ' rbDefault gets a new font, while rbPasswdC, set next, gets bounds only.
@@ -739,7 +739,7 @@ Partial Public Class RfPanel2
         rbDefault.Left = pr_resizeParameters.GetLeft(rbDefault.Name, Me.Width, rbDefault.Left)
         rbDefault.Height = pr_resizeParameters.GetHeight(rbDefault.Name, Me.Height, rbDefault.Height)
         rbDefault.Width = pr_resizeParameters.GetWidth(rbDefault.Name, Me.Width, rbDefault.Width)
-        rbDefault.Font = New System.Drawing.Font(rbDefault.Font.FontFamily, pr_resizeParameters.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints), rbDefault.Font.Style)
+        pr_resizeParameters.SetFontSize(rbDefault, pr_resizeParameters.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints))
 
         ' rbPasswdC is the last control on the main form. The pop-up dialogs that follow are sized
         ' from the same Me.Height and Me.Width.

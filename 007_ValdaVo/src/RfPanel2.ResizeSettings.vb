@@ -92,7 +92,7 @@ Partial Public Class RfPanel2
         ' then left unscaled for this pass. The font is assigned after the bounds, so a control
         ' with AutoSize on can recompute its size from the new font, overriding the Height and
         ' Width just set.
-        rbStartStopClean.Font = New Drawing.Font(rbStartStopClean.Font.FontFamily, pr_resizeSettings.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints), rbStartStopClean.Font.Style)
+        pr_resizeSettings.SetFontSize(rbStartStopClean, pr_resizeSettings.GetFontSize(rbStartStopClean.Name, Me.Width, Me.Height, rbStartStopClean.Font.SizeInPoints))
 
         ' Where a control sits inside another control that is resized later in this method, Anchor
         ' or Dock settings on it can move or stretch it again when its parent's bounds change. The
@@ -103,7 +103,7 @@ Partial Public Class RfPanel2
         rpSample.Left = pr_resizeSettings.GetLeft(rpSample.Name, Me.Width, rpSample.Left)
         rpSample.Height = pr_resizeSettings.GetHeight(rpSample.Name, Me.Height, rpSample.Height)
         rpSample.Width = pr_resizeSettings.GetWidth(rpSample.Name, Me.Width, rpSample.Width)
-        rpSample.Font = New Drawing.Font(rpSample.Font.FontFamily, pr_resizeSettings.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints), rpSample.Font.Style)
+        pr_resizeSettings.SetFontSize(rpSample, pr_resizeSettings.GetFontSize(rpSample.Name, Me.Width, Me.Height, rpSample.Font.SizeInPoints))
 
         ' pbSample, rbScaleUp and rbScaleDown below get bounds only; none of the three has a font
         ' line.
@@ -126,37 +126,37 @@ Partial Public Class RfPanel2
         rlSampleConductivity.Left = pr_resizeSettings.GetLeft(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Left)
         rlSampleConductivity.Height = pr_resizeSettings.GetHeight(rlSampleConductivity.Name, Me.Height, rlSampleConductivity.Height)
         rlSampleConductivity.Width = pr_resizeSettings.GetWidth(rlSampleConductivity.Name, Me.Width, rlSampleConductivity.Width)
-        rlSampleConductivity.Font = New Drawing.Font(rlSampleConductivity.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints), rlSampleConductivity.Font.Style)
+        pr_resizeSettings.SetFontSize(rlSampleConductivity, pr_resizeSettings.GetFontSize(rlSampleConductivity.Name, Me.Width, Me.Height, rlSampleConductivity.Font.SizeInPoints))
 
         rlSampleConductivityL.Top = pr_resizeSettings.GetTop(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Top)
         rlSampleConductivityL.Left = pr_resizeSettings.GetLeft(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Left)
         rlSampleConductivityL.Height = pr_resizeSettings.GetHeight(rlSampleConductivityL.Name, Me.Height, rlSampleConductivityL.Height)
         rlSampleConductivityL.Width = pr_resizeSettings.GetWidth(rlSampleConductivityL.Name, Me.Width, rlSampleConductivityL.Width)
-        rlSampleConductivityL.Font = New Drawing.Font(rlSampleConductivityL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints), rlSampleConductivityL.Font.Style)
+        pr_resizeSettings.SetFontSize(rlSampleConductivityL, pr_resizeSettings.GetFontSize(rlSampleConductivityL.Name, Me.Width, Me.Height, rlSampleConductivityL.Font.SizeInPoints))
 
         rlSampleConductivityL1.Top = pr_resizeSettings.GetTop(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Top)
         rlSampleConductivityL1.Left = pr_resizeSettings.GetLeft(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Left)
         rlSampleConductivityL1.Height = pr_resizeSettings.GetHeight(rlSampleConductivityL1.Name, Me.Height, rlSampleConductivityL1.Height)
         rlSampleConductivityL1.Width = pr_resizeSettings.GetWidth(rlSampleConductivityL1.Name, Me.Width, rlSampleConductivityL1.Width)
-        rlSampleConductivityL1.Font = New Drawing.Font(rlSampleConductivityL1.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints), rlSampleConductivityL1.Font.Style)
+        pr_resizeSettings.SetFontSize(rlSampleConductivityL1, pr_resizeSettings.GetFontSize(rlSampleConductivityL1.Name, Me.Width, Me.Height, rlSampleConductivityL1.Font.SizeInPoints))
 
         rlSampleConductivityL2.Top = pr_resizeSettings.GetTop(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Top)
         rlSampleConductivityL2.Left = pr_resizeSettings.GetLeft(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Left)
         rlSampleConductivityL2.Height = pr_resizeSettings.GetHeight(rlSampleConductivityL2.Name, Me.Height, rlSampleConductivityL2.Height)
         rlSampleConductivityL2.Width = pr_resizeSettings.GetWidth(rlSampleConductivityL2.Name, Me.Width, rlSampleConductivityL2.Width)
-        rlSampleConductivityL2.Font = New Drawing.Font(rlSampleConductivityL2.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints), rlSampleConductivityL2.Font.Style)
+        pr_resizeSettings.SetFontSize(rlSampleConductivityL2, pr_resizeSettings.GetFontSize(rlSampleConductivityL2.Name, Me.Width, Me.Height, rlSampleConductivityL2.Font.SizeInPoints))
 
         rlSampleTemperature.Top = pr_resizeSettings.GetTop(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Top)
         rlSampleTemperature.Left = pr_resizeSettings.GetLeft(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Left)
         rlSampleTemperature.Height = pr_resizeSettings.GetHeight(rlSampleTemperature.Name, Me.Height, rlSampleTemperature.Height)
         rlSampleTemperature.Width = pr_resizeSettings.GetWidth(rlSampleTemperature.Name, Me.Width, rlSampleTemperature.Width)
-        rlSampleTemperature.Font = New Drawing.Font(rlSampleTemperature.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints), rlSampleTemperature.Font.Style)
+        pr_resizeSettings.SetFontSize(rlSampleTemperature, pr_resizeSettings.GetFontSize(rlSampleTemperature.Name, Me.Width, Me.Height, rlSampleTemperature.Font.SizeInPoints))
 
         rlSampleTemperatureL.Top = pr_resizeSettings.GetTop(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Top)
         rlSampleTemperatureL.Left = pr_resizeSettings.GetLeft(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Left)
         rlSampleTemperatureL.Height = pr_resizeSettings.GetHeight(rlSampleTemperatureL.Name, Me.Height, rlSampleTemperatureL.Height)
         rlSampleTemperatureL.Width = pr_resizeSettings.GetWidth(rlSampleTemperatureL.Name, Me.Width, rlSampleTemperatureL.Width)
-        rlSampleTemperatureL.Font = New Drawing.Font(rlSampleTemperatureL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints), rlSampleTemperatureL.Font.Style)
+        pr_resizeSettings.SetFontSize(rlSampleTemperatureL, pr_resizeSettings.GetFontSize(rlSampleTemperatureL.Name, Me.Width, Me.Height, rlSampleTemperatureL.Font.SizeInPoints))
 
         ' The check boxes from here on carry fonts, so their captions scale with the window,
         ' unlike the buttons without a font line.
@@ -164,19 +164,19 @@ Partial Public Class RfPanel2
         rcbISTCDissolution.Left = pr_resizeSettings.GetLeft(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Left)
         rcbISTCDissolution.Height = pr_resizeSettings.GetHeight(rcbISTCDissolution.Name, Me.Height, rcbISTCDissolution.Height)
         rcbISTCDissolution.Width = pr_resizeSettings.GetWidth(rcbISTCDissolution.Name, Me.Width, rcbISTCDissolution.Width)
-        rcbISTCDissolution.Font = New Drawing.Font(rcbISTCDissolution.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints), rcbISTCDissolution.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbISTCDissolution, pr_resizeSettings.GetFontSize(rcbISTCDissolution.Name, Me.Width, Me.Height, rcbISTCDissolution.Font.SizeInPoints))
 
         rcbStabilabSimulation.Top = pr_resizeSettings.GetTop(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Top)
         rcbStabilabSimulation.Left = pr_resizeSettings.GetLeft(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Left)
         rcbStabilabSimulation.Height = pr_resizeSettings.GetHeight(rcbStabilabSimulation.Name, Me.Height, rcbStabilabSimulation.Height)
         rcbStabilabSimulation.Width = pr_resizeSettings.GetWidth(rcbStabilabSimulation.Name, Me.Width, rcbStabilabSimulation.Width)
-        rcbStabilabSimulation.Font = New Drawing.Font(rcbStabilabSimulation.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints), rcbStabilabSimulation.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbStabilabSimulation, pr_resizeSettings.GetFontSize(rcbStabilabSimulation.Name, Me.Width, Me.Height, rcbStabilabSimulation.Font.SizeInPoints))
 
         labAdminUser.Top = pr_resizeSettings.GetTop(labAdminUser.Name, Me.Height, labAdminUser.Top)
         labAdminUser.Left = pr_resizeSettings.GetLeft(labAdminUser.Name, Me.Width, labAdminUser.Left)
         labAdminUser.Height = pr_resizeSettings.GetHeight(labAdminUser.Name, Me.Height, labAdminUser.Height)
         labAdminUser.Width = pr_resizeSettings.GetWidth(labAdminUser.Name, Me.Width, labAdminUser.Width)
-        labAdminUser.Font = New Drawing.Font(labAdminUser.Font.FontFamily, pr_resizeSettings.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints), labAdminUser.Font.Style)
+        pr_resizeSettings.SetFontSize(labAdminUser, pr_resizeSettings.GetFontSize(labAdminUser.Name, Me.Width, Me.Height, labAdminUser.Font.SizeInPoints))
 
         ' The comparison is an exact string match, case-sensitive under the default Option Compare
         ' Binary. Only "Bath" and "iBATH" select the prefixed keys below. Any other value, Nothing
@@ -196,7 +196,7 @@ Partial Public Class RfPanel2
             rpBath.Left = pr_resizeSettings.GetLeft("BATH" & rpBath.Name, Me.Width, rpBath.Left)
             rpBath.Height = pr_resizeSettings.GetHeight("BATH" & rpBath.Name, Me.Height, rpBath.Height)
             rpBath.Width = pr_resizeSettings.GetWidth("BATH" & rpBath.Name, Me.Width, rpBath.Width)
-            rpBath.Font = New Drawing.Font(rpBath.Font.FontFamily, pr_resizeSettings.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+            pr_resizeSettings.SetFontSize(rpBath, pr_resizeSettings.GetFontSize("BATH" & rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints))
 
             ' The On and Off pictures of each pair are all resized on every pass, whichever one is
             ' showing. Each of the six picture boxes reads its own entry, so the members of a pair
@@ -235,13 +235,13 @@ Partial Public Class RfPanel2
             rlBathTemperature.Left = pr_resizeSettings.GetLeft("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
             rlBathTemperature.Height = pr_resizeSettings.GetHeight("BATH" & rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
             rlBathTemperature.Width = pr_resizeSettings.GetWidth("BATH" & rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-            rlBathTemperature.Font = New Drawing.Font(rlBathTemperature.Font.FontFamily, pr_resizeSettings.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+            pr_resizeSettings.SetFontSize(rlBathTemperature, pr_resizeSettings.GetFontSize("BATH" & rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints))
 
             rlBathUdm.Top = pr_resizeSettings.GetTop("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Top)
             rlBathUdm.Left = pr_resizeSettings.GetLeft("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Left)
             rlBathUdm.Height = pr_resizeSettings.GetHeight("BATH" & rlBathUdm.Name, Me.Height, rlBathUdm.Height)
             rlBathUdm.Width = pr_resizeSettings.GetWidth("BATH" & rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-            rlBathUdm.Font = New Drawing.Font(rlBathUdm.Font.FontFamily, pr_resizeSettings.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+            pr_resizeSettings.SetFontSize(rlBathUdm, pr_resizeSettings.GetFontSize("BATH" & rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints))
 
         Else
 
@@ -252,7 +252,7 @@ Partial Public Class RfPanel2
             rpBath.Left = pr_resizeSettings.GetLeft(rpBath.Name, Me.Width, rpBath.Left)
             rpBath.Height = pr_resizeSettings.GetHeight(rpBath.Name, Me.Height, rpBath.Height)
             rpBath.Width = pr_resizeSettings.GetWidth(rpBath.Name, Me.Width, rpBath.Width)
-            rpBath.Font = New Drawing.Font(rpBath.Font.FontFamily, pr_resizeSettings.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints), rpBath.Font.Style)
+            pr_resizeSettings.SetFontSize(rpBath, pr_resizeSettings.GetFontSize(rpBath.Name, Me.Width, Me.Height, rpBath.Font.SizeInPoints))
 
             pbLevelOn.Top = pr_resizeSettings.GetTop(pbLevelOn.Name, Me.Height, pbLevelOn.Top)
             pbLevelOn.Left = pr_resizeSettings.GetLeft(pbLevelOn.Name, Me.Width, pbLevelOn.Left)
@@ -288,13 +288,13 @@ Partial Public Class RfPanel2
             rlBathTemperature.Left = pr_resizeSettings.GetLeft(rlBathTemperature.Name, Me.Width, rlBathTemperature.Left)
             rlBathTemperature.Height = pr_resizeSettings.GetHeight(rlBathTemperature.Name, Me.Height, rlBathTemperature.Height)
             rlBathTemperature.Width = pr_resizeSettings.GetWidth(rlBathTemperature.Name, Me.Width, rlBathTemperature.Width)
-            rlBathTemperature.Font = New Drawing.Font(rlBathTemperature.Font.FontFamily, pr_resizeSettings.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints), rlBathTemperature.Font.Style)
+            pr_resizeSettings.SetFontSize(rlBathTemperature, pr_resizeSettings.GetFontSize(rlBathTemperature.Name, Me.Width, Me.Height, rlBathTemperature.Font.SizeInPoints))
 
             rlBathUdm.Top = pr_resizeSettings.GetTop(rlBathUdm.Name, Me.Height, rlBathUdm.Top)
             rlBathUdm.Left = pr_resizeSettings.GetLeft(rlBathUdm.Name, Me.Width, rlBathUdm.Left)
             rlBathUdm.Height = pr_resizeSettings.GetHeight(rlBathUdm.Name, Me.Height, rlBathUdm.Height)
             rlBathUdm.Width = pr_resizeSettings.GetWidth(rlBathUdm.Name, Me.Width, rlBathUdm.Width)
-            rlBathUdm.Font = New Drawing.Font(rlBathUdm.Font.FontFamily, pr_resizeSettings.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints), rlBathUdm.Font.Style)
+            pr_resizeSettings.SetFontSize(rlBathUdm, pr_resizeSettings.GetFontSize(rlBathUdm.Name, Me.Width, Me.Height, rlBathUdm.Font.SizeInPoints))
 
         End If
 
@@ -304,13 +304,13 @@ Partial Public Class RfPanel2
         rpBattery.Left = pr_resizeSettings.GetLeft(rpBattery.Name, Me.Width, rpBattery.Left)
         rpBattery.Height = pr_resizeSettings.GetHeight(rpBattery.Name, Me.Height, rpBattery.Height)
         rpBattery.Width = pr_resizeSettings.GetWidth(rpBattery.Name, Me.Width, rpBattery.Width)
-        rpBattery.Font = New Drawing.Font(rpBattery.Font.FontFamily, pr_resizeSettings.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints), rpBattery.Font.Style)
+        pr_resizeSettings.SetFontSize(rpBattery, pr_resizeSettings.GetFontSize(rpBattery.Name, Me.Width, Me.Height, rpBattery.Font.SizeInPoints))
 
         rlBattery.Top = pr_resizeSettings.GetTop(rlBattery.Name, Me.Height, rlBattery.Top)
         rlBattery.Left = pr_resizeSettings.GetLeft(rlBattery.Name, Me.Width, rlBattery.Left)
         rlBattery.Height = pr_resizeSettings.GetHeight(rlBattery.Name, Me.Height, rlBattery.Height)
         rlBattery.Width = pr_resizeSettings.GetWidth(rlBattery.Name, Me.Width, rlBattery.Width)
-        rlBattery.Font = New Drawing.Font(rlBattery.Font.FontFamily, pr_resizeSettings.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints), rlBattery.Font.Style)
+        pr_resizeSettings.SetFontSize(rlBattery, pr_resizeSettings.GetFontSize(rlBattery.Name, Me.Width, Me.Height, rlBattery.Font.SizeInPoints))
 
         ' ubBattery gets bounds only, unlike the battery panel and labels around it, which also
         ' get fonts.
@@ -323,7 +323,7 @@ Partial Public Class RfPanel2
         rlVolt.Left = pr_resizeSettings.GetLeft(rlVolt.Name, Me.Width, rlVolt.Left)
         rlVolt.Height = pr_resizeSettings.GetHeight(rlVolt.Name, Me.Height, rlVolt.Height)
         rlVolt.Width = pr_resizeSettings.GetWidth(rlVolt.Name, Me.Width, rlVolt.Width)
-        rlVolt.Font = New Drawing.Font(rlVolt.Font.FontFamily, pr_resizeSettings.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints), rlVolt.Font.Style)
+        pr_resizeSettings.SetFontSize(rlVolt, pr_resizeSettings.GetFontSize(rlVolt.Name, Me.Width, Me.Height, rlVolt.Font.SizeInPoints))
 
         ' pbBluetooth gets bounds only; a picture box has no text to rescale.
         pbBluetooth.Top = pr_resizeSettings.GetTop(pbBluetooth.Name, Me.Height, pbBluetooth.Top)
@@ -335,7 +335,7 @@ Partial Public Class RfPanel2
         rpProbe.Left = pr_resizeSettings.GetLeft(rpProbe.Name, Me.Width, rpProbe.Left)
         rpProbe.Height = pr_resizeSettings.GetHeight(rpProbe.Name, Me.Height, rpProbe.Height)
         rpProbe.Width = pr_resizeSettings.GetWidth(rpProbe.Name, Me.Width, rpProbe.Width)
-        rpProbe.Font = New Drawing.Font(rpProbe.Font.FontFamily, pr_resizeSettings.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints), rpProbe.Font.Style)
+        pr_resizeSettings.SetFontSize(rpProbe, pr_resizeSettings.GetFontSize(rpProbe.Name, Me.Width, Me.Height, rpProbe.Font.SizeInPoints))
 
         ' rbCalibrate gets bounds only, so its caption keeps its current size while
         ' rlCalibrationMsg below is re-fonted.
@@ -348,103 +348,103 @@ Partial Public Class RfPanel2
         rlCalibrationMsg.Left = pr_resizeSettings.GetLeft(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Left)
         rlCalibrationMsg.Height = pr_resizeSettings.GetHeight(rlCalibrationMsg.Name, Me.Height, rlCalibrationMsg.Height)
         rlCalibrationMsg.Width = pr_resizeSettings.GetWidth(rlCalibrationMsg.Name, Me.Width, rlCalibrationMsg.Width)
-        rlCalibrationMsg.Font = New Drawing.Font(rlCalibrationMsg.Font.FontFamily, pr_resizeSettings.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints), rlCalibrationMsg.Font.Style)
+        pr_resizeSettings.SetFontSize(rlCalibrationMsg, pr_resizeSettings.GetFontSize(rlCalibrationMsg.Name, Me.Width, Me.Height, rlCalibrationMsg.Font.SizeInPoints))
 
         rpbProbeLife.Top = pr_resizeSettings.GetTop(rpbProbeLife.Name, Me.Height, rpbProbeLife.Top)
         rpbProbeLife.Left = pr_resizeSettings.GetLeft(rpbProbeLife.Name, Me.Width, rpbProbeLife.Left)
         rpbProbeLife.Height = pr_resizeSettings.GetHeight(rpbProbeLife.Name, Me.Height, rpbProbeLife.Height)
         rpbProbeLife.Width = pr_resizeSettings.GetWidth(rpbProbeLife.Name, Me.Width, rpbProbeLife.Width)
-        rpbProbeLife.Font = New Drawing.Font(rpbProbeLife.Font.FontFamily, pr_resizeSettings.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints), rpbProbeLife.Font.Style)
+        pr_resizeSettings.SetFontSize(rpbProbeLife, pr_resizeSettings.GetFontSize(rpbProbeLife.Name, Me.Width, Me.Height, rpbProbeLife.Font.SizeInPoints))
 
         rlProbeLife.Top = pr_resizeSettings.GetTop(rlProbeLife.Name, Me.Height, rlProbeLife.Top)
         rlProbeLife.Left = pr_resizeSettings.GetLeft(rlProbeLife.Name, Me.Width, rlProbeLife.Left)
         rlProbeLife.Height = pr_resizeSettings.GetHeight(rlProbeLife.Name, Me.Height, rlProbeLife.Height)
         rlProbeLife.Width = pr_resizeSettings.GetWidth(rlProbeLife.Name, Me.Width, rlProbeLife.Width)
-        rlProbeLife.Font = New Drawing.Font(rlProbeLife.Font.FontFamily, pr_resizeSettings.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints), rlProbeLife.Font.Style)
+        pr_resizeSettings.SetFontSize(rlProbeLife, pr_resizeSettings.GetFontSize(rlProbeLife.Name, Me.Width, Me.Height, rlProbeLife.Font.SizeInPoints))
 
         rpStatus.Top = pr_resizeSettings.GetTop(rpStatus.Name, Me.Height, rpStatus.Top)
         rpStatus.Left = pr_resizeSettings.GetLeft(rpStatus.Name, Me.Width, rpStatus.Left)
         rpStatus.Height = pr_resizeSettings.GetHeight(rpStatus.Name, Me.Height, rpStatus.Height)
         rpStatus.Width = pr_resizeSettings.GetWidth(rpStatus.Name, Me.Width, rpStatus.Width)
-        rpStatus.Font = New Drawing.Font(rpStatus.Font.FontFamily, pr_resizeSettings.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints), rpStatus.Font.Style)
+        pr_resizeSettings.SetFontSize(rpStatus, pr_resizeSettings.GetFontSize(rpStatus.Name, Me.Width, Me.Height, rpStatus.Font.SizeInPoints))
 
         rlDeviceStatus.Top = pr_resizeSettings.GetTop(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Top)
         rlDeviceStatus.Left = pr_resizeSettings.GetLeft(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Left)
         rlDeviceStatus.Height = pr_resizeSettings.GetHeight(rlDeviceStatus.Name, Me.Height, rlDeviceStatus.Height)
         rlDeviceStatus.Width = pr_resizeSettings.GetWidth(rlDeviceStatus.Name, Me.Width, rlDeviceStatus.Width)
-        rlDeviceStatus.Font = New Drawing.Font(rlDeviceStatus.Font.FontFamily, pr_resizeSettings.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints), rlDeviceStatus.Font.Style)
+        pr_resizeSettings.SetFontSize(rlDeviceStatus, pr_resizeSettings.GetFontSize(rlDeviceStatus.Name, Me.Width, Me.Height, rlDeviceStatus.Font.SizeInPoints))
 
         rlDeviceStatusL.Top = pr_resizeSettings.GetTop(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Top)
         rlDeviceStatusL.Left = pr_resizeSettings.GetLeft(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Left)
         rlDeviceStatusL.Height = pr_resizeSettings.GetHeight(rlDeviceStatusL.Name, Me.Height, rlDeviceStatusL.Height)
         rlDeviceStatusL.Width = pr_resizeSettings.GetWidth(rlDeviceStatusL.Name, Me.Width, rlDeviceStatusL.Width)
-        rlDeviceStatusL.Font = New Drawing.Font(rlDeviceStatusL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints), rlDeviceStatusL.Font.Style)
+        pr_resizeSettings.SetFontSize(rlDeviceStatusL, pr_resizeSettings.GetFontSize(rlDeviceStatusL.Name, Me.Width, Me.Height, rlDeviceStatusL.Font.SizeInPoints))
 
         rlCommandStatus.Top = pr_resizeSettings.GetTop(rlCommandStatus.Name, Me.Height, rlCommandStatus.Top)
         rlCommandStatus.Left = pr_resizeSettings.GetLeft(rlCommandStatus.Name, Me.Width, rlCommandStatus.Left)
         rlCommandStatus.Height = pr_resizeSettings.GetHeight(rlCommandStatus.Name, Me.Height, rlCommandStatus.Height)
         rlCommandStatus.Width = pr_resizeSettings.GetWidth(rlCommandStatus.Name, Me.Width, rlCommandStatus.Width)
-        rlCommandStatus.Font = New Drawing.Font(rlCommandStatus.Font.FontFamily, pr_resizeSettings.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints), rlCommandStatus.Font.Style)
+        pr_resizeSettings.SetFontSize(rlCommandStatus, pr_resizeSettings.GetFontSize(rlCommandStatus.Name, Me.Width, Me.Height, rlCommandStatus.Font.SizeInPoints))
 
         rlCommandStatusL.Top = pr_resizeSettings.GetTop(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Top)
         rlCommandStatusL.Left = pr_resizeSettings.GetLeft(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Left)
         rlCommandStatusL.Height = pr_resizeSettings.GetHeight(rlCommandStatusL.Name, Me.Height, rlCommandStatusL.Height)
         rlCommandStatusL.Width = pr_resizeSettings.GetWidth(rlCommandStatusL.Name, Me.Width, rlCommandStatusL.Width)
-        rlCommandStatusL.Font = New Drawing.Font(rlCommandStatusL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints), rlCommandStatusL.Font.Style)
+        pr_resizeSettings.SetFontSize(rlCommandStatusL, pr_resizeSettings.GetFontSize(rlCommandStatusL.Name, Me.Width, Me.Height, rlCommandStatusL.Font.SizeInPoints))
 
         rlPrecipitationL.Top = pr_resizeSettings.GetTop(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Top)
         rlPrecipitationL.Left = pr_resizeSettings.GetLeft(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Left)
         rlPrecipitationL.Height = pr_resizeSettings.GetHeight(rlPrecipitationL.Name, Me.Height, rlPrecipitationL.Height)
         rlPrecipitationL.Width = pr_resizeSettings.GetWidth(rlPrecipitationL.Name, Me.Width, rlPrecipitationL.Width)
-        rlPrecipitationL.Font = New Drawing.Font(rlPrecipitationL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints), rlPrecipitationL.Font.Style)
+        pr_resizeSettings.SetFontSize(rlPrecipitationL, pr_resizeSettings.GetFontSize(rlPrecipitationL.Name, Me.Width, Me.Height, rlPrecipitationL.Font.SizeInPoints))
 
         rlPrecipitation.Top = pr_resizeSettings.GetTop(rlPrecipitation.Name, Me.Height, rlPrecipitation.Top)
         rlPrecipitation.Left = pr_resizeSettings.GetLeft(rlPrecipitation.Name, Me.Width, rlPrecipitation.Left)
         rlPrecipitation.Height = pr_resizeSettings.GetHeight(rlPrecipitation.Name, Me.Height, rlPrecipitation.Height)
         rlPrecipitation.Width = pr_resizeSettings.GetWidth(rlPrecipitation.Name, Me.Width, rlPrecipitation.Width)
-        rlPrecipitation.Font = New Drawing.Font(rlPrecipitation.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints), rlPrecipitation.Font.Style)
+        pr_resizeSettings.SetFontSize(rlPrecipitation, pr_resizeSettings.GetFontSize(rlPrecipitation.Name, Me.Width, Me.Height, rlPrecipitation.Font.SizeInPoints))
 
         rlPrecipitation4L.Top = pr_resizeSettings.GetTop(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Top)
         rlPrecipitation4L.Left = pr_resizeSettings.GetLeft(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Left)
         rlPrecipitation4L.Height = pr_resizeSettings.GetHeight(rlPrecipitation4L.Name, Me.Height, rlPrecipitation4L.Height)
         rlPrecipitation4L.Width = pr_resizeSettings.GetWidth(rlPrecipitation4L.Name, Me.Width, rlPrecipitation4L.Width)
-        rlPrecipitation4L.Font = New Drawing.Font(rlPrecipitation4L.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints), rlPrecipitation4L.Font.Style)
+        pr_resizeSettings.SetFontSize(rlPrecipitation4L, pr_resizeSettings.GetFontSize(rlPrecipitation4L.Name, Me.Width, Me.Height, rlPrecipitation4L.Font.SizeInPoints))
 
         rlPrecipitation4.Top = pr_resizeSettings.GetTop(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Top)
         rlPrecipitation4.Left = pr_resizeSettings.GetLeft(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Left)
         rlPrecipitation4.Height = pr_resizeSettings.GetHeight(rlPrecipitation4.Name, Me.Height, rlPrecipitation4.Height)
         rlPrecipitation4.Width = pr_resizeSettings.GetWidth(rlPrecipitation4.Name, Me.Width, rlPrecipitation4.Width)
-        rlPrecipitation4.Font = New Drawing.Font(rlPrecipitation4.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints), rlPrecipitation4.Font.Style)
+        pr_resizeSettings.SetFontSize(rlPrecipitation4, pr_resizeSettings.GetFontSize(rlPrecipitation4.Name, Me.Width, Me.Height, rlPrecipitation4.Font.SizeInPoints))
 
         rlPrecipitation24.Top = pr_resizeSettings.GetTop(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Top)
         rlPrecipitation24.Left = pr_resizeSettings.GetLeft(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Left)
         rlPrecipitation24.Height = pr_resizeSettings.GetHeight(rlPrecipitation24.Name, Me.Height, rlPrecipitation24.Height)
         rlPrecipitation24.Width = pr_resizeSettings.GetWidth(rlPrecipitation24.Name, Me.Width, rlPrecipitation24.Width)
-        rlPrecipitation24.Font = New Drawing.Font(rlPrecipitation24.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints), rlPrecipitation24.Font.Style)
+        pr_resizeSettings.SetFontSize(rlPrecipitation24, pr_resizeSettings.GetFontSize(rlPrecipitation24.Name, Me.Width, Me.Height, rlPrecipitation24.Font.SizeInPoints))
 
         rlPrecipitation24L.Top = pr_resizeSettings.GetTop(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Top)
         rlPrecipitation24L.Left = pr_resizeSettings.GetLeft(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Left)
         rlPrecipitation24L.Height = pr_resizeSettings.GetHeight(rlPrecipitation24L.Name, Me.Height, rlPrecipitation24L.Height)
         rlPrecipitation24L.Width = pr_resizeSettings.GetWidth(rlPrecipitation24L.Name, Me.Width, rlPrecipitation24L.Width)
-        rlPrecipitation24L.Font = New Drawing.Font(rlPrecipitation24L.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints), rlPrecipitation24L.Font.Style)
+        pr_resizeSettings.SetFontSize(rlPrecipitation24L, pr_resizeSettings.GetFontSize(rlPrecipitation24L.Name, Me.Width, Me.Height, rlPrecipitation24L.Font.SizeInPoints))
 
         rlPrecipitationINFL.Top = pr_resizeSettings.GetTop(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Top)
         rlPrecipitationINFL.Left = pr_resizeSettings.GetLeft(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Left)
         rlPrecipitationINFL.Height = pr_resizeSettings.GetHeight(rlPrecipitationINFL.Name, Me.Height, rlPrecipitationINFL.Height)
         rlPrecipitationINFL.Width = pr_resizeSettings.GetWidth(rlPrecipitationINFL.Name, Me.Width, rlPrecipitationINFL.Width)
-        rlPrecipitationINFL.Font = New Drawing.Font(rlPrecipitationINFL.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints), rlPrecipitationINFL.Font.Style)
+        pr_resizeSettings.SetFontSize(rlPrecipitationINFL, pr_resizeSettings.GetFontSize(rlPrecipitationINFL.Name, Me.Width, Me.Height, rlPrecipitationINFL.Font.SizeInPoints))
 
         rlPrecipitationINF.Top = pr_resizeSettings.GetTop(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Top)
         rlPrecipitationINF.Left = pr_resizeSettings.GetLeft(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Left)
         rlPrecipitationINF.Height = pr_resizeSettings.GetHeight(rlPrecipitationINF.Name, Me.Height, rlPrecipitationINF.Height)
         rlPrecipitationINF.Width = pr_resizeSettings.GetWidth(rlPrecipitationINF.Name, Me.Width, rlPrecipitationINF.Width)
-        rlPrecipitationINF.Font = New Drawing.Font(rlPrecipitationINF.Font.FontFamily, pr_resizeSettings.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints), rlPrecipitationINF.Font.Style)
+        pr_resizeSettings.SetFontSize(rlPrecipitationINF, pr_resizeSettings.GetFontSize(rlPrecipitationINF.Name, Me.Width, Me.Height, rlPrecipitationINF.Font.SizeInPoints))
 
         rlStatusStep.Top = pr_resizeSettings.GetTop(rlStatusStep.Name, Me.Height, rlStatusStep.Top)
         rlStatusStep.Left = pr_resizeSettings.GetLeft(rlStatusStep.Name, Me.Width, rlStatusStep.Left)
         rlStatusStep.Height = pr_resizeSettings.GetHeight(rlStatusStep.Name, Me.Height, rlStatusStep.Height)
         rlStatusStep.Width = pr_resizeSettings.GetWidth(rlStatusStep.Name, Me.Width, rlStatusStep.Width)
-        rlStatusStep.Font = New Drawing.Font(rlStatusStep.Font.FontFamily, pr_resizeSettings.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints), rlStatusStep.Font.Style)
+        pr_resizeSettings.SetFontSize(rlStatusStep, pr_resizeSettings.GetFontSize(rlStatusStep.Name, Me.Width, Me.Height, rlStatusStep.Font.SizeInPoints))
 
         ' dagGraphic gets bounds only, while dhcGraphic below also gets a font. A font change for
         ' dagGraphic would need its own line.
@@ -457,13 +457,13 @@ Partial Public Class RfPanel2
         dhcGraphic.Left = pr_resizeSettings.GetLeft(dhcGraphic.Name, Me.Width, dhcGraphic.Left)
         dhcGraphic.Height = pr_resizeSettings.GetHeight(dhcGraphic.Name, Me.Height, dhcGraphic.Height)
         dhcGraphic.Width = pr_resizeSettings.GetWidth(dhcGraphic.Name, Me.Width, dhcGraphic.Width)
-        dhcGraphic.Font = New Drawing.Font(dhcGraphic.Font.FontFamily, pr_resizeSettings.GetFontSize(dhcGraphic.Name, Me.Width, Me.Height, dhcGraphic.Font.SizeInPoints), dhcGraphic.Font.Style)
+        pr_resizeSettings.SetFontSize(dhcGraphic, pr_resizeSettings.GetFontSize(dhcGraphic.Name, Me.Width, Me.Height, dhcGraphic.Font.SizeInPoints))
 
         rpStatusBar.Top = pr_resizeSettings.GetTop(rpStatusBar.Name, Me.Height, rpStatusBar.Top)
         rpStatusBar.Left = pr_resizeSettings.GetLeft(rpStatusBar.Name, Me.Width, rpStatusBar.Left)
         rpStatusBar.Height = pr_resizeSettings.GetHeight(rpStatusBar.Name, Me.Height, rpStatusBar.Height)
         rpStatusBar.Width = pr_resizeSettings.GetWidth(rpStatusBar.Name, Me.Width, rpStatusBar.Width)
-        rpStatusBar.Font = New Drawing.Font(rpStatusBar.Font.FontFamily, pr_resizeSettings.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints), rpStatusBar.Font.Style)
+        pr_resizeSettings.SetFontSize(rpStatusBar, pr_resizeSettings.GetFontSize(rpStatusBar.Name, Me.Width, Me.Height, rpStatusBar.Font.SizeInPoints))
 
         ' utlCommunication gets bounds only.
         utlCommunication.Top = pr_resizeSettings.GetTop(utlCommunication.Name, Me.Height, utlCommunication.Top)
@@ -475,13 +475,13 @@ Partial Public Class RfPanel2
         rlTimeWaited.Left = pr_resizeSettings.GetLeft(rlTimeWaited.Name, Me.Width, rlTimeWaited.Left)
         rlTimeWaited.Height = pr_resizeSettings.GetHeight(rlTimeWaited.Name, Me.Height, rlTimeWaited.Height)
         rlTimeWaited.Width = pr_resizeSettings.GetWidth(rlTimeWaited.Name, Me.Width, rlTimeWaited.Width)
-        rlTimeWaited.Font = New Drawing.Font(rlTimeWaited.Font.FontFamily, pr_resizeSettings.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints), rlTimeWaited.Font.Style)
+        pr_resizeSettings.SetFontSize(rlTimeWaited, pr_resizeSettings.GetFontSize(rlTimeWaited.Name, Me.Width, Me.Height, rlTimeWaited.Font.SizeInPoints))
 
         rpbProgress.Top = pr_resizeSettings.GetTop(rpbProgress.Name, Me.Height, rpbProgress.Top)
         rpbProgress.Left = pr_resizeSettings.GetLeft(rpbProgress.Name, Me.Width, rpbProgress.Left)
         rpbProgress.Height = pr_resizeSettings.GetHeight(rpbProgress.Name, Me.Height, rpbProgress.Height)
         rpbProgress.Width = pr_resizeSettings.GetWidth(rpbProgress.Name, Me.Width, rpbProgress.Width)
-        rpbProgress.Font = New Drawing.Font(rpbProgress.Font.FontFamily, pr_resizeSettings.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints), rpbProgress.Font.Style)
+        pr_resizeSettings.SetFontSize(rpbProgress, pr_resizeSettings.GetFontSize(rpbProgress.Name, Me.Width, Me.Height, rpbProgress.Font.SizeInPoints))
 
         ' rbGraphicSet, rbNotes and rbReport get bounds only, so their captions do not scale with
         ' the window.
@@ -504,7 +504,7 @@ Partial Public Class RfPanel2
         rpParameters.Left = pr_resizeSettings.GetLeft(rpParameters.Name, Me.Width, rpParameters.Left)
         rpParameters.Height = pr_resizeSettings.GetHeight(rpParameters.Name, Me.Height, rpParameters.Height)
         rpParameters.Width = pr_resizeSettings.GetWidth(rpParameters.Name, Me.Width, rpParameters.Width)
-        rpParameters.Font = New Drawing.Font(rpParameters.Font.FontFamily, pr_resizeSettings.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints), rpParameters.Font.Style)
+        pr_resizeSettings.SetFontSize(rpParameters, pr_resizeSettings.GetFontSize(rpParameters.Name, Me.Width, Me.Height, rpParameters.Font.SizeInPoints))
 
         ' The list views are re-fonted along with their bounds. A larger font with a fixed row
         ' layout can show fewer rows in the same height.
@@ -512,109 +512,109 @@ Partial Public Class RfPanel2
         lvParameters.Left = pr_resizeSettings.GetLeft(lvParameters.Name, Me.Width, lvParameters.Left)
         lvParameters.Height = pr_resizeSettings.GetHeight(lvParameters.Name, Me.Height, lvParameters.Height)
         lvParameters.Width = pr_resizeSettings.GetWidth(lvParameters.Name, Me.Width, lvParameters.Width)
-        lvParameters.Font = New Drawing.Font(lvParameters.Font.FontFamily, pr_resizeSettings.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints), lvParameters.Font.Style)
+        pr_resizeSettings.SetFontSize(lvParameters, pr_resizeSettings.GetFontSize(lvParameters.Name, Me.Width, Me.Height, lvParameters.Font.SizeInPoints))
 
         rlParameters.Top = pr_resizeSettings.GetTop(rlParameters.Name, Me.Height, rlParameters.Top)
         rlParameters.Left = pr_resizeSettings.GetLeft(rlParameters.Name, Me.Width, rlParameters.Left)
         rlParameters.Height = pr_resizeSettings.GetHeight(rlParameters.Name, Me.Height, rlParameters.Height)
         rlParameters.Width = pr_resizeSettings.GetWidth(rlParameters.Name, Me.Width, rlParameters.Width)
-        rlParameters.Font = New Drawing.Font(rlParameters.Font.FontFamily, pr_resizeSettings.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints), rlParameters.Font.Style)
+        pr_resizeSettings.SetFontSize(rlParameters, pr_resizeSettings.GetFontSize(rlParameters.Name, Me.Width, Me.Height, rlParameters.Font.SizeInPoints))
 
         lvReadOnlyPars.Top = pr_resizeSettings.GetTop(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Top)
         lvReadOnlyPars.Left = pr_resizeSettings.GetLeft(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Left)
         lvReadOnlyPars.Height = pr_resizeSettings.GetHeight(lvReadOnlyPars.Name, Me.Height, lvReadOnlyPars.Height)
         lvReadOnlyPars.Width = pr_resizeSettings.GetWidth(lvReadOnlyPars.Name, Me.Width, lvReadOnlyPars.Width)
-        lvReadOnlyPars.Font = New Drawing.Font(lvReadOnlyPars.Font.FontFamily, pr_resizeSettings.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints), lvReadOnlyPars.Font.Style)
+        pr_resizeSettings.SetFontSize(lvReadOnlyPars, pr_resizeSettings.GetFontSize(lvReadOnlyPars.Name, Me.Width, Me.Height, lvReadOnlyPars.Font.SizeInPoints))
 
         rcbBekerClosed.Top = pr_resizeSettings.GetTop(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Top)
         rcbBekerClosed.Left = pr_resizeSettings.GetLeft(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Left)
         rcbBekerClosed.Height = pr_resizeSettings.GetHeight(rcbBekerClosed.Name, Me.Height, rcbBekerClosed.Height)
         rcbBekerClosed.Width = pr_resizeSettings.GetWidth(rcbBekerClosed.Name, Me.Width, rcbBekerClosed.Width)
-        rcbBekerClosed.Font = New Drawing.Font(rcbBekerClosed.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints), rcbBekerClosed.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbBekerClosed, pr_resizeSettings.GetFontSize(rcbBekerClosed.Name, Me.Width, Me.Height, rcbBekerClosed.Font.SizeInPoints))
 
         rcbFreezerON.Top = pr_resizeSettings.GetTop(rcbFreezerON.Name, Me.Height, rcbFreezerON.Top)
         rcbFreezerON.Left = pr_resizeSettings.GetLeft(rcbFreezerON.Name, Me.Width, rcbFreezerON.Left)
         rcbFreezerON.Height = pr_resizeSettings.GetHeight(rcbFreezerON.Name, Me.Height, rcbFreezerON.Height)
         rcbFreezerON.Width = pr_resizeSettings.GetWidth(rcbFreezerON.Name, Me.Width, rcbFreezerON.Width)
-        rcbFreezerON.Font = New Drawing.Font(rcbFreezerON.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints), rcbFreezerON.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbFreezerON, pr_resizeSettings.GetFontSize(rcbFreezerON.Name, Me.Width, Me.Height, rcbFreezerON.Font.SizeInPoints))
 
         rcbAcceptFC.Top = pr_resizeSettings.GetTop(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Top)
         rcbAcceptFC.Left = pr_resizeSettings.GetLeft(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Left)
         rcbAcceptFC.Height = pr_resizeSettings.GetHeight(rcbAcceptFC.Name, Me.Height, rcbAcceptFC.Height)
         rcbAcceptFC.Width = pr_resizeSettings.GetWidth(rcbAcceptFC.Name, Me.Width, rcbAcceptFC.Width)
-        rcbAcceptFC.Font = New Drawing.Font(rcbAcceptFC.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints), rcbAcceptFC.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbAcceptFC, pr_resizeSettings.GetFontSize(rcbAcceptFC.Name, Me.Width, Me.Height, rcbAcceptFC.Font.SizeInPoints))
 
         rcbAutomaticOutON.Top = pr_resizeSettings.GetTop(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Top)
         rcbAutomaticOutON.Left = pr_resizeSettings.GetLeft(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Left)
         rcbAutomaticOutON.Height = pr_resizeSettings.GetHeight(rcbAutomaticOutON.Name, Me.Height, rcbAutomaticOutON.Height)
         rcbAutomaticOutON.Width = pr_resizeSettings.GetWidth(rcbAutomaticOutON.Name, Me.Width, rcbAutomaticOutON.Width)
-        rcbAutomaticOutON.Font = New Drawing.Font(rcbAutomaticOutON.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints), rcbAutomaticOutON.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbAutomaticOutON, pr_resizeSettings.GetFontSize(rcbAutomaticOutON.Name, Me.Width, Me.Height, rcbAutomaticOutON.Font.SizeInPoints))
 
         rcbMCLFC.Top = pr_resizeSettings.GetTop(rcbMCLFC.Name, Me.Height, rcbMCLFC.Top)
         rcbMCLFC.Left = pr_resizeSettings.GetLeft(rcbMCLFC.Name, Me.Width, rcbMCLFC.Left)
         rcbMCLFC.Height = pr_resizeSettings.GetHeight(rcbMCLFC.Name, Me.Height, rcbMCLFC.Height)
         rcbMCLFC.Width = pr_resizeSettings.GetWidth(rcbMCLFC.Name, Me.Width, rcbMCLFC.Width)
-        rcbMCLFC.Font = New Drawing.Font(rcbMCLFC.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints), rcbMCLFC.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbMCLFC, pr_resizeSettings.GetFontSize(rcbMCLFC.Name, Me.Width, Me.Height, rcbMCLFC.Font.SizeInPoints))
 
         rcbMCLAutoScale.Top = pr_resizeSettings.GetTop(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Top)
         rcbMCLAutoScale.Left = pr_resizeSettings.GetLeft(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Left)
         rcbMCLAutoScale.Height = pr_resizeSettings.GetHeight(rcbMCLAutoScale.Name, Me.Height, rcbMCLAutoScale.Height)
         rcbMCLAutoScale.Width = pr_resizeSettings.GetWidth(rcbMCLAutoScale.Name, Me.Width, rcbMCLAutoScale.Width)
-        rcbMCLAutoScale.Font = New Drawing.Font(rcbMCLAutoScale.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints), rcbMCLAutoScale.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbMCLAutoScale, pr_resizeSettings.GetFontSize(rcbMCLAutoScale.Name, Me.Width, Me.Height, rcbMCLAutoScale.Font.SizeInPoints))
 
         rcbExportON.Top = pr_resizeSettings.GetTop(rcbExportON.Name, Me.Height, rcbExportON.Top)
         rcbExportON.Left = pr_resizeSettings.GetLeft(rcbExportON.Name, Me.Width, rcbExportON.Left)
         rcbExportON.Height = pr_resizeSettings.GetHeight(rcbExportON.Name, Me.Height, rcbExportON.Height)
         rcbExportON.Width = pr_resizeSettings.GetWidth(rcbExportON.Name, Me.Width, rcbExportON.Width)
-        rcbExportON.Font = New Drawing.Font(rcbExportON.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints), rcbExportON.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbExportON, pr_resizeSettings.GetFontSize(rcbExportON.Name, Me.Width, Me.Height, rcbExportON.Font.SizeInPoints))
 
         rcbCSVON.Top = pr_resizeSettings.GetTop(rcbCSVON.Name, Me.Height, rcbCSVON.Top)
         rcbCSVON.Left = pr_resizeSettings.GetLeft(rcbCSVON.Name, Me.Width, rcbCSVON.Left)
         rcbCSVON.Height = pr_resizeSettings.GetHeight(rcbCSVON.Name, Me.Height, rcbCSVON.Height)
         rcbCSVON.Width = pr_resizeSettings.GetWidth(rcbCSVON.Name, Me.Width, rcbCSVON.Width)
-        rcbCSVON.Font = New Drawing.Font(rcbCSVON.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints), rcbCSVON.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbCSVON, pr_resizeSettings.GetFontSize(rcbCSVON.Name, Me.Width, Me.Height, rcbCSVON.Font.SizeInPoints))
 
         rpSaturationMode.Top = pr_resizeSettings.GetTop(rpSaturationMode.Name, Me.Height, rpSaturationMode.Top)
         rpSaturationMode.Left = pr_resizeSettings.GetLeft(rpSaturationMode.Name, Me.Width, rpSaturationMode.Left)
         rpSaturationMode.Height = pr_resizeSettings.GetHeight(rpSaturationMode.Name, Me.Height, rpSaturationMode.Height)
         rpSaturationMode.Width = pr_resizeSettings.GetWidth(rpSaturationMode.Name, Me.Width, rpSaturationMode.Width)
-        rpSaturationMode.Font = New Drawing.Font(rpSaturationMode.Font.FontFamily, pr_resizeSettings.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints), rpSaturationMode.Font.Style)
+        pr_resizeSettings.SetFontSize(rpSaturationMode, pr_resizeSettings.GetFontSize(rpSaturationMode.Name, Me.Width, Me.Height, rpSaturationMode.Font.SizeInPoints))
 
         cbSatMode.Top = pr_resizeSettings.GetTop(cbSatMode.Name, Me.Height, cbSatMode.Top)
         cbSatMode.Left = pr_resizeSettings.GetLeft(cbSatMode.Name, Me.Width, cbSatMode.Left)
         cbSatMode.Height = pr_resizeSettings.GetHeight(cbSatMode.Name, Me.Height, cbSatMode.Height)
         cbSatMode.Width = pr_resizeSettings.GetWidth(cbSatMode.Name, Me.Width, cbSatMode.Width)
-        cbSatMode.Font = New Drawing.Font(cbSatMode.Font.FontFamily, pr_resizeSettings.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints), cbSatMode.Font.Style)
+        pr_resizeSettings.SetFontSize(cbSatMode, pr_resizeSettings.GetFontSize(cbSatMode.Name, Me.Width, Me.Height, cbSatMode.Font.SizeInPoints))
 
         rpReports.Top = pr_resizeSettings.GetTop(rpReports.Name, Me.Height, rpReports.Top)
         rpReports.Left = pr_resizeSettings.GetLeft(rpReports.Name, Me.Width, rpReports.Left)
         rpReports.Height = pr_resizeSettings.GetHeight(rpReports.Name, Me.Height, rpReports.Height)
         rpReports.Width = pr_resizeSettings.GetWidth(rpReports.Name, Me.Width, rpReports.Width)
-        rpReports.Font = New Drawing.Font(rpReports.Font.FontFamily, pr_resizeSettings.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints), rpReports.Font.Style)
+        pr_resizeSettings.SetFontSize(rpReports, pr_resizeSettings.GetFontSize(rpReports.Name, Me.Width, Me.Height, rpReports.Font.SizeInPoints))
 
         rrbCellsHistory.Top = pr_resizeSettings.GetTop(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Top)
         rrbCellsHistory.Left = pr_resizeSettings.GetLeft(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Left)
         rrbCellsHistory.Height = pr_resizeSettings.GetHeight(rrbCellsHistory.Name, Me.Height, rrbCellsHistory.Height)
         rrbCellsHistory.Width = pr_resizeSettings.GetWidth(rrbCellsHistory.Name, Me.Width, rrbCellsHistory.Width)
-        rrbCellsHistory.Font = New Drawing.Font(rrbCellsHistory.Font.FontFamily, pr_resizeSettings.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints), rrbCellsHistory.Font.Style)
+        pr_resizeSettings.SetFontSize(rrbCellsHistory, pr_resizeSettings.GetFontSize(rrbCellsHistory.Name, Me.Width, Me.Height, rrbCellsHistory.Font.SizeInPoints))
 
         rrbCalibrations.Top = pr_resizeSettings.GetTop(rrbCalibrations.Name, Me.Height, rrbCalibrations.Top)
         rrbCalibrations.Left = pr_resizeSettings.GetLeft(rrbCalibrations.Name, Me.Width, rrbCalibrations.Left)
         rrbCalibrations.Height = pr_resizeSettings.GetHeight(rrbCalibrations.Name, Me.Height, rrbCalibrations.Height)
         rrbCalibrations.Width = pr_resizeSettings.GetWidth(rrbCalibrations.Name, Me.Width, rrbCalibrations.Width)
-        rrbCalibrations.Font = New Drawing.Font(rrbCalibrations.Font.FontFamily, pr_resizeSettings.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints), rrbCalibrations.Font.Style)
+        pr_resizeSettings.SetFontSize(rrbCalibrations, pr_resizeSettings.GetFontSize(rrbCalibrations.Name, Me.Width, Me.Height, rrbCalibrations.Font.SizeInPoints))
 
         rbReadAnalysis.Top = pr_resizeSettings.GetTop(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Top)
         rbReadAnalysis.Left = pr_resizeSettings.GetLeft(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Left)
         rbReadAnalysis.Height = pr_resizeSettings.GetHeight(rbReadAnalysis.Name, Me.Height, rbReadAnalysis.Height)
         rbReadAnalysis.Width = pr_resizeSettings.GetWidth(rbReadAnalysis.Name, Me.Width, rbReadAnalysis.Width)
-        rbReadAnalysis.Font = New Drawing.Font(rbReadAnalysis.Font.FontFamily, pr_resizeSettings.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints), rbReadAnalysis.Font.Style)
+        pr_resizeSettings.SetFontSize(rbReadAnalysis, pr_resizeSettings.GetFontSize(rbReadAnalysis.Name, Me.Width, Me.Height, rbReadAnalysis.Font.SizeInPoints))
 
         rbUpgrade.Top = pr_resizeSettings.GetTop(rbUpgrade.Name, Me.Height, rbUpgrade.Top)
         rbUpgrade.Left = pr_resizeSettings.GetLeft(rbUpgrade.Name, Me.Width, rbUpgrade.Left)
         rbUpgrade.Height = pr_resizeSettings.GetHeight(rbUpgrade.Name, Me.Height, rbUpgrade.Height)
         rbUpgrade.Width = pr_resizeSettings.GetWidth(rbUpgrade.Name, Me.Width, rbUpgrade.Width)
-        rbUpgrade.Font = New Drawing.Font(rbUpgrade.Font.FontFamily, pr_resizeSettings.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints), rbUpgrade.Font.Style)
+        pr_resizeSettings.SetFontSize(rbUpgrade, pr_resizeSettings.GetFontSize(rbUpgrade.Name, Me.Width, Me.Height, rbUpgrade.Font.SizeInPoints))
 
         ' rbReportSelect, rbPasswd and rbChangeRepPar get bounds only, unlike the re-fonted
         ' buttons just above them in the same reports group.
@@ -637,79 +637,79 @@ Partial Public Class RfPanel2
         rpSettings.Left = pr_resizeSettings.GetLeft(rpSettings.Name, Me.Width, rpSettings.Left)
         rpSettings.Height = pr_resizeSettings.GetHeight(rpSettings.Name, Me.Height, rpSettings.Height)
         rpSettings.Width = pr_resizeSettings.GetWidth(rpSettings.Name, Me.Width, rpSettings.Width)
-        rpSettings.Font = New Drawing.Font(rpSettings.Font.FontFamily, pr_resizeSettings.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints), rpSettings.Font.Style)
+        pr_resizeSettings.SetFontSize(rpSettings, pr_resizeSettings.GetFontSize(rpSettings.Name, Me.Width, Me.Height, rpSettings.Font.SizeInPoints))
 
         lvConfiguration.Top = pr_resizeSettings.GetTop(lvConfiguration.Name, Me.Height, lvConfiguration.Top)
         lvConfiguration.Left = pr_resizeSettings.GetLeft(lvConfiguration.Name, Me.Width, lvConfiguration.Left)
         lvConfiguration.Height = pr_resizeSettings.GetHeight(lvConfiguration.Name, Me.Height, lvConfiguration.Height)
         lvConfiguration.Width = pr_resizeSettings.GetWidth(lvConfiguration.Name, Me.Width, lvConfiguration.Width)
-        lvConfiguration.Font = New Drawing.Font(lvConfiguration.Font.FontFamily, pr_resizeSettings.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints), lvConfiguration.Font.Style)
+        pr_resizeSettings.SetFontSize(lvConfiguration, pr_resizeSettings.GetFontSize(lvConfiguration.Name, Me.Width, Me.Height, lvConfiguration.Font.SizeInPoints))
 
         rlConfiguration.Top = pr_resizeSettings.GetTop(rlConfiguration.Name, Me.Height, rlConfiguration.Top)
         rlConfiguration.Left = pr_resizeSettings.GetLeft(rlConfiguration.Name, Me.Width, rlConfiguration.Left)
         rlConfiguration.Height = pr_resizeSettings.GetHeight(rlConfiguration.Name, Me.Height, rlConfiguration.Height)
         rlConfiguration.Width = pr_resizeSettings.GetWidth(rlConfiguration.Name, Me.Width, rlConfiguration.Width)
-        rlConfiguration.Font = New Drawing.Font(rlConfiguration.Font.FontFamily, pr_resizeSettings.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints), rlConfiguration.Font.Style)
+        pr_resizeSettings.SetFontSize(rlConfiguration, pr_resizeSettings.GetFontSize(rlConfiguration.Name, Me.Width, Me.Height, rlConfiguration.Font.SizeInPoints))
 
         rcbDispenser.Top = pr_resizeSettings.GetTop(rcbDispenser.Name, Me.Height, rcbDispenser.Top)
         rcbDispenser.Left = pr_resizeSettings.GetLeft(rcbDispenser.Name, Me.Width, rcbDispenser.Left)
         rcbDispenser.Height = pr_resizeSettings.GetHeight(rcbDispenser.Name, Me.Height, rcbDispenser.Height)
         rcbDispenser.Width = pr_resizeSettings.GetWidth(rcbDispenser.Name, Me.Width, rcbDispenser.Width)
-        rcbDispenser.Font = New Drawing.Font(rcbDispenser.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints), rcbDispenser.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbDispenser, pr_resizeSettings.GetFontSize(rcbDispenser.Name, Me.Width, Me.Height, rcbDispenser.Font.SizeInPoints))
 
         rcbDosatore2.Top = pr_resizeSettings.GetTop(rcbDosatore2.Name, Me.Height, rcbDosatore2.Top)
         rcbDosatore2.Left = pr_resizeSettings.GetLeft(rcbDosatore2.Name, Me.Width, rcbDosatore2.Left)
         rcbDosatore2.Height = pr_resizeSettings.GetHeight(rcbDosatore2.Name, Me.Height, rcbDosatore2.Height)
         rcbDosatore2.Width = pr_resizeSettings.GetWidth(rcbDosatore2.Name, Me.Width, rcbDosatore2.Width)
-        rcbDosatore2.Font = New Drawing.Font(rcbDosatore2.Font.FontFamily, pr_resizeSettings.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints), rcbDosatore2.Font.Style)
+        pr_resizeSettings.SetFontSize(rcbDosatore2, pr_resizeSettings.GetFontSize(rcbDosatore2.Name, Me.Width, Me.Height, rcbDosatore2.Font.SizeInPoints))
 
         rbTemperatureCalibration.Top = pr_resizeSettings.GetTop(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Top)
         rbTemperatureCalibration.Left = pr_resizeSettings.GetLeft(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Left)
         rbTemperatureCalibration.Height = pr_resizeSettings.GetHeight(rbTemperatureCalibration.Name, Me.Height, rbTemperatureCalibration.Height)
         rbTemperatureCalibration.Width = pr_resizeSettings.GetWidth(rbTemperatureCalibration.Name, Me.Width, rbTemperatureCalibration.Width)
-        rbTemperatureCalibration.Font = New Drawing.Font(rbTemperatureCalibration.Font.FontFamily, pr_resizeSettings.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints), rbTemperatureCalibration.Font.Style)
+        pr_resizeSettings.SetFontSize(rbTemperatureCalibration, pr_resizeSettings.GetFontSize(rbTemperatureCalibration.Name, Me.Width, Me.Height, rbTemperatureCalibration.Font.SizeInPoints))
 
         rbCounterReset.Top = pr_resizeSettings.GetTop(rbCounterReset.Name, Me.Height, rbCounterReset.Top)
         rbCounterReset.Left = pr_resizeSettings.GetLeft(rbCounterReset.Name, Me.Width, rbCounterReset.Left)
         rbCounterReset.Height = pr_resizeSettings.GetHeight(rbCounterReset.Name, Me.Height, rbCounterReset.Height)
         rbCounterReset.Width = pr_resizeSettings.GetWidth(rbCounterReset.Name, Me.Width, rbCounterReset.Width)
-        rbCounterReset.Font = New Drawing.Font(rbCounterReset.Font.FontFamily, pr_resizeSettings.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints), rbCounterReset.Font.Style)
+        pr_resizeSettings.SetFontSize(rbCounterReset, pr_resizeSettings.GetFontSize(rbCounterReset.Name, Me.Width, Me.Height, rbCounterReset.Font.SizeInPoints))
 
         labAbilitazioni.Top = pr_resizeSettings.GetTop(labAbilitazioni.Name, Me.Height, labAbilitazioni.Top)
         labAbilitazioni.Left = pr_resizeSettings.GetLeft(labAbilitazioni.Name, Me.Width, labAbilitazioni.Left)
         labAbilitazioni.Height = pr_resizeSettings.GetHeight(labAbilitazioni.Name, Me.Height, labAbilitazioni.Height)
         labAbilitazioni.Width = pr_resizeSettings.GetWidth(labAbilitazioni.Name, Me.Width, labAbilitazioni.Width)
-        labAbilitazioni.Font = New Drawing.Font(labAbilitazioni.Font.FontFamily, pr_resizeSettings.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints), labAbilitazioni.Font.Style)
+        pr_resizeSettings.SetFontSize(labAbilitazioni, pr_resizeSettings.GetFontSize(labAbilitazioni.Name, Me.Width, Me.Height, labAbilitazioni.Font.SizeInPoints))
 
         rbTemperatureCertification.Top = pr_resizeSettings.GetTop(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Top)
         rbTemperatureCertification.Left = pr_resizeSettings.GetLeft(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Left)
         rbTemperatureCertification.Height = pr_resizeSettings.GetHeight(rbTemperatureCertification.Name, Me.Height, rbTemperatureCertification.Height)
         rbTemperatureCertification.Width = pr_resizeSettings.GetWidth(rbTemperatureCertification.Name, Me.Width, rbTemperatureCertification.Width)
-        rbTemperatureCertification.Font = New Drawing.Font(rbTemperatureCertification.Font.FontFamily, pr_resizeSettings.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints), rbTemperatureCertification.Font.Style)
+        pr_resizeSettings.SetFontSize(rbTemperatureCertification, pr_resizeSettings.GetFontSize(rbTemperatureCertification.Name, Me.Width, Me.Height, rbTemperatureCertification.Font.SizeInPoints))
 
         rbImportTempCertification.Top = pr_resizeSettings.GetTop(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Top)
         rbImportTempCertification.Left = pr_resizeSettings.GetLeft(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Left)
         rbImportTempCertification.Height = pr_resizeSettings.GetHeight(rbImportTempCertification.Name, Me.Height, rbImportTempCertification.Height)
         rbImportTempCertification.Width = pr_resizeSettings.GetWidth(rbImportTempCertification.Name, Me.Width, rbImportTempCertification.Width)
-        rbImportTempCertification.Font = New Drawing.Font(rbImportTempCertification.Font.FontFamily, pr_resizeSettings.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints), rbImportTempCertification.Font.Style)
+        pr_resizeSettings.SetFontSize(rbImportTempCertification, pr_resizeSettings.GetFontSize(rbImportTempCertification.Name, Me.Width, Me.Height, rbImportTempCertification.Font.SizeInPoints))
 
         rbCheckService.Top = pr_resizeSettings.GetTop(rbCheckService.Name, Me.Height, rbCheckService.Top)
         rbCheckService.Left = pr_resizeSettings.GetLeft(rbCheckService.Name, Me.Width, rbCheckService.Left)
         rbCheckService.Height = pr_resizeSettings.GetHeight(rbCheckService.Name, Me.Height, rbCheckService.Height)
         rbCheckService.Width = pr_resizeSettings.GetWidth(rbCheckService.Name, Me.Width, rbCheckService.Width)
-        rbCheckService.Font = New Drawing.Font(rbCheckService.Font.FontFamily, pr_resizeSettings.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints), rbCheckService.Font.Style)
+        pr_resizeSettings.SetFontSize(rbCheckService, pr_resizeSettings.GetFontSize(rbCheckService.Name, Me.Width, Me.Height, rbCheckService.Font.SizeInPoints))
 
         rbUpdateTempCertificate.Top = pr_resizeSettings.GetTop(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Top)
         rbUpdateTempCertificate.Left = pr_resizeSettings.GetLeft(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Left)
         rbUpdateTempCertificate.Height = pr_resizeSettings.GetHeight(rbUpdateTempCertificate.Name, Me.Height, rbUpdateTempCertificate.Height)
         rbUpdateTempCertificate.Width = pr_resizeSettings.GetWidth(rbUpdateTempCertificate.Name, Me.Width, rbUpdateTempCertificate.Width)
-        rbUpdateTempCertificate.Font = New Drawing.Font(rbUpdateTempCertificate.Font.FontFamily, pr_resizeSettings.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints), rbUpdateTempCertificate.Font.Style)
+        pr_resizeSettings.SetFontSize(rbUpdateTempCertificate, pr_resizeSettings.GetFontSize(rbUpdateTempCertificate.Name, Me.Width, Me.Height, rbUpdateTempCertificate.Font.SizeInPoints))
 
         rbDefault.Top = pr_resizeSettings.GetTop(rbDefault.Name, Me.Height, rbDefault.Top)
         rbDefault.Left = pr_resizeSettings.GetLeft(rbDefault.Name, Me.Width, rbDefault.Left)
         rbDefault.Height = pr_resizeSettings.GetHeight(rbDefault.Name, Me.Height, rbDefault.Height)
         rbDefault.Width = pr_resizeSettings.GetWidth(rbDefault.Name, Me.Width, rbDefault.Width)
-        rbDefault.Font = New Drawing.Font(rbDefault.Font.FontFamily, pr_resizeSettings.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints), rbDefault.Font.Style)
+        pr_resizeSettings.SetFontSize(rbDefault, pr_resizeSettings.GetFontSize(rbDefault.Name, Me.Width, Me.Height, rbDefault.Font.SizeInPoints))
 
         ' rbPasswdC gets bounds only, unlike the settings buttons before it, which are all
         ' re-fonted.

@@ -15,6 +15,9 @@ Namespace Utilities
         Private pr_controlsWidth As New Collection
         Private pr_controlsTop As New Collection
         Private pr_controlsLeft As New Collection
+
+        ' The font SetFontSize last gave each control, disposed once it is replaced.
+        Private Shared pr_ownFonts As New System.Runtime.CompilerServices.ConditionalWeakTable(Of Object, System.Drawing.Font)
 #End Region
 
 #Region "Public"
@@ -180,6 +183,26 @@ Namespace Utilities
             'Set Form default values
             pr_formWidth = pWidth
             pr_formHeight = pHeight
+        End Sub
+
+        ''' <summary>
+        ''' Gives pControl (a control or any item with a Font) a font of pSize points in its own family
+        ''' and style, and disposes the font this method gave it before. A control that keeps its equal
+        ''' font refuses the new one, which is then disposed instead.
+        ''' </summary>
+        Public Sub SetFontSize(ByVal pControl As Object, ByVal pSize As Single)
+            Dim oldFont As System.Drawing.Font = pControl.Font
+            Dim newFont As New System.Drawing.Font(oldFont.FontFamily, pSize, oldFont.Style)
+            pControl.Font = newFont
+            If pControl.Font IsNot newFont Then
+                newFont.Dispose()
+            Else
+                If pr_ownFonts.TryGetValue(pControl, oldFont) Then
+                    pr_ownFonts.Remove(pControl)
+                    oldFont.Dispose()
+                End If
+                pr_ownFonts.Add(pControl, newFont)
+            End If
         End Sub
 
 #End Region

@@ -168,7 +168,7 @@ Public Class ucDAQEmails
         If pr_resizeSet Then
             rgvEmails.Top = pr_resize.GetTop(rgvEmails.Name, Me.Height, rgvEmails.Top)
             rgvEmails.Left = pr_resize.GetLeft(rgvEmails.Name, Me.Width, rgvEmails.Left)
-            rgvEmails.Font = New Drawing.Font(rgvEmails.Font.FontFamily, pr_resize.GetFontSize(rgvEmails.Name, Me.Width, Me.Height, rgvEmails.Font.SizeInPoints), rgvEmails.Font.Style)
+            pr_resize.SetFontSize(rgvEmails, pr_resize.GetFontSize(rgvEmails.Name, Me.Width, Me.Height, rgvEmails.Font.SizeInPoints))
             rgvEmails.Height = pr_resize.GetHeight(rgvEmails.Name, Me.Height, rgvEmails.Height)
             rgvEmails.Width = pr_resize.GetWidth(rgvEmails.Name, Me.Width, rgvEmails.Width)
 

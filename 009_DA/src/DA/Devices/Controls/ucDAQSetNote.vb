@@ -81,19 +81,19 @@ Public Class ucDAQSetNote
             ' branch; renaming a control means keeping both in step.
             rlNote.Top = pr_resize.GetTop(rlNote.Name, Me.Height, rlNote.Top)
             rlNote.Left = pr_resize.GetLeft(rlNote.Name, Me.Width, rlNote.Left)
-            rlNote.Font = New Font(rlNote.Font.FontFamily, pr_resize.GetFontSize(rlNote.Name, Me.Width, Me.Height, rlNote.Font.SizeInPoints), rlNote.Font.Style)
+            pr_resize.SetFontSize(rlNote, pr_resize.GetFontSize(rlNote.Name, Me.Width, Me.Height, rlNote.Font.SizeInPoints))
             rlNote.Height = pr_resize.GetHeight(rlNote.Name, Me.Height, rlNote.Height)
             rlNote.Width = pr_resize.GetWidth(rlNote.Name, Me.Width, rlNote.Width)
 
             rlSampleName.Top = pr_resize.GetTop(rlSampleName.Name, Me.Height, rlSampleName.Top)
             rlSampleName.Left = pr_resize.GetLeft(rlSampleName.Name, Me.Width, rlSampleName.Left)
-            rlSampleName.Font = New Font(rlSampleName.Font.FontFamily, pr_resize.GetFontSize(rlSampleName.Name, Me.Width, Me.Height, rlSampleName.Font.SizeInPoints), rlSampleName.Font.Style)
+            pr_resize.SetFontSize(rlSampleName, pr_resize.GetFontSize(rlSampleName.Name, Me.Width, Me.Height, rlSampleName.Font.SizeInPoints))
             rlSampleName.Height = pr_resize.GetHeight(rlSampleName.Name, Me.Height, rlSampleName.Height)
             rlSampleName.Width = pr_resize.GetWidth(rlSampleName.Name, Me.Width, rlSampleName.Width)
 
             rtbNote.Top = pr_resize.GetTop(rtbNote.Name, Me.Height, rtbNote.Top)
             rtbNote.Left = pr_resize.GetLeft(rtbNote.Name, Me.Width, rtbNote.Left)
-            rtbNote.Font = New Font(rtbNote.Font.FontFamily, pr_resize.GetFontSize(rtbNote.Name, Me.Width, Me.Height, rtbNote.Font.SizeInPoints), rtbNote.Font.Style)
+            pr_resize.SetFontSize(rtbNote, pr_resize.GetFontSize(rtbNote.Name, Me.Width, Me.Height, rtbNote.Font.SizeInPoints))
             rtbNote.Height = pr_resize.GetHeight(rtbNote.Name, Me.Height, rtbNote.Height)
             rtbNote.Width = pr_resize.GetWidth(rtbNote.Name, Me.Width, rtbNote.Width)
 

@@ -139,7 +139,7 @@ Public Class ucDAQWTC1_CheckISOKey
             rlTitle.Left = pr_resize.GetLeft(rlTitle.Name, Me.Width, rlTitle.Left)
             ' The font is replaced before the height and width are set, so the explicit size is
             ' the value that remains.
-            rlTitle.Font = New Drawing.Font(rlTitle.Font.FontFamily, pr_resize.GetFontSize(rlTitle.Name, Me.Width, Me.Height, rlTitle.Font.SizeInPoints), rlTitle.Font.Style)
+            pr_resize.SetFontSize(rlTitle, pr_resize.GetFontSize(rlTitle.Name, Me.Width, Me.Height, rlTitle.Font.SizeInPoints))
             rlTitle.Height = pr_resize.GetHeight(rlTitle.Name, Me.Height, rlTitle.Height)
             rlTitle.Width = pr_resize.GetWidth(rlTitle.Name, Me.Width, rlTitle.Width)
 
@@ -155,7 +155,7 @@ Public Class ucDAQWTC1_CheckISOKey
 
             labInfo.Top = pr_resize.GetTop(labInfo.Name, Me.Height, labInfo.Top)
             labInfo.Left = pr_resize.GetLeft(labInfo.Name, Me.Width, labInfo.Left)
-            labInfo.Font = New Drawing.Font(labInfo.Font.FontFamily, pr_resize.GetFontSize(labInfo.Name, Me.Width, Me.Height, labInfo.Font.SizeInPoints), labInfo.Font.Style)
+            pr_resize.SetFontSize(labInfo, pr_resize.GetFontSize(labInfo.Name, Me.Width, Me.Height, labInfo.Font.SizeInPoints))
             labInfo.Height = pr_resize.GetHeight(labInfo.Name, Me.Height, labInfo.Height)
             labInfo.Width = pr_resize.GetWidth(labInfo.Name, Me.Width, labInfo.Width)
 

@@ -160,13 +160,13 @@ Public Class ucErrorMessage
     If Me.pr_resizeSet Then
       Me.rlMessage.Top = CType(pr_resize.GetTop(Me.rlMessage.Name, Me.Height, Me.rlMessage.Top), Integer)
       Me.rlMessage.Left = CType(pr_resize.GetLeft(Me.rlMessage.Name, Me.Width, Me.rlMessage.Left), Integer)
-      Me.rlMessage.Font = New Font(Me.rlMessage.Font.FontFamily, CType(pr_resize.GetFontSize(Me.rlMessage.Name, Me.Width, Me.Height, Me.rlMessage.Font.SizeInPoints), Single), Me.rlMessage.Font.Style)
+      pr_resize.SetFontSize(Me.rlMessage, CType(pr_resize.GetFontSize(Me.rlMessage.Name, Me.Width, Me.Height, Me.rlMessage.Font.SizeInPoints), Single))
       Me.rlMessage.Height = CType(pr_resize.GetHeight(Me.rlMessage.Name, Me.Height, Me.rlMessage.Height), Integer)
       Me.rlMessage.Width = CType(pr_resize.GetWidth(Me.rlMessage.Name, Me.Width, Me.rlMessage.Width), Integer)
 
       Me.rtbMsg.Top = CType(pr_resize.GetTop(Me.rtbMsg.Name, Me.Height, Me.rtbMsg.Top), Integer)
       Me.rtbMsg.Left = CType(pr_resize.GetLeft(Me.rtbMsg.Name, Me.Width, Me.rtbMsg.Left), Integer)
-      Me.rtbMsg.Font = New Font(Me.rtbMsg.Font.FontFamily, CType(pr_resize.GetFontSize(Me.rtbMsg.Name, Me.Width, Me.Height, Me.rtbMsg.Font.SizeInPoints), Single), Me.rtbMsg.Font.Style)
+      pr_resize.SetFontSize(Me.rtbMsg, CType(pr_resize.GetFontSize(Me.rtbMsg.Name, Me.Width, Me.Height, Me.rtbMsg.Font.SizeInPoints), Single))
       Me.rtbMsg.Height = CType(pr_resize.GetHeight(Me.rtbMsg.Name, Me.Height, Me.rtbMsg.Height), Integer)
       Me.rtbMsg.Width = CType(pr_resize.GetWidth(Me.rtbMsg.Name, Me.Width, Me.rtbMsg.Width), Integer)
 

@@ -116,10 +116,10 @@ Public Class ucText
         If pr_resizeSet Then
             labTitle.Top = pr_resize.GetTop(labTitle.Name, Me.Height, labTitle.Top)
             labTitle.Left = pr_resize.GetLeft(labTitle.Name, Me.Width, labTitle.Left)
-            labTitle.Font = New Font(labTitle.Font.FontFamily, pr_resize.GetFontSize(labTitle.Name, CShort(Me.Width), CShort(Me.Height), labTitle.Font.SizeInPoints), labTitle.Font.Style)
+            pr_resize.SetFontSize(labTitle, pr_resize.GetFontSize(labTitle.Name, CShort(Me.Width), CShort(Me.Height), labTitle.Font.SizeInPoints))
             rtbValue.Top = pr_resize.GetTop(rtbValue.Name, Me.Height, rtbValue.Top)
             rtbValue.Left = pr_resize.GetLeft(rtbValue.Name, Me.Width, rtbValue.Left)
-            rtbValue.Font = New Font(rtbValue.Font.FontFamily, pr_resize.GetFontSize(rtbValue.Name, CShort(Me.Width), CShort(Me.Height), rtbValue.Font.SizeInPoints), rtbValue.Font.Style)
+            pr_resize.SetFontSize(rtbValue, pr_resize.GetFontSize(rtbValue.Name, CShort(Me.Width), CShort(Me.Height), rtbValue.Font.SizeInPoints))
             rtbValue.Height = pr_resize.GetHeight(rtbValue.Name, Me.Height, rtbValue.Height)
             rtbValue.Width = pr_resize.GetWidth(rtbValue.Name, Me.Width, rtbValue.Width)
             pbAccept.Top = pr_resize.GetTop(pbAccept.Name, Me.Height, pbAccept.Top)

@@ -86,15 +86,15 @@ Public Class ucDAQCorrectionFactor
             ' why their defaults record 0 for both.
             rlCorrectionFactor.Top = pr_resize.GetTop(Me.rlCorrectionFactor.Name, CShort(Me.Height), CDec(Me.rlCorrectionFactor.Top))
             rlCorrectionFactor.Left = pr_resize.GetLeft(Me.rlCorrectionFactor.Name, CShort(Me.Width), CDec(Me.rlCorrectionFactor.Left))
-            rlCorrectionFactor.Font = New Font(rlCorrectionFactor.Font.FontFamily, pr_resize.GetFontSize(Me.rlCorrectionFactor.Name, CShort(Me.Width), CShort(Me.Height), CDec(rlCorrectionFactor.Font.SizeInPoints)), rlCorrectionFactor.Font.Style)
+            pr_resize.SetFontSize(rlCorrectionFactor, pr_resize.GetFontSize(Me.rlCorrectionFactor.Name, CShort(Me.Width), CShort(Me.Height), CDec(rlCorrectionFactor.Font.SizeInPoints)))
 
             rlCorrectionFactorL.Top = pr_resize.GetTop(Me.rlCorrectionFactorL.Name, CShort(Me.Height), CDec(Me.rlCorrectionFactorL.Top))
             rlCorrectionFactorL.Left = pr_resize.GetLeft(Me.rlCorrectionFactorL.Name, CShort(Me.Width), CDec(Me.rlCorrectionFactorL.Left))
-            rlCorrectionFactorL.Font = New Font(rlCorrectionFactorL.Font.FontFamily, pr_resize.GetFontSize(Me.rlCorrectionFactorL.Name, CShort(Me.Width), CShort(Me.Height), CDec(rlCorrectionFactorL.Font.SizeInPoints)), rlCorrectionFactorL.Font.Style)
+            pr_resize.SetFontSize(rlCorrectionFactorL, pr_resize.GetFontSize(Me.rlCorrectionFactorL.Name, CShort(Me.Width), CShort(Me.Height), CDec(rlCorrectionFactorL.Font.SizeInPoints)))
 
             rlUdm.Top = pr_resize.GetTop(Me.rlUdm.Name, CShort(Me.Height), CDec(Me.rlUdm.Top))
             rlUdm.Left = pr_resize.GetLeft(Me.rlUdm.Name, CShort(Me.Width), CDec(Me.rlUdm.Left))
-            rlUdm.Font = New Font(rlUdm.Font.FontFamily, pr_resize.GetFontSize(Me.rlUdm.Name, CShort(Me.Width), CShort(Me.Height), CDec(rlUdm.Font.SizeInPoints)), rlUdm.Font.Style)
+            pr_resize.SetFontSize(rlUdm, pr_resize.GetFontSize(Me.rlUdm.Name, CShort(Me.Width), CShort(Me.Height), CDec(rlUdm.Font.SizeInPoints)))
 
             pbCancel.Top = pr_resize.GetTop(Me.pbCancel.Name, CShort(Me.Height), CDec(Me.pbCancel.Top))
             pbCancel.Left = pr_resize.GetLeft(Me.pbCancel.Name, CShort(Me.Width), CDec(Me.pbCancel.Left))

@@ -236,13 +236,13 @@ Public Class ucDAQWTC2_CheckTermometer
             ' name the same controls, or a resize asks for a key that was never registered.
             Me.rlTitle.Top = pr_resize.GetTop(Me.rlTitle.Name, Me.Height, Me.rlTitle.Top)
             Me.rlTitle.Left = pr_resize.GetLeft(Me.rlTitle.Name, Me.Width, Me.rlTitle.Left)
-            Me.rlTitle.Font = New Font(Me.rlTitle.Font.FontFamily, pr_resize.GetFontSize(Me.rlTitle.Name, Me.Width, Me.Height, Me.rlTitle.Font.SizeInPoints), Me.rlTitle.Font.Style)
+            pr_resize.SetFontSize(Me.rlTitle, pr_resize.GetFontSize(Me.rlTitle.Name, Me.Width, Me.Height, Me.rlTitle.Font.SizeInPoints))
             Me.rlTitle.Height = pr_resize.GetHeight(Me.rlTitle.Name, Me.Height, Me.rlTitle.Height)
             Me.rlTitle.Width = pr_resize.GetWidth(Me.rlTitle.Name, Me.Width, Me.rlTitle.Width)
 
             Me.rcbShared.Top = pr_resize.GetTop(Me.rcbShared.Name, Me.Height, Me.rcbShared.Top)
             Me.rcbShared.Left = pr_resize.GetLeft(Me.rcbShared.Name, Me.Width, Me.rcbShared.Left)
-            Me.rcbShared.Font = New Font(Me.rcbShared.Font.FontFamily, pr_resize.GetFontSize(Me.rcbShared.Name, Me.Width, Me.Height, Me.rcbShared.Font.SizeInPoints), Me.rcbShared.Font.Style)
+            pr_resize.SetFontSize(Me.rcbShared, pr_resize.GetFontSize(Me.rcbShared.Name, Me.Width, Me.Height, Me.rcbShared.Font.SizeInPoints))
             Me.rcbShared.Height = pr_resize.GetHeight(Me.rcbShared.Name, Me.Height, Me.rcbShared.Height)
             Me.rcbShared.Width = pr_resize.GetWidth(Me.rcbShared.Name, Me.Width, Me.rcbShared.Width)
 
@@ -263,19 +263,19 @@ Public Class ucDAQWTC2_CheckTermometer
 
             Me.rlTemperature.Top = pr_resize.GetTop(Me.rlTemperature.Name, Me.Height, Me.rlTemperature.Top)
             Me.rlTemperature.Left = pr_resize.GetLeft(Me.rlTemperature.Name, Me.Width, Me.rlTemperature.Left)
-            Me.rlTemperature.Font = New Font(Me.rlTemperature.Font.FontFamily, pr_resize.GetFontSize(Me.rlTemperature.Name, Me.Width, Me.Height, Me.rlTemperature.Font.SizeInPoints), Me.rlTemperature.Font.Style)
+            pr_resize.SetFontSize(Me.rlTemperature, pr_resize.GetFontSize(Me.rlTemperature.Name, Me.Width, Me.Height, Me.rlTemperature.Font.SizeInPoints))
             Me.rlTemperature.Height = pr_resize.GetHeight(Me.rlTemperature.Name, Me.Height, Me.rlTemperature.Height)
             Me.rlTemperature.Width = pr_resize.GetWidth(Me.rlTemperature.Name, Me.Width, Me.rlTemperature.Width)
 
             Me.rlUdm.Top = pr_resize.GetTop(Me.rlUdm.Name, Me.Height, Me.rlUdm.Top)
             Me.rlUdm.Left = pr_resize.GetLeft(Me.rlUdm.Name, Me.Width, Me.rlUdm.Left)
-            Me.rlUdm.Font = New Font(Me.rlUdm.Font.FontFamily, pr_resize.GetFontSize(Me.rlUdm.Name, Me.Width, Me.Height, Me.rlUdm.Font.SizeInPoints), Me.rlUdm.Font.Style)
+            pr_resize.SetFontSize(Me.rlUdm, pr_resize.GetFontSize(Me.rlUdm.Name, Me.Width, Me.Height, Me.rlUdm.Font.SizeInPoints))
             Me.rlUdm.Height = pr_resize.GetHeight(Me.rlUdm.Name, Me.Height, Me.rlUdm.Height)
             Me.rlUdm.Width = pr_resize.GetWidth(Me.rlUdm.Name, Me.Width, Me.rlUdm.Width)
 
             Me.labInfo.Top = pr_resize.GetTop(Me.labInfo.Name, Me.Height, Me.labInfo.Top)
             Me.labInfo.Left = pr_resize.GetLeft(Me.labInfo.Name, Me.Width, Me.labInfo.Left)
-            Me.labInfo.Font = New Font(Me.labInfo.Font.FontFamily, pr_resize.GetFontSize(Me.labInfo.Name, Me.Width, Me.Height, Me.labInfo.Font.SizeInPoints), Me.labInfo.Font.Style)
+            pr_resize.SetFontSize(Me.labInfo, pr_resize.GetFontSize(Me.labInfo.Name, Me.Width, Me.Height, Me.labInfo.Font.SizeInPoints))
             Me.labInfo.Height = pr_resize.GetHeight(Me.labInfo.Name, Me.Height, Me.labInfo.Height)
             Me.labInfo.Width = pr_resize.GetWidth(Me.labInfo.Name, Me.Width, Me.labInfo.Width)
 

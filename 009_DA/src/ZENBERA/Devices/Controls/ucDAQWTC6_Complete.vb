@@ -342,13 +342,13 @@ Public Class ucDAQWTC6_Complete
             Me.rlTitle.Left = pr_resize.GetLeft(Me.rlTitle.Name, Me.Width, Me.rlTitle.Left)
             ' A new Font is built because Font is immutable. Only labels get font scaling; picture
             ' boxes have no text.
-            Me.rlTitle.Font = New Font(Me.rlTitle.Font.FontFamily, pr_resize.GetFontSize(Me.rlTitle.Name, Me.Width, Me.Height, Me.rlTitle.Font.SizeInPoints), Me.rlTitle.Font.Style)
+            pr_resize.SetFontSize(Me.rlTitle, pr_resize.GetFontSize(Me.rlTitle.Name, Me.Width, Me.Height, Me.rlTitle.Font.SizeInPoints))
             Me.rlTitle.Height = pr_resize.GetHeight(Me.rlTitle.Name, Me.Height, Me.rlTitle.Height)
             Me.rlTitle.Width = pr_resize.GetWidth(Me.rlTitle.Name, Me.Width, Me.rlTitle.Width)
 
             Me.labSavedToDB.Top = pr_resize.GetTop(Me.labSavedToDB.Name, Me.Height, Me.labSavedToDB.Top)
             Me.labSavedToDB.Left = pr_resize.GetLeft(Me.labSavedToDB.Name, Me.Width, Me.labSavedToDB.Left)
-            Me.labSavedToDB.Font = New Font(Me.labSavedToDB.Font.FontFamily, pr_resize.GetFontSize(Me.labSavedToDB.Name, Me.Width, Me.Height, Me.labSavedToDB.Font.SizeInPoints), Me.labSavedToDB.Font.Style)
+            pr_resize.SetFontSize(Me.labSavedToDB, pr_resize.GetFontSize(Me.labSavedToDB.Name, Me.Width, Me.Height, Me.labSavedToDB.Font.SizeInPoints))
             Me.labSavedToDB.Height = pr_resize.GetHeight(Me.labSavedToDB.Name, Me.Height, Me.labSavedToDB.Height)
             Me.labSavedToDB.Width = pr_resize.GetWidth(Me.labSavedToDB.Name, Me.Width, Me.labSavedToDB.Width)
 
@@ -360,7 +360,7 @@ Public Class ucDAQWTC6_Complete
 
             Me.labSentToDevice.Top = pr_resize.GetTop(Me.labSentToDevice.Name, Me.Height, Me.labSentToDevice.Top)
             Me.labSentToDevice.Left = pr_resize.GetLeft(Me.labSentToDevice.Name, Me.Width, Me.labSentToDevice.Left)
-            Me.labSentToDevice.Font = New Font(Me.labSentToDevice.Font.FontFamily, pr_resize.GetFontSize(Me.labSentToDevice.Name, Me.Width, Me.Height, Me.labSentToDevice.Font.SizeInPoints), Me.labSentToDevice.Font.Style)
+            pr_resize.SetFontSize(Me.labSentToDevice, pr_resize.GetFontSize(Me.labSentToDevice.Name, Me.Width, Me.Height, Me.labSentToDevice.Font.SizeInPoints))
             Me.labSentToDevice.Height = pr_resize.GetHeight(Me.labSentToDevice.Name, Me.Height, Me.labSentToDevice.Height)
             Me.labSentToDevice.Width = pr_resize.GetWidth(Me.labSentToDevice.Name, Me.Width, Me.labSentToDevice.Width)
 
@@ -371,7 +371,7 @@ Public Class ucDAQWTC6_Complete
 
             Me.labSavedToISOKey.Top = pr_resize.GetTop(Me.labSavedToISOKey.Name, Me.Height, Me.labSavedToISOKey.Top)
             Me.labSavedToISOKey.Left = pr_resize.GetLeft(Me.labSavedToISOKey.Name, Me.Width, Me.labSavedToISOKey.Left)
-            Me.labSavedToISOKey.Font = New Font(Me.labSavedToISOKey.Font.FontFamily, pr_resize.GetFontSize(Me.labSavedToISOKey.Name, Me.Width, Me.Height, Me.labSavedToISOKey.Font.SizeInPoints), Me.labSavedToISOKey.Font.Style)
+            pr_resize.SetFontSize(Me.labSavedToISOKey, pr_resize.GetFontSize(Me.labSavedToISOKey.Name, Me.Width, Me.Height, Me.labSavedToISOKey.Font.SizeInPoints))
             Me.labSavedToISOKey.Height = pr_resize.GetHeight(Me.labSavedToISOKey.Name, Me.Height, Me.labSavedToISOKey.Height)
             Me.labSavedToISOKey.Width = pr_resize.GetWidth(Me.labSavedToISOKey.Name, Me.Width, Me.labSavedToISOKey.Width)
 
@@ -382,7 +382,7 @@ Public Class ucDAQWTC6_Complete
 
             Me.labReportSavedToISOKey.Top = pr_resize.GetTop(Me.labReportSavedToISOKey.Name, Me.Height, Me.labReportSavedToISOKey.Top)
             Me.labReportSavedToISOKey.Left = pr_resize.GetLeft(Me.labReportSavedToISOKey.Name, Me.Width, Me.labReportSavedToISOKey.Left)
-            Me.labReportSavedToISOKey.Font = New Font(Me.labReportSavedToISOKey.Font.FontFamily, pr_resize.GetFontSize(Me.labReportSavedToISOKey.Name, Me.Width, Me.Height, Me.labReportSavedToISOKey.Font.SizeInPoints), Me.labReportSavedToISOKey.Font.Style)
+            pr_resize.SetFontSize(Me.labReportSavedToISOKey, pr_resize.GetFontSize(Me.labReportSavedToISOKey.Name, Me.Width, Me.Height, Me.labReportSavedToISOKey.Font.SizeInPoints))
             Me.labReportSavedToISOKey.Height = pr_resize.GetHeight(Me.labReportSavedToISOKey.Name, Me.Height, Me.labReportSavedToISOKey.Height)
             Me.labReportSavedToISOKey.Width = pr_resize.GetWidth(Me.labReportSavedToISOKey.Name, Me.Width, Me.labReportSavedToISOKey.Width)
 
@@ -393,7 +393,7 @@ Public Class ucDAQWTC6_Complete
 
             Me.labSentToService.Top = pr_resize.GetTop(Me.labSentToService.Name, Me.Height, Me.labSentToService.Top)
             Me.labSentToService.Left = pr_resize.GetLeft(Me.labSentToService.Name, Me.Width, Me.labSentToService.Left)
-            Me.labSentToService.Font = New Font(Me.labSentToService.Font.FontFamily, pr_resize.GetFontSize(Me.labSentToService.Name, Me.Width, Me.Height, Me.labSentToService.Font.SizeInPoints), Me.labSentToService.Font.Style)
+            pr_resize.SetFontSize(Me.labSentToService, pr_resize.GetFontSize(Me.labSentToService.Name, Me.Width, Me.Height, Me.labSentToService.Font.SizeInPoints))
             Me.labSentToService.Height = pr_resize.GetHeight(Me.labSentToService.Name, Me.Height, Me.labSentToService.Height)
             Me.labSentToService.Width = pr_resize.GetWidth(Me.labSentToService.Name, Me.Width, Me.labSentToService.Width)
 
@@ -404,7 +404,7 @@ Public Class ucDAQWTC6_Complete
 
             Me.labInfo.Top = pr_resize.GetTop(Me.labInfo.Name, Me.Height, Me.labInfo.Top)
             Me.labInfo.Left = pr_resize.GetLeft(Me.labInfo.Name, Me.Width, Me.labInfo.Left)
-            Me.labInfo.Font = New Font(Me.labInfo.Font.FontFamily, pr_resize.GetFontSize(Me.labInfo.Name, Me.Width, Me.Height, Me.labInfo.Font.SizeInPoints), Me.labInfo.Font.Style)
+            pr_resize.SetFontSize(Me.labInfo, pr_resize.GetFontSize(Me.labInfo.Name, Me.Width, Me.Height, Me.labInfo.Font.SizeInPoints))
             Me.labInfo.Height = pr_resize.GetHeight(Me.labInfo.Name, Me.Height, Me.labInfo.Height)
             Me.labInfo.Width = pr_resize.GetWidth(Me.labInfo.Name, Me.Width, Me.labInfo.Width)
 
