@@ -37,75 +37,75 @@ Public Class daAGBaseControl
             Me.cbISTC4.Left = pr_resize.GetLeft(Me.cbISTC4.Name, pSender.Width, Me.cbISTC4.Left)
             ' A new Font is built on each resize because a Font's size cannot be changed in place.
             ' Family and style are kept.
-            Me.cbISTC4.Font = New Drawing.Font(Me.cbISTC4.Font.FontFamily, pr_resize.GetFontSize(Me.cbISTC4.Name, pSender.Width, pSender.Height, Me.cbISTC4.Font.SizeInPoints), Me.cbISTC4.Font.Style)
+            pr_resize.SetFontSize(Me.cbISTC4, pr_resize.GetFontSize(Me.cbISTC4.Name, pSender.Width, pSender.Height, Me.cbISTC4.Font.SizeInPoints))
             Me.cbISTC4.Height = pr_resize.GetHeight(Me.cbISTC4.Name, pSender.Height, Me.cbISTC4.Height)
             Me.cbISTC4.Width = pr_resize.GetWidth(Me.cbISTC4.Name, pSender.Width, Me.cbISTC4.Width)
 
             Me.cbISTC20.Top = pr_resize.GetTop(Me.cbISTC20.Name, pSender.Height, Me.cbISTC20.Top)
             Me.cbISTC20.Left = pr_resize.GetLeft(Me.cbISTC20.Name, pSender.Width, Me.cbISTC20.Left)
-            Me.cbISTC20.Font = New Drawing.Font(Me.cbISTC20.Font.FontFamily, pr_resize.GetFontSize(Me.cbISTC20.Name, pSender.Width, pSender.Height, Me.cbISTC20.Font.SizeInPoints), Me.cbISTC20.Font.Style)
+            pr_resize.SetFontSize(Me.cbISTC20, pr_resize.GetFontSize(Me.cbISTC20.Name, pSender.Width, pSender.Height, Me.cbISTC20.Font.SizeInPoints))
             Me.cbISTC20.Height = pr_resize.GetHeight(Me.cbISTC20.Name, pSender.Height, Me.cbISTC20.Height)
             Me.cbISTC20.Width = pr_resize.GetWidth(Me.cbISTC20.Name, pSender.Width, Me.cbISTC20.Width)
 
             Me.cbForecast.Top = pr_resize.GetTop(Me.cbForecast.Name, pSender.Height, Me.cbForecast.Top)
             Me.cbForecast.Left = pr_resize.GetLeft(Me.cbForecast.Name, pSender.Width, Me.cbForecast.Left)
-            Me.cbForecast.Font = New Drawing.Font(Me.cbForecast.Font.FontFamily, pr_resize.GetFontSize(Me.cbForecast.Name, pSender.Width, pSender.Height, Me.cbForecast.Font.SizeInPoints), Me.cbForecast.Font.Style)
+            pr_resize.SetFontSize(Me.cbForecast, pr_resize.GetFontSize(Me.cbForecast.Name, pSender.Width, pSender.Height, Me.cbForecast.Font.SizeInPoints))
             Me.cbForecast.Height = pr_resize.GetHeight(Me.cbForecast.Name, pSender.Height, Me.cbForecast.Height)
             Me.cbForecast.Width = pr_resize.GetWidth(Me.cbForecast.Name, pSender.Width, Me.cbForecast.Width)
 
             Me.cbAutoScaleX.Top = pr_resize.GetTop(Me.cbAutoScaleX.Name, pSender.Height, Me.cbAutoScaleX.Top)
             Me.cbAutoScaleX.Left = pr_resize.GetLeft(Me.cbAutoScaleX.Name, pSender.Width, Me.cbAutoScaleX.Left)
-            Me.cbAutoScaleX.Font = New Drawing.Font(Me.cbAutoScaleX.Font.FontFamily, pr_resize.GetFontSize(Me.cbAutoScaleX.Name, pSender.Width, pSender.Height, Me.cbAutoScaleX.Font.SizeInPoints), Me.cbAutoScaleX.Font.Style)
+            pr_resize.SetFontSize(Me.cbAutoScaleX, pr_resize.GetFontSize(Me.cbAutoScaleX.Name, pSender.Width, pSender.Height, Me.cbAutoScaleX.Font.SizeInPoints))
             Me.cbAutoScaleX.Height = pr_resize.GetHeight(Me.cbAutoScaleX.Name, pSender.Height, Me.cbAutoScaleX.Height)
             Me.cbAutoScaleX.Width = pr_resize.GetWidth(Me.cbAutoScaleX.Name, pSender.Width, Me.cbAutoScaleX.Width)
 
 
             Me.cbAutoScaleY.Top = pr_resize.GetTop(Me.cbAutoScaleY.Name, pSender.Height, Me.cbAutoScaleY.Top)
             Me.cbAutoScaleY.Left = pr_resize.GetLeft(Me.cbAutoScaleY.Name, pSender.Width, Me.cbAutoScaleY.Left)
-            Me.cbAutoScaleY.Font = New Drawing.Font(Me.cbAutoScaleY.Font.FontFamily, pr_resize.GetFontSize(Me.cbAutoScaleY.Name, pSender.Width, pSender.Height, Me.cbAutoScaleY.Font.SizeInPoints), Me.cbAutoScaleY.Font.Style)
+            pr_resize.SetFontSize(Me.cbAutoScaleY, pr_resize.GetFontSize(Me.cbAutoScaleY.Name, pSender.Width, pSender.Height, Me.cbAutoScaleY.Font.SizeInPoints))
             Me.cbAutoScaleY.Height = pr_resize.GetHeight(Me.cbAutoScaleY.Name, pSender.Height, Me.cbAutoScaleY.Height)
             Me.cbAutoScaleY.Width = pr_resize.GetWidth(Me.cbAutoScaleY.Name, pSender.Width, Me.cbAutoScaleY.Width)
 
 
             Me.cbSampleTypes.Top = pr_resize.GetTop(Me.cbSampleTypes.Name, pSender.Height, Me.cbSampleTypes.Top)
             Me.cbSampleTypes.Left = pr_resize.GetLeft(Me.cbSampleTypes.Name, pSender.Width, Me.cbSampleTypes.Left)
-            Me.cbSampleTypes.Font = New Drawing.Font(Me.cbSampleTypes.Font.FontFamily, pr_resize.GetFontSize(Me.cbSampleTypes.Name, pSender.Width, pSender.Height, Me.cbSampleTypes.Font.SizeInPoints), Me.cbSampleTypes.Font.Style)
+            pr_resize.SetFontSize(Me.cbSampleTypes, pr_resize.GetFontSize(Me.cbSampleTypes.Name, pSender.Width, pSender.Height, Me.cbSampleTypes.Font.SizeInPoints))
             Me.cbSampleTypes.Height = pr_resize.GetHeight(Me.cbSampleTypes.Name, pSender.Height, Me.cbSampleTypes.Height)
             Me.cbSampleTypes.Width = pr_resize.GetWidth(Me.cbSampleTypes.Name, pSender.Width, Me.cbSampleTypes.Width)
 
             Me.rbDifferential.Top = pr_resize.GetTop(Me.rbDifferential.Name, pSender.Height, Me.rbDifferential.Top)
             Me.rbDifferential.Left = pr_resize.GetLeft(Me.rbDifferential.Name, pSender.Width, Me.rbDifferential.Left)
-            Me.rbDifferential.Font = New Drawing.Font(Me.rbDifferential.Font.FontFamily, pr_resize.GetFontSize(Me.rbDifferential.Name, pSender.Width, pSender.Height, Me.rbDifferential.Font.SizeInPoints), Me.rbDifferential.Font.Style)
+            pr_resize.SetFontSize(Me.rbDifferential, pr_resize.GetFontSize(Me.rbDifferential.Name, pSender.Width, pSender.Height, Me.rbDifferential.Font.SizeInPoints))
             Me.rbDifferential.Height = pr_resize.GetHeight(Me.rbDifferential.Name, pSender.Height, Me.rbDifferential.Height)
             Me.rbDifferential.Width = pr_resize.GetWidth(Me.rbDifferential.Name, pSender.Width, Me.rbDifferential.Width)
 
             Me.rbSaturation.Top = pr_resize.GetTop(Me.rbSaturation.Name, pSender.Height, Me.rbSaturation.Top)
             Me.rbSaturation.Left = pr_resize.GetLeft(Me.rbSaturation.Name, pSender.Width, Me.rbSaturation.Left)
-            Me.rbSaturation.Font = New Drawing.Font(Me.rbSaturation.Font.FontFamily, pr_resize.GetFontSize(Me.rbSaturation.Name, pSender.Width, pSender.Height, Me.rbSaturation.Font.SizeInPoints), Me.rbSaturation.Font.Style)
+            pr_resize.SetFontSize(Me.rbSaturation, pr_resize.GetFontSize(Me.rbSaturation.Name, pSender.Width, pSender.Height, Me.rbSaturation.Font.SizeInPoints))
             Me.rbSaturation.Height = pr_resize.GetHeight(Me.rbSaturation.Name, pSender.Height, Me.rbSaturation.Height)
             Me.rbSaturation.Width = pr_resize.GetWidth(Me.rbSaturation.Name, pSender.Width, Me.rbSaturation.Width)
 
             Me.rbCalcium.Top = pr_resize.GetTop(Me.rbCalcium.Name, pSender.Height, Me.rbCalcium.Top)
             Me.rbCalcium.Left = pr_resize.GetLeft(Me.rbCalcium.Name, pSender.Width, Me.rbCalcium.Left)
-            Me.rbCalcium.Font = New Drawing.Font(Me.rbCalcium.Font.FontFamily, pr_resize.GetFontSize(Me.rbCalcium.Name, pSender.Width, pSender.Height, Me.rbCalcium.Font.SizeInPoints), Me.rbCalcium.Font.Style)
+            pr_resize.SetFontSize(Me.rbCalcium, pr_resize.GetFontSize(Me.rbCalcium.Name, pSender.Width, pSender.Height, Me.rbCalcium.Font.SizeInPoints))
             Me.rbCalcium.Height = pr_resize.GetHeight(Me.rbCalcium.Name, pSender.Height, Me.rbCalcium.Height)
             Me.rbCalcium.Width = pr_resize.GetWidth(Me.rbCalcium.Name, pSender.Width, Me.rbCalcium.Width)
 
             Me.rbPercentageRelative.Top = pr_resize.GetTop(Me.rbPercentageRelative.Name, pSender.Height, Me.rbPercentageRelative.Top)
             Me.rbPercentageRelative.Left = pr_resize.GetLeft(Me.rbPercentageRelative.Name, pSender.Width, Me.rbPercentageRelative.Left)
-            Me.rbPercentageRelative.Font = New Drawing.Font(Me.rbPercentageRelative.Font.FontFamily, pr_resize.GetFontSize(Me.rbPercentageRelative.Name, pSender.Width, pSender.Height, Me.rbPercentageRelative.Font.SizeInPoints), Me.rbPercentageRelative.Font.Style)
+            pr_resize.SetFontSize(Me.rbPercentageRelative, pr_resize.GetFontSize(Me.rbPercentageRelative.Name, pSender.Width, pSender.Height, Me.rbPercentageRelative.Font.SizeInPoints))
             Me.rbPercentageRelative.Height = pr_resize.GetHeight(Me.rbPercentageRelative.Name, pSender.Height, Me.rbPercentageRelative.Height)
             Me.rbPercentageRelative.Width = pr_resize.GetWidth(Me.rbPercentageRelative.Name, pSender.Width, Me.rbPercentageRelative.Width)
 
             Me.rbRelative.Top = pr_resize.GetTop(Me.rbRelative.Name, pSender.Height, Me.rbRelative.Top)
             Me.rbRelative.Left = pr_resize.GetLeft(Me.rbRelative.Name, pSender.Width, Me.rbRelative.Left)
-            Me.rbRelative.Font = New Drawing.Font(Me.rbRelative.Font.FontFamily, pr_resize.GetFontSize(Me.rbRelative.Name, pSender.Width, pSender.Height, Me.rbRelative.Font.SizeInPoints), Me.rbRelative.Font.Style)
+            pr_resize.SetFontSize(Me.rbRelative, pr_resize.GetFontSize(Me.rbRelative.Name, pSender.Width, pSender.Height, Me.rbRelative.Font.SizeInPoints))
             Me.rbRelative.Height = pr_resize.GetHeight(Me.rbRelative.Name, pSender.Height, Me.rbRelative.Height)
             Me.rbRelative.Width = pr_resize.GetWidth(Me.rbRelative.Name, pSender.Width, Me.rbRelative.Width)
 
             Me.rbAbsolute.Top = pr_resize.GetTop(Me.rbAbsolute.Name, pSender.Height, Me.rbAbsolute.Top)
             Me.rbAbsolute.Left = pr_resize.GetLeft(Me.rbAbsolute.Name, pSender.Width, Me.rbAbsolute.Left)
-            Me.rbAbsolute.Font = New Drawing.Font(Me.rbAbsolute.Font.FontFamily, pr_resize.GetFontSize(Me.rbAbsolute.Name, pSender.Width, pSender.Height, Me.rbAbsolute.Font.SizeInPoints), Me.rbAbsolute.Font.Style)
+            pr_resize.SetFontSize(Me.rbAbsolute, pr_resize.GetFontSize(Me.rbAbsolute.Name, pSender.Width, pSender.Height, Me.rbAbsolute.Font.SizeInPoints))
             Me.rbAbsolute.Height = pr_resize.GetHeight(Me.rbAbsolute.Name, pSender.Height, Me.rbAbsolute.Height)
             Me.rbAbsolute.Width = pr_resize.GetWidth(Me.rbAbsolute.Name, pSender.Width, Me.rbAbsolute.Width)
 
@@ -529,10 +529,12 @@ Public Class daAGBaseControl
                 Me.cbSampleTypes.SelectedValue = wOldVal
                 Me.pr_changinglayout = False
             Else
+                Me.pr_changinglayout = True
                 pr_sampletypes = value
                 Me.cbSampleTypes.DataSource = value
                 Me.cbSampleTypes.ValueMember = "typId"
                 Me.cbSampleTypes.DisplayMember = "Code"
+                Me.pr_changinglayout = False
             End If
             Me.prs_refreshLimits()
             RaiseEvent OnSampleTypeChange()
@@ -644,6 +646,7 @@ Public Class daAGBaseControl
             Case daAnalysisGraphic.AnalysisType.Minicontact
                 wKey(2) = "MCO"
             Case daAnalysisGraphic.AnalysisType.Saturation
+                wKey(2) = "SAT"
             Case Else
                 wKey(2) = "MCO"
         End Select

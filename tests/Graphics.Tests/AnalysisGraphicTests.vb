@@ -126,4 +126,44 @@ Public Class AnalysisGraphicTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SampleTypeLimitsComeFromTheAnalysisTypeRows()
+        Dim pars As New DataTable
+        Dim k1 = pars.Columns.Add("typId", GetType(Integer))
+        Dim k2 = pars.Columns.Add("DisplayMode", GetType(String))
+        Dim k3 = pars.Columns.Add("anaType", GetType(String))
+        For Each c In {"Measure2", "Measure3", "Measure4"}
+            pars.Columns.Add(c, GetType(Decimal))
+        Next
+        For Each c In {"Text1", "Text2", "Text3", "Text4"}
+            pars.Columns.Add(c, GetType(String))
+        Next
+        pars.PrimaryKey = {k1, k2, k3}
+        pars.Rows.Add(1, "REL", "MCO", -90D, -80D, -40D, "MCO 1", "MCO 2", "MCO 3", "MCO 4")
+        pars.Rows.Add(1, "REL", "SAT", -75D, -50D, -20D, "SAT 1", "SAT 2", "SAT 3", "SAT 4")
+        Dim types As New DataTable
+        types.Columns.Add("typId", GetType(Integer))
+        types.Columns.Add("Code", GetType(String))
+        types.Rows.Add(1, "ACQUA")
+        Using frm As New Form, hc As New daAGHorizontalControl, hc2 As New daAGHorizontalControl
+            frm.Controls.Add(hc)
+            frm.Controls.Add(hc2)
+            frm.Show()
+            ' A saturation run reads its own rows, as the device panel binds them.
+            hc.SampleTypeParameters = pars
+            hc.SampleTypes = types
+            hc.AnalysisType = daAnalysisGraphic.AnalysisType.Saturation
+            Assert.Equal({-75D, -50D, -20D}, {hc.RelativeCriticalLimit, hc.RelativeHighLimit, hc.RelativeLowLimit})
+            Assert.Equal("SAT 3", hc.StableText)
+            ' Binding a list with no selection yet raises one change, with the limits loaded.
+            Dim changes As Integer = 0
+            AddHandler hc2.OnSampleTypeChange, Sub() changes += 1
+            hc2.AnalysisType = daAnalysisGraphic.AnalysisType.Minicontact
+            hc2.SampleTypeParameters = pars
+            hc2.SampleTypes = types
+            Assert.Equal(1, changes)
+            Assert.Equal("MCO 4", hc2.VeryStableText)
+        End Using
+    End Sub
+
 End Class
