@@ -127,7 +127,7 @@ Partial Class daAnalysisGraphic
         StripLine1.TextAlignment = System.Drawing.StringAlignment.Near
         StripLine2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255,Byte),Integer), CType(CType(255,Byte),Integer), CType(CType(192,Byte),Integer))
         StripLine2.IntervalOffset = -40.0R
-        StripLine2.StripWidth = 15.0R
+        StripLine2.StripWidth = 10.0R
         StripLine2.Text = "Stabile"
         StripLine2.TextAlignment = System.Drawing.StringAlignment.Near
         StripLine3.BackColor = System.Drawing.Color.FromArgb(CType(CType(255,Byte),Integer), CType(CType(224,Byte),Integer), CType(CType(192,Byte),Integer))
