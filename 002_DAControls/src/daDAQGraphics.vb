@@ -722,6 +722,11 @@ Public Class daDAQGraphics
         pr_analysisFilterPoints(pr_numAnalysis) = pFilterPointsCount
 
         pr_numAnalysis += 1
+        ' The first analysis is stored only after SetGraphic, so its parameters are loaded here.
+        If pr_numAnalysis = 1 AndAlso prf_getAnalysisType() <> pr_analysisTypeDisplay Then
+            pr_changed = True
+            prs_setGraphicParameters()
+        End If
         Return pr_numAnalysis - 1
 
     End Function
@@ -993,9 +998,29 @@ Public Class daDAQGraphics
         Dim j
         Dim i As Integer
         If Me.pr_automaticX OrElse Me.pr_automaticY Then
+            Dim loX As Decimal = 10000
+            Dim hiX As Decimal = 0
+            Dim loY As Decimal = 80000
+            Dim hiY As Decimal = -80000
             For j = 0 To pr_numAnalysis - 1
                 Me.prs_checkAutomatic(pr_displayMode, pr_analysisSamples(j))
+                loX = Math.Min(loX, pr_minX)
+                hiX = Math.Max(hiX, pr_maxX)
+                loY = Math.Min(loY, pr_minY)
+                hiY = Math.Max(hiY, pr_maxY)
             Next
+            If pr_numAnalysis > 0 Then
+                If pr_automaticX Then
+                    pr_minX = loX
+                    pr_maxX = hiX
+                    pr_stepX = (pr_maxX - pr_minX) / pr_numStepsX
+                End If
+                If pr_automaticY Then
+                    pr_minY = loY
+                    pr_maxY = hiY
+                    pr_stepY = (pr_maxY - pr_minY) / pr_numStepsY
+                End If
+            End If
 
         End If
 
@@ -1040,7 +1065,7 @@ Public Class daDAQGraphics
     End Sub
     ''' <summary>
     ''' Collects the values of pField around row pIndex for a moving average. The half-width is the
-    ''' array length \ 2, so a 5-slot array takes rows pIndex-2 to pIndex+2; for pIndex 10 that is
+    ''' (array length - 1) \ 2, so a 5-slot array takes rows pIndex-2 to pIndex+2; for pIndex 10 that is
     ''' rows 8 to 12. The number of values actually stored goes to poutPointsCount.
     ''' </summary>
     Public Shared Sub GetFilteringPoints(ByRef pDT As DataTable, ByRef poutPointsCount As Integer, ByRef poutPoints() As Decimal, _
@@ -1054,7 +1079,7 @@ Public Class daDAQGraphics
         End If
         poutPointsCount = 0
         'la dimensione dell'array viene utilizzata per trovare il punto centrale
-        Dim points As Integer = poutPoints.Length \ 2
+        Dim points As Integer = (poutPoints.Length - 1) \ 2
         Dim i As Integer
         ' The first row is never averaged, so every curve starts at its raw value.
         If pIndex = 0 Then

@@ -118,4 +118,44 @@ Public Class DAQGraficoTests
         Assert.Equal(0D, daDAQGraphics.FilterPoints(two, 0))
     End Sub
 
+    <Fact>
+    Public Sub FilteringFitsAnEvenSizedArray()
+        Dim dt As New DataTable
+        dt.Columns.Add("MCMeasure", GetType(Decimal))
+        For Each v In {10D, 12D, 14D, 16D, 18D, 20D}
+            dt.Rows.Add(v)
+        Next
+        ' A filter count of 3 gives four slots: rows 2 to 4 around row 3.
+        Dim four(3) As Decimal
+        Dim n As Integer
+        daDAQGraphics.GetFilteringPoints(dt, n, four, 3, "MCMeasure", 1D)
+        Assert.Equal(3, n)
+        Assert.Equal(16D, daDAQGraphics.FilterPoints(four, n))
+    End Sub
+
+    <Fact>
+    Public Sub ReportGraphicLoadsTheAddedTypeAndScalesToEveryAnalysis()
+        Dim gf As New DA.Controls.Graphics.daBaseGraphicXY(Nothing, "report")
+        Dim g As New daDAQGraphics(gf)
+        Dim types As New DataTable
+        types.Columns.Add("TypId", GetType(Integer))
+        types.Rows.Add(1)
+        Dim pars = prf_parameters()
+        pars.Rows.Add(1, "REL", "MCC", -100D, -30D, -60D, -70D, 60D, 0, 0, 0, 0, "", "", "", "", 0D, 240D)
+        g.SampleTypeDT = types
+        g.SampleTypeParametersDT = pars
+        g.AnalysisAdd("A", "MCC / 1", 1, "MCC", prf_samples(), 1)
+        Assert.Equal("Calcium Relative", gf.Title)
+
+        ' Automatic Y spans both curves: the first falls to -90, the second rises to 45.
+        Dim rising = prf_samples()
+        For i = 0 To rising.Rows.Count - 1
+            rising.Rows(i)("MCMeasure") = 1000D + i * 5
+        Next
+        g.AnalysisAdd("B", "MCC / 2", 1, "MCC", rising, 1)
+        g.AutomaticY = True
+        g.SetDisplay()
+        Assert.Equal(New Decimal() {-90D, 45D}, {gf.YMin, gf.YMax})
+    End Sub
+
 End Class
