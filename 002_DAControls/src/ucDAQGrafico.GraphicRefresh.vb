@@ -261,8 +261,7 @@ Partial Public Class ucDAQGrafico
                     End If
 
 
-                ' SAT draws no bands, and its Y range gets no check that the start is below the
-                ' end.
+                ' SAT draws no bands.
                 Case "SAT"
                     measure1Y = CDec(sampleTypeParameter("Measure1"))
                     measure5Y = CDec(sampleTypeParameter("Measure5"))
@@ -290,6 +289,10 @@ Partial Public Class ucDAQGrafico
                     If rcbScaleY.Checked AndAlso pr_minY < pr_maxY Then
                         measure1Y = pr_minY
                         measure5Y = pr_maxY
+                    End If
+
+                    If measure1Y >= measure5Y Then
+                        measure5Y = measure1Y + 1
                     End If
 
                     ugGraphic.ChangeYScale(measure1Y, measure5Y, (measure5Y - measure1Y) / pr_numStepsY, "µS")
