@@ -10,6 +10,7 @@ Public Class ucTouchLed
         ' Height follows Width, so the bar stays square.
         rwbWait.Height = Width
         pr_timer = New Timer(5000)
+        pr_timer.SynchronizingObject = Me
         pr_timer.Enabled = False
     End Sub
     Public ReadOnly Property Touched As Boolean
