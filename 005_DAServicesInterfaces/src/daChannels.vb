@@ -21,6 +21,8 @@ Public Class daChannels
         End If
 
         ' The caller owns the returned channel and closes it.
-        Return mChannelFactory.CreateChannel(addr)
+        Dim mChannel As ICheckStabMonitorService = mChannelFactory.CreateChannel(addr)
+        AddHandler DirectCast(mChannel, ICommunicationObject).Closed, Sub(s, e) mChannelFactory.Abort()
+        Return mChannel
     End Function
 End Class
