@@ -223,7 +223,7 @@ Public Class RfNewPanel
     End Property
 
     Private Sub RfNewPanel_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        If pr_broadcast.isOpened Then
+        If Not pr_broadcast Is Nothing AndAlso pr_broadcast.isOpened Then
             prs_broadcastClose()
         End If
 
@@ -279,7 +279,7 @@ Public Class RfNewPanel
             MsgBox(My.Resources.MB_OK_Button_Click2)
             rtbNome.Focus()
         Else
-            If pr_broadcast.isOpened Then
+            If Not pr_broadcast Is Nothing AndAlso pr_broadcast.isOpened Then
                 prs_broadcastClose()
             End If
             Me.DialogResult = Windows.Forms.DialogResult.OK
@@ -291,7 +291,7 @@ Public Class RfNewPanel
 
 
     Private Sub pbCancel_Click(sender As System.Object, e As System.EventArgs) Handles pbCancel.Click
-        If pr_broadcast.isOpened Then
+        If Not pr_broadcast Is Nothing AndAlso pr_broadcast.isOpened Then
             prs_broadcastClose()
         End If
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
@@ -314,7 +314,7 @@ Public Class RfNewPanel
             rtbIP.Enabled = False
             prs_broadcastOpen()
         Else
-            If pr_broadcast.isOpened Then
+            If Not pr_broadcast Is Nothing AndAlso pr_broadcast.isOpened Then
                 prs_broadcastClose()
             End If
             ' Only index 0, plain LAN, lets the user type an IP address.
@@ -329,7 +329,7 @@ Public Class RfNewPanel
     Private Sub pr_timer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles pr_timer.Elapsed
         pr_sem.WaitOne()
         ' Stopping under the mutex keeps this from racing the restart done in pr_broadcast_onComm.
-        pr_timer.Stop()
+        DirectCast(sender, System.Timers.Timer).Stop()
         pr_sem.ReleaseMutex()
         WriteLog("pr_timer_Elapsed", "check devices", "")
         prs_checkDevices()
@@ -368,7 +368,9 @@ Public Class RfNewPanel
             ' The mutex stays held while the list dialog is open. It must be released on both the
             ' Cancel exit and the normal exit.
             pr_sem.WaitOne()
-            pr_timer.Stop()
+            If Not pr_timer Is Nothing Then
+                pr_timer.Stop()
+            End If
             Me.Cursor = Cursors.Default
             WriteLog("prs_checkDevices", "deviceCount", pr_deviceCount)
             If pr_deviceCount > 0 Then
@@ -376,6 +378,7 @@ Public Class RfNewPanel
                 Try
                     rf.ClearDevices()
                     For ind1 = 0 To pr_deviceCount - 1
+                        Try
                         WriteLog("prs_checkDevices", "Device index", ind1)
                         inizind = pr_deviceList(ind1).IndexOf("<")
                         kip = pr_deviceList(ind1).Substring(0, inizind)
@@ -413,6 +416,9 @@ Public Class RfNewPanel
                         kdev = pr_deviceList(ind1).Substring(pr_deviceList(ind1).Length - 4)
                         rf.AddDevice(ktoip, kdev, kip, strDev, protoc, gate)
                         WriteLog("prs_checkDevices", "AddDevice end index", ind1)
+                        Catch ex
+                            WriteLog("prs_checkDevices", "exception", ex.Message)
+                        End Try
                     Next ind1
                     rf.SetFirstDevice()
                 Catch ex
