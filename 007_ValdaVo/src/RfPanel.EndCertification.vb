@@ -288,7 +288,7 @@ Partial Public Class RfPanel
 
         ' Only iLIFE and iDRY at ISERIESVER "4.3.5" or above report remaining life directly.
         ' Other devices report percentage used, so 70 used shows as 30.
-        If (pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iDRY") AndAlso pr_daqDevice.GetParameter("ISERIESVER", False) >= "4.3.5" Then
+        If (pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iDRY") AndAlso daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER", False), "4.3.5") Then
             wMin = pr_daqDevice.GetParameter("ISERIESLIFE", False)
             ' A negative reading leaves the bar at its previous value.
             If wMin >= 0 Then
@@ -300,6 +300,7 @@ Partial Public Class RfPanel
 
         ' Thresholds: 0 or less is red with "CHANGE CELL", up to 20 is red, up to 40 is
         ' yellow, and above 40 is green.
+        rpbProbeLife.Text = ""
         If rpbProbeLife.Value1 <= 0 Then
             Me.rpbProbeLife.ProgressBarElement.IndicatorElement1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
             CType(Me.rpbProbeLife.ProgressBarElement.IndicatorElement1, Telerik.WinControls.UI.LightVisualElement).BackColor2 = System.Drawing.Color.FromArgb(CType(CType(235, Byte), Integer), CType(CType(164, Byte), Integer), CType(CType(179, Byte), Integer))
