@@ -210,6 +210,7 @@ Partial Public Class RfPanel
 
             ' _result holds "True" or "False" as text, and CBool turns it back into a Boolean.
             If CBool(_result) Then
+                Try
                 pr_dbFunc.LoadSMTP(_smtpserver, _smtplogin, _smtppassword, _smtpemail, _smtpport, _smtpssl, _smtpMessageHeader)
                 ' Mail goes out only when server, login, password and sender are all non-empty and
                 ' the port is positive, as checked after LoadSMTP runs. Otherwise nothing is sent,
@@ -515,7 +516,7 @@ Partial Public Class RfPanel
                                 End If
 
                                 _report = _report & "</body></html>" & vbCrLf
-                            Case "pr"
+                            Case "pt"
                                 _report = "<html><body>" & vbCrLf
                                 _report = _report + IIf(_analysisType = "IST", "ISTC-CHECK", IIf(_analysisType = "SAT", "Saturation Analysis", IIf(_analysisType = "FST", "Würdig Saturation", IIf(_analysisType = "MCC", "Calcium Analysis", IIf(_analysisType = "MCL", "Long Minicontact Analysis", IIf(_analysisType = "DIT", "DIT Analysis", "Minicontact Analysis")))))) + "<br>" + vbCrLf
                                 _report = _report & _tempDT.Rows(0)("SaveTime") & "<br>" & vbCrLf
@@ -744,9 +745,11 @@ Partial Public Class RfPanel
                     End If
                 End If
 
+                Finally
                 ' This closes whichever database was opened above. It runs even when the SMTP
                 ' settings were incomplete or the analysis row was missing.
                 pr_dbFunc.CloseDB()
+                End Try
             End If
         End If
 
