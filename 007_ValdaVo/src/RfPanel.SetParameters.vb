@@ -115,10 +115,10 @@ Partial Public Class RfPanel
        ByVal pRange As String, ByRef pLabel As RadLabel) As Boolean
         Dim p As Int16
 
-        ' AndAlso stops CInt from running on non-numeric text. CInt rounds fractions instead of
-        ' rejecting them, so "2.5" passes as 2. A numeric string outside the Int32 range throws
-        ' OverflowException before the range message can be shown.
-        If IsNumeric(pValue) AndAlso CInt(pValue) <= pMax AndAlso CInt(pValue) >= pMin Then
+        ' AndAlso stops CDbl from running on non-numeric text. Math.Round rounds fractions instead of
+        ' rejecting them, so "2.5" passes as 2. A numeric string outside the range gets the range
+        ' message.
+        If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= pMax AndAlso Math.Round(CDbl(pValue)) >= pMin Then
             ' Narrowing to Int16 cannot overflow here because the value was already checked
             ' against Int16 bounds.
             p = CInt(pValue)
@@ -146,7 +146,7 @@ Partial Public Class RfPanel
        ByVal pRange As String, ByRef pLabel As RadLabel) As Boolean
         Dim p As Int16
 
-        If IsNumeric(pValue) AndAlso CInt(pValue) <= pMax AndAlso CInt(pValue) >= pMin Then
+        If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= pMax AndAlso Math.Round(CDbl(pValue)) >= pMin Then
             p = CInt(pValue)
             pLabel.Text = ""
             If pr_daqDevice.IsOpened() = True Then
@@ -166,7 +166,7 @@ Partial Public Class RfPanel
        ByVal pCommand As String, ByVal pMin As Int32, ByVal pMax As Int32, _
        ByVal pRange As String, ByRef pLabel As RadLabel) As Boolean
 
-        If IsNumeric(pValue) AndAlso CInt(pValue) <= pMax AndAlso CInt(pValue) >= pMin Then
+        If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= pMax AndAlso Math.Round(CDbl(pValue)) >= pMin Then
             pLabel.Text = ""
             If pr_daqDevice.IsOpened() = True Then
                 pr_daqDevice.SetParameter(pKey, CInt(pValue), True)
@@ -186,7 +186,7 @@ Partial Public Class RfPanel
        ByVal pMin As Int32, ByVal pMax As Int32, _
        ByVal pRange As String, ByRef pLabel As RadLabel) As Boolean
 
-        If IsNumeric(pValue) AndAlso CInt(pValue) <= pMax AndAlso CInt(pValue) >= pMin Then
+        If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= pMax AndAlso Math.Round(CDbl(pValue)) >= pMin Then
             pLabel.Text = ""
             If pr_daqDevice.IsOpened() = True Then
                 pr_daqDevice.SetParameter(pKey, CInt(pValue), False)
@@ -377,7 +377,7 @@ Partial Public Class RfPanel
                 End If
                 ' The serial range is checked before the device-open check, in the same order as
                 ' the shared helpers.
-                If IsNumeric(pValue) AndAlso CInt(pValue) <= 65534 AndAlso CInt(pValue) >= 1 Then
+                If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= 65534 AndAlso Math.Round(CDbl(pValue)) >= 1 Then
                     Dim lsn As Int32 = CInt(pValue)
                     Dim p As String
                     rlConfiguration.Text = ""
@@ -505,7 +505,9 @@ Partial Public Class RfPanel
 
                 End If
             Case Else
+                Return False
         End Select
+        Return True
 
     End Function
 

@@ -160,6 +160,28 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
+    ' A number beyond any field's size, typed in the value pop-up, gets the field's range message
+    ' like any other value out of range, and nothing is sent.
+    <Fact>
+    Public Sub TooLargeParameterGetsTheRangeMessage()
+        TestDatabase.CreateDatabase()
+        Dim lIp As String = ""
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp)
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+            Dim lValue As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqPopUpValue")
+            lValue.Action = "parameter"
+            lValue.DataName = "MCOMEMORIES"
+            lValue.Value = "99999999999"
+            RfPanelAnalysisTests.prs_invoke(lValue, "pbAccept_Click")
+            Assert.EndsWith("(1 to 240)", CStr(RfPanelAnalysisTests.prf_get(lPanel, "rlParameters").Text))
+        Finally
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' STOP, pressed on the panel while a Life measures an MCO, reaches the device between the
     ' analysis' steps: the device stops its job, the panel can start again and the device is
     ' still read.
