@@ -137,9 +137,9 @@ Partial Public Class RfPanel
                     Exit Function
                 End If
             Case "CELLSERIAL"
-                ' AndAlso makes CInt run only after IsNumeric passes. The 1 to 65534 range keeps
+                ' AndAlso makes CDbl run only after IsNumeric passes. The 1 to 65534 range keeps
                 ' the value within four hex digits.
-                If IsNumeric(pValue) AndAlso CInt(pValue) <= 65534 AndAlso CInt(pValue) >= 1 Then
+                If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= 65534 AndAlso Math.Round(CDbl(pValue)) >= 1 Then
                     rInt = CInt(pValue)
                     Me.rlParameters.Text = ""
                     ' With the device closed, nothing is stored, saved or reset. The operator only
@@ -197,10 +197,12 @@ Partial Public Class RfPanel
                     Else
                         Me.rlParameters.Text = My.Resources.PI_saveParameterInserText
                         prf_saveParameter = False
+                        Exit Function
                     End If
                 Else
                     Me.rlParameters.Text = My.Resources.PI_saveParameterInserText1
                     prf_saveParameter = False
+                    Exit Function
                 End If
             Case "CELLCONSTANT"
                 ' The confirmation dialog appears only after the cell constant is validated and
@@ -238,6 +240,7 @@ Partial Public Class RfPanel
             Case Else
                 Exit Function
         End Select
+        prf_saveParameter = True
     End Function
 
     ''' <summary>
