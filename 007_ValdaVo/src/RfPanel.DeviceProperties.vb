@@ -343,6 +343,7 @@ Partial Public Class RfPanel
                     If pr_connectionFails > 0 AndAlso pr_connectionFails Mod 4 <> 0 Then
                         Exit Sub
                     End If
+                    pr_testSocket.Close()
                     pr_testSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
                 Else
                     pr_testSocket.Blocking = True
