@@ -343,25 +343,28 @@ Partial Public Class RfPanel
                 ' falls back to the Telerik report.
                 If pr_dbFunc.OpenDB(mDBPath, "", "", "", "") Then
                     lUseRDLC = True
-                    For Each tag As Object In mIds
+                    Try
+                        For Each tag As Object In mIds
 
-                        myRD = pr_dbFunc.GetAnalysisDT("ana_id = " & tag, "")
+                            myRD = pr_dbFunc.GetAnalysisDT("ana_id = " & tag, "")
 
-                        If myRD Is Nothing OrElse myRD.Rows.Count <= 0 Then
-                            'qUERY fallita
-                            lUseRDLC = False
-                            Exit For
-                        End If
-                        ' After the loop analysisType holds the type of the last analysis checked,
-                        ' and that is what the RDLC form receives.
-                        analysisType = myRD.Rows(0)("type")
-                        isSimStabilab = myRD.Rows(0)("simstabilab")
-                        If (analysisType <> "IST" AndAlso analysisType <> "DIT") OrElse Not isSimStabilab Then
-                            lUseRDLC = False
-                            Exit For
-                        End If
-                    Next
-                    pr_dbFunc.CloseDB()
+                            If myRD Is Nothing OrElse myRD.Rows.Count <= 0 Then
+                                'qUERY fallita
+                                lUseRDLC = False
+                                Exit For
+                            End If
+                            ' After the loop analysisType holds the type of the last analysis checked,
+                            ' and that is what the RDLC form receives.
+                            analysisType = myRD.Rows(0)("type")
+                            isSimStabilab = myRD.Rows(0)("simstabilab")
+                            If (analysisType <> "IST" AndAlso analysisType <> "DIT") OrElse Not isSimStabilab Then
+                                lUseRDLC = False
+                                Exit For
+                            End If
+                        Next
+                    Finally
+                        pr_dbFunc.CloseDB()
+                    End Try
                 End If
 
                 Dim DisplayForecast As String = udgGrafico.DisplayMode
