@@ -394,6 +394,15 @@ Partial Public Class RfPanel
                         Me.Close()
                     Else
                         pr_panelAutomaticStartErrors = pr_panelAutomaticStartErrors + 1
+                        Me.pr_alertWaiting = True
+                        Me.daqAlertMessage.AlertEnabled = True
+                        Me.daqAlertMessage.YesNo = False
+                        Me.daqAlertMessage.OnlyWait = True
+                        Me.daqAlertMessage.Message = My.Resources.MB_connect & " " & pr_deviceName & " " & My.Resources.MB_connect2 & " " & pr_ip & vbCrLf & vbCrLf & "trying to connect again"
+                        Me.daqAlertMessage.Action = ""
+
+                        Me.prs_showDialog(Me.daqAlertMessage)
+
                         If Me.pr_daqDevice.isOpened Then
                             Me.pr_daqDevice.ConnectionReset()
 
@@ -402,15 +411,6 @@ Partial Public Class RfPanel
 
                         End If
                     End If
-
-                    Me.pr_alertWaiting = True
-                    Me.daqAlertMessage.AlertEnabled = True
-                    Me.daqAlertMessage.YesNo = False
-                    Me.daqAlertMessage.OnlyWait = True
-                    Me.daqAlertMessage.Message = My.Resources.MB_connect & " " & pr_deviceName & " " & My.Resources.MB_connect2 & " " & pr_ip & vbCrLf & vbCrLf & "trying to connect again"
-                    Me.daqAlertMessage.Action = ""
-
-                    Me.prs_showDialog(Me.daqAlertMessage)
                 Else
                     Me.daqErrorMessage.BeepCount = 3 'ripetizione messaggio
                     Me.daqErrorMessage.AlertInterval = 5000 'ripetizione messaggio
