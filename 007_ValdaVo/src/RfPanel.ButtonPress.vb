@@ -429,7 +429,7 @@ Partial Public Class RfPanel
         If pNew Then
             ' SYNCRO|4&0 is sent only for a new graph on iLIFE or iDRY when ISERIESVER is at or
             ' above "1.3.5".
-            If (pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iDRY") AndAlso pr_daqDevice.GetParameter("ISERIESVER", False) >= "1.3.5" Then
+            If (pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iDRY") AndAlso daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER", False), "1.3.5") Then
                 'version With reading of graph
                 pr_daqDevice.Write("SYNCRO|4&0")
             End If
@@ -444,6 +444,7 @@ Partial Public Class RfPanel
             pr_waitStart = False
         End If
     End Sub
+
 #End Region
 
 
