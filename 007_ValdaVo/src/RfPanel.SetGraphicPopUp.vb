@@ -367,10 +367,10 @@ Partial Class RfPanel
         End If
 
 
-        ' The firmware version is compared as a string, character by character, not as a number.
-        ' Only iLIFE and iDRY devices at or above that string are told to resynchronise.
+        ' The firmware version is compared component by component as a number when it parses as a
+        ' version, otherwise as a string. Only iLIFE and iDRY devices at or above it are told to resynchronise.
         If (pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iDRY") AndAlso
-           pr_daqDevice.GetParameter("ISERIESVER", False) >= "1.3.5" Then
+           daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER", False), "1.3.5") Then
             If pNew Then
                 ' A new sample type always sends the first SYNCRO message. An existing one sends
                 ' the second only if a time, memories or MCL max value was saved to the DB above.
