@@ -249,7 +249,7 @@ Partial Public Class RfPanel
                             lNewPoint = True
                             Do While lNewPoint
                                 lNextPoint = False
-                                lTemp -= 1
+                                lTemp = Math.Round(lTemp) - 1
                                 pr_daqDevice.SetParameter("WORKINGTEMPERATURE", lTemp, True)
                                 pr_daqDevice.Write("SET&TMP")
                                 Select Case lTemp
