@@ -80,6 +80,7 @@ Partial Public Class RfPanel
             If (daqPopUpText.Value > "") Then
                 pr_dataTempCalTechnician = daqPopUpText.Value
 
+                daqPopUpText.Value = ""
                 daqPopUpText.Action = "tempcalcliente"
                 daqPopUpText.Title = "Insert the customer"
                 prs_showDialog(daqPopUpText)
@@ -309,9 +310,9 @@ Partial Public Class RfPanel
             If (pr_daqDevice.IsOpened) Then
                 pr_daqDevice.SetParameter("MCCTEMPERATURE", pMCCTemperature, False)
                 If (deviceModel = "iLIFE") OrElse (deviceModel = "iDRY") Then
-                    ' The version check compares text, not numbers, so it goes character by
-                    ' character; "4.6.0" passes and "4.5.3" does not.
-                    If (pr_daqDevice.GetParameter("ISERIESVER", False) >= "4.5.4") Then
+                    ' The version check compares each numeric part in turn; "4.6.0" and "4.10.0"
+                    ' pass and "4.5.3" does not.
+                    If daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER", False), "4.5.4") Then
                         ' Convert.ToInt16 rounds a Decimal half to even, so 20.5 is sent as 20 and
                         ' 21.5 as 22.
                         prs_sendControlCommand(deviceModel, "PADMCC", Convert.ToInt16(pMCCTemperature), 0)
