@@ -159,9 +159,9 @@ Partial Public Class RfPanel
             pr_daqDevice.SetParameter("BEKERCLOSED", rcbBekerClosed.IsChecked)
 
             lstrModel = pr_daqDevice.GetParameter("DEVICEMODEL")
-            ' The version is compared as a string, not numerically, and PAFLAG is sent only when
-            ' it sorts after "1.7.6".
-            If (pr_daqDevice.GetParameter("ISERIESVER") > "1.7.6") Then
+            ' The version is compared component by component, and PAFLAG is sent only when
+            ' it is newer than "1.7.6".
+            If Not TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast("1.7.6", pr_daqDevice.GetParameter("ISERIESVER")) Then
                 prs_sendControlCommand(lstrModel, "PAFLAG", 0, 0)
             End If
         End If
@@ -176,9 +176,8 @@ Partial Public Class RfPanel
             pr_daqDevice.SetParameter("SIMSTABILAB", rcbStabilabSimulation.IsChecked)
 
             lstrModel = pr_daqDevice.GetParameter("DEVICEMODEL")
-            ' Same string comparison as the other flags, but here "4.7.7" itself also qualifies
-            ' because of the >= operator.
-            If (pr_daqDevice.GetParameter("ISERIESVER") >= "4.7.7") Then
+            ' Same version comparison as the other flags, but here "4.7.7" itself also qualifies.
+            If (TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER"), "4.7.7")) Then
                 prs_sendControlCommand(lstrModel, "PAFLAG", 0, 0)
             End If
         End If
@@ -194,9 +193,9 @@ Partial Public Class RfPanel
             pr_daqDevice.SetParameter("DISPENSERENABLED", rcbDispenser.IsChecked)
 
             lstrModel = pr_daqDevice.GetParameter("DEVICEMODEL")
-            ' PAFLAG is sent only when the version string sorts after "1.4.0"; the parameter
+            ' PAFLAG is sent only when the version is newer than "1.4.0"; the parameter
             ' itself is set for every version.
-            If (pr_daqDevice.GetParameter("ISERIESVER") > "1.4.0") Then
+            If (Not TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast("1.4.0", pr_daqDevice.GetParameter("ISERIESVER"))) Then
                 prs_sendControlCommand(lstrModel, "PAFLAG", 0, 0)
             End If
         End If
@@ -368,9 +367,9 @@ Partial Public Class RfPanel
         lstrModel = pr_daqDevice.GetParameter("DEVICEMODEL")
         lstrSeries = pr_daqDevice.GetParameter("ISERIESVER")
 
-        ' The version text has its dots removed and is read as an integer, so "2.9.5" becomes 295
-        ' and asks for confirmation first, while "3.0.0" becomes 300 and upgrades at once.
-        If CInt(lstrSeries.Replace(".", "")) < 300 Then
+        ' The major version is read as an integer, so "2.9.5" gives 2 and asks for confirmation
+        ' first, while "3.0.0" gives 3 and upgrades at once.
+        If CInt(lstrSeries.Split("."c)(0)) < 3 Then
             'avviso per upgrade da versione < 3
             daqAlertMessage.AlertEnabled = False
             daqAlertMessage.YesNo = True
