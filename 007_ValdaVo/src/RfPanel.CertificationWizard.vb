@@ -204,7 +204,7 @@ Partial Public Class RfPanel
 
     End Sub
 
-    Private Function prf_isPrimaryTermometerConnected(ByVal poutShared As Boolean) As Boolean
+    Private Function prf_isPrimaryTermometerConnected(ByRef poutShared As Boolean) As Boolean
         ' CommonAppDataPath ends in a version folder. Taking its parent lets every version of the
         ' program read the same tempservice.txt.
         Dim serviceurl As String = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(Application.CommonAppDataPath), "tempservice.txt")
@@ -252,11 +252,10 @@ Partial Public Class RfPanel
 
             Catch ex As Exception
                 prf_isPrimaryTermometerConnected = False
-                pr_temp70 = Nothing
             End Try
 
-            ' If the query above failed, pr_temp70 is already Nothing. This call then throws, and
-            ' the empty Catch absorbs it.
+            ' The session is ended even if the query above failed. Any exception here is
+            ' absorbed by the empty Catch.
             Try
                 pr_temp70.EndSession()
             Catch ex As Exception
@@ -315,7 +314,6 @@ Partial Public Class RfPanel
 
             Catch ex As Exception
                 _cantemp70 = False
-                pr_temp70 = Nothing
             End Try
 
             Try
@@ -540,9 +538,9 @@ Partial Public Class RfPanel
         If pr_daqDevice.IsOpened = True Then
             pr_daqDevice.SetParameter("ISTCUPENABLED", rcbISTCDissolution.IsChecked, False)
             Dim tempModel As String = pr_daqDevice.GetParameter("DEVICEMODEL", False)
-            ' ISERIESVER is compared as text, one character at a time, so "1.9.0" counts as
-            ' greater than "1.8.1".
-            If pr_daqDevice.GetParameter("ISERIESVER", False) > "1.8.1" Then
+            ' ISERIESVER is compared as a version number, so "1.10" counts as greater than
+            ' "1.8.1". Text that is not a version number is compared as text.
+            If Not TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast("1.8.1", pr_daqDevice.GetParameter("ISERIESVER", False)) Then
                 prs_sendControlCommand(tempModel, "PAIST1", 0, 0)
             End If
         End If
@@ -594,23 +592,30 @@ Partial Public Class RfPanel
     ''' </summary>
     Protected Sub prs_threadCheckService()
 
-        If RabInfo.CheckService() = True Then
-            pr_checkservice = -1
-            Me.rbCheckService.Image = My.Resources.SERVER_ON
-            If pr_calibrationWizardStep = CalibrationWizardStep.CheckingService Then
-                daqWTC_CheckService.SetServiceStatus(False, pr_checkservice, True)
-            Else
-                MsgService(True)
-            End If
-        Else
-            pr_checkservice = -1
-            Me.rbCheckService.Image = My.Resources.SERVER_OFF
-            If pr_calibrationWizardStep = CalibrationWizardStep.CheckingService Then
-                daqWTC_CheckService.SetServiceStatus(False, pr_checkservice, False)
-            Else
-                MsgService(False)
-            End If
-        End If
+        Dim serviceAvailable As Boolean = RabInfo.CheckService()
+        Try
+            Me.Invoke(New System.Windows.Forms.MethodInvoker(Sub()
+                If serviceAvailable = True Then
+                    pr_checkservice = -1
+                    Me.rbCheckService.Image = My.Resources.SERVER_ON
+                    If pr_calibrationWizardStep = CalibrationWizardStep.CheckingService Then
+                        daqWTC_CheckService.SetServiceStatus(False, pr_checkservice, True)
+                    Else
+                        MsgService(True)
+                    End If
+                Else
+                    pr_checkservice = -1
+                    Me.rbCheckService.Image = My.Resources.SERVER_OFF
+                    If pr_calibrationWizardStep = CalibrationWizardStep.CheckingService Then
+                        daqWTC_CheckService.SetServiceStatus(False, pr_checkservice, False)
+                    Else
+                        MsgService(False)
+                    End If
+                End If
+            End Sub))
+        Catch ex As Exception
+
+        End Try
 
     End Sub
 
