@@ -132,7 +132,7 @@ Partial Public Class RfPanel
             If rbOFF.Enabled Then
                 pr_idle = False
             End If
-            rbOFF.Enabled = True
+            rbOFF.Enabled = False
         End If
 
         ' rbScaleDown e rbScaleUp
