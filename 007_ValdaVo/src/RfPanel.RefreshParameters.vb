@@ -43,10 +43,10 @@ Partial Public Class RfPanel
             If pDeviceModel = "iDRY" OrElse pDeviceModel = "Alfa 2012 WIS" OrElse pDeviceModel = "DRY" Then
                 prs_removeParameter("BATHSPEED")
             ElseIf pDeviceModel = "iLIFE" OrElse pDeviceModel = "iBATH" Then
-                ' ISERIESVER is compared with a text literal, so the comparison goes character by
-                ' character: "1.10.0" sorts below "1.5.3". Bath speed also needs the joined
+                ' ISERIESVER is compared part by part as a version, so "1.10.0" sorts above
+                ' "1.5.3". Bath speed also needs the joined
                 ' version to be at least 430 or exactly 0.
-                If pr_daqDevice.GetParameter("ISERIESVER") >= "1.5.3" AndAlso (CInt(Format(lVer, "00") & Format(lRev, "00")) >= 430 OrElse CInt(Format(lVer, "00") & Format(lRev, "00")) = 0) Then
+                If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER"), "1.5.3") AndAlso (CInt(Format(lVer, "00") & Format(lRev, "00")) >= 430 OrElse CInt(Format(lVer, "00") & Format(lRev, "00")) = 0) Then
                     prs_setParameter("BATHSPEED", My.Resources.PI_BathSpeed, Format(pr_daqDevice.GetParameter("BATHSPEED"), "#0") + " %*10")
                 Else
                     prs_removeParameter("BATHSPEED")
@@ -78,9 +78,9 @@ Partial Public Class RfPanel
                 prs_removeParameter("CORRECTIONFACTORMIN")
                 prs_removeParameter("CORRECTIONFACTORMAX")
 
-                prs_removeParameter("TITLE-MCOPAR")
-                prs_removeParameter("MCOMEMORIES")
-                prs_removeParameter("MCOSAMPLETIME")
+                prs_removeReadOnlyParameter("TITLE-MCOPAR")
+                prs_removeReadOnlyParameter("MCOMEMORIES")
+                prs_removeReadOnlyParameter("MCOSAMPLETIME")
 
                 prs_removeParameter("TITLE-MCLPAR")
                 prs_removeParameter("MCLSTABILITYTIME")
@@ -162,22 +162,22 @@ Partial Public Class RfPanel
                 prs_removeReadOnlyParameter("ROOMTEMPERATURE")
             End If
             If pDeviceModel = "Bath" OrElse pDeviceModel = "iBATH" Then
-                prs_removeParameter("TITLE-PROBEDATA")
-                prs_removeParameter("CELLLIFEPERC")
-                prs_removeParameter("CELLSTARTDATETIME")
-                prs_removeParameter("TITLE-LOGDATA")
-                prs_removeParameter("PROBESATANALYSISNUMBER")
-                prs_removeParameter("PROBEMCOANALYSISNUMBER")
-                prs_removeParameter("PROBEMCLANALYSISNUMBER")
-                prs_removeParameter("DEVICESATANALYSISNUMBER")
-                prs_removeParameter("DEVICEMCOANALYSISNUMBER")
-                prs_removeParameter("DEVICEMCLANALYSISNUMBER")
+                prs_removeReadOnlyParameter("TITLE-PROBEDATA")
+                prs_removeReadOnlyParameter("CELLLIFEPERC")
+                prs_removeReadOnlyParameter("CELLSTARTDATETIME")
+                prs_removeReadOnlyParameter("TITLE-LOGDATA")
+                prs_removeReadOnlyParameter("PROBESATANALYSISNUMBER")
+                prs_removeReadOnlyParameter("PROBEMCOANALYSISNUMBER")
+                prs_removeReadOnlyParameter("PROBEMCLANALYSISNUMBER")
+                prs_removeReadOnlyParameter("DEVICESATANALYSISNUMBER")
+                prs_removeReadOnlyParameter("DEVICEMCOANALYSISNUMBER")
+                prs_removeReadOnlyParameter("DEVICEMCLANALYSISNUMBER")
             Else
                 prs_setReadOnlyParameter("TITLE-PROBEDATA", My.Resources.PAR_PROBEDATA, "")
                 'PROBEDATA
                 If IsNumeric(pr_daqDevice.GetParameter("CELLLIFEPERC")) AndAlso IsDate(pr_daqDevice.GetParameter("CELLSTARTDATETIME")) Then
                     'Cella con percentuale di vita
-                    If (pr_daqDevice.GetParameter("DEVICEMODEL") = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL") = "iDRY") AndAlso pr_daqDevice.GetParameter("ISERIESVER") >= "4.3.5" Then
+                    If (pr_daqDevice.GetParameter("DEVICEMODEL") = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL") = "iDRY") AndAlso TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER"), "4.3.5") Then
                         ' iLIFE and iDRY from I-series 4.3.5 report remaining life directly in
                         ' ISERIESLIFE. The model tested here is DEVICEMODEL from the device, not
                         ' pDeviceModel.
@@ -299,7 +299,7 @@ Partial Public Class RfPanel
                 If pr_istcenabled Then
                     rcbISTCDissolution.Visible = True
                     If pr_daqDevice.GetParameter("DEVICEMODEL") = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL") = "iDRY" Then
-                        If pr_daqDevice.GetParameter("ISERIESVER") >= "4.7.7" Then
+                        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER"), "4.7.7") Then
                             ' On iLIFE and iDRY the simulation option needs I-series firmware
                             ' 4.7.7 or later. Other models show it whenever ISTC is enabled.
                             rcbStabilabSimulation.Visible = True
@@ -393,8 +393,7 @@ Partial Public Class RfPanel
                 prs_removeConfParameter("ISTCDOWNTEMP")
             End If
 
-            ' There is no Else branch, so AC rows added by an earlier refresh are not removed when
-            ' ACINFO is false.
+            ' AC rows added by an earlier refresh are removed when ACINFO is false.
             If pr_daqDevice.GetParameter("ACINFO") Then
                 prs_setReadOnlyParameter("TITLE-ACINFO", "AC Info", "")
 
@@ -404,14 +403,18 @@ Partial Public Class RfPanel
                 Else
                     prs_setReadOnlyParameter("AC230", "AC 115 V", "")
                 End If
+            Else
+                prs_removeReadOnlyParameter("TITLE-ACINFO")
+                prs_removeReadOnlyParameter("AC230")
             End If
 
-            ' Reached only when no step throws. After an exception the empty Catch ends the method
-            ' with pr_setting still True and the panel partly refreshed.
+            ' Reached only when no step throws. After an exception the Catch logs the error and
+            ' clears pr_setting, leaving the panel partly refreshed.
             pr_setting = False
 
         Catch ex As Exception
-
+            TeltaVan.Devices.Data.daDAQDBSFunctions.WriteLog("EXCEPTION", "rfPanel", "RefreshParameters: " & ex.Message)
+            pr_setting = False
         End Try
 
     End Sub
