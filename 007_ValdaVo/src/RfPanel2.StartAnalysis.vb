@@ -42,11 +42,11 @@ Partial Public Class RfPanel2
                 End If
             End If
         End If
-        ' The version is compared as text. Matching iLIFE/iDRY units report remaining life
-        ' directly. Other units report the percentage used, so 30 used shows as 70.
+        ' The version is compared by its numeric components. Matching iLIFE/iDRY units report
+        ' remaining life directly. Other units report the percentage used, so 30 used shows as 70.
         If (pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iLIFE" OrElse
            pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iDRY") AndAlso
-           pr_daqDevice.GetParameter("ISERIESVER", False) >= "4.3.5" Then
+           daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER", False), "4.3.5") Then
             mLife = pr_daqDevice.GetParameter("ISERIESLIFE", False)
             ' A negative life reading leaves the bar at its previous value.
             If mLife >= 0 Then
@@ -58,6 +58,7 @@ Partial Public Class RfPanel2
 
         ' Bands are 0 or less (red, "CHANGE CELL"), up to 20 (red), up to 40 (yellow), and above
         ' 40 (green).
+        rpbProbeLife.Text = ""
         If rpbProbeLife.Value1 <= 0 Then
             rpbProbeLife.ProgressBarElement.IndicatorElement1.BackColor = Color.FromArgb(255, 0, 0)
             CType(rpbProbeLife.ProgressBarElement.IndicatorElement1, Telerik.WinControls.UI.LightVisualElement).BackColor2 = Color.FromArgb(235, 164, 179)
