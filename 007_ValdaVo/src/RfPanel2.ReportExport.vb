@@ -148,6 +148,7 @@ Partial Public Class RfPanel2
                 vDbFound = True
             End If
             If vDbFound Then
+                Try
                 pr_dbFunc.LoadSMTP(eMailFrom, eMailUser, eMailPwd, eMailServer, eMailPort, SmtpProtected, sendTo)
 
                 ' All five SMTP settings must be present and the port must be positive. If any is
@@ -651,9 +652,11 @@ Partial Public Class RfPanel2
                         End If
                     End If
                 End If
+                Finally
                 ' The database is closed only on the branch where it was opened, whether or not
                 ' any mail was sent.
                 pr_dbFunc.CloseDB()
+                End Try
             End If
 
         End If
