@@ -217,17 +217,19 @@ Partial Public Class RfPanel2
 
                 If _iSeriesVersion > "" Then
                     If pr_adminUser IsNot Nothing AndAlso pr_adminUser.Superuser Then
-                        If CInt(_iSeriesVersion.Replace(".", "")) >= "400" Then
+                        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(_iSeriesVersion, "4.0.0") Then
                             Dim _upgradeExist As Boolean = System.IO.File.Exists(_fileDirectory & "\checkstabupgrade4.tar.gz")
                             If _upgradeExist Then
                                 rbUpgrade.Enabled = True
                             Else
                                 rbUpgrade.Enabled = False
                             End If
+                        Else
+                            rbUpgrade.Enabled = False
                         End If
 
                     Else
-                        If CInt(_iSeriesVersion.Replace(".", "")) >= "400" AndAlso CInt(_iSeriesVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
+                        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(_iSeriesVersion, "4.0.0") AndAlso CInt(_iSeriesVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
                             Dim _upgradeExist As Boolean = System.IO.File.Exists(_fileDirectory & "\checkstabupgrade4.tar.gz")
                             If _upgradeExist Then
                                 rbUpgrade.Enabled = True
@@ -323,17 +325,19 @@ Partial Public Class RfPanel2
 
                     If _iSeriesVersion > "" Then
                         If pr_adminUser.Superuser Then
-                            If CInt(_iSeriesVersion.Replace(".", "")) >= "400" Then
+                            If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(_iSeriesVersion, "4.0.0") Then
                                 Dim _upgradeExist As Boolean = System.IO.File.Exists(_fileDirectory & "\checkstabupgrade4.tar.gz")
                                 If _upgradeExist Then
                                     rbUpgrade.Enabled = True
                                 Else
                                     rbUpgrade.Enabled = False
                                 End If
+                            Else
+                                rbUpgrade.Enabled = False
                             End If
 
                         Else
-                            If CInt(_iSeriesVersion.Replace(".", "")) >= "400" AndAlso CInt(_iSeriesVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
+                            If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(_iSeriesVersion, "4.0.0") AndAlso CInt(_iSeriesVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
                                 Dim _upgradeExist As Boolean = System.IO.File.Exists(_fileDirectory & "\checkstabupgrade4.tar.gz")
                                 If _upgradeExist Then
                                     rbUpgrade.Enabled = True
