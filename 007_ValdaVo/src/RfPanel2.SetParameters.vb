@@ -115,7 +115,7 @@ Partial Public Class RfPanel2
     ''' </summary>
     Private Function prf_sendInt16Parameter(ByVal pKey As String, ByVal pValue As String, ByVal pCommand As String, ByVal pMin As Int16, ByVal pMax As Int16, ByVal pRange As String, ByRef pLabel As RadLabel) As Boolean
         '
-        If IsNumeric(pValue) AndAlso CInt(pValue) <= pMax AndAlso CInt(pValue) >= pMin Then
+        If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= pMax AndAlso Math.Round(CDbl(pValue)) >= pMin Then
             Dim lValue As Int16 = CInt(pValue)
             '
             pLabel.Text = ""
@@ -135,7 +135,7 @@ Partial Public Class RfPanel2
     End Function
     Private Function prf_setInt16Parameter(ByVal pKey As String, ByVal pValue As String, ByVal pMin As Int16, ByVal pMax As Int16, ByVal pRange As String, ByRef pLabel As RadLabel) As Boolean
         '
-        If IsNumeric(pValue) AndAlso CInt(pValue) <= pMax AndAlso CInt(pValue) >= pMin Then
+        If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= pMax AndAlso Math.Round(CDbl(pValue)) >= pMin Then
             Dim lValue As Int16 = CInt(pValue)
             '
             pLabel.Text = ""
@@ -153,7 +153,7 @@ Partial Public Class RfPanel2
     End Function
     Private Function prf_sendInt32Parameter(ByVal pKey As String, ByVal pValue As String, ByVal pCommand As String, ByVal pMin As Int32, ByVal pMax As Int32, ByVal pRange As String, ByRef pLabel As RadLabel) As Boolean
         '
-        If IsNumeric(pValue) AndAlso CInt(pValue) <= pMax AndAlso CInt(pValue) >= pMin Then
+        If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= pMax AndAlso Math.Round(CDbl(pValue)) >= pMin Then
             '
             pLabel.Text = ""
             If pr_daqDevice.IsOpened Then
@@ -171,7 +171,7 @@ Partial Public Class RfPanel2
     End Function
     Private Function prf_setInt32Parameter(ByVal pKey As String, ByVal pValue As String, ByVal pMin As Int32, ByVal pMax As Int32, ByVal pRange As String, ByRef pLabel As RadLabel) As Boolean
         '
-        If IsNumeric(pValue) AndAlso CInt(pValue) <= pMax AndAlso CInt(pValue) >= pMin Then
+        If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= pMax AndAlso Math.Round(CDbl(pValue)) >= pMin Then
             '
             pLabel.Text = ""
             If pr_daqDevice.IsOpened Then
@@ -304,6 +304,8 @@ Partial Public Class RfPanel2
                         End If
                         Call pr_dbFunc.CloseDB()
                     End If
+                Else
+                    Return False
                 End If
                 '
             Case "SERIAL"
@@ -312,7 +314,7 @@ Partial Public Class RfPanel2
                 If Not pr_daqDevice.GetProtocol.IsTxCmdEnabled("SET&MAT", lDAQFlags) Then Return False
                 ' The serial is limited to 1 to 65534 so that it fits in four hex digits: 65534
                 ' becomes "FFFE".
-                If IsNumeric(pValue) AndAlso CInt(pValue) <= 65534 AndAlso CInt(pValue) >= 1 Then
+                If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= 65534 AndAlso Math.Round(CDbl(pValue)) >= 1 Then
                     Dim lSerialNumber As Int32 = CInt(pValue)
                     Dim lFormattedNumber As String
                     '
