@@ -62,8 +62,8 @@ Partial Public Class RfPanel2
                 If prf_sendDecParameter(pName, pValue, "SET&OFA", -5, 5, "-5.0 to 5.0 °C", rlParameters) = False Then Return False
             Case "CELLSERIAL"
                 ' The range 1 to 65534 keeps the serial within four hex digits (65534 gives FFFE).
-                ' AndAlso makes sure CInt runs only on numeric text.
-                If IsNumeric(pValue) AndAlso CInt(pValue) <= 65534 AndAlso CInt(pValue) >= 1 Then
+                ' AndAlso makes sure the conversions run only on numeric text.
+                If IsNumeric(pValue) AndAlso Math.Round(CDbl(pValue)) <= 65534 AndAlso Math.Round(CDbl(pValue)) >= 1 Then
                     Dim vSerial As Integer = CInt(pValue)
                     Dim vSerialString As String
                     rlParameters.Text = ""
