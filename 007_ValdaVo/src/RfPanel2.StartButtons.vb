@@ -195,6 +195,7 @@ Partial Public Class RfPanel2
                 Else
                     daqPopUpStartAnalysis.ProjectsDT = Nothing
                     daqPopUpStartAnalysis.SampleTypesDT = Nothing
+                    daqPopUpStartAnalysis.AnalysisTypeSampleTypeDT = Nothing
                 End If
 
                 pr_preset = False
@@ -421,9 +422,9 @@ Partial Public Class RfPanel2
             daqPopUpStartAnalysis.Visible = True
         End If
         If pNew Then
-            ' ISERIESVER is compared as text against "1.3.5", and SYNCRO|4&0 is written only for
+            ' ISERIESVER must be at least "1.3.5", and SYNCRO|4&0 is written only for
             ' new graphs on iLIFE or iDRY.
-            If (pr_daqDevice.GetParameter("DEVICEMODEL") = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL") = "iDRY") AndAlso pr_daqDevice.GetParameter("ISERIESVER") >= "1.3.5" Then
+            If (pr_daqDevice.GetParameter("DEVICEMODEL") = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL") = "iDRY") AndAlso daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER"), "1.3.5") Then
                 pr_daqDevice.Write("SYNCRO|4&0")
             End If
         End If
