@@ -91,7 +91,7 @@ Partial Public Class RfPanel2
                     labAbilitazioni.Text = "Temperature certification enabled." & vbCrLf & "Connect the certified termometer or check the termometer configuration or wait a few time and retry if already done"
                 End If
             Catch ex As Exception
-                temperatureService = Nothing
+                serviceStarted = False
             End Try
             ' Failures while closing the session are ignored.
             Try
@@ -179,7 +179,6 @@ Partial Public Class RfPanel2
             Catch ex As Exception
                 poutErrorMsg = ex.Message
                 ritorno.UnreadableSample = True
-                temperatureService = Nothing
             End Try
             Try
                 temperatureService.EndSession()
@@ -321,6 +320,7 @@ Partial Public Class RfPanel2
                 If pr_connectionFails > 0 AndAlso pr_connectionFails Mod 4 <> 0 Then
                     Exit Sub
                 End If
+                pr_testSocket.Close()
                 pr_testSocket = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
             Else
                 pr_testSocket.Blocking = True
@@ -333,12 +333,18 @@ Partial Public Class RfPanel2
                 ' TestIP must be a dotted four-part address. With any other number of parts, no
                 ' connect is tried in this round.
                 If ipParts.Length = 4 Then
-                    ipBytes(0) = CByte(ipParts(0))
-                    ipBytes(1) = CByte(ipParts(1))
-                    ipBytes(2) = CByte(ipParts(2))
-                    ipBytes(3) = CByte(ipParts(3))
-                    endPoint = New IPEndPoint(New IPAddress(ipBytes), 50100)
-                    connectable = True
+                    Try
+                        ipBytes(0) = CByte(ipParts(0))
+                        ipBytes(1) = CByte(ipParts(1))
+                        ipBytes(2) = CByte(ipParts(2))
+                        ipBytes(3) = CByte(ipParts(3))
+                        endPoint = New IPEndPoint(New IPAddress(ipBytes), 50100)
+                        connectable = True
+                    Catch ex As InvalidCastException
+
+                    Catch ex As OverflowException
+
+                    End Try
                 End If
                 If connectable Then
                     Try
