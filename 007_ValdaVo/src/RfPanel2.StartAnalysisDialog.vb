@@ -88,6 +88,7 @@ Partial Public Class RfPanel2
             If daqPopUpText.Value > "" Then
                 pr_dataTempCalTechnician = daqPopUpText.Value
 
+                daqPopUpText.Value = ""
                 daqPopUpText.Action = "tempcalcliente"
                 daqPopUpText.Title = "Insert the customer"
                 prs_showDialog(daqPopUpText)
@@ -309,7 +310,7 @@ Partial Public Class RfPanel2
                 If deviceModel = "iLIFE" OrElse deviceModel = "iDRY" Then
                     ' PADMCC is sent only to iLIFE and iDRY whose ISERIESVER is at least "4.5.4".
                     ' MCCTEMPERATURE above is set on any open device.
-                    If pr_daqDevice.GetParameter("ISERIESVER", False) >= "4.5.4" Then
+                    If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER", False), "4.5.4") Then
                         ' CShort rounds half to even, so 20.5 is sent as 20 and 21.5 as 22.
                         Call prs_sendControlCommand(deviceModel, "PADMCC", CShort(pMCCTemperature), 0)
                     End If
