@@ -154,8 +154,8 @@ Partial Public Class RfPanel2
             ' The flag is stored before PAFLAG is sent. Firmware at or below 1.7.6 gets no PAFLAG.
             pr_daqDevice.SetParameter("BEKERCLOSED", rcbBekerClosed.IsChecked, False)
             modello = pr_daqDevice.GetParameter("DEVICEMODEL", False)
-            ' The firmware version is compared as text, character by character, not as a number.
-            If pr_daqDevice.GetParameter("ISERIESVER", False) > "1.7.6" Then
+            ' The firmware version is compared numerically, one dot-separated part at a time.
+            If Not daDAQConfiguration.VersionAtLeast("1.7.6", pr_daqDevice.GetParameter("ISERIESVER", False)) Then
                 Me.prs_sendControlCommand(modello, "PAFLAG", 0, 0)
             End If
         End If
@@ -169,7 +169,7 @@ Partial Public Class RfPanel2
             pr_daqDevice.SetParameter("SIMSTABILAB", rcbStabilabSimulation.IsChecked, False)
             modello = pr_daqDevice.GetParameter("DEVICEMODEL", False)
             ' This uses "at least 4.7.7", while the other toggles use "greater than".
-            If pr_daqDevice.GetParameter("ISERIESVER", False) >= "4.7.7" Then
+            If daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER", False), "4.7.7") Then
                 Me.prs_sendControlCommand(modello, "PAFLAG", 0, 0)
             End If
         End If
@@ -185,7 +185,7 @@ Partial Public Class RfPanel2
             pr_daqDevice.SetParameter("DISPENSERENABLED", rcbDispenser.IsChecked, False)
             modello = pr_daqDevice.GetParameter("DEVICEMODEL", False)
             ' PAFLAG is sent only for firmware above 1.4.0.
-            If pr_daqDevice.GetParameter("ISERIESVER", False) > "1.4.0" Then
+            If Not daDAQConfiguration.VersionAtLeast("1.4.0", pr_daqDevice.GetParameter("ISERIESVER", False)) Then
                 Me.prs_sendControlCommand(modello, "PAFLAG", 0, 0)
             End If
         End If
@@ -339,10 +339,9 @@ Partial Public Class RfPanel2
 
         modello = pr_daqDevice.GetParameter("DEVICEMODEL", False)
         iserie = pr_daqDevice.GetParameter("ISERIESVER", False)
-        ' The version is turned into a number by dropping the dots, so "2.9.9" gives 299 and asks
-        ' for confirmation of a large upgrade, while "3.0.0" gives 300 and starts the upgrade at
-        ' once. The version must contain only digits and dots, or CInt throws.
-        If CInt(iserie.Replace(".", "")) < 300 Then
+        ' The version is compared numerically part by part, so "2.9.9" is below 3.0.0 and asks
+        ' for confirmation of a large upgrade, while "3.0.0" starts the upgrade at once.
+        If Not daDAQConfiguration.VersionAtLeast(iserie, "3.0.0") Then
             daqAlertMessage.AlertEnabled = False
             daqAlertMessage.YesNo = True
             daqAlertMessage.OnlyWait = False
