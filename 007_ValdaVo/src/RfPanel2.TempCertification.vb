@@ -273,9 +273,9 @@ Partial Public Class RfPanel2
         If pr_daqDevice.IsOpened() = True Then
             pr_daqDevice.SetParameter("ISTCUPENABLED", rcbISTCDissolution.IsChecked, False)
             Dim lDeviceModel As String = CStr(pr_daqDevice.GetParameter("DEVICEMODEL", False))
-            ' PAIST1 is sent only when ISERIESVER compares greater than "1.8.1". The parameter
+            ' PAIST1 is sent only when ISERIESVER is a version greater than 1.8.1. The parameter
             ' itself is stored on every toggle while the device is open.
-            If pr_daqDevice.GetParameter("ISERIESVER", False) > "1.8.1" Then
+            If Not daDAQConfiguration.VersionAtLeast("1.8.1", pr_daqDevice.GetParameter("ISERIESVER", False)) Then
                 prs_sendControlCommand(lDeviceModel, "PAIST1", 0, 0)
             End If
         End If
@@ -297,6 +297,7 @@ Partial Public Class RfPanel2
             Catch ex As Exception
             End Try
         Else
+            rbCheckService.Image = If(pAvailable, My.Resources.SERVER_ON, My.Resources.SERVER_OFF)
             If pAvailable = True Then
                 ' An alert that is already showing is left in place, so the service result is then
                 ' not shown at all.
@@ -322,18 +323,16 @@ Partial Public Class RfPanel2
     End Sub
     ''' <summary>
     ''' Runs on the worker thread started by prs_startCheckService. The availability result is
-    ''' passed to MsgService, which moves the alert onto the UI thread.
+    ''' passed to MsgService, which moves the alert and the final icon onto the UI thread.
     ''' </summary>
     Protected Sub prs_threadCheckService()
         If RabInfo.CheckService() Then
             ' Both outcomes set -1, which stops the search animation in prs_checkService before
             ' the final icon is set.
             pr_checkservice = -1
-            rbCheckService.Image = My.Resources.SERVER_ON
             MsgService(True)
         Else
             pr_checkservice = -1
-            rbCheckService.Image = My.Resources.SERVER_OFF
             MsgService(False)
         End If
     End Sub
