@@ -283,6 +283,7 @@ Partial Public Class RfPanel2
         End If
         If CBool(istab) Then
             Me.pr_dbFunc.LoadSMTP(myFromEmail, mysmtpServer, mysmtpLogin, mysmtpPwd, mysmtpPort, mysmtpSSL, myEmail)
+            Me.pr_dbFunc.CloseDB()
             ' The email is raised only when every SMTP setting is filled in and the port is
             ' positive. Otherwise nothing is sent and no error is reported.
             If myFromEmail > "" AndAlso mysmtpServer > "" AndAlso mysmtpLogin > "" AndAlso mysmtpPwd > "" AndAlso mysmtpPort > 0 AndAlso myEmail > "" Then
@@ -369,20 +370,20 @@ Partial Public Class RfPanel2
                         Me.Close()
                     Else
                         Me.pr_panelAutomaticStartErrors += 1
+                        pr_alertWaiting = True
+                        daqAlertMessage.AlertEnabled = True
+                        daqAlertMessage.YesNo = False
+                        daqAlertMessage.OnlyWait = True
+                        daqAlertMessage.Message = My.Resources.MB_connect & " " & Me.pr_deviceName & " " & My.Resources.MB_connect2 & " " & Me.pr_ip & vbCrLf & vbCrLf &
+                                   "trying to connect again"
+                        daqAlertMessage.Action = ""
+                        prs_showDialog(daqAlertMessage)
                         If Me.pr_daqDevice.IsOpened Then
                             Me.pr_daqDevice.ConnectionReset()
                         Else
                             Me.Connect(pr_lastDeviceIp, pr_lastName, pr_lastMAC, pr_lastTop, pr_lastLeft, pr_lastTraceLevel)
                         End If
                     End If
-                    pr_alertWaiting = True
-                    daqAlertMessage.AlertEnabled = True
-                    daqAlertMessage.YesNo = False
-                    daqAlertMessage.OnlyWait = True
-                    daqAlertMessage.Message = My.Resources.MB_connect & " " & Me.pr_deviceName & " " & My.Resources.MB_connect2 & " " & Me.pr_ip & vbCrLf & vbCrLf &
-                               "trying to connect again"
-                    daqAlertMessage.Action = ""
-                    prs_showDialog(daqAlertMessage)
                 Else
                     daqErrorMessage.BeepCount = 3
                     daqErrorMessage.AlertInterval = 5000
