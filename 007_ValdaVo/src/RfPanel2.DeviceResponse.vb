@@ -452,11 +452,10 @@ Partial Public Class RfPanel2
                         Else
                             Me.Text = DeviceName & " (" & m & " Ver. " & iseriesver & ")" & " ON " & pr_title
                         End If
-                        ' The version string loses its dots and is compared as a number, e.g.
-                        ' "4.3.5" becomes 435. The upgrade alert is shown only when upgrade alerts
-                        ' are on and the version is at least 400 and below the latest number from
-                        ' RabInfo.
-                        If pr_iseriesUpgradeAlert AndAlso CInt(iseriesver.Replace(".", "")) >= "400" AndAlso CInt(iseriesver.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
+                        ' The upgrade alert is shown only when upgrade alerts are on and the
+                        ' version is at least 4.0.0 and, without its dots ("4.3.5" becomes 435),
+                        ' below the latest number from RabInfo.
+                        If pr_iseriesUpgradeAlert AndAlso TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(iseriesver, "4.0.0") AndAlso CInt(iseriesver.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
                             daqAlertMessage.AlertInterval = 15000
                             daqAlertMessage.AlertEnabled = True
                             daqAlertMessage.OnlyWait = False
@@ -679,7 +678,7 @@ Partial Public Class RfPanel2
                                 ' CELLLIFEPERC, and life is 100 minus it, e.g. 30 gives 70. Life,
                                 ' dates and calibration are filled only when the percentage is
                                 ' numeric and the start date parses.
-                                If (pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iDRY") AndAlso pr_daqDevice.GetParameter("ISERIESVER", False) >= "4.3.5" Then
+                                If (pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL", False) = "iDRY") AndAlso TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER", False), "4.3.5") Then
                                     info.ProbeLife = pr_daqDevice.GetParameter("ISERIESLIFE", False)
                                 Else
                                     info.ProbeLife = 100 - pr_daqDevice.GetParameter("CELLLIFEPERC", False)
@@ -950,8 +949,8 @@ SUCCESSIVO:
                                 pr_lastMCLCount = -20
 
                                 'Qui non c è abbastanza storicizzazione dei campioni per fare le previsioni di precipitazione 
+                                rv = Math.Abs(CDec(pr_daqDevice.GetParameter("ANALYSISPRECIPITATION", False)))
                                 If rv >= 0 AndAlso rv < 5 Then
-                                    rv = Math.Abs(CDec(pr_daqDevice.GetParameter("ANALYSISPRECIPITATION", False)))
                                     rlStatusStep.Text = My.Resources.PI_SystemMathAbsLowPrec
 
                                 Else
