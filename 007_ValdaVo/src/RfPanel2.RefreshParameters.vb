@@ -46,9 +46,9 @@ Partial Public Class RfPanel2
       Else
         If pDeviceModel = "iLIFE" OrElse pDeviceModel = "iBATH" Then
           ' BATHSPEED for iLIFE and iBATH needs both an ISERIESVER of at least "1.5.3" and the
-          ' firmware gate below. ISERIESVER is compared as text, character by character, not as a
-          ' version number.
-          If pr_daqDevice.getParameter("ISERIESVER", False) >= "1.5.3" AndAlso Not (CInt(Format(vVersion, "00") & Format(vRevision, "00")) < 430 AndAlso CInt(Format(vVersion, "00") & Format(vRevision, "00")) <> 0) Then
+          ' firmware gate below. ISERIESVER is compared as a version number, component by
+          ' component.
+          If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.getParameter("ISERIESVER", False), "1.5.3") AndAlso Not (CInt(Format(vVersion, "00") & Format(vRevision, "00")) < 430 AndAlso CInt(Format(vVersion, "00") & Format(vRevision, "00")) <> 0) Then
             prs_setParameter("BATHSPEED", My.Resources.PI_BathSpeed, Format(pr_daqDevice.getParameter("BATHSPEED", False), "#0") & " %*10")
           Else
             prs_removeParameter("BATHSPEED")
@@ -84,9 +84,9 @@ Partial Public Class RfPanel2
         prs_removeParameter("CORRECTIONFACTORMAX")
 
         'Parametri di MCO
-        prs_removeParameter("TITLE-MCOPAR")
-        prs_removeParameter("MCOMEMORIES")
-        prs_removeParameter("MCOSAMPLETIME")
+        prs_removeReadOnlyParameter("TITLE-MCOPAR")
+        prs_removeReadOnlyParameter("MCOMEMORIES")
+        prs_removeReadOnlyParameter("MCOSAMPLETIME")
 
         'Parametri di MCL
         prs_removeParameter("TITLE-MCLPAR")
@@ -184,16 +184,16 @@ Partial Public Class RfPanel2
         prs_removeReadOnlyParameter("ROOMTEMPERATURE")
       End If
       If (pDeviceModel = "Bath" OrElse pDeviceModel = "iBATH") Then  'Solo Bath
-        prs_removeParameter("TITLE-PROBEDATA")
-        prs_removeParameter("CELLLIFEPERC")
-        prs_removeParameter("CELLSTARTDATETIME")
-        prs_removeParameter("TITLE-LOGDATA")
-        prs_removeParameter("PROBESATANALYSISNUMBER")
-        prs_removeParameter("PROBEMCOANALYSISNUMBER")
-        prs_removeParameter("PROBEMCLANALYSISNUMBER")
-        prs_removeParameter("DEVICESATANALYSISNUMBER")
-        prs_removeParameter("DEVICEMCOANALYSISNUMBER")
-        prs_removeParameter("DEVICEMCLANALYSISNUMBER")
+        prs_removeReadOnlyParameter("TITLE-PROBEDATA")
+        prs_removeReadOnlyParameter("CELLLIFEPERC")
+        prs_removeReadOnlyParameter("CELLSTARTDATETIME")
+        prs_removeReadOnlyParameter("TITLE-LOGDATA")
+        prs_removeReadOnlyParameter("PROBESATANALYSISNUMBER")
+        prs_removeReadOnlyParameter("PROBEMCOANALYSISNUMBER")
+        prs_removeReadOnlyParameter("PROBEMCLANALYSISNUMBER")
+        prs_removeReadOnlyParameter("DEVICESATANALYSISNUMBER")
+        prs_removeReadOnlyParameter("DEVICEMCOANALYSISNUMBER")
+        prs_removeReadOnlyParameter("DEVICEMCLANALYSISNUMBER")
       Else
         prs_setReadOnlyParameter("TITLE-PROBEDATA", My.Resources.PAR_PROBEDATA, "")
         ' If the life value is not numeric or the insertion date is not a date, both rows are
@@ -202,7 +202,7 @@ Partial Public Class RfPanel2
           ' The model is read from the device's DEVICEMODEL here, not from pDeviceModel. iLIFE and
           ' iDRY at ISERIESVER "4.3.5" or later report the remaining life directly in ISERIESLIFE.
           ' The guard above still requires CELLLIFEPERC to be numeric on this path.
-          If (pr_daqDevice.getParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.getParameter("DEVICEMODEL", False) = "iDRY") AndAlso pr_daqDevice.getParameter("ISERIESVER", False) >= "4.3.5" Then
+          If (pr_daqDevice.getParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.getParameter("DEVICEMODEL", False) = "iDRY") AndAlso TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.getParameter("ISERIESVER", False), "4.3.5") Then
             prs_setReadOnlyParameter("CELLLIFEPERC", My.Resources.PI_CellLife, Format(pr_daqDevice.getParameter("ISERIESLIFE", False), "#0") & " %")
           Else
             ' On this path CELLLIFEPERC holds the consumed share, so the remaining life is shown.
@@ -339,12 +339,20 @@ Partial Public Class RfPanel2
         'parametri di operazione sola lettura
         lvReadOnlyPars.Visible = False
       Else
+        rcbAcceptFC.Visible = True
+        cbSatMode.Visible = True
+        rcbAutomaticOutON.Visible = True
+        rcbMCLFC.Visible = True
+        rcbMCLAutoScale.Visible = True
+        rcbExportON.Visible = True
+        rcbCSVON.Visible = True
+        lvReadOnlyPars.Visible = True
         ' The dissolution and Stabilab simulation boxes appear only when pr_istcenabled is set. On
         ' iLIFE and iDRY the simulation box also needs ISERIESVER "4.7.7" or later.
         If pr_istcenabled Then
           rcbISTCDissolution.Visible = True
           If pr_daqDevice.getParameter("DEVICEMODEL", False) = "iLIFE" OrElse pr_daqDevice.getParameter("DEVICEMODEL", False) = "iDRY" Then
-            If pr_daqDevice.getParameter("ISERIESVER", False) >= "4.7.7" Then
+            If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.getParameter("ISERIESVER", False), "4.7.7") Then
               rcbStabilabSimulation.Visible = True
             Else
               rcbStabilabSimulation.Visible = False
@@ -435,5 +443,4 @@ Partial Public Class RfPanel2
       pr_setting = False
     End Try
   End Sub
-
 End Class
