@@ -209,6 +209,7 @@ Partial Public Class RfPanel2
         If Not vData Is Nothing AndAlso vData.Length > 0 Then
             vdbPath = SharedFunctions.GetDBPath()
             If pr_dbFunc.OpenDB(vdbPath, "", "", "", "") Then
+                Try
 
                 ' Host and MAC are stored only when HOST exists and is non-empty; otherwise
                 ' both are saved as empty strings.
@@ -242,7 +243,9 @@ Partial Public Class RfPanel2
                 Next
 
 
-                pr_dbFunc.CloseDB()
+                Finally
+                    pr_dbFunc.CloseDB()
+                End Try
 
                 vDeviceModel = pr_daqDevice.GetParameter("DEVICEMODEL", False)
                 ' Only these models get the follow-up certificate update.
