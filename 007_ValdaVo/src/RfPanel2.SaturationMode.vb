@@ -180,9 +180,10 @@ Partial Public Class RfPanel2
             Case pr_4_40
                 wBottom = 4
                 wtop = 40
-            ' Any index without an entry, including -1 for no selection, falls back to the 2 to 26
-            ' °C range. That range is still sent to an open device.
+            ' Any other index without an entry falls back to the 2 to 26 °C range. For -1 (no
+            ' selection) nothing is sent, so the device keeps its own limits.
             Case Else
+                If Me.cbSatMode.SelectedIndex < 0 Then Exit Sub
                 wBottom = 2
                 wtop = 26
         End Select
