@@ -459,7 +459,7 @@ Public Class RfRDLCReports
                     If AnalysisType = "DIT" Then
                         max_x = sampleDT.Rows(0).Item("MCMeasure")
                     Else
-                        max_x = sampleDT.Rows(40).Item("MCMeasure")
+                        max_x = sampleDT.Rows(Math.Min(40, sampleDT.Rows.Count - 1)).Item("MCMeasure")
                     End If
 
                     analysis_samples_res = True

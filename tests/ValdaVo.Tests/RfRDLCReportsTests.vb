@@ -7,10 +7,10 @@ Imports Xunit
 <Collection("ValdaVo database")>
 Public Class RfRDLCReportsTests
 
-    ''' <summary>A simulated DIT analysis of the default sample type, rendered in pDisplayMode.</summary>
-    Private Shared Function prf_renderDIT(ByVal pDisplayMode As String, Optional ByVal pSql As String = "") As String
+    ''' <summary>A simulated analysis (DIT unless pType says) of the default sample type, rendered in pDisplayMode.</summary>
+    Private Shared Function prf_renderDIT(ByVal pDisplayMode As String, Optional ByVal pSql As String = "", Optional ByVal pType As String = "DIT") As String
         Dim lDB As String = TestDatabase.CreateDatabase()
-        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "TANK 3", "WINE DIT", "DIT", 1500D, 80D)
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "TANK 3", "WINE " & pType, pType, 1500D, 80D)
         ' A simulated analysis saved by a device: its device snapshot and the device itself.
         Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)
             conn.Open()
@@ -34,7 +34,7 @@ Public Class RfRDLCReportsTests
         Try
             Dim lReport As New Global.ValdaVo.RfRDLCReports
             lReport.AnalysisIds = New ArrayList From {lId}
-            lReport.AnalysisType = "DIT"
+            lReport.AnalysisType = pType
             lReport.DisplayMode = pDisplayMode
             Dim lText As String = Text.Encoding.GetEncoding("iso-8859-1").GetString(lReport.GetReport("PDF"))
             lReport.Close()
@@ -66,6 +66,15 @@ Public Class RfRDLCReportsTests
 
         Assert.Contains("DSParameters", lText)
         Assert.Contains("DSDatas", lText)
+    End Sub
+
+    ' An IST analysis shorter than 41 samples still gets its sample table.
+    <Fact>
+    Public Sub ShortISTAnalysisRendersItsSamples()
+        Dim lText As String = prf_renderDIT("MCO", "", "IST")
+
+        Assert.Contains("WINE IST", lText)
+        Assert.Contains("DASamples", lText)
     End Sub
 
 End Class
