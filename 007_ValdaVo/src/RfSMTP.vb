@@ -132,6 +132,13 @@ Public Class RfSMTP
         Me.Close()
     End Sub
 
+    Private Sub RfSMTP_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        If pr_enabled = True Then
+            pr_enabled = False
+            pr_dbFunctions.CloseDB()
+        End If
+    End Sub
+
     ''' <summary>
     ''' Any change of the SSL box overwrites a hand-typed port with that default.
     ''' </summary>
