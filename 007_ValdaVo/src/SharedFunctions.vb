@@ -29,6 +29,7 @@ Public Class SharedFunctions
     End If
 
     If lAccessOpened Then
+      Try
       'apertura file per export
       lDt = pDBFunc.GetAnalysisDT("analisi.ana_id = " & pAnaId, "")
       If lDt IsNot Nothing AndAlso lDt.Rows.Count > 0 Then
@@ -51,6 +52,7 @@ Public Class SharedFunctions
         Else
           lCsvWriter = File.CreateText(lRetPath)
         End If
+        Try
 
         If Not lDt.Rows(0).IsNull("Type") Then
           lReadingType = lDt.Rows(0)("Type")
@@ -134,8 +136,8 @@ Public Class SharedFunctions
                 Else
                   ' The two fields are still written here so that the row keeps the same column
                   ' count as when saturation is computed.
-                  lRCsv += Trim(Replace(Format(lIpt, "####0.00"), ",", ".")) & ";"
-                  lRCsv += Trim(Replace(Format(lIpt, "####0.00"), ",", ".")) & ";"
+                  lRCsv += ";"
+                  lRCsv += ";"
                 End If
               End If
 
@@ -303,12 +305,16 @@ Public Class SharedFunctions
           End If
         End If
         lCsvWriter.Flush()
+        Finally
         lCsvWriter.Close()
+        End Try
 
       End If
 
       ' The database is closed only on the path where it was opened.
+      Finally
       pDBFunc.CloseDB()
+      End Try
     End If
     Return lRetPath
   End Function
