@@ -110,9 +110,14 @@ Public Class daDeviceGraphic
         Dim xOffsetY As Integer
         Dim xErr As Exception
         Try
-            ' The note takes its colour from the device's sample series. That series must already
-            ' exist, so notes are drawn after points.
+            ' The note takes its colour from the device's sample series. If that series does not
+            ' exist yet, it is created here.
             xSample = pr_deviceSeries.Item(pNote.DeviceName & "sample")
+            If xSample Is Nothing Then
+                xSample = pr_graphic.GetNewSeries(pNote.DeviceName & " SAMPLE T.")
+                pr_deviceSeries.Add(pNote.DeviceName & "sample", xSample)
+                pr_graphic.AddSeries(xSample)
+            End If
             If pr_rtbeStartTime Is Nothing Then
                 If pNote.NoteSeconds >= 0 Then
                     xSeconds = pNote.NoteSeconds - pr_startTimeScroll
