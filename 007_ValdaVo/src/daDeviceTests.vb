@@ -70,7 +70,8 @@ Public Class daDeviceTests
 
 	Public Function DeviceName(ByVal pIndex As Integer) As String
 		' The key order is the Hashtable's own order, not the order in which devices were added.
-		Return CStr(pr_devices.Keys(pIndex))
+		Dim vKeys As New ArrayList(pr_devices.Keys)
+		Return CStr(vKeys(pIndex))
 	End Function
 
 	Public Function DeviceCount(ByVal pDevice As String) As Integer
