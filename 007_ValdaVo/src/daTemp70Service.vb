@@ -193,6 +193,7 @@ Public Class daTemp70Service
                pr_sem.ReleaseMutex()
                Exit Sub
            End If
+           pr_closing = True
            pr_sem.ReleaseMutex()
 
            prs_stop(True)
@@ -337,6 +338,7 @@ Public Class daTemp70Service
                pr_host.Open()
            Catch ex As Exception
                DA.Services.Base.daSharedUtility.AddLog("START", "EXCEPTION STARTING NET.TCP SERVICE", ex.Message, pr_applicationpath)
+               Return False
            End Try
 
            DA.Services.Base.daSharedUtility.AddLog("daTemp70Service", "Servizio", "Attivo", pr_applicationpath)
