@@ -194,18 +194,23 @@ Partial Class mdiCheckstab
                                 End If
                             Next
                         End If
-                        ' Errors while opening the database or removing the record are swallowed,
+                        ' Errors while opening the database or removing the record are shown to the user,
                         ' and the lists and toolbar keep the changes made above whatever happens
                         ' here.
                         Try
                             Dim wFileDBS As String
                             wFileDBS = GetDBPath()
                             If pr_dbFunctions.OpenDB(wFileDBS, "", "", "", "") Then
-                                pr_dbFunctions.RemoveDevice("", pIP, wOldDevName, "")
-                                pr_dbFunctions.CloseDB()
+                                Try
+                                    pr_dbFunctions.RemoveDevice("", pIP, wOldDevName, "")
+                                Finally
+                                    pr_dbFunctions.CloseDB()
+                                End Try
+                            Else
+                                MsgBox(Replace(My.Resources.MB_DBPathError, "$path$", wFileDBS), vbExclamation)
                             End If
                         Catch ex As Exception
-
+                            MsgBox(ex.Message, vbExclamation)
                         End Try
 
                     Else
@@ -264,10 +269,16 @@ Partial Class mdiCheckstab
                             Dim wFileDBS As String
                             wFileDBS = GetDBPath()
                             If pr_dbFunctions.OpenDB(wFileDBS, "", "", "", "") Then
-                                pr_dbFunctions.RemoveDevice(pName, pIP, wOldIP, pMAC)
-                                pr_dbFunctions.CloseDB()
+                                Try
+                                    pr_dbFunctions.RemoveDevice(pName, pIP, wOldIP, pMAC)
+                                Finally
+                                    pr_dbFunctions.CloseDB()
+                                End Try
+                            Else
+                                MsgBox(Replace(My.Resources.MB_DBPathError, "$path$", wFileDBS), vbExclamation)
                             End If
                         Catch ex As Exception
+                            MsgBox(ex.Message, vbExclamation)
                         End Try
 
                     Else
