@@ -135,7 +135,7 @@ Partial Public Class mdiCheckstab
                 pr_dbFunctions.CloseDB()
             End If
         Catch ex As Exception
-
+            pr_dbFunctions.CloseDB()
         End Try
 
         If w_frmSet.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
@@ -185,7 +185,8 @@ Partial Public Class mdiCheckstab
                 pr_dbFunctions.CloseDB()
             End If
         Catch ex As Exception
-
+            pr_dbFunctions.CloseDB()
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
         ' Runs the start-up check at once so the new schedule applies without waiting for a tick.
@@ -518,7 +519,8 @@ Partial Public Class mdiCheckstab
                 seMainBar.OverflowButton.ItemsLayout.Children.Remove(DirectCast(sender, Telerik.WinControls.UI.RadMenuItem).Owner)
             End If
         Catch ex As Exception
-
+            pr_dbFunctions.CloseDB()
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
