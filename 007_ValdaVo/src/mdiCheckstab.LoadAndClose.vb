@@ -89,7 +89,7 @@ Partial Public Class mdiCheckstab
         ' other close reasons skip it.
         If e.CloseReason = CloseReason.UserClosing Then
             If Me.MdiChildren.Count > 0 Then
-                Dim ret As Boolean = MsgBox(My.Resources.MB_formClosing, MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical) = MsgBoxResult.No
+                Dim ret As Boolean = MsgBox(My.Resources.MB_formClosing, MsgBoxStyle.Question Or MsgBoxStyle.YesNo) = MsgBoxResult.No
                 If ret Then e.Cancel = True
             End If
 
