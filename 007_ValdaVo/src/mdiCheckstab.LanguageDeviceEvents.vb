@@ -482,9 +482,9 @@ Partial Public Class mdiCheckstab
         myRec.SmtpSSL = pSmtpSSL
         myRec.Notify = pNotify
 
-        ' The wait gives up after 2000 ms. The record is added to pr_emailsToSend whether or not
-        ' the mutex was obtained.
-        ok = pr_emailMutex.WaitOne(2000)
+        ' The wait lasts until the mutex is obtained, so the record is added to pr_emailsToSend
+        ' only while this thread owns the mutex.
+        ok = pr_emailMutex.WaitOne()
 
         pr_emailsToSend.Add(myRec)
 
