@@ -137,10 +137,13 @@ Partial Public Class mdiCheckstab
                             Try
                                 tempApp = SharedFunctions.GetDBPath()
                                 If pr_dbFunctions.OpenDB(tempApp, "", "", "", "") Then
-                                    If pr_dbFunctions.SetDeviceMode(tempSerial, tempMode) Then
-                                        tempProxy.SetDeviceMode(tempSerial, "TESTMODE")
-                                    End If
-                                    pr_dbFunctions.CloseDB()
+                                    Try
+                                        If pr_dbFunctions.SetDeviceMode(tempSerial, tempMode) Then
+                                            tempProxy.SetDeviceMode(tempSerial, "TESTMODE")
+                                        End If
+                                    Finally
+                                        pr_dbFunctions.CloseDB()
+                                    End Try
                                 End If
                             Catch ex As Exception
 
@@ -151,10 +154,13 @@ Partial Public Class mdiCheckstab
                                 If pr_dbFunctions.OpenDB(tempApp, "", "", "", "") Then
                                     ' TONORMAL is stored locally, then the service mode is cleared
                                     ' to "".
-                                    If pr_dbFunctions.SetDeviceMode(tempSerial, "TONORMAL") Then
-                                        tempProxy.SetDeviceMode(tempSerial, "")
-                                    End If
-                                    pr_dbFunctions.CloseDB()
+                                    Try
+                                        If pr_dbFunctions.SetDeviceMode(tempSerial, "TONORMAL") Then
+                                            tempProxy.SetDeviceMode(tempSerial, "")
+                                        End If
+                                    Finally
+                                        pr_dbFunctions.CloseDB()
+                                    End Try
                                 End If
                             Catch ex As Exception
 
@@ -189,6 +195,10 @@ Partial Public Class mdiCheckstab
                     ' Updated only when SetMonitorData returns without an exception.
                     pr_lastSendMonitordata = Now
                 Catch ex As Exception
+                    Try
+                        tempProxy.EndSession()
+                    Catch
+                    End Try
                     tempProxy = Nothing
                 End Try
             End If
@@ -269,6 +279,7 @@ Partial Public Class mdiCheckstab
 
 
             If tempDeviceData.OpenDB(tempDbPath, "", "", "", "") Then
+                Try
                 Dim tempDeviceKey As String = ""
                 Dim tempSerial As String
                 Dim tempCom As String
@@ -440,7 +451,9 @@ Partial Public Class mdiCheckstab
                         End If
                     End If
                 Next
-                tempDeviceData.CloseDB()
+                Finally
+                    tempDeviceData.CloseDB()
+                End Try
             End If
         Catch ex As Exception
 
@@ -477,8 +490,8 @@ Partial Public Class mdiCheckstab
     End Sub
 
     ''' <summary>
-    ''' Returns "" on success or the exception message if the SMTP send fails. Exceptions raised
-    ''' while building the addresses or attachments reach the caller.
+    ''' Returns "" on success or the exception message if the attachments or the SMTP send fail.
+    ''' Exceptions raised while building the addresses reach the caller.
     ''' </summary>
     Public Shared Function SendEmail(ByVal pSubject As String, ByVal pBody As String, ByVal pAttachFiles() As String,
                               ByVal pFromEmail As String, ByVal pFromDisplay As String,
@@ -496,6 +509,7 @@ Partial Public Class mdiCheckstab
         tempMessage.BodyEncoding = System.Text.Encoding.UTF8
         tempMessage.SubjectEncoding = System.Text.Encoding.UTF8
 
+        Try
         If pAttachFiles IsNot Nothing Then
             For Each file As String In pAttachFiles
                 If file > "" Then
@@ -506,10 +520,9 @@ Partial Public Class mdiCheckstab
             Next
         End If
 
-        Try
             ' pSmtpPort is a String converted to the Integer port. A non-numeric value throws
             ' inside the Try and comes back as the returned message.
-            Dim tempSmtp As New Net.Mail.SmtpClient(pSmtpServer, pSmtpPort)
+            Using tempSmtp As New Net.Mail.SmtpClient(pSmtpServer, pSmtpPort)
             ' Credentials are set only when a login is given. Otherwise the client's defaults
             ' apply.
             If pSmtpLogin > "" Then
@@ -517,8 +530,11 @@ Partial Public Class mdiCheckstab
             End If
             tempSmtp.EnableSsl = pSmtpSSL
             tempSmtp.Send(tempMessage)
+            End Using
         Catch ex As Exception
             Return ex.Message
+        Finally
+            tempMessage.Dispose()
         End Try
         Return ""
     End Function
@@ -537,8 +553,8 @@ Partial Public Class mdiCheckstab
         Dim tempError2 As String = ""
         Do While tempContinue
             tempContinue = False
-            ' Waits up to 2 seconds. The mutex is released only if it was acquired.
-            tempLockAlreadyTaken = pr_emailMutex.WaitOne(2000)
+            ' Waits until the mutex is obtained, so the queue is never read while a record is added.
+            tempLockAlreadyTaken = pr_emailMutex.WaitOne()
             If pr_emailsToSend.Count > 0 Then
                 ' Collection is 1-based, so item 1 is the oldest queued email.
                 tempEmail = pr_emailsToSend.Item(1)

@@ -125,6 +125,25 @@ Public Class MainWindowTests
         Next
     End Sub
 
+    ' A queued e-mail whose attachment file is gone comes back as an error, and the main timer
+    ' (blink, schedules, e-mails) keeps running.
+    <Fact>
+    Public Sub EmailWithMissingAttachmentKeepsMainTimerRunning()
+        TestDatabase.CreateDatabase()
+        IO.File.WriteAllText(prf_noShowInfo(), "")
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            lMain.Show()
+            Dim lAttach As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pdf")
+            lMain.GetType().GetMethod("Device_OnEmail", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lMain, New Object() {Nothing, "Report", "Body", New String() {lAttach}, "lab@example.org", "Lab", "boss@example.org", "Boss", "127.0.0.1", "", "", "25", False, False})
+            lMain.GetType().GetMethod("timMain_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lMain, New Object() {Nothing, EventArgs.Empty})
+            Assert.True(CType(prf_get(lMain, "timMain"), Timer).Enabled)
+            Assert.Equal(0, CType(prf_get(lMain, "pr_emailsToSend"), Collection).Count)
+        Finally
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' By serial port: a socat pseudo-terminal pair, the program on one end (/dev/pts/N, as Mono
     ' names a port) and the instrument on the other.
     <Theory>
