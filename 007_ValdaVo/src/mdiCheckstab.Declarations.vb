@@ -35,6 +35,10 @@ Partial Public Class mdiCheckstab
         Try
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Ssl3 Or System.Net.SecurityProtocolType.Tls Or CType(768, System.Net.SecurityProtocolType) Or CType(3072, System.Net.SecurityProtocolType) Or CType(12288, System.Net.SecurityProtocolType)
         Catch ex As Exception
+            Try
+                System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Ssl3 Or System.Net.SecurityProtocolType.Tls Or CType(768, System.Net.SecurityProtocolType) Or CType(3072, System.Net.SecurityProtocolType)
+            Catch
+            End Try
         End Try
     End Sub
 
