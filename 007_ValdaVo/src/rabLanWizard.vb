@@ -93,8 +93,10 @@ Public Class rabLanWizard
 
     Protected Sub prs_broadcastClose()
         ' After this, replies no longer restart a timer and go straight to prs_checkDevices.
+        pr_sem.WaitOne()
         pr_timer.Stop()
         pr_timer = Nothing
+        pr_sem.ReleaseMutex()
 
         pr_broadcast.Close()
         If pr_broadcast.isOpened() Then
@@ -154,7 +156,9 @@ Public Class rabLanWizard
     ''' </summary>
     Private Sub pr_timer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles pr_timer.Elapsed
         pr_sem.WaitOne()
-        pr_timer.Stop()
+        If pr_timer IsNot Nothing Then
+            pr_timer.Stop()
+        End If
         pr_sem.ReleaseMutex()
         WriteLog("pr_timer_Elapsed", "check devices", "")
 
@@ -352,8 +356,8 @@ Public Class rabLanWizard
                     For i = 0 To pr_deviceCount - 1
                         If pr_deviceIPs(i) > "" AndAlso pr_deviceIPs(i).StartsWith("192.168." & pr_ip3USB & ".") Then
                             deviceMAC = pr_deviceMACs(i)
-                            If frm.AddDevice(pr_deviceIPs(i), Format("00", i + 10), deviceMAC, -1D, -1D) Then
-                                prs_display(My.Resources.LAN_Configured & " " & Format("00", i + 10) & " " & My.Resources.LAN_with & " mac " & deviceMAC & " " & My.Resources.LAN_on & " " & pr_deviceIPs(i))
+                            If frm.AddDevice(pr_deviceIPs(i), Format(i + 10, "00"), deviceMAC, -1D, -1D) Then
+                                prs_display(My.Resources.LAN_Configured & " " & Format(i + 10, "00") & " " & My.Resources.LAN_with & " mac " & deviceMAC & " " & My.Resources.LAN_on & " " & pr_deviceIPs(i))
                             End If
                         End If
                     Next i
@@ -449,6 +453,7 @@ Public Class rabLanWizard
                                     Dim t() As String
                                     t = deviceIP.Split(".")
                                     ip3USB = CInt(t(2))
+                                    pr_IPAddress = deviceIP
                                     prs_display(My.Resources.LAN_AdapterConfigured & " IP: " & deviceIP & " " & My.Resources.LAN_with & " SubNet Mask: " & deviceMask)
                                     Exit For
                                 Catch ex As Exception
@@ -592,15 +597,16 @@ Public Class rabLanWizard
             prs_display(My.Resources.LAN_Searching)
 
             ' The gateway is set before the broadcast opens, so the SET messages send .1 as the
-            ' gateway. The adapter itself stays at .2 with an empty gateway.
+            ' gateway. An adapter configured here stays at .2 with an empty gateway.
+            ips = ip3USB
             pr_gateway = "192.168." & ips & ".1"
             pr_ip3USB = ip3USB
             pr_reconfigured = False
 
-            prs_broadcastOpen("192.168." & ips & ".255", "192.168." & ips & ".2")
-            ' Only prs_checkDevices sets pr_reconfigured, so this thread waits until the device
-            ' check has run at least once.
-            Do While Not pr_reconfigured
+            prs_broadcastOpen("192.168." & ips & ".255", pr_IPAddress)
+            ' Only prs_checkDevices sets pr_reconfigured, so while the broadcast is open this
+            ' thread waits until the device check has run at least once.
+            Do While Not pr_reconfigured AndAlso pr_broadcast.isOpened()
                 Threading.Thread.Sleep(500)
             Loop
 
