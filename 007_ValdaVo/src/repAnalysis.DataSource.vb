@@ -141,6 +141,7 @@ Partial Public Class repAnalysis
                 End If
 
             Catch ex As Exception
+                Throw
 
             End Try
         End If
