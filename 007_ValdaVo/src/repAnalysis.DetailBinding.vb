@@ -363,7 +363,7 @@ Partial Public Class repAnalysis
                     If Not TypeOf (tipo) Is DBNull AndAlso tipo <> "MCL" AndAlso tipo <> "SAT" AndAlso tmax > 0 Then
                         txtAnalysisTime.Value = Format(DateAdd(DateInterval.Second, tmax, Today), "HH:mm:ss")
                     Else
-                        txtAnalysisTime.Value = Format(DateAdd(DateInterval.Second, LCounter, Today), "HH:mm:ss")
+                        txtAnalysisTime.Value = Format(DateAdd(DateInterval.Minute, LCounter, Today), "HH:mm:ss")
                     End If
 
                     txtAnalysisTime.Visible = True
@@ -371,6 +371,7 @@ Partial Public Class repAnalysis
                 End If
             End If
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError(ex.ToString())
         End Try
     End Sub
 

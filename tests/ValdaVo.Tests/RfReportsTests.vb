@@ -24,6 +24,22 @@ Public Class RfReportsTests
         Assert.Contains((120.5D).ToString("N1"), lText)
     End Sub
 
+    <Fact>
+    Public Sub AnalysisReportShowsTheAnalysisTimeInMinutes()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        ' Saved from 10:00 to 10:30.
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 9", "WINE 13", "MCL", 1500D, 120.5D)
+
+        Dim lSource As New Telerik.Reporting.InstanceReportSource()
+        lSource.ReportDocument = New Global.ValdaVo.repAnalysis()
+        lSource.Parameters.Add(New Telerik.Reporting.Parameter("Ids", New ArrayList From {lId}))
+        lSource.Parameters.Add(New Telerik.Reporting.Parameter("typId", 1))
+        lSource.Parameters.Add(New Telerik.Reporting.Parameter("DisplayType", "MCO"))
+        Dim lText As String = Text.Encoding.UTF8.GetString(New Telerik.Reporting.Processing.ReportProcessor().RenderReport("TXT", lSource, Nothing).DocumentBytes)
+
+        Assert.Contains("00:30:00", lText)
+    End Sub
+
     Private Shared Function prf_render(ByVal pReport As Telerik.Reporting.Report, ByVal pSerial As String) As String
         Dim lSource As New Telerik.Reporting.InstanceReportSource()
         lSource.ReportDocument = pReport
