@@ -66,8 +66,8 @@ Partial Public Class repAnalysis2
         RepAnalysisSamples1.SetPaths(dbpath, repPath)
 
         If pr_enabled Then
-            ' Any failure below, including a bad parameter cast, is caught silently, and the
-            ' report keeps the DataSource it had, Nothing from the constructor.
+            ' Any failure below, including a bad parameter cast, is passed on to the report
+            ' engine, which reports the error instead of rendering the report.
             Try
                 Dim legendPosition As Integer
                 Dim automaticX As Boolean
@@ -139,7 +139,7 @@ Partial Public Class repAnalysis2
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
 
         End If
