@@ -70,7 +70,7 @@ Partial Public Class repAnalysis2
         ' Cleared before the Try block, so the value stays blank unless an analysis configuration
         ' is found further down.
         txtMCOTemp.Value = ""
-        ' Any exception is swallowed here. The row then renders with whatever values and
+        ' Any exception is caught and traced here. The row then renders with whatever values and
         ' visibility were already set when it was thrown.
         Try
             ' Hidden by default; only the MCL branch shows it.
@@ -422,7 +422,7 @@ Partial Public Class repAnalysis2
                 End If
             End If
         Catch ex As Exception
-
+            System.Diagnostics.Trace.TraceError(ex.ToString())
         End Try
 
     End Sub
