@@ -33,8 +33,10 @@ Public Class rfDeviceNote
         rddlDevice.Items.Clear()
 
         ' Items follow the Hashtable's key order, which is not insertion order.
+        Dim TmpKeys(pDevices.Count - 1) As Object
+        pDevices.Keys.CopyTo(TmpKeys, 0)
         For TmpIdx As Integer = 0 To pDevices.Count - 1
-            rddlDevice.Items.Add(pDevices.Keys(TmpIdx))
+            rddlDevice.Items.Add(TmpKeys(TmpIdx))
         Next
 
         ' Preselects the first device so SelectedDevice has a selection to read.
