@@ -21,6 +21,9 @@ Partial Public Class RfPanel
 
 #Region " Declarations "
 
+    ' True from the moment a worker is started until it finds the queue empty. Guarded by
+    ' pr_rxStatusMutex.
+    Private pr_rxWorkerActive As Boolean = False
 
 #End Region
 
@@ -191,6 +194,7 @@ Partial Public Class RfPanel
             retrieved = True
         Else
             retrieved = False
+            pr_rxWorkerActive = False
         End If
         pr_rxStatusMutex.ReleaseMutex()
 
@@ -211,19 +215,24 @@ Partial Public Class RfPanel
                 Next
                 pr_rxStatusCount -= 1
                 retrieved = True
+            Else
+                pr_rxWorkerActive = False
             End If
             pr_rxStatusMutex.ReleaseMutex()
         End While
     End Sub
 
     Protected Sub prs_startCheckRxStatus()
-        ' A new worker is started only when none is alive. Statuses are therefore handled one at a
+        ' A new worker is started only when none is active. Statuses are therefore handled one at a
         ' time, in arrival order. The worker ends as soon as the queue is empty and is started
         ' again by the next prs_addRxStatus.
-        If pr_checkRxStatusThread Is Nothing OrElse Not pr_checkRxStatusThread.IsAlive Then
+        pr_rxStatusMutex.WaitOne()
+        If Not pr_rxWorkerActive Then
+            pr_rxWorkerActive = True
             pr_checkRxStatusThread = New Thread(AddressOf prs_threadCheckRxStatus)
             pr_checkRxStatusThread.Start()
         End If
+        pr_rxStatusMutex.ReleaseMutex()
     End Sub
 
 #End Region
@@ -463,7 +472,7 @@ manageMCO:
 
                     ' Rows are keyed on columns 0 and 1, so a repeated time point is ignored
                     ' rather than added twice.
-                    If pr_dtSamplesSat.Rows.Find(index) Is Nothing Then
+                    If pr_dtSamplesSat IsNot Nothing AndAlso pr_dtSamplesSat.Rows.Find(index) Is Nothing Then
                         pr_dtSamplesSat.LoadDataRow(data, True)
                         ' Every new point is stored, but the graphic is rebuilt at most once every
                         ' 5 seconds.
@@ -527,7 +536,7 @@ manageMCO:
                 index(0) = data(0)
                 index(1) = data(1)
 
-                If pr_dtSamples.Rows.Find(index) Is Nothing Then
+                If pr_dtSamples IsNot Nothing AndAlso pr_dtSamples.Rows.Find(index) Is Nothing Then
                     pr_dtSamples.LoadDataRow(data, True)
                     If DateDiff(DateInterval.Second, pr_lastMeasureTime, Now) >= 5 Then
                         pr_lastMeasureTime = Now
