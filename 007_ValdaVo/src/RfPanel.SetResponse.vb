@@ -436,11 +436,11 @@ Partial Public Class RfPanel
                             Me.Text = DeviceName & " (" & sDeviceModel & " Ver. " & istr & ") ON " & pr_title
                         End If
                         If pr_iseriesUpgradeAlert Then
-                            ' ISERIESVER is compared as an integer after removing the dots, so
-                            ' "4.3.5" becomes 435. The alert applies only from 400 up and below
-                            ' the latest known version. A version holding anything other than
+                            ' The alert applies only from version 4.0.0 up and below the latest
+                            ' known version, which is compared as an integer after removing the
+                            ' dots ("4.3.5" becomes 435). A version holding anything other than
                             ' digits and dots makes CInt throw.
-                            If CInt(istr.Replace(".", "")) >= "400" AndAlso CInt(istr.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
+                            If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(istr, "4.0.0") AndAlso CInt(istr.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
                                 daqAlertMessage.AlertInterval = 15000
                                 daqAlertMessage.AlertEnabled = True
                                 daqAlertMessage.OnlyWait = False
@@ -752,10 +752,7 @@ Partial Public Class RfPanel
                             ' "1A2B" becomes 6699. A non-hex value throws.
                             probeData.ProbeSerial = Convert.ToInt32(pr_daqDevice.GetParameter("CELLSERIAL"), 16)
                             If IsNumeric(pr_daqDevice.GetParameter("CELLLIFEPERC")) AndAlso IsDate(pr_daqDevice.GetParameter("CELLSTARTDATETIME")) Then
-                                ' The version test compares text character by character. It orders
-                                ' versions correctly only while every part has the same number of
-                                ' digits.
-                                If (pr_daqDevice.GetParameter("DEVICEMODEL") = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL") = "iDRY") AndAlso pr_daqDevice.GetParameter("ISERIESVER") >= "4.3.5" Then
+                                If (pr_daqDevice.GetParameter("DEVICEMODEL") = "iLIFE" OrElse pr_daqDevice.GetParameter("DEVICEMODEL") = "iDRY") AndAlso TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER"), "4.3.5") Then
                                     probeData.ProbeLife = pr_daqDevice.GetParameter("ISERIESLIFE")
                                 Else
                                     ' Older firmware reports the part of the cell life that is
@@ -1063,9 +1060,9 @@ Partial Public Class RfPanel
                                             pr_stepStatus2Old = ""
                                             pr_lastMCLCount = -20
 
+                                            Dim av As Decimal = pr_daqDevice.GetParameter("ANALYSISPRECIPITATION")
+                                            ab = Abs(av)
                                             If ab >= 0 AndAlso ab < 5 Then
-                                                Dim av As Decimal = pr_daqDevice.GetParameter("ANALYSISPRECIPITATION")
-                                                ab = Abs(av)
                                                 rlStatusStep.Text = My.Resources.PI_SystemMathAbsLowPrec
                                             Else
                                                 rlStatusStep.Text = sDeviceStatusStep
@@ -1363,12 +1360,11 @@ Partial Public Class RfPanel
                 End If
 
                 ' The simulation label shows only while a DIT or IST runs with SIMSTABILAB on. On
-                ' i-series models it also needs firmware 4.7.7 or later, using the same text
-                ' comparison as above.
+                ' i-series models it also needs firmware 4.7.7 or later.
                 If pr_daqDevice.GetParameter("SIMSTABILAB") AndAlso _
                     pr_daqDevice.GetParameter("DEVICESTATUS") = "WORKING" AndAlso (pr_daqDevice.GetParameter("PROCEDURENAME") = "DIT" OrElse pr_daqDevice.GetParameter("PROCEDURENAME") = "IST" OrElse pr_daqDevice.GetParameter("ANALYSISTYPE") = "DIT" OrElse pr_daqDevice.GetParameter("ANALYSISTYPE") = "IST") Then
                     If sDeviceModel = "iDRY" Or sDeviceModel = "iLIFE" Then
-                        If pr_daqDevice.GetParameter("ISERIESVER") >= "4.7.7" Then
+                        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_daqDevice.GetParameter("ISERIESVER"), "4.7.7") Then
                             rlStabilab.Visible = True
                         Else
                             rlStabilab.Visible = False
