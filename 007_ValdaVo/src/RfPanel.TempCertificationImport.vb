@@ -225,29 +225,32 @@ Partial Public Class RfPanel
         If Not lCertData Is Nothing AndAlso lCertData.Length > 0 Then
             lPath = SharedFunctions.GetDBPath()
             If pr_dbFunc.OpenDB(lPath) Then
-                Dim lId As Integer
-                ' Host and MAC are stored only when HOST exists and is not empty; otherwise both
-                ' are saved as empty.
-                If (pr_daqDevice.IsParameter("HOST") AndAlso pr_daqDevice.GetParameter("HOST") > "") Then
-                    lId = pr_dbFunc.SaveConfiguration(pr_daqDevice, pr_daqDevice.GetParameter("DEVICETYPE"), pr_daqDevice.GetParameter("DEVICECONNECTION"), pr_daqDevice.GetParameter("HOST"), pr_daqDevice.GetParameter("PORT"), pr_daqDevice.GetParameter("MAC"))
-                Else
-                    lId = pr_dbFunc.SaveConfiguration(pr_daqDevice, pr_daqDevice.GetParameter("DEVICETYPE"), pr_daqDevice.GetParameter("DEVICECONNECTION"), "", pr_daqDevice.GetParameter("PORT"), "")
-                End If
+                Try
+                    Dim lId As Integer
+                    ' Host and MAC are stored only when HOST exists and is not empty; otherwise both
+                    ' are saved as empty.
+                    If (pr_daqDevice.IsParameter("HOST") AndAlso pr_daqDevice.GetParameter("HOST") > "") Then
+                        lId = pr_dbFunc.SaveConfiguration(pr_daqDevice, pr_daqDevice.GetParameter("DEVICETYPE"), pr_daqDevice.GetParameter("DEVICECONNECTION"), pr_daqDevice.GetParameter("HOST"), pr_daqDevice.GetParameter("PORT"), pr_daqDevice.GetParameter("MAC"))
+                    Else
+                        lId = pr_dbFunc.SaveConfiguration(pr_daqDevice, pr_daqDevice.GetParameter("DEVICETYPE"), pr_daqDevice.GetParameter("DEVICECONNECTION"), "", pr_daqDevice.GetParameter("PORT"), "")
+                    End If
 
-                pr_dbFunc.SaveTemperatureCalibration(lCertData(0), lCertData(1).Replace("^", vbCrLf), lCertData(2),
-                                                     lCertData(3), lCertData(4), lFunctions.GetCDec(lCertData(5)),
-                                                     lCertData(6), lFunctions.GetCDec(lCertData(7)),
-                                                     lFunctions.GetCDec(lCertData(8)), lFunctions.GetCDec(lCertData(9)),
-                                                     prf_getTime(lCertData(10)), lFunctions.GetCDec(lCertData(11)), lFunctions.GetCDec(lCertData(12)),
-                                                     lFunctions.GetCDec(lCertData(13)), prf_getTime(lCertData(14)), lId, lCertData(15).Replace("^", vbCrLf))
+                    pr_dbFunc.SaveTemperatureCalibration(lCertData(0), lCertData(1).Replace("^", vbCrLf), lCertData(2),
+                                                         lCertData(3), lCertData(4), lFunctions.GetCDec(lCertData(5)),
+                                                         lCertData(6), lFunctions.GetCDec(lCertData(7)),
+                                                         lFunctions.GetCDec(lCertData(8)), lFunctions.GetCDec(lCertData(9)),
+                                                         prf_getTime(lCertData(10)), lFunctions.GetCDec(lCertData(11)), lFunctions.GetCDec(lCertData(12)),
+                                                         lFunctions.GetCDec(lCertData(13)), prf_getTime(lCertData(14)), lId, lCertData(15).Replace("^", vbCrLf))
 
-                For lIdx = 16 To lCertData.Length - 3 Step 11
-                    pr_dbFunc.SaveTemperatureCertifiedPoint(lCertData(0), prf_getTime(lCertData(lIdx)), lFunctions.GetCDec(lCertData(lIdx + 1)), lFunctions.GetCDec(lCertData(lIdx + 2)), lFunctions.GetCDec(lCertData(lIdx + 3)),
-                                                            lFunctions.GetCDec(lCertData(lIdx + 4)), lFunctions.GetCDec(lCertData(lIdx + 5)),
-                                                            lFunctions.GetCDec(lCertData(lIdx + 6)), lFunctions.GetCDec(lCertData(lIdx + 7)),
-                                                            0, 0, True)
-                Next lIdx
-                pr_dbFunc.CloseDB()
+                    For lIdx = 16 To lCertData.Length - 3 Step 11
+                        pr_dbFunc.SaveTemperatureCertifiedPoint(lCertData(0), prf_getTime(lCertData(lIdx)), lFunctions.GetCDec(lCertData(lIdx + 1)), lFunctions.GetCDec(lCertData(lIdx + 2)), lFunctions.GetCDec(lCertData(lIdx + 3)),
+                                                                lFunctions.GetCDec(lCertData(lIdx + 4)), lFunctions.GetCDec(lCertData(lIdx + 5)),
+                                                                lFunctions.GetCDec(lCertData(lIdx + 6)), lFunctions.GetCDec(lCertData(lIdx + 7)),
+                                                                0, 0, True)
+                    Next lIdx
+                Finally
+                    pr_dbFunc.CloseDB()
+                End Try
                 lDeviceModel = pr_daqDevice.GetParameter("DEVICEMODEL")
 
                 ' Only these models refresh the certificate after an import.
