@@ -215,6 +215,7 @@ Partial Public Class RfPanel2
             [resume] = True
         Else
             [resume] = False
+            pr_checkRxStatusThread = Nothing
         End If
         pr_rxStatusMutex.ReleaseMutex()
         ' Each status is handled outside the mutex so the OnComm handler can keep queueing
@@ -231,6 +232,8 @@ Partial Public Class RfPanel2
                 Next
                 pr_rxStatusCount -= 1
                 [resume] = True
+            Else
+                pr_checkRxStatusThread = Nothing
             End If
             pr_rxStatusMutex.ReleaseMutex()
         End While
@@ -242,10 +245,12 @@ Partial Public Class RfPanel2
     ''' queued status.
     ''' </summary>
     Protected Sub prs_startCheckRxStatus()
+        pr_rxStatusMutex.WaitOne()
         If pr_checkRxStatusThread Is Nothing OrElse Not pr_checkRxStatusThread.IsAlive Then
             pr_checkRxStatusThread = New System.Threading.Thread(AddressOf prs_threadCheckRxStatus)
             pr_checkRxStatusThread.Start()
         End If
+        pr_rxStatusMutex.ReleaseMutex()
     End Sub
 
 #End Region
@@ -375,6 +380,7 @@ Partial Public Class RfPanel2
                 sampleTypeId = pr_dbFunc.GetSampleTypeId(pSampleType)
                 If sampleTypeId > 0 Then dhcGraphic.SampleTypeID = sampleTypeId
             End If
+            pr_dbFunc.CloseDB()
         End If
 
     End Sub
@@ -479,7 +485,7 @@ Partial Public Class RfPanel2
                 propVal(1) = propVal2(1)
                 ' A sample whose key already exists is ignored, so a repeated counter adds no row
                 ' and triggers no redraw.
-                If pr_dtSamplesSat.Rows.Find(propVal) Is Nothing Then
+                If pr_dtSamplesSat IsNot Nothing AndAlso pr_dtSamplesSat.Rows.Find(propVal) Is Nothing Then
                     pr_dtSamplesSat.LoadDataRow(propVal2, True)
                     ' The graph is rebuilt at most once every 5 seconds. Rows arriving in between
                     ' are only added to the table.
