@@ -112,7 +112,7 @@ Partial Public Class RfPanel2
                 If rbOFF.Enabled = True Then
                     pr_idle = False
                 End If
-                rbOFF.Enabled = True
+                rbOFF.Enabled = False
             End If
         End If
         If pr_daqDevice.GetProtocol.IsTxCmdEnabled("SCALEDOWN", aCommandFlags) = True Then
