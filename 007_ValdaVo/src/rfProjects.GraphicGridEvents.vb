@@ -315,6 +315,20 @@ Partial Public Class rfProjects
     End Sub
 #End Region
 
+    Private pr_satBaseFont As Font
+    Private pr_satBoldFont As Font
+    Private pr_satRegularFont As Font
+
+    Private Function prf_satFont(ByVal pBase As Font, ByVal pStyle As FontStyle) As Font
+        If pr_satBaseFont Is Nothing OrElse Not pBase.Equals(pr_satBaseFont) Then
+            pr_satBaseFont = pBase
+            pr_satBoldFont = New Font(pBase, FontStyle.Bold)
+            pr_satRegularFont = New Font(pBase, FontStyle.Regular)
+        End If
+        If pStyle = FontStyle.Bold Then Return pr_satBoldFont
+        Return pr_satRegularFont
+    End Function
+
     Private Sub rgvAnalysis_RowFormatting(ByVal sender As System.Object, ByVal e As Telerik.WinControls.UI.RowFormattingEventArgs) Handles rgvAnalysis.RowFormatting
         Dim resStab As String = ""
 
@@ -338,28 +352,28 @@ Partial Public Class rfProjects
                         ' The row element's font can be Nothing. In that case only the colour
                         ' changes.
                         If Not e.RowElement.Font Is Nothing Then
-                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Font(e.RowElement.Font, FontStyle.Bold)
+                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Bold)
                         End If
                         e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Color.DarkGreen
                     Case "RISCHIO"
                         If Not e.RowElement.Font Is Nothing Then
-                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Font(e.RowElement.Font, FontStyle.Bold)
+                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Bold)
                         End If
                         e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Color.DarkOrange
                     Case "INSTABILE"
                         If Not e.RowElement.Font Is Nothing Then
-                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Font(e.RowElement.Font, FontStyle.Bold)
+                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Bold)
                         End If
                         e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Color.Red
                     Case Else
                         If Not e.RowElement.Font Is Nothing Then
-                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Font(e.RowElement.Font, FontStyle.Regular)
+                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Regular)
                         End If
                         e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Color.Black
                 End Select
             Else
                 If Not e.RowElement.Font Is Nothing Then
-                    e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Font(e.RowElement.Font, FontStyle.Regular)
+                    e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Regular)
                 End If
                 e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Color.Black
             End If
