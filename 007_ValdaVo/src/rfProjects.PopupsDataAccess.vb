@@ -247,6 +247,7 @@ Partial Public Class rfProjects
                     ' HideAnalysis reports success.
                     If pr_dbFunctions.HideAnalysis(rgvAnalysis.SelectedRows(0).Cells("anaId").Value) Then Me.prs_viewProjects()
                 Catch vEx As Exception
+                    MessageBox.Show(vEx.Message)
 
                 End Try
             End If
@@ -276,6 +277,7 @@ Partial Public Class rfProjects
                     Try
                         Me.prs_refreshProjects()
                     Catch vEx As Exception
+                        MessageBox.Show(vEx.Message)
 
                     End Try
                 End If
@@ -293,6 +295,7 @@ Partial Public Class rfProjects
                     ' success.
                     If pr_dbFunctions.ShowAnalysis(rgvAnalysis.SelectedRows(0).Cells("anaId").Value) Then Me.prs_viewProjects()
                 Catch vEx As Exception
+                    MessageBox.Show(vEx.Message)
 
                 End Try
             End If
@@ -321,6 +324,7 @@ Partial Public Class rfProjects
                     Try
                         Me.prs_refreshProjects()
                     Catch vEx As Exception
+                        MessageBox.Show(vEx.Message)
 
                     End Try
                 End If
