@@ -20,7 +20,7 @@ Partial Public Class rfProjects
 
             If Not PR_dbEnabled Then Exit Sub
 
-            ' Any exception below ends the view without a message. Steps already done stay
+            ' Any exception below ends the view and shows its message. Steps already done stay
             ' applied, e.g. PR_lastAnaId, PR_note and the grid data source. A DBNull start
             ' measure, a zero start measure or a missing column all end up here.
             Try
@@ -288,12 +288,13 @@ Partial Public Class rfProjects
                 If rgvAnalysisSamples.Columns("MCPerc").IsVisible Then
                     For i = 0 To rgvAnalysisSamples.Rows.Count - 1
                         ' Example: start 2000, MCMeasure 1850 gives "7.50". A zero start measure
-                        ' throws and lands in the empty Catch.
+                        ' throws and lands in the Catch below.
                         rgvAnalysisSamples.Rows(i).Cells("MCPerc").Value = Format(Math.Abs(((loc_initialMeasure - rgvAnalysisSamples.Rows(i).Cells("MCMeasure").Value) * 100) / loc_initialMeasure), "##0.00")
                     Next
                 End If
 
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)
 
             End Try
 
