@@ -36,7 +36,7 @@ Partial Public Class rfProjects
       ' stays {0} when there is no current row.
       If rgvProjects.SelectedRows.Count = 0 Then
         If rgvProjects.CurrentRow IsNot Nothing Then
-          If rgvProjects.CurrentRow.Cells("proId").Value > 0 Then
+          If Not IsDBNull(rgvProjects.CurrentRow.Cells("proId").Value) AndAlso rgvProjects.CurrentRow.Cells("proId").Value > 0 Then
             vProject(0) = CInt(rgvProjects.CurrentRow.Cells("proId").Value)
           Else
             Try
@@ -181,7 +181,7 @@ Partial Public Class rfProjects
       ' vLastTime is the drop row's offset from row 0. The fit's x axis starts at the drop, so
       ' GetY takes vMaxIndex - vLastTime, and output rows add vLastTime back.
       vLastTime = DateDiff(DateInterval.Second, pSamplesDT.Rows(0)("SampleTime"), pSamplesDT.Rows(vInitIndex)("SampleTime"))
-      vter = vInitIndex + 1
+      vter = Math.Min(vInitIndex + 1, vEndIndex)
       vMaxIndex = DateDiff(DateInterval.Second, pSamplesDT.Rows(0)("SampleTime"), pSamplesDT.Rows(vter)("SampleTime"))
       vPreviousValue = pSamplesDT.Rows(vter)("MCMeasure")
       Try
