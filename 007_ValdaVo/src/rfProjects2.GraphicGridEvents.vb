@@ -371,6 +371,20 @@ Partial Public Class rfProjects2
 
     End Sub
 
+    Private pr_satBaseFont As Drawing.Font
+    Private pr_satBoldFont As Drawing.Font
+    Private pr_satRegularFont As Drawing.Font
+
+    Private Function prf_satFont(pBase As Drawing.Font, pStyle As FontStyle) As Drawing.Font
+        If pr_satBaseFont Is Nothing OrElse Not pBase.Equals(pr_satBaseFont) Then
+            pr_satBaseFont = pBase
+            pr_satBoldFont = New Drawing.Font(pBase, FontStyle.Bold)
+            pr_satRegularFont = New Drawing.Font(pBase, FontStyle.Regular)
+        End If
+        If pStyle = FontStyle.Bold Then Return pr_satBoldFont
+        Return pr_satRegularFont
+    End Function
+
     ''' <summary>
     ''' Only the SaturationTemperature cell is styled. Every branch sets both font and colour, so a
     ''' cell styled earlier does not keep an old colour after its values change.
@@ -398,32 +412,32 @@ Partial Public Class rfProjects2
                 ' other label is plain black.
                 Select Case pRes2
                     Case "STABILE"
-                        ' A new bold font is built only when the row element already has a font to
+                        ' A bold font is applied only when the row element already has a font to
                         ' base it on. Otherwise only the colour changes.
                         If Not e.RowElement.Font Is Nothing Then
-                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Drawing.Font(e.RowElement.Font, FontStyle.Bold)
+                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Bold)
                         End If
                         e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Drawing.Color.DarkGreen
                     Case "RISCHIO"
                         If Not e.RowElement.Font Is Nothing Then
-                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Drawing.Font(e.RowElement.Font, FontStyle.Bold)
+                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Bold)
                         End If
                         e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Drawing.Color.DarkOrange
                     Case "INSTABILE"
                         If Not e.RowElement.Font Is Nothing Then
-                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Drawing.Font(e.RowElement.Font, FontStyle.Bold)
+                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Bold)
                         End If
                         e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Drawing.Color.Red
                     Case Else
                         If Not e.RowElement.Font Is Nothing Then
-                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Drawing.Font(e.RowElement.Font, FontStyle.Regular)
+                            e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Regular)
                         End If
                         e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Drawing.Color.Black
                 End Select
 
             Else
                 If Not e.RowElement.Font Is Nothing Then
-                    e.RowElement.Data.Cells("SaturationTemperature").Style.Font = New Drawing.Font(e.RowElement.Font, FontStyle.Regular)
+                    e.RowElement.Data.Cells("SaturationTemperature").Style.Font = prf_satFont(e.RowElement.Font, FontStyle.Regular)
                 End If
                 e.RowElement.Data.Cells("SaturationTemperature").Style.ForeColor = Drawing.Color.Black
             End If
