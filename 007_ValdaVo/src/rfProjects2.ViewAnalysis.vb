@@ -23,8 +23,8 @@ Partial Public Class rfProjects2
 
     ''' <summary>
     ''' Shows the first selected analysis in the samples grid and the graph. Nothing happens when no
-    ''' row is selected or pr_dbEnabled is False. Any exception in the body is caught and dropped,
-    ''' so the grid and graph keep whatever was applied before the failing step.
+    ''' row is selected or pr_dbEnabled is False. Any exception in the body is caught and its message
+    ''' shown; the grid and graph keep whatever was applied before the failing step.
     ''' </summary>
     Private Sub prs_viewAnalysis()
         Dim msgAreaCheckIss As String = ""
@@ -257,6 +257,7 @@ Partial Public Class rfProjects2
                         Next
                     End If
                 Catch ex
+                    MsgBox(ex.Message, MsgBoxStyle.Exclamation, Me.Text)
                 End Try
 
 
