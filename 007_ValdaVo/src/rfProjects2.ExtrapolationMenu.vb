@@ -50,7 +50,7 @@ Partial Public Class rfProjects2
             ' With no selection, the current row's project is used. With no current row either,
             ' project id 0 is sent.
             If rgvProjects.SelectedRows.Count = 0 Then
-                If rgvProjects.CurrentRow IsNot Nothing Then
+                If rgvProjects.CurrentRow IsNot Nothing AndAlso Not IsDBNull(rgvProjects.CurrentRow.Cells("proId").Value) Then
                     _projects(0) = CInt(rgvProjects.CurrentRow.Cells("proId").Value)
                 End If
                 rgvAnalysis.DataSource = pr_dbFunctions.GetAnalysisByProjectsDT(_projects, _analysis, _Value, pr_searchdata)
@@ -68,7 +68,9 @@ Partial Public Class rfProjects2
                 ' branches.
                 ReDim _projects(rgvProjects.SelectedRows.Count - 1)
                 For _Index As Integer = 0 To rgvProjects.SelectedRows.Count - 1
-                    _projects(_Index) = CInt(rgvProjects.SelectedRows(_Index).Cells("proId").Value)
+                    If Not IsDBNull(rgvProjects.SelectedRows(_Index).Cells("proId").Value) Then
+                        _projects(_Index) = CInt(rgvProjects.SelectedRows(_Index).Cells("proId").Value)
+                    End If
                 Next
                 rgvAnalysis.DataSource = pr_dbFunctions.GetAnalysisByProjectsDT(_projects, _analysis, _Value, pr_searchdata)
             End If
@@ -200,9 +202,8 @@ Partial Public Class rfProjects2
 
             _TimeDif = CInt(DateDiff(DateInterval.Second, CType(pSamplesDT.Rows(0)("SampleTime"), Date), CType(pSamplesDT.Rows(_LastReal)("SampleTime"), Date)))
 
-            ' This reads the row after the first drop outside any Try, so at least one sample must
-            ' follow the drop.
-            _Index = _LastReal + 1
+            ' The row after the first drop, or the drop itself when it is the last row.
+            _Index = Math.Min(_LastReal + 1, _LastIndex)
 
             _TimeOne = CInt(DateDiff(DateInterval.Second, CType(pSamplesDT.Rows(0)("SampleTime"), Date), CType(pSamplesDT.Rows(_Index)("SampleTime"), Date)))
             _ValueOne = CDec(pSamplesDT.Rows(_Index)("MCMeasure"))
