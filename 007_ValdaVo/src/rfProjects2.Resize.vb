@@ -215,6 +215,8 @@ Partial Public Class rfProjects2
             ' This must run after the graph has been moved, or both baselines would hold the same
             ' layout.
             prs_setSizeGraphic()
+            ' The window opens in the normal view: the chart goes back beside the samples grid.
+            prs_resizeNormal()
             pr_resizeSet = True
             pr_resizing = False
         End If
