@@ -116,16 +116,16 @@ Partial Public Class rfProjects2
             ' An id with no row is skipped without a message and adds neither text nor title.
             If Not dtAnalysis Is Nothing AndAlso dtAnalysis.Rows.Count > 0 Then
                 ' Locals declared in this loop without an initializer keep their value from the
-                ' previous analysis, as Visual Basic allows. ipt_sat and analysis_time are
-                ' overwritten only when their column is non-null. sat_temp, saturationText, the
-                ' times and the serial strings are reset on each pass.
+                ' previous analysis, as Visual Basic allows. ipt_sat is overwritten only when its
+                ' column is non-null. sat_temp, analysis_time, saturationText, the times and the
+                ' serial strings are reset on each pass.
                 Dim ipt_sat As Decimal
                 ' sat_temp starts at -100 on every pass and stays there unless a
                 ' SaturationTemperature is read. Every language branch tests for -100 to decide
                 ' whether to print the saturation lines, so a stored temperature of exactly -100
                 ' is printed as if it were missing.
                 Dim sat_temp As Decimal = -100
-                Dim analysis_time As Decimal
+                Dim analysis_time As Decimal = 0
                 Dim ss As String
                 Dim str As String
                 Dim saturationText As String = ""
@@ -236,20 +236,20 @@ Partial Public Class rfProjects2
                         ' conductivity, cut to two decimals by CInt(x * 100) / 100. Example:
                         ' Precipitation -37 and StartMeasure 450 give 37 * 100 / 450 = 8.2222;
                         ' times 100 is 822.22, CInt gives 822, and the line shows 8.22. CInt
-                        ' rounds an exact .5 to the even integer. A StartMeasure of zero makes
-                        ' this line throw.
-                        sEmailBody = sEmailBody + "Précipitation finale (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        ' rounds an exact .5 to the even integer. The line is left out when
+                        ' StartMeasure is null or zero.
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody + "Précipitation finale (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If ss = "MCL" OrElse ss = "DIT" Then
                         ' For MCL and DIT the 4h, 24h and INF columns are read with no null check,
                         ' so they must be filled for these types. The same absolute-value and
                         ' two-decimal percentage rule applies to each of them.
                         sEmailBody = sEmailBody & "Précipitation à 4h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Précipitation à 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Précipitation à 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Précipitation à 24h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Précipitation à 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Précipitation à 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Précipitation à INF(µS): " & IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Précipitation à INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Précipitation à INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     ' The ISS line shows the areadif value. It appears only when the iss module is
                     ' enabled and a saturation temperature was read.
@@ -297,15 +297,15 @@ Partial Public Class rfProjects2
                     End If
                     If Not dtAnalysis.Rows(0).IsNull("Precipitation") Then
                         sEmailBody = sEmailBody + "Gesamte Abnahme (µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody + "Gesamte Abnahme (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody + "Gesamte Abnahme (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If ss = "MCL" OrElse ss = "DIT" Then
                         sEmailBody = sEmailBody & "Abnahme nach 4h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Abnahme nach 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Abnahme nach 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Abnahme nach 24h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Abnahme nach 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Abnahme nach 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Abnahme Maximal (µS): " & IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Abnahme Maximal (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Abnahme Maximal (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If Not sat_temp = -100 Then
                         sEmailBody = sEmailBody & "Sättigungstemperatur (°C): " & sat_temp & "<br>" & vbCrLf
@@ -346,15 +346,15 @@ Partial Public Class rfProjects2
                     End If
                     If Not dtAnalysis.Rows(0).IsNull("Precipitation") Then
                         sEmailBody = sEmailBody + "Precipitación Final (µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody + "Precipitación Final (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody + "Precipitación Final (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If ss = "MCL" OrElse ss = "DIT" Then
                         sEmailBody = sEmailBody & "Precipitación a las 4h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitación a las 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitación a las 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Precipitación a las 24h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitación a las 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitación a las 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Precipitación al INF(µS): " & IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitación al INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitación al INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If Not sat_temp = -100 Then
                         sEmailBody = sEmailBody & "Temperatura de Saturación (°C): " & sat_temp & "<br>" & vbCrLf
@@ -395,15 +395,15 @@ Partial Public Class rfProjects2
                     End If
                     If Not dtAnalysis.Rows(0).IsNull("Precipitation") Then
                         sEmailBody = sEmailBody + "Precipitação Final (µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody + "Precipitação Final (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody + "Precipitação Final (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If ss = "MCL" OrElse ss = "DIT" Then
                         sEmailBody = sEmailBody & "Precipitação ao fim de 4h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitação ao fim de 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitação ao fim de 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Precipitação ao fim de 24h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitação ao fim de 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitação ao fim de 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Precipitação em INF(µS): " & IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitação em INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitação em INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If Not sat_temp = -100 Then
                         sEmailBody = sEmailBody & "Temperatura de Saturação (°C): " & sat_temp & "<br>" & vbCrLf
@@ -444,15 +444,15 @@ Partial Public Class rfProjects2
                     End If
                     If Not dtAnalysis.Rows(0).IsNull("Precipitation") Then
                         sEmailBody = sEmailBody + "Precipitazione finale  (µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody + "Precipitazione finale (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody + "Precipitazione finale (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If ss = "MCL" OrElse ss = "DIT" Then
                         sEmailBody = sEmailBody & "Precipitazione a 4h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitazione a 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitazione a 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Precipitazione a 24h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitazione a 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitazione a 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Precipitazione a INF(µS): " & IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitazione a INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitazione a INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If Not sat_temp = -100 Then
                         sEmailBody = sEmailBody & "Temperatura di saturazione (°C): " & sat_temp & "<br>" & vbCrLf
@@ -493,15 +493,15 @@ Partial Public Class rfProjects2
                     End If
                     If Not dtAnalysis.Rows(0).IsNull("Precipitation") Then
                         sEmailBody = sEmailBody + "Final precipitation (µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody + "Final precipitation (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody + "Final precipitation (%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation") < 0, -dtAnalysis.Rows(0).Item("Precipitation"), dtAnalysis.Rows(0).Item("Precipitation")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If ss = "MCL" OrElse ss = "DIT" Then
                         sEmailBody = sEmailBody & "Precipitation at 4h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitation at 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitation at 4h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation4") < 0, -dtAnalysis.Rows(0).Item("Precipitation4"), dtAnalysis.Rows(0).Item("Precipitation4")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Precipitation at 24h(µS): " & IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitation at 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitation at 24h(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("Precipitation24") < 0, -dtAnalysis.Rows(0).Item("Precipitation24"), dtAnalysis.Rows(0).Item("Precipitation24")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                         sEmailBody = sEmailBody & "Precipitation at INF(µS): " & IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) & "<br>" & vbCrLf
-                        sEmailBody = sEmailBody & "Precipitation at INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
+                        If Not dtAnalysis.Rows(0).IsNull("StartMeasure") AndAlso dtAnalysis.Rows(0).Item("StartMeasure") <> 0 Then sEmailBody = sEmailBody & "Precipitation at INF(%): " & CInt((IIf(dtAnalysis.Rows(0).Item("PrecipitationINF") < 0, -dtAnalysis.Rows(0).Item("PrecipitationINF"), dtAnalysis.Rows(0).Item("PrecipitationINF")) * 100 / dtAnalysis.Rows(0).Item("StartMeasure")) * 100) / 100 & "<br>" & vbCrLf
                     End If
                     If Not sat_temp = -100 Then
                         sEmailBody = sEmailBody & "Saturation Temperature (°C): " & sat_temp & "<br>" & vbCrLf
@@ -523,9 +523,9 @@ Partial Public Class rfProjects2
                 ' The first analysis that has a row sets the title to "Report " plus its
                 ' Description, with backslashes and slashes turned into underscores. Any later
                 ' analysis replaces that with "CheckStab Report", so the title tells one analysis
-                ' from several. Description is read here without the null check used in the body.
+                ' from several. A null Description gives an empty name after "Report ".
                 If sEmailTitle = "" Then
-                    sEmailTitle = "Report " & Replace(Replace(dtAnalysis.Rows(0).Item("Description"), "\", "_"), "/", "_")
+                    sEmailTitle = "Report " & Replace(Replace(dtAnalysis.Rows(0).Item("Description").ToString(), "\", "_"), "/", "_")
                 Else
                     sEmailTitle = "CheckStab Report"
                 End If
