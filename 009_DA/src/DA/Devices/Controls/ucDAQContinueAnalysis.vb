@@ -11,6 +11,9 @@ Public Class ucDAQContinueAnalysis
     Protected pr_beepCount As Integer
     Protected pr_timercount As Integer
     Protected pr_istcMessage As Boolean
+    Private pr_accepted As Boolean = False
+    Private ReadOnly pr_timerLock As New Object()
+    Private pr_displayFont As Font
 
 #Region " Properties & Functions"
     Public Property BeepCount() As Integer
@@ -38,9 +41,12 @@ Public Class ucDAQContinueAnalysis
         'system sound
         Beep()
         'custom sound
-        Dim player As New Media.SoundPlayer(My.Resources.Notify)
-        ' Blocks until the sound finishes, so the next interval counts from the end of the sound.
-        player.PlaySync()
+        Using stream As IO.Stream = My.Resources.Notify
+            Using player As New Media.SoundPlayer(stream)
+                ' Blocks until the sound finishes, so the next interval counts from the end of the sound.
+                player.PlaySync()
+            End Using
+        End Using
     End Sub
 
     ''' <summary>
@@ -50,10 +56,12 @@ Public Class ucDAQContinueAnalysis
     ''' </summary>
     Private Sub OnTimedEvent(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs)
         pr_timer.Stop()
-        If Me.Visible Then
+        If Me.Visible AndAlso Not pr_accepted Then
             prs_beep()
             pr_timercount = pr_timercount + 1
-            pr_timer.Start()
+            SyncLock pr_timerLock
+                If Not pr_accepted Then pr_timer.Start()
+            End SyncLock
         End If
     End Sub
     ''' <summary>
@@ -63,8 +71,11 @@ Public Class ucDAQContinueAnalysis
     Public Sub PlayBeep()
         If pr_alert Then
             pr_timercount = 1
+            pr_accepted = False
             Me.prs_beep()
-            pr_timer.Start()
+            SyncLock pr_timerLock
+                If Not pr_accepted Then pr_timer.Start()
+            End SyncLock
         End If
     End Sub
 
@@ -102,7 +113,10 @@ Public Class ucDAQContinueAnalysis
 #Region "Button clicks"
     Private Sub pbAccept_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbAccept.Click
         ' Stop the repeating alert before notifying listeners.
-        pr_timer.Stop()
+        SyncLock pr_timerLock
+            pr_accepted = True
+            pr_timer.Stop()
+        End SyncLock
         RaiseEvent OnAccept()
     End Sub
 
@@ -132,7 +146,10 @@ Public Class ucDAQContinueAnalysis
             Me.picAlert.Width = Me.pr_resize.GetWidth(Me.picAlert.Name, Me.Width, Me.picAlert.Width)
             Me.rlDisplayL.Top = Me.pr_resize.GetTop(Me.rlDisplayL.Name, Me.Height, Me.rlDisplayL.Top)
             Me.rlDisplayL.Left = Me.pr_resize.GetLeft(Me.rlDisplayL.Name, Me.Width, Me.rlDisplayL.Left)
-            Me.rlDisplayL.Font = New Font(Me.rlDisplayL.Font.FontFamily, Me.pr_resize.GetFontSize(Me.rlDisplayL.Name, Me.Width, Me.Height, Me.rlDisplayL.Font.SizeInPoints), Me.rlDisplayL.Font.Style)
+            Dim oldFont As Font = pr_displayFont
+            pr_displayFont = New Font(Me.rlDisplayL.Font.FontFamily, Me.pr_resize.GetFontSize(Me.rlDisplayL.Name, Me.Width, Me.Height, Me.rlDisplayL.Font.SizeInPoints), Me.rlDisplayL.Font.Style)
+            Me.rlDisplayL.Font = pr_displayFont
+            If oldFont IsNot Nothing Then oldFont.Dispose()
             Me.pbAccept.Top = Me.pr_resize.GetTop(Me.pbAccept.Name, Me.Height, Me.pbAccept.Top)
             Me.pbAccept.Left = Me.pr_resize.GetLeft(Me.pbAccept.Name, Me.Width, Me.pbAccept.Left)
             Me.pbAccept.Height = Me.pr_resize.GetHeight(Me.pbAccept.Name, Me.Height, Me.pbAccept.Height)
@@ -150,6 +167,14 @@ Public Class ucDAQContinueAnalysis
             End With
         End If
 
+    End Sub
+
+    Private Sub ucDAQContinueAnalysis_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        ' Under the lock, so a tick that is still playing cannot restart the disposed timer.
+        SyncLock pr_timerLock
+            pr_accepted = True
+            pr_timer.Dispose()
+        End SyncLock
     End Sub
 #End Region
 End Class
