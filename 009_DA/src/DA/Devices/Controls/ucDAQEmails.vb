@@ -53,7 +53,7 @@ Public Class ucDAQEmails
                 Dim ppRow(1) As String
                 ' Addresses are separated by ';' only; each segment is compared as given, without
                 ' trimming spaces.
-                ppSplit = ppEmails.Split(";"c)
+                ppSplit = ppEmails.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
                 Dim x As Int16
                 Dim ppRowInd As Int16
 
