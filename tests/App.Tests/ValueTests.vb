@@ -40,4 +40,29 @@ Public Class ValueTests
         Assert.Equal("TEMP", vAction)
     End Sub
 
+    ''' <summary>
+    ''' The probe calibration's value pad: while it is open a ready reading does not enable Start,
+    ''' and closing it with OK leaves Start disabled while the sample is not ready.
+    ''' </summary>
+    <Fact>
+    Public Sub ProbeCalibrationPad_KeepsStartBlockedUntilTheSampleIsReady()
+        Dim vPopUp As New ucDAQProbeCalibration()
+        Dim vForm As Form = Host(vPopUp)
+        Try
+            vPopUp.SampleStability = True
+            vPopUp.SampleTemperature = "5"
+            Click(Ctl(Of RadButton)(vPopUp, "rbSpeed"))
+            vPopUp.SampleTemperature = "0"
+            Assert.False(Ctl(Of PictureBox)(vPopUp, "pbAccept").Enabled)
+            vPopUp.SampleTemperature = "5"
+            Dim vPad As ucValue = Ctl(Of ucValue)(vPopUp, "daqValue")
+            vPad.Value = "50"
+            Click(Ctl(Of PictureBox)(vPad, "pbAccept"))
+            Assert.False(vPad.Visible)
+            Assert.False(Ctl(Of PictureBox)(vPopUp, "pbAccept").Enabled)
+        Finally
+            vForm.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -118,6 +118,7 @@ Public Class ucDAQProbeCalibration
         chkAutomaticStart.ResumeLayout()
 
         'Controllo nuovo OK 27/02/2014
+        If daqValue.Visible Then Exit Sub
 
         If IsNumeric(rlSampleTemperature.Text) AndAlso Fun.GetCDec(rlSampleTemperature.Text) >= pr_bottomlimit AndAlso Fun.GetCDec(rlSampleTemperature.Text) <= pr_toplimit Then
             If SampleStability Then
@@ -342,13 +343,14 @@ Public Class ucDAQProbeCalibration
                     ' rejected; -3.9 and 20 are accepted.
                     If Valore <= 20 AndAlso Valore > -4 Then
                         pbCancel.Enabled = True
-                        pbAccept.Enabled = True
+                        pbAccept.Enabled = False
                         rbSetTmp.Enabled = True
                         rbSpeed.Enabled = True
                         daqValue.Visible = False
                         rlMessage.Text = ""
 
                         RaiseEvent OnSetTmp(Valore)
+                        Call prs_check()
 
 
                     Else
@@ -363,20 +365,21 @@ Public Class ucDAQProbeCalibration
 
             Case "setspeed"
                 If IsNumeric(daqValue.Value) Then
-                    ' CInt rounds before the range check, using half to even. "0.4" and "0.5"
+                    ' Rounding comes before the range check, using half to even. "0.4" and "0.5"
                     ' become 0 and are rejected, "1.5" becomes 2, and "100.4" becomes 100 and is
                     ' accepted.
-                    Valore = CInt(daqValue.Value)
+                    Valore = Math.Round(CDec(daqValue.Value))
                     ' The accepted speed range is 1 to 100, both ends included.
                     If Valore <= 100 AndAlso Valore > 0 Then
                         pbCancel.Enabled = True
-                        pbAccept.Enabled = True
+                        pbAccept.Enabled = False
                         rbSetTmp.Enabled = True
                         rbSpeed.Enabled = True
                         daqValue.Visible = False
                         rlMessage.Text = ""
 
                         RaiseEvent OnSetSpeed(CInt(Valore))
+                        Call prs_check()
 
                     Else
                         Beep()
@@ -400,19 +403,21 @@ Public Class ucDAQProbeCalibration
 
             Case "settmp"
                 pbCancel.Enabled = True
-                pbAccept.Enabled = True
+                pbAccept.Enabled = False
                 rbSetTmp.Enabled = True
                 rbSpeed.Enabled = True
                 daqValue.Visible = False
                 rlMessage.Text = ""
+                Call prs_check()
 
             Case "setspeed"
                 pbCancel.Enabled = True
-                pbAccept.Enabled = True
+                pbAccept.Enabled = False
                 rbSetTmp.Enabled = True
                 rbSpeed.Enabled = True
                 daqValue.Visible = False
                 rlMessage.Text = ""
+                Call prs_check()
 
         End Select
     End Sub
