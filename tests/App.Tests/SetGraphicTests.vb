@@ -51,4 +51,25 @@ Public Class SetGraphicTests
         Assert.Equal(True, vCancelled)
     End Sub
 
+    ''' <summary>
+    ''' A number too big for an Integer is refused with a message like any other out-of-range value.
+    ''' </summary>
+    <Theory>
+    <InlineData("rtbXMax")>
+    <InlineData("rtbSampleTime")>
+    Public Sub Accept_RefusesAHugeNumberWithAMessage(ByVal pBox As String)
+        Dim vForm As Form = Nothing
+        Dim vPopUp As ucDAQSetGraphic = prf_popUp(vForm, False)
+        Dim vConfigured As Boolean = False
+        AddHandler vPopUp.OnConfigure, Sub(pType, pTime, pMemories, pMCL, pMode, pXMin, pXMax, pY1, pY2, pY3, pY4, pY5, pP1, pP2, pP3, pP4, pP5, pT1, pT2, pT3, pT4, pC1, pC2, pC3, pC4, pTemp, pNew) vConfigured = True
+        Try
+            Ctl(Of RadTextBox)(vPopUp, pBox).Text = "99999999999"
+            Click(Ctl(Of PictureBox)(vPopUp, "pbAccept"))
+            Assert.False(vConfigured)
+            Assert.NotEqual("", Ctl(Of RadLabel)(vPopUp, "rlMessage").Text)
+        Finally
+            vForm.Dispose()
+        End Try
+    End Sub
+
 End Class

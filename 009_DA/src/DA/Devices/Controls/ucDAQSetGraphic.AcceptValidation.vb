@@ -44,9 +44,9 @@ Partial Public Class ucDAQSetGraphic
         ' strictly greater than XMin.
         Select Case pr_displayMode
             Case "MCO", "REL", "MCP", "REP"
-                ' AndAlso short-circuits, so CInt runs only after the text has proved non-empty
-                ' and numeric.
-                If (rtbXMin.Text > "" AndAlso IsNumeric(rtbXMin.Text) AndAlso CInt(rtbXMin.Text) >= 0) AndAlso (rtbXMax.Text > "" AndAlso IsNumeric(rtbXMax.Text) AndAlso (CInt(rtbXMax.Text) > CInt(rtbXMin.Text)) AndAlso (CInt(rtbXMax.Text) <= 30000)) Then
+                ' AndAlso short-circuits, so the conversions run only after the text has proved
+                ' non-empty and numeric.
+                If (rtbXMin.Text > "" AndAlso IsNumeric(rtbXMin.Text) AndAlso CDbl(rtbXMin.Text) >= 0) AndAlso (rtbXMax.Text > "" AndAlso IsNumeric(rtbXMax.Text) AndAlso (CDbl(rtbXMax.Text) > CDbl(rtbXMin.Text)) AndAlso (CDbl(rtbXMax.Text) <= 30000)) Then
                     mXMin = CInt(rtbXMin.Text)
                     mXMax = CInt(rtbXMax.Text)
                 Else
@@ -55,7 +55,7 @@ Partial Public Class ucDAQSetGraphic
                     Exit Sub
                 End If
             Case Else
-                If (rtbXMin.Text > "" AndAlso IsNumeric(rtbXMin.Text) AndAlso CInt(rtbXMin.Text) >= -50) AndAlso (rtbXMax.Text > "" AndAlso IsNumeric(rtbXMax.Text) AndAlso (CInt(rtbXMax.Text) > CInt(rtbXMin.Text)) AndAlso (CInt(rtbXMax.Text) <= 50)) Then
+                If (rtbXMin.Text > "" AndAlso IsNumeric(rtbXMin.Text) AndAlso CDbl(rtbXMin.Text) >= -50) AndAlso (rtbXMax.Text > "" AndAlso IsNumeric(rtbXMax.Text) AndAlso (CDbl(rtbXMax.Text) > CDbl(rtbXMin.Text)) AndAlso (CDbl(rtbXMax.Text) <= 50)) Then
                     mXMin = CInt(rtbXMin.Text)
                     mXMax = CInt(rtbXMax.Text)
                 Else
@@ -145,11 +145,11 @@ Partial Public Class ucDAQSetGraphic
             End If
         End If
 
-        ' If level 2 was left empty, mYRef2 is still 0, so level 3 must be above 0.
+        ' If level 2 was left empty, level 3 must be above level 1.
         If rtbYRef3.Text > "" Then
             If IsNumeric(rtbYRef3.Text) Then
                 mYRef3 = mF1.GetCDec(rtbYRef3.Text)
-                If mYRef3 > mYRef2 AndAlso mYRef3 < mYRef5 Then
+                If mYRef3 > If(rtbYRef2.Text > "", mYRef2, mYRef1) AndAlso mYRef3 < mYRef5 Then
                     mTesto3 = rtbTesto3.Text
                     mColor3 = rbColor3.BackColor
                 Else
@@ -207,7 +207,7 @@ Partial Public Class ucDAQSetGraphic
         If rtbP3.Text > "" Then
             If IsNumeric(rtbP3.Text) Then
                 mP3 = mF1.GetCDec(rtbP3.Text)
-                If mP3 > mP2 AndAlso mP3 < mP5 Then
+                If mP3 > If(rtbP2.Text > "", mP2, mP1) AndAlso mP3 < mP5 Then
                     mTesto3 = rtbTesto3.Text
                     mColor3 = rbColor3.BackColor
                 Else
@@ -244,12 +244,12 @@ Partial Public Class ucDAQSetGraphic
         ' The visibility of the boxes decides which sampling fields are checked and sent. A hidden
         ' field is passed as "". Sample time must be 1 to 99, and memories 1 to 240.
         If rtbSampleMemories.Visible = True Then
-            ' The text is passed on raw, not as the checked integer. Because CInt rounds, "99.4"
-            ' passes the check and is sent as "99.4".
-            If rtbSampleTime.Text > "" AndAlso IsNumeric(rtbSampleTime.Text) AndAlso rtbSampleMemories.Text > "" AndAlso IsNumeric(rtbSampleMemories.Text) AndAlso CInt(rtbSampleTime.Text) >= 1 AndAlso CInt(rtbSampleTime.Text) <= 99 AndAlso CInt(rtbSampleMemories.Text) >= 1 AndAlso CInt(rtbSampleMemories.Text) <= 240 Then
+            ' The text is passed on raw, not as the checked value. Because the check rounds, "99.4"
+            ' passes it and is sent as "99.4".
+            If rtbSampleTime.Text > "" AndAlso IsNumeric(rtbSampleTime.Text) AndAlso rtbSampleMemories.Text > "" AndAlso IsNumeric(rtbSampleMemories.Text) AndAlso Math.Round(CDbl(rtbSampleTime.Text)) >= 1 AndAlso Math.Round(CDbl(rtbSampleTime.Text)) <= 99 AndAlso Math.Round(CDbl(rtbSampleMemories.Text)) >= 1 AndAlso Math.Round(CDbl(rtbSampleMemories.Text)) <= 240 Then
                 If rtbMCLDuration.Visible = True Then
                     ' When the MCL duration box is shown, it must be 60 to 14400.
-                    If rtbMCLDuration.Text > "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso CInt(rtbMCLDuration.Text) >= 60 AndAlso CInt(rtbMCLDuration.Text) <= 14400 Then
+                    If rtbMCLDuration.Text > "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) >= 60 AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) <= 14400 Then
                         RaiseEvent OnConfigure(pr_analysisType, rtbSampleTime.Text, rtbSampleMemories.Text, rtbMCLDuration.Text, pr_displayMode, mXMin, mXMax, mYRef1, mYRef2, mYRef3, mYRef4, mYRef5, mP1, mP2, mP3, mP4, mP5, mTesto1, mTesto2, mTesto3, mTesto4, mColor1, mColor2, mColor3, mColor4, mTemp, pr_new)
                     Else
                         rlMessage.Text = "Attention! Insert a correct value for mcl duration."
@@ -266,7 +266,7 @@ Partial Public Class ucDAQSetGraphic
             End If
         Else
             If rtbMCLDuration.Visible = True Then
-                If rtbMCLDuration.Text > "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso CInt(rtbMCLDuration.Text) >= 60 AndAlso CInt(rtbMCLDuration.Text) <= 14400 Then
+                If rtbMCLDuration.Text > "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) >= 60 AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) <= 14400 Then
                     RaiseEvent OnConfigure(pr_analysisType, "", "", rtbMCLDuration.Text, pr_displayMode, mXMin, mXMax, mYRef1, mYRef2, mYRef3, mYRef4, mYRef5, mP1, mP2, mP3, mP4, mP5, mTesto1, mTesto2, mTesto3, mTesto4, mColor1, mColor2, mColor3, mColor4, mTemp, pr_new)
                 Else
                     rlMessage.Text = "Attention! Insert a correct value for mcl duration."
