@@ -22,10 +22,11 @@ Partial Public Class ucDAQSetGraphic
         ' The sample fields take priority over the MCL field. If neither is visible, the label is
         ' left unchanged.
         If rtbSampleTime.Visible Then
-            ' IsNumeric and the empty check run before every CInt, so AndAlso stops at text CInt
-            ' cannot convert. The limits keep the product at 23760 or less.
+            ' IsNumeric and the empty check run before every conversion, and the range checks run
+            ' before every CInt, so AndAlso stops at text CInt cannot convert. The limits keep the
+            ' product at 23760 or less.
             If rtbSampleTime.Text > "" AndAlso IsNumeric(rtbSampleTime.Text) AndAlso rtbSampleMemories.Text > "" AndAlso IsNumeric(rtbSampleMemories.Text) AndAlso _
-                CInt(rtbSampleTime.Text) >= 1 AndAlso CInt(rtbSampleTime.Text) <= 99 AndAlso CInt(rtbSampleMemories.Text) >= 1 AndAlso CInt(rtbSampleMemories.Text) <= 240 Then
+                Math.Round(CDbl(rtbSampleTime.Text)) >= 1 AndAlso Math.Round(CDbl(rtbSampleTime.Text)) <= 99 AndAlso Math.Round(CDbl(rtbSampleMemories.Text)) >= 1 AndAlso Math.Round(CDbl(rtbSampleMemories.Text)) <= 240 Then
                 ' Duration is memories times sample time. For example, 240 × 99 = 23760, which
                 ' shows as 06:36:00.
                 rlDuration.Text = "MCO ANALYSIS DURATION: " & prf_timeFormat(CInt(rtbSampleMemories.Text) * CInt(rtbSampleTime.Text))
@@ -38,7 +39,7 @@ Partial Public Class ucDAQSetGraphic
             End If
         ElseIf rtbMCLDuration.Visible Then
             If rtbMCLDuration.Text > "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso _
-                CInt(rtbMCLDuration.Text) >= 60 AndAlso CInt(rtbMCLDuration.Text) <= 14400 Then
+                Math.Round(CDbl(rtbMCLDuration.Text)) >= 60 AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) <= 14400 Then
                 rlDuration.Text = "MCL ANALYSIS DURATION: " & prf_timeFormat(CInt(rtbMCLDuration.Text))
                 If pRefreshMax Then
                     rtbXMax.Text = CStr(CInt(rtbMCLDuration.Text))
