@@ -72,4 +72,30 @@ Public Class SetGraphicTests
         End Try
     End Sub
 
+    Private Function prf_popUp2(ByRef pForm As Form, ByVal pTemperature As Decimal) As ucDAQSetGraphic2
+        Dim vPopUp As New ucDAQSetGraphic2()
+        pForm = Host(vPopUp)
+        vPopUp.SetParameter("WINE", False, "MCO", "10", "120", "", "MCO", 0, 1200, _
+                            0D, 0D, 0D, 0D, 2000D, 0D, 0D, 0D, 0D, 0D, "", "", "", "", _
+                            Color.Red, Color.Green, Color.Blue, Color.Yellow, pTemperature, False)
+        Return vPopUp
+    End Function
+
+    ''' <summary>
+    ''' The panel's twin: a temperature above -20 is shown and passed on; -20 stays blank, so accept
+    ''' is not refused for the working range and sends -50.
+    ''' </summary>
+    <Theory>
+    <InlineData(21, 21)>
+    <InlineData(-20, -50)>
+    Public Sub Accept2_PassesOnTheTemperatureGiven(ByVal pTemperature As Integer, ByVal pExpected As Integer)
+        Dim vForm As Form = Nothing
+        Dim vPopUp As ucDAQSetGraphic2 = prf_popUp2(vForm, CDec(pTemperature))
+        Dim vTemperature As Decimal? = Nothing
+        AddHandler vPopUp.OnConfigure, Sub(pType, pTime, pMemories, pMCL, pMode, pY2, pY3, pY4, pP2, pP3, pP4, pT1, pT2, pT3, pT4, pC1, pC2, pC3, pC4, pTemp, pNew) vTemperature = pTemp
+        Click(Ctl(Of PictureBox)(vPopUp, "pbAccept"))
+        vForm.Dispose()
+        Assert.Equal(CDec(pExpected), vTemperature)
+    End Sub
+
 End Class

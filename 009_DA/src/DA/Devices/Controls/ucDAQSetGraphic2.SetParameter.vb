@@ -65,6 +65,8 @@ Partial Public Class ucDAQSetGraphic2
         rtbSampleTime.Text = pSampleTime
         rtbSampleMemories.Text = pSampleMemories
         rtbMCLDuration.Text = pSampleMclMax
+        ' As in ucDAQSetGraphic, only a temperature above -20 is shown; -20 or lower leaves it blank.
+        If pTemperature > -20 Then rtbTemp.Text = pTemperature
         ' Both values must be non-empty to show the sampling row. VB string comparison treats
         ' Nothing like "", so a null value hides the row just like an empty one.
         If pSampleMemories > "" AndAlso pSampleTime > "" Then
