@@ -98,4 +98,20 @@ Public Class SetGraphicTests
         Assert.Equal(CDec(pExpected), vTemperature)
     End Sub
 
+    <Fact>
+    Public Sub Accept2_RefusesAHugeSampleTimeWithAMessage()
+        Dim vForm As Form = Nothing
+        Dim vPopUp As ucDAQSetGraphic2 = prf_popUp2(vForm, -50D)
+        Dim vConfigured As Boolean = False
+        AddHandler vPopUp.OnConfigure, Sub(pType, pTime, pMemories, pMCL, pMode, pY2, pY3, pY4, pP2, pP3, pP4, pT1, pT2, pT3, pT4, pC1, pC2, pC3, pC4, pTemp, pNew) vConfigured = True
+        Try
+            Ctl(Of RadTextBox)(vPopUp, "rtbSampleTime").Text = "99999999999"
+            Click(Ctl(Of PictureBox)(vPopUp, "pbAccept"))
+            Assert.False(vConfigured)
+            Assert.NotEqual("", Ctl(Of RadLabel)(vPopUp, "rlMessage").Text)
+        Finally
+            vForm.Dispose()
+        End Try
+    End Sub
+
 End Class

@@ -171,16 +171,16 @@ Partial Public Class ucDAQSetGraphic2
         ' Visibility decides which fields are required. Hidden sample and MCL fields are skipped
         ' and passed on as "".
         If rtbSampleMemories.Visible = True Then
-            ' AndAlso short-circuits, so CInt only runs on text that IsNumeric accepted. CInt
-            ' rounds, so "1.5" is checked as 2 against 1..99 and 1..240, while the raw text is
+            ' AndAlso short-circuits, so the conversion only runs on text that IsNumeric accepted.
+            ' Values are rounded, so "1.5" is checked as 2 against 1..99 and 1..240, while the raw text is
             ' what gets passed on.
             If rtbSampleTime.Text <> "" AndAlso IsNumeric(rtbSampleTime.Text) AndAlso rtbSampleMemories.Text <> "" AndAlso IsNumeric(rtbSampleMemories.Text) _
-               AndAlso CInt(rtbSampleTime.Text) >= 1 AndAlso CInt(rtbSampleTime.Text) <= 99 AndAlso CInt(rtbSampleMemories.Text) >= 1 AndAlso CInt(rtbSampleMemories.Text) <= 240 Then
+               AndAlso Math.Round(CDbl(rtbSampleTime.Text)) >= 1 AndAlso Math.Round(CDbl(rtbSampleTime.Text)) <= 99 AndAlso Math.Round(CDbl(rtbSampleMemories.Text)) >= 1 AndAlso Math.Round(CDbl(rtbSampleMemories.Text)) <= 240 Then
 
                 'If MclDuration is visible (there is the this field in the graphic sheet, in the left corner of the right side) then is mandatory:
                 If rtbMCLDuration.Visible = True Then
                     ' When visible, the MCL duration is mandatory and must be 60..14400.
-                    If rtbMCLDuration.Text <> "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso CInt(rtbMCLDuration.Text) >= 60 AndAlso CInt(rtbMCLDuration.Text) <= 14400 Then
+                    If rtbMCLDuration.Text <> "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) >= 60 AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) <= 14400 Then
                         RaiseEvent OnConfigure(pr_analysisType, rtbSampleTime.Text, rtbSampleMemories.Text, rtbMCLDuration.Text, pr_displayMode, Yref2, Yref3, Yref4, P2, P3, P4, testo1, testo2, testo3, testo4, color1, color2, color3, color4, temperature, pr_new)
                     Else
                         rlMessage.Text = "Attention! Insert a correct value for mcl duration."
@@ -195,7 +195,7 @@ Partial Public Class ucDAQSetGraphic2
                 Exit Sub
             End If
         ElseIf rtbMCLDuration.Visible = True Then 'If MclDuration is visible (there is the this field in the graphic sheet, in the left corner of the right side)
-            If rtbMCLDuration.Text <> "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso CInt(rtbMCLDuration.Text) >= 60 AndAlso CInt(rtbMCLDuration.Text) <= 14400 Then
+            If rtbMCLDuration.Text <> "" AndAlso IsNumeric(rtbMCLDuration.Text) AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) >= 60 AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) <= 14400 Then
                 RaiseEvent OnConfigure(pr_analysisType, "", "", rtbMCLDuration.Text, pr_displayMode, Yref2, Yref3, Yref4, P2, P3, P4, testo1, testo2, testo3, testo4, color1, color2, color3, color4, temperature, pr_new)
             Else
                 rlMessage.Text = "Attention! Insert a correct value for mcl duration."
