@@ -78,8 +78,8 @@ Partial Public Class ucDAQSetGraphic2
             ' duration is 240 * 99 = 23760 s, shown as "06:36:00".
             If ((rtbSampleTime.Text > "") AndAlso (IsNumeric(rtbSampleTime.Text)) _
                 AndAlso (rtbSampleMemories.Text > "") AndAlso (IsNumeric(rtbSampleMemories.Text)) _
-                AndAlso CInt(rtbSampleTime.Text) >= 1 AndAlso CInt(rtbSampleTime.Text) <= 99 _
-                AndAlso CInt(rtbSampleMemories.Text) >= 1 AndAlso CInt(rtbSampleMemories.Text) <= 240) Then
+                AndAlso Math.Round(CDbl(rtbSampleTime.Text)) >= 1 AndAlso Math.Round(CDbl(rtbSampleTime.Text)) <= 99 _
+                AndAlso Math.Round(CDbl(rtbSampleMemories.Text)) >= 1 AndAlso Math.Round(CDbl(rtbSampleMemories.Text)) <= 240) Then
                 rlDuration.Text = "MCO ANALYSIS DURATION: " + prf_timeFormat(CInt(rtbSampleMemories.Text) * CInt(rtbSampleTime.Text))
             Else
                 ' An empty, non-numeric or out-of-range field clears the label so no stale
@@ -90,7 +90,7 @@ Partial Public Class ucDAQSetGraphic2
         ElseIf rtbMCLDuration.Visible Then
             ' Allowed values run from 60 s to 4 hours (14400 s, shown as "04:00:00").
             If ((rtbMCLDuration.Text > "") AndAlso (IsNumeric(rtbMCLDuration.Text)) _
-                         AndAlso CInt(rtbMCLDuration.Text) >= 60 AndAlso CInt(rtbMCLDuration.Text) <= 4 * 60 * 60) Then
+                         AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) >= 60 AndAlso Math.Round(CDbl(rtbMCLDuration.Text)) <= 4 * 60 * 60) Then
                 rlDuration.Text = "MCL ANALYSIS DURATION: " + prf_timeFormat(CInt(rtbMCLDuration.Text))
             Else
                 rlDuration.Text = ""
