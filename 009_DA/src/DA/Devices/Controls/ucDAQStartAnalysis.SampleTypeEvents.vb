@@ -25,7 +25,7 @@ Partial Public Class ucDAQStartAnalysis
         Dim lMCL As Boolean
         If rcbSampleType.Text = "" Then
             rlMessage.Text = My.Resources.SA_rbStartClickSampleType
-            rcbProject.Focus()
+            rcbSampleType.Focus()
             Beep()
         Else
             ' Stored before raising the event so handlers can read the chosen type through
