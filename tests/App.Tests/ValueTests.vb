@@ -65,4 +65,24 @@ Public Class ValueTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A new temperature calibration frees the probe choice that the second point locked.
+    ''' </summary>
+    <Fact>
+    Public Sub TemperatureCalibrationStart_FreesTheProbeChoice()
+        Dim vPopUp As New ucDAQTemperatureCalibration()
+        Dim vForm As Form = Host(vPopUp)
+        Try
+            vPopUp.CalibrationStarted = True
+            Ctl(Of RadRadioButton)(vPopUp, "rrbSample").IsChecked = True
+            vPopUp.SampleStability = True
+            Assert.False(Ctl(Of RadRadioButton)(vPopUp, "rrbBathProbe").Enabled)
+            vPopUp.StartCalibration()
+            Assert.True(Ctl(Of RadRadioButton)(vPopUp, "rrbBathProbe").Enabled)
+            Assert.True(Ctl(Of RadRadioButton)(vPopUp, "rrbBothProbes").Enabled)
+        Finally
+            vForm.Dispose()
+        End Try
+    End Sub
+
 End Class

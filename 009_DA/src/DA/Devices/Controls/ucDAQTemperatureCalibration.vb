@@ -152,6 +152,9 @@ Public Class ucDAQTemperatureCalibration
         rrbBathProbe.IsChecked = False
         rrbBothProbes.IsChecked = False
         rrbSample.IsChecked = False
+        rrbBathProbe.Enabled = pr_bathEnabled
+        rrbBothProbes.Enabled = pr_bathEnabled
+        rrbSample.Enabled = True
 
         CalibrationStarted = False
 
@@ -720,10 +723,10 @@ Public Class ucDAQTemperatureCalibration
 
             Case "setspeed"
                 If IsNumeric(daqValue.Value) Then
-                    ' CInt rounds before the range check, so a fractional entry is accepted if it
+                    ' Rounding comes before the range check, so a fractional entry is accepted if it
                     ' rounds into 1..100. For example "0.6" becomes 1 and is accepted, while "0.4"
                     ' becomes 0 and is rejected.
-                    lvl = CInt(daqValue.Value)
+                    lvl = Math.Round(CDec(daqValue.Value))
                     If lvl <= 100 AndAlso lvl > 0 Then
                         pbCancel.Enabled = True
                         pbAccept.Enabled = True
@@ -815,10 +818,12 @@ Public Class ucDAQTemperatureCalibration
 
     Private Sub daqValue_OnCancel(ByVal pAction As String) Handles daqValue.OnCancel
 
-        ' Cancel only closes the pad and restores the buttons that opening it disabled. No value
+        ' Cancel closes the pad, stops any blinking and restores the buttons that opening it disabled. No value
         ' or event is sent, and Accept stays disabled until the next state check enables it.
         Select Case daqValue.DataName
             Case "settmp"
+                timAlert.Enabled = False
+                rlMessage.Visible = True
                 pbCancel.Enabled = True
                 rbSetTmp.Enabled = True
                 rbSpeed.Enabled = True
@@ -1201,6 +1206,7 @@ Public Class ucDAQTemperatureCalibration
             pr_resize.AddControlDefaults(rrbBothProbes.Name, rrbBothProbes.Font.Size, rrbBothProbes.Width, rrbBothProbes.Height, rrbBothProbes.Top, rrbBothProbes.Left)
             pr_resize.AddControlDefaults(pbCancel.Name, 0, pbCancel.Width, pbCancel.Height, pbCancel.Top, pbCancel.Left)
             pr_resize.AddControlDefaults(pbAccept.Name, 0, pbAccept.Width, pbAccept.Height, pbAccept.Top, pbAccept.Left)
+            pr_resize.AddControlDefaults(daqValue.Name, 0, daqValue.Width, daqValue.Height, daqValue.Top, daqValue.Left)
             pr_resize.AddControlDefaults(rcb1.Name, rcb1.Font.Size, rcb1.Width, rcb1.Height, rcb1.Top, rcb1.Left)
             pr_resize.AddControlDefaults(rcb2.Name, rcb2.Font.Size, rcb2.Width, rcb2.Height, rcb2.Top, rcb2.Left)
             pr_resize.AddControlDefaults(rcb3.Name, rcb3.Font.Size, rcb3.Width, rcb3.Height, rcb3.Top, rcb3.Left)
