@@ -20,6 +20,8 @@ Public Class ucDAQWTC3_CheckService
 
     Private pr_resizeSet As Boolean = False
     Private pr_resize As talveNo
+    Private pr_titleFont As Font = Nothing
+    Private pr_infoFont As Font = Nothing
 
     Public Sub New()
 
@@ -49,7 +51,10 @@ Public Class ucDAQWTC3_CheckService
             Me.rlTitle.Left = pr_resize.GetLeft(Me.rlTitle.Name, Me.Width, Me.rlTitle.Left)
             ' The font is set before Height and Width, so the explicit sizes are applied last even
             ' if a new font changes an autosizing control's size.
-            Me.rlTitle.Font = New Font(Me.rlTitle.Font.FontFamily, pr_resize.GetFontSize(Me.rlTitle.Name, Me.Width, Me.Height, Me.rlTitle.Font.SizeInPoints), Me.rlTitle.Font.Style)
+            Dim oldTitleFont As Font = pr_titleFont
+            pr_titleFont = New Font(Me.rlTitle.Font.FontFamily, pr_resize.GetFontSize(Me.rlTitle.Name, Me.Width, Me.Height, Me.rlTitle.Font.SizeInPoints), Me.rlTitle.Font.Style)
+            Me.rlTitle.Font = pr_titleFont
+            If (oldTitleFont IsNot Nothing) Then oldTitleFont.Dispose()
             Me.rlTitle.Height = pr_resize.GetHeight(Me.rlTitle.Name, Me.Height, Me.rlTitle.Height)
             Me.rlTitle.Width = pr_resize.GetWidth(Me.rlTitle.Name, Me.Width, Me.rlTitle.Width)
 
@@ -60,7 +65,10 @@ Public Class ucDAQWTC3_CheckService
 
             Me.labInfo.Top = pr_resize.GetTop(Me.labInfo.Name, Me.Height, Me.labInfo.Top)
             Me.labInfo.Left = pr_resize.GetLeft(Me.labInfo.Name, Me.Width, Me.labInfo.Left)
-            Me.labInfo.Font = New Font(Me.labInfo.Font.FontFamily, pr_resize.GetFontSize(Me.labInfo.Name, Me.Width, Me.Height, Me.labInfo.Font.SizeInPoints), Me.labInfo.Font.Style)
+            Dim oldInfoFont As Font = pr_infoFont
+            pr_infoFont = New Font(Me.labInfo.Font.FontFamily, pr_resize.GetFontSize(Me.labInfo.Name, Me.Width, Me.Height, Me.labInfo.Font.SizeInPoints), Me.labInfo.Font.Style)
+            Me.labInfo.Font = pr_infoFont
+            If (oldInfoFont IsNot Nothing) Then oldInfoFont.Dispose()
             Me.labInfo.Height = pr_resize.GetHeight(Me.labInfo.Name, Me.Height, Me.labInfo.Height)
             Me.labInfo.Width = pr_resize.GetWidth(Me.labInfo.Name, Me.Width, Me.labInfo.Width)
 
