@@ -21,6 +21,8 @@ Public Class ucErrorMessage
 #Region "Variables"
   Private pr_resizeSet As Boolean = False
   Private pr_resize As TeltaVan.Utilities.talveNo
+  Private pr_answered As Boolean = False
+  Private ReadOnly pr_lock As New Object
 #End Region
 
 #Region "Properties"
@@ -48,8 +50,11 @@ Public Class ucErrorMessage
   ''' </summary>
   Private Sub prs_beep()
     Beep()
-    Dim soundPlayer As New System.Media.SoundPlayer(My.Resources.Notify)
-    soundPlayer.PlaySync()
+    Using soundStream As System.IO.Stream = My.Resources.Notify
+      Using soundPlayer As New System.Media.SoundPlayer(soundStream)
+        soundPlayer.PlaySync()
+      End Using
+    End Using
   End Sub
   ''' <summary>
   ''' Runs on a System.Timers thread. The timer is stopped first so a slow PlaySync cannot overlap
@@ -61,10 +66,13 @@ Public Class ucErrorMessage
 
     ' With BeepCount = 3, PlayBeep's beep plus ticks at counts 1, 2 and 3 give 4 beeps, always
     ' BeepCount + 1; BeepCount = 0 gives the single initial beep.
-    If Me.pr_timercount <= Me.pr_beepCount AndAlso Me.Visible Then
+    If Me.pr_timercount <= Me.pr_beepCount AndAlso Me.Visible AndAlso Not Me.pr_answered Then
       Me.prs_beep()
       Me.pr_timercount += 1
-      Me.pr_timer.Start()
+      ' Under the lock, so an answer or Dispose during the sound is not undone.
+      SyncLock Me.pr_lock
+        If Not Me.pr_answered Then Me.pr_timer.Start()
+      End SyncLock
     End If
 
   End Sub
@@ -75,6 +83,7 @@ Public Class ucErrorMessage
   Public Sub PlayBeep()
     If Me.pr_alert Then
       Me.pr_timercount = 1
+      Me.pr_answered = False
       Me.prs_beep()
       Me.pr_timer.Start()
     End If
@@ -198,17 +207,30 @@ Public Class ucErrorMessage
   End Sub
   Private Sub pbCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbCancel.Click
     ' Stopping before raising the event ends the beep series once the user answers.
-    Me.pr_timer.Stop()
+    SyncLock Me.pr_lock
+      Me.pr_answered = True
+      Me.pr_timer.Stop()
+    End SyncLock
     RaiseEvent OnNO()
   End Sub
 
   Private Sub pbAccept_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pbAccept.Click
-    Me.pr_timer.Stop()
+    SyncLock Me.pr_lock
+      Me.pr_answered = True
+      Me.pr_timer.Stop()
+    End SyncLock
     If Me.YesNo Then
       RaiseEvent OnYES()
     Else
       RaiseEvent OnOK()
     End If
+  End Sub
+
+  Private Sub ucErrorMessage_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+    SyncLock Me.pr_lock
+      Me.pr_answered = True
+      Me.pr_timer.Dispose()
+    End SyncLock
   End Sub
 End Class
 End Namespace
