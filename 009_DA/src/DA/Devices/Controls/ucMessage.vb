@@ -15,13 +15,16 @@ Namespace DA.Devices.Controls
         Protected pr_action As String
         Protected pr_alert As Boolean
         Protected pr_beepCount, pr_timercount As Integer
+        Private ReadOnly pr_lock As New Object
+        Private pr_stopped As Boolean
 
 
 #Region "Methods"
         Private Sub prs_beep()
             Beep()
-            Dim mps As New Media.SoundPlayer(My.Resources.Notify)
-            mps.PlaySync()
+            Using snd As IO.Stream = My.Resources.Notify, mps As New Media.SoundPlayer(snd)
+                mps.PlaySync()
+            End Using
         End Sub
         Private Sub OnTimedEvent(ByVal source As Object, ByVal e As System.Timers.ElapsedEventArgs)
             ' The timer is stopped before PlaySync, which blocks until the sound ends, so no tick
@@ -33,8 +36,10 @@ Namespace DA.Devices.Controls
             ' next tick.
             If pr_timercount <= pr_beepCount AndAlso Visible Then
                 prs_beep()
-                pr_timercount += 1
-                pr_timer.Start()
+                SyncLock pr_lock
+                    pr_timercount += 1
+                    If Not pr_stopped Then pr_timer.Start()
+                End SyncLock
             End If
         End Sub
 #End Region
@@ -49,6 +54,7 @@ Namespace DA.Devices.Controls
             ' that has already started.
             If pr_alert Then
                 pr_timercount = 1
+                pr_stopped = False
                 prs_beep()
                 pr_timer.Start()
             End If
@@ -185,6 +191,7 @@ Namespace DA.Devices.Controls
 
         Private pr_resizeSet As Boolean
         Private pr_resize As talveNo
+        Private pr_msgFont, pr_waitFont As Font
         ''' <summary>
         ''' The first Resize only records the current size and child layout as the baseline. Every
         ''' later Resize scales these five controls from that baseline, so the baseline must come
@@ -194,12 +201,18 @@ Namespace DA.Devices.Controls
             If pr_resizeSet Then
                 rlMessage.Top = pr_resize.GetTop(rlMessage.Name, Me.Height, rlMessage.Top)
                 rlMessage.Left = pr_resize.GetLeft(rlMessage.Name, Me.Width, rlMessage.Left)
-                rlMessage.Font = New Font(rlMessage.Font.FontFamily, pr_resize.GetFontSize(rlMessage.Name, Me.Width, Me.Height, rlMessage.Font.SizeInPoints), rlMessage.Font.Style)
+                Dim oldMsgFont As Font = pr_msgFont
+                pr_msgFont = New Font(rlMessage.Font.FontFamily, pr_resize.GetFontSize(rlMessage.Name, Me.Width, Me.Height, rlMessage.Font.SizeInPoints), rlMessage.Font.Style)
+                rlMessage.Font = pr_msgFont
+                If oldMsgFont IsNot Nothing Then oldMsgFont.Dispose()
                 rlMessage.Height = pr_resize.GetHeight(rlMessage.Name, Me.Height, rlMessage.Height)
                 rlMessage.Width = pr_resize.GetWidth(rlMessage.Name, Me.Width, rlMessage.Width)
                 rwbWait.Top = pr_resize.GetTop(rwbWait.Name, Me.Height, rwbWait.Top)
                 rwbWait.Left = pr_resize.GetLeft(rwbWait.Name, Me.Width, rwbWait.Left)
-                rwbWait.Font = New Font(rwbWait.Font.FontFamily, pr_resize.GetFontSize(rwbWait.Name, Me.Width, Me.Height, rwbWait.Font.SizeInPoints), rwbWait.Font.Style)
+                Dim oldWaitFont As Font = pr_waitFont
+                pr_waitFont = New Font(rwbWait.Font.FontFamily, pr_resize.GetFontSize(rwbWait.Name, Me.Width, Me.Height, rwbWait.Font.SizeInPoints), rwbWait.Font.Style)
+                rwbWait.Font = pr_waitFont
+                If oldWaitFont IsNot Nothing Then oldWaitFont.Dispose()
                 rwbWait.Height = pr_resize.GetHeight(rwbWait.Name, Me.Height, rwbWait.Height)
                 rwbWait.Width = pr_resize.GetWidth(rwbWait.Name, Me.Width, rwbWait.Width)
                 picAlert.Top = pr_resize.GetTop(picAlert.Name, Me.Height, picAlert.Top)
@@ -227,11 +240,17 @@ Namespace DA.Devices.Controls
         End Sub
         Private Sub pbCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbCancel.Click
             ' Any answer stops the repeating alert.
-            pr_timer.Stop()
+            SyncLock pr_lock
+                pr_stopped = True
+                pr_timer.Stop()
+            End SyncLock
             RaiseEvent OnNO()
         End Sub
         Private Sub pbAccept_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbAccept.Click
-            pr_timer.Stop()
+            SyncLock pr_lock
+                pr_stopped = True
+                pr_timer.Stop()
+            End SyncLock
             ' Whether the click means Yes or OK depends on whether the No button is visible at
             ' click time.
             If Me.YesNo Then
@@ -239,6 +258,14 @@ Namespace DA.Devices.Controls
             Else
                 RaiseEvent OnOK()
             End If
+        End Sub
+
+        Private Sub ucMessage_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+            ' Under the lock, so a tick that is still playing cannot restart the disposed timer.
+            SyncLock pr_lock
+                pr_stopped = True
+                pr_timer.Dispose()
+            End SyncLock
         End Sub
     End Class
 End Namespace
