@@ -211,17 +211,17 @@ Public Class ucValue
             'resize
             Me.labTitle.Top = pr_resize.GetTop(Me.labTitle.Name, Me.Height, Me.labTitle.Top)
             Me.labTitle.Left = pr_resize.GetLeft(Me.labTitle.Name, Me.Width, Me.labTitle.Left)
-            Me.labTitle.Font = New Font(Me.labTitle.Font.FontFamily, pr_resize.GetFontSize(Me.labTitle.Name, Me.Width, Me.Height, Me.labTitle.Font.SizeInPoints), Me.labTitle.Font.Style)
+            pr_resize.SetFontSize(Me.labTitle, pr_resize.GetFontSize(Me.labTitle.Name, Me.Width, Me.Height, Me.labTitle.Font.SizeInPoints))
             Me.labTitle.Height = pr_resize.GetHeight(Me.labTitle.Name, Me.Height, Me.labTitle.Height)
             Me.labTitle.Width = pr_resize.GetWidth(Me.labTitle.Name, Me.Width, Me.labTitle.Width)
 
             Me.lbSubtitle.Top = pr_resize.GetTop(Me.lbSubtitle.Name, Me.Height, Me.lbSubtitle.Top)
             Me.lbSubtitle.Left = pr_resize.GetLeft(Me.lbSubtitle.Name, Me.Width, Me.lbSubtitle.Left)
-            Me.lbSubtitle.Font = New Font(Me.lbSubtitle.Font.FontFamily, pr_resize.GetFontSize(Me.lbSubtitle.Name, Me.Width, Me.Height, Me.lbSubtitle.Font.SizeInPoints), Me.lbSubtitle.Font.Style)
+            pr_resize.SetFontSize(Me.lbSubtitle, pr_resize.GetFontSize(Me.lbSubtitle.Name, Me.Width, Me.Height, Me.lbSubtitle.Font.SizeInPoints))
 
             Me.rtbValue.Top = pr_resize.GetTop(Me.rtbValue.Name, Me.Height, Me.rtbValue.Top)
             Me.rtbValue.Left = pr_resize.GetLeft(Me.rtbValue.Name, Me.Width, Me.rtbValue.Left)
-            Me.rtbValue.Font = New Font(Me.rtbValue.Font.FontFamily, pr_resize.GetFontSize(Me.rtbValue.Name, Me.Width, Me.Height, Me.rtbValue.Font.SizeInPoints), Me.rtbValue.Font.Style)
+            pr_resize.SetFontSize(Me.rtbValue, pr_resize.GetFontSize(Me.rtbValue.Name, Me.Width, Me.Height, Me.rtbValue.Font.SizeInPoints))
             Me.rtbValue.Height = pr_resize.GetHeight(Me.rtbValue.Name, Me.Height, Me.rtbValue.Height)
             Me.rtbValue.Width = pr_resize.GetWidth(Me.rtbValue.Name, Me.Width, Me.rtbValue.Width)
 
