@@ -157,19 +157,19 @@ Public Class ucDAQSelectProject
             rcbProject.Left = pr_resize.GetLeft(rcbProject.Name, Me.Width, rcbProject.Left)
             ' Font is replaced before Height and Width, so the size set next is the one that
             ' remains.
-            rcbProject.Font = New Font(rcbProject.Font.FontFamily, pr_resize.GetFontSize(rcbProject.Name, Me.Width, Me.Height, rcbProject.Font.SizeInPoints), rcbProject.Font.Style)
+            pr_resize.SetFontSize(rcbProject, pr_resize.GetFontSize(rcbProject.Name, Me.Width, Me.Height, rcbProject.Font.SizeInPoints))
             rcbProject.Height = pr_resize.GetHeight(rcbProject.Name, Me.Height, rcbProject.Height)
             rcbProject.Width = pr_resize.GetWidth(rcbProject.Name, Me.Width, rcbProject.Width)
 
             rlMessage.Top = pr_resize.GetTop(rlMessage.Name, Me.Height, rlMessage.Top)
             rlMessage.Left = pr_resize.GetLeft(rlMessage.Name, Me.Width, rlMessage.Left)
-            rlMessage.Font = New Font(rlMessage.Font.FontFamily, pr_resize.GetFontSize(rlMessage.Name, Me.Width, Me.Height, rlMessage.Font.SizeInPoints), rlMessage.Font.Style)
+            pr_resize.SetFontSize(rlMessage, pr_resize.GetFontSize(rlMessage.Name, Me.Width, Me.Height, rlMessage.Font.SizeInPoints))
             rlMessage.Height = pr_resize.GetHeight(rlMessage.Name, Me.Height, rlMessage.Height)
             rlMessage.Width = pr_resize.GetWidth(rlMessage.Name, Me.Width, rlMessage.Width)
 
             rlProjectL.Top = pr_resize.GetTop(rlProjectL.Name, Me.Height, rlProjectL.Top)
             rlProjectL.Left = pr_resize.GetLeft(rlProjectL.Name, Me.Width, rlProjectL.Left)
-            rlProjectL.Font = New Font(rlProjectL.Font.FontFamily, pr_resize.GetFontSize(rlProjectL.Name, Me.Width, Me.Height, rlProjectL.Font.SizeInPoints), rlProjectL.Font.Style)
+            pr_resize.SetFontSize(rlProjectL, pr_resize.GetFontSize(rlProjectL.Name, Me.Width, Me.Height, rlProjectL.Font.SizeInPoints))
             rlProjectL.Height = pr_resize.GetHeight(rlProjectL.Name, Me.Height, rlProjectL.Height)
             rlProjectL.Width = pr_resize.GetWidth(rlProjectL.Name, Me.Width, rlProjectL.Width)
 
