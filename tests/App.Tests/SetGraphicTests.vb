@@ -72,6 +72,26 @@ Public Class SetGraphicTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A temperature above -20 is shown in its box and passed on by accept; -20 or lower stays blank
+    ''' and goes out as -50.
+    ''' </summary>
+    <Theory>
+    <InlineData(21, 21)>
+    <InlineData(-20, -50)>
+    Public Sub Accept_PassesOnTheTemperatureGiven(ByVal pTemperature As Integer, ByVal pExpected As Integer)
+        Dim vPopUp As New ucDAQSetGraphic()
+        Dim vForm As Form = Host(vPopUp)
+        vPopUp.SetParameter("WINE", False, "MCO", "10", "120", "", "MCO", 0, 1200, _
+                            0D, 0D, 0D, 0D, 2000D, 0D, 0D, 0D, 0D, 0D, "", "", "", "", _
+                            Color.Red, Color.Green, Color.Blue, Color.Yellow, CDec(pTemperature), False)
+        Dim vTemperature As Decimal? = Nothing
+        AddHandler vPopUp.OnConfigure, Sub(pType, pTime, pMemories, pMCL, pMode, pXMin, pXMax, pY1, pY2, pY3, pY4, pY5, pP1, pP2, pP3, pP4, pP5, pT1, pT2, pT3, pT4, pC1, pC2, pC3, pC4, pTemp, pNew) vTemperature = pTemp
+        Click(Ctl(Of PictureBox)(vPopUp, "pbAccept"))
+        vForm.Dispose()
+        Assert.Equal(CDec(pExpected), vTemperature)
+    End Sub
+
     Private Function prf_popUp2(ByRef pForm As Form, ByVal pTemperature As Decimal) As ucDAQSetGraphic2
         Dim vPopUp As New ucDAQSetGraphic2()
         pForm = Host(vPopUp)

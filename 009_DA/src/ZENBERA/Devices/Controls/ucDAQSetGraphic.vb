@@ -97,15 +97,13 @@ Partial Public Class ucDAQSetGraphic
             Me.rtbTemp.Enabled = True
         End If
 
-        ' Only a temperature above -20 is shown; -20 itself or lower leaves the field blank. Every
-        ' listed display mode then overwrites rtbP1, either clearing it or putting pYP1 in it, so
-        ' the temperature stays visible only for a mode matching no Case.
+        ' Only a temperature above -20 is shown; -20 itself or lower leaves the field blank.
         If pTemperature > -20 Then
             ' The Decimal becomes text through implicit conversion, so the decimal separator
             ' follows the current culture, e.g. 21.5 may show as "21,5".
-            rtbP1.Text = pTemperature
+            rtbTemp.Text = pTemperature
         Else
-            rtbP1.Text = ""
+            rtbTemp.Text = ""
         End If
 
         Me.rlSampleType.Text = pSampleType
