@@ -277,4 +277,24 @@ Public Class ProtocolTests
         Assert.Equal(22D, samples(1).SampleTemperature)
     End Sub
 
+    ''' <summary>A peer that closes the link: the client connects again instead of reading nothing forever.</summary>
+    <Fact>
+    Public Sub ClientSocket_ReconnectsWhenThePeerCloses()
+        Dim listener As New System.Net.Sockets.TcpListener(System.Net.IPAddress.Loopback, 0)
+        listener.Start()
+        Dim client As New TeltaVan.Controllers.daClientSocket
+        Try
+            client.SetParameter("HOST", "127.0.0.1", False)
+            client.SetParameter("PORT", CType(listener.LocalEndpoint, System.Net.IPEndPoint).Port, False)
+            client.Open()
+            listener.AcceptTcpClient().Close()
+            Dim second = listener.AcceptTcpClientAsync()
+            Assert.True(second.Wait(6000))
+            second.Result.Close()
+        Finally
+            client.Close()
+            listener.Stop()
+        End Try
+    End Sub
+
 End Class

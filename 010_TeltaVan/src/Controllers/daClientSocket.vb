@@ -32,8 +32,8 @@ Namespace Controllers
 
         Protected pr_socket As Socket
         ''' <summary>
-        ''' Set by Close and cleared only in Open. WaitOpen goes through Close, so after a CommReset
-        ''' it stays True and Received skips the reset path when the socket drops.
+        ''' Set by Close and cleared by Open and WaitOpen after their own Close, so drops after a
+        ''' CommReset still reach the reset path in Received.
         ''' </summary>
         Protected pr_closing As Boolean = False
         Protected pr_rxType As String
@@ -165,6 +165,7 @@ Namespace Controllers
                     WriteLog("DEBUG", "daClientSocket.Close", "")
                 End If
             Catch ex As Exception
+                If Not pr_socket Is Nothing Then pr_socket.Close()
                 pr_socket = Nothing
 
                 WriteLog("WARNING", "daClientSocket.Close exception", pr_func.GetErrorMessage(ex))
@@ -286,6 +287,7 @@ Namespace Controllers
             Dim lexit As Boolean = True
             Dim ltryReset As Boolean = False
             Dim ltryClose As Boolean = False
+            Dim lpeerClosed As Boolean = False
 
             Dim lTmp As String
             Dim k As Integer
@@ -294,7 +296,10 @@ Namespace Controllers
                 Try
                     lNumberOfByteReceived = pr_socket.EndReceive(result)
 
-                    pr_resetcount = 0 ' Tots els caracters donen un reset, per tant cada lectura es succesfull returna el comptador a 0
+                    ' A zero-byte TCP read means the peer closed the connection.
+                    lpeerClosed = (lNumberOfByteReceived = 0 And pr_protocol = Net.Sockets.ProtocolType.Tcp)
+
+                    If Not lpeerClosed Then pr_resetcount = 0 ' Tots els caracters donen un reset, per tant cada lectura es succesfull returna el comptador a 0
 
                 Catch ex As Exception
                     WriteLog("WARNING", "daClientSocket.Received EndReceive exception", pr_func.GetErrorMessage(ex))
@@ -331,6 +336,30 @@ Namespace Controllers
                     End If
 
                 End Try
+
+                ' The peer closed the link; receive is not re-armed on this socket.
+                If lpeerClosed Then
+                    WriteLog("DEBUG", "daClientSocket.Received remote close", "")
+
+                    If Not pr_closing Then
+                        If pr_resetcount < CO_RESETMAX Then
+                            CommReset()
+
+                        Else
+                            RaiseEvent OnCommRemoteClose(lexit, ltryReset, ltryClose)
+
+                            If ltryReset Then
+                                CommReset()
+
+                            ElseIf ltryClose Then
+                                Close()
+
+                            End If
+                        End If
+                    End If
+
+                    Exit Sub
+                End If
 
                 If lNumberOfByteReceived > 0 Then
                     ' The mutex covers the append and the COMM dump. OnComm is raised only after
@@ -370,7 +399,7 @@ Namespace Controllers
 
                 End If
 
-                ' Receive is re-armed after every completion; if this call throws, nothing more
+                ' Receive is re-armed after every completion except a peer close; if this call throws, nothing more
                 ' arrives until the next reset or Open.
                 Try
                     pr_socket.BeginReceive(pr_RXBuffer, 0, CO_BUFFERSIZE, SocketFlags.None, New AsyncCallback(AddressOf ProcessRX), Me)
@@ -450,6 +479,8 @@ Namespace Controllers
             ' Em de fer un delay 
             System.Threading.Thread.Sleep(2000)
 
+            pr_closing = False
+
             Try
                 If pr_protocol = Net.Sockets.ProtocolType.Tcp Then
                     If pr_server > "" And pr_port > 0 Then
@@ -512,6 +543,7 @@ Namespace Controllers
             Catch ex As Exception
                 WriteLog("WARNING", "daClientSocket.WaitOpen exception", pr_func.GetErrorMessage(ex))
 
+                If Not pr_socket Is Nothing Then pr_socket.Close()
                 pr_socket = Nothing
 
                 Return False
@@ -562,8 +594,8 @@ Namespace Controllers
 
         ''' <summary>
         ''' Asynchronous: it returns once BeginConnect is issued, so the link is usually not ready
-        ''' yet and callers poll IsOpened. Unlike WaitOpen, it clears pr_closing and neither sleeps
-        ''' nor touches pr_resetcount.
+        ''' yet and callers poll IsOpened. Unlike WaitOpen, it does not sleep, and it does not
+        ''' touch pr_resetcount.
         ''' </summary>
         Public Sub Open() Implements daStdCommInterface.Open
 
@@ -650,6 +682,7 @@ Namespace Controllers
 
                 WriteLog("WARNING", "daClientSocket.Open exception", pr_func.GetErrorMessage(ex))
 
+                If Not pr_socket Is Nothing Then pr_socket.Close()
                 pr_socket = Nothing
             End Try
 
