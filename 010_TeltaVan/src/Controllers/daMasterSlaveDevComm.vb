@@ -208,9 +208,6 @@ Public Class daMasterSlaveDevComm
                     ' ends in the same error path as a failed write.
                     If pr_rxStatus = "" Then
                         throwError = True
-                    Else
-                        pr_timer.Interval = pr_timeout
-                        pr_timer.Start()
                     End If
                 Else
                     throwError = True
@@ -385,6 +382,7 @@ Public Class daMasterSlaveDevComm
         WriteLog("DEBUG", "daMasterSlaveDevComm.prf_write start", pTxCommand)
 
         pr_mutex.WaitOne()
+        Try
         lTxCommand = pTxCommand
         ' The retry limit is taken per command, so CommError applies the limit of the command
         ' currently pending.
@@ -421,6 +419,14 @@ Public Class daMasterSlaveDevComm
                 End If
             End If
         Loop While pr_rxStatus = "" And lTxCommand > ""
+        Catch ex As Exception
+            WriteLog("WARNING", "daMasterSlaveDevComm.prf_write exception", pr_func.GetErrorMessage(ex))
+            success = False
+        End Try
+        If success = True AndAlso pr_rxStatus > "" Then
+            pr_timer.Interval = pr_timeout
+            pr_timer.Start()
+        End If
 
         pr_mutex.ReleaseMutex()
         WriteLog("DEBUG", "daMasterSlaveDevComm.prf_write end", success)
@@ -458,9 +464,6 @@ Public Class daMasterSlaveDevComm
         If prf_write(pr_txCommand) Then
             If pr_rxStatus = "" Then
                 BusyOFF()
-            Else
-                pr_timer.Interval = pr_timeout
-                pr_timer.Start()
             End If
         Else
             BusyOFF()
@@ -844,12 +847,14 @@ Public Class daMasterSlaveDevComm
                         error1 = ""
                         If pr_devProtocol.ParseRxMsg(pr_txCommand, pr_rxStatus, txData, rxMsgId, element, count, txStatus, nextTx, waitNext, error1) Then
                             WriteLog("COMM", "daMasterSlaveDevComm.pr_devController_OnComm", "ParseRxMsg " & rxMsgId)
+                            pr_mutex.WaitOne()
                             If pr_rxBuffer.Write(element) = False Then
                                 WriteLog("WARNING", "daMasterSlaveDevComm.pr_devController_OnComm", " circular buffer write fail")
                                 rx = pr_rxBuffer.Read
                                 WriteLog("WARNING", "daMasterSlaveDevComm.pr_devController_OnComm", " circular buffer discard")
                                 pr_rxBuffer.Write(element)
                             End If
+                            pr_mutex.ReleaseMutex()
                             RaiseEvent OnComm()
                         Else
                             ' A parse error while a reply is still expected goes through
@@ -886,9 +891,6 @@ Public Class daMasterSlaveDevComm
                         If prf_write(pr_txCommand) Then
                             If pr_rxStatus = "" Then
                                 BusyOFF()
-                            Else
-                                pr_timer.Interval = pr_timeout
-                                pr_timer.Start()
                             End If
                         Else
                             pr_rxStatus = ""
@@ -896,6 +898,7 @@ Public Class daMasterSlaveDevComm
                         End If
                     Else
                         pr_rxStatus = ""
+                        pr_errorsCounter = 0
                         BusyOFF()
                     End If
 
