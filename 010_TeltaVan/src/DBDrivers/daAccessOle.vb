@@ -61,7 +61,7 @@ Public Class daAccessOle
         lValue2 = SQLValueFormat(lValue2, pFieldType)
         Return pFieldName & " between " & lValue1 & " and " & lValue2
       Case "match"
-        Return pFieldName & " like """ & "%" & Replace(lValue1, """", """""") & "%" & """"
+        Return pFieldName & " like """ & "%" & Replace(pValue1, """", """""") & "%" & """"
       Case Else
         Return pFieldName & " " & lOperator & " " & lValue1
     End Select
@@ -359,8 +359,8 @@ Public Class daAccessOle
     If pRs.IsDBNull(pOrdinal) Then
       Return False
     End If
-    ' Yes/No fields are read as 16-bit integers; any nonzero value is True and DBNull is False.
-    If pRs.GetInt16(pOrdinal) = 0 Then
+    ' Yes/No fields are read as their stored value; any nonzero value is True and DBNull is False.
+    If CInt(pRs.GetValue(pOrdinal)) = 0 Then
       Return False
     Else
       Return True
