@@ -67,6 +67,7 @@ Namespace Devices.Controllers
 						WriteLog("WARNING", "daDAQDevice.pr_device_OnCommRemoteClose", "MCL SAVED WITH RESUME")
 					End If
 				Catch exc As Exception
+					WriteLog("EXCEPTION", "daDAQDevice.pr_device_OnCommRemoteClose", exc.Message)
 
 				End Try
 			ElseIf pr_device.GetParameter("ANALYSISTYPE", False) > "" AndAlso pr_device.GetParameter("DEVICESTATUS", False) = "WORKING" AndAlso pr_device.GetParameter("PROCEDURESTATUS", False) > "" Then
@@ -92,6 +93,7 @@ Namespace Devices.Controllers
 				pr_procedureCommand = ""
 				pr_isOpening = False
 				pr_nextCommand = ""
+				pr_opened = False
 
 				If Not pr_device Is Nothing AndAlso pr_device.IsOpened Then pr_device.Close()
 				pr_txBuffer.Reset()
@@ -129,14 +131,14 @@ Namespace Devices.Controllers
 						Try
 							prs_initialize()
 						Catch exc As Exception
-							pr_mutex.ReleaseMutex()
 							Throw New ApplicationException(DevCommType + "::: Copy ::: Catched Error", exc)
 						End Try
 					End If
 				End If
 
 				pr_sampleTime = pStdDataComm.GetParameter("DEVICESAMPLETIME", False)
-				pr_commandFlags = pStdDataComm.GetParameter("DEVICECOMMANDFLAGS", False)
+				Dim _srcFlags() As Integer = pStdDataComm.GetParameter("DEVICECOMMANDFLAGS", False)
+				If _srcFlags Is Nothing Then pr_commandFlags = Nothing Else pr_commandFlags = CType(_srcFlags.Clone(), Integer())
 			Catch exc As Exception
 				pr_mutex.ReleaseMutex()
 				Throw New ApplicationException(DevCommType + "::: Copy ::: Catched Error :::", exc)
@@ -159,6 +161,7 @@ Namespace Devices.Controllers
 						If _result > 0 Then
 						End If
 					Catch exc As Exception
+						WriteLog("EXCEPTION", "daDAQDevice.Close", exc.Message)
 
 					End Try
 				End If
@@ -170,10 +173,13 @@ Namespace Devices.Controllers
 				' and the link is only closed in prf_checkStatus once an OK status reports the
 				' device OFF. That path does not raise OnClose.
 				If IsOpened() AndAlso pr_device.GetParameter("DEVICEMODEL", False) <> "iDRY" AndAlso pr_device.GetParameter("DEVICEMODEL", False) <> "iLIFE" AndAlso pr_device.GetParameter("DEVICEMODEL", False) <> "iBATH" Then
+					pr_mutex.WaitOne()
 					pr_isClosing = True
 					pr_nextCommand = "OFF"
+					pr_mutex.ReleaseMutex()
 				Else
 					pr_nextCommand = ""
+					pr_opened = False
 
 					If Not pr_device Is Nothing AndAlso pr_device.IsOpened Then pr_device.Close()
 					RaiseEvent OnClose()
@@ -215,6 +221,7 @@ Namespace Devices.Controllers
 				If pr_dbClosed Then
 					If pr_dbFunctions.OpenDB(pr_dbServer, pr_dbUID, pr_dbPWD, pr_dbName, pr_dbOptions) Then
 						pr_dbEnabled = True
+						pr_dbClosed = False
 					Else
 						pr_dbEnabled = False
 					End If
@@ -343,6 +350,10 @@ Namespace Devices.Controllers
 		''' a device, and an unknown connection leaves pr_initialized unchanged.
 		''' </summary>
 		Protected Sub prs_initialize()
+			If Not pr_dbFunctions Is Nothing AndAlso pr_dbEnabled AndAlso Not pr_dbClosed Then pr_dbFunctions.CloseDB()
+			pr_dbClosed = False
+			If Not pr_device Is Nothing AndAlso pr_device.IsOpened Then pr_device.Close()
+
 			Try
 				pr_dbFunctions = New daDAQDBSFunctions()
 				If pr_dbFunctions.OpenDB(pr_dbServer, pr_dbUID, pr_dbPWD, pr_dbName, pr_dbOptions) Then
@@ -511,6 +522,7 @@ Namespace Devices.Controllers
 			' Only one command is taken from the queue, and only when none is pending. A pending
 			' command is kept across ticks while the device is busy or in a state that does not
 			' send.
+			pr_mutex.WaitOne()
 			If pr_nextCommand = "" Then
 				Dim _next As Object = pr_txBuffer.Read()
 
@@ -518,6 +530,7 @@ Namespace Devices.Controllers
 					pr_nextCommand = _next
 				End If
 			End If
+			pr_mutex.ReleaseMutex()
 
 			If IsOpened() Then
 				Dim _deviceTx As Integer = pr_device.GetParameter("DEVICETX", False)
@@ -610,10 +623,12 @@ Namespace Devices.Controllers
 				' Before the first OK status, only "ON" is written, without checking the command
 				' flags. The timer keeps running while opening is in progress.
 				If pr_isOpening Then
+					pr_mutex.WaitOne()
 					If pr_nextCommand = "ON" AndAlso pr_initialized AndAlso pr_device.IsOpened AndAlso Not pr_device.IsBusy Then
 						pr_device.Write(pr_nextCommand)
 						pr_nextCommand = ""
 					End If
+					pr_mutex.ReleaseMutex()
 
 					pr_timer.Interval = pr_sampleTime
 					pr_timer.Start()
