@@ -56,7 +56,7 @@ Namespace Devices.Data
             sql += prf_getNumberField(pData, "CELLCONSTANT") & ","
 
             'usura della cella = friabilita' 100-X
-            If deviceName = "iDRY" Or deviceName = "iLIFE" AndAlso pData.GetParameter("ISERIESVER", False) >= "4.3.5" Then
+            If deviceName = "iDRY" Or deviceName = "iLIFE" AndAlso daDAQConfiguration.VersionAtLeast(pData.GetParameter("ISERIESVER", False), "4.3.5") Then
                 sql += prf_getNumberField(pData, "ISERIESLIFE") & ","
             Else
                 sql += prf_getNumberField(pData, "CELLLIFEPERC") & ","
@@ -232,7 +232,6 @@ Namespace Devices.Data
             End If
             Throw New ArgumentException("Invalid numeric value: " & pValue)
         End Function
-
         Public Function ImportProject(ByVal pProject As String) As Integer
             Dim tmpId As Integer = 0
             Dim dr As IDataReader
@@ -257,18 +256,24 @@ Namespace Devices.Data
                                               & pr_dbDriver.SQLTextFormat(pProject) & "," _
                                               & pr_dbDriver.GetFunction("NOW") & ")", trans)
                     Catch ex As Exception
-                        pr_dbDriver.SelectSql(pr_dbConn, "SELECT max(pro_id) FROM progetto", trans, dr)
-                        If dr.Read Then
-                            tmpId = dr.GetInt32(0)
-                        End If
-                        dr.Close()
-                        If tmpId > 0 Then
-                            pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO progetto (pro_id,pro_descrizione,pro_codice,pro_tempoInserimento) VALUES(" _
-                                                  & tmpId + 1 & "," _
-                                                  & pr_dbDriver.SQLTextFormat(pProject) & "," _
-                                                  & pr_dbDriver.SQLTextFormat(pProject) & "," _
-                                                  & pr_dbDriver.GetFunction("NOW") & ")", trans)
-                        End If
+                        Try
+                            pr_dbDriver.SelectSql(pr_dbConn, "SELECT max(pro_id) FROM progetto", trans, dr)
+                            If dr.Read Then
+                                tmpId = dr.GetInt32(0)
+                            End If
+                            dr.Close()
+                            If tmpId > 0 Then
+                                pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO progetto (pro_id,pro_descrizione,pro_codice,pro_tempoInserimento) VALUES(" _
+                                                      & tmpId + 1 & "," _
+                                                      & pr_dbDriver.SQLTextFormat(pProject) & "," _
+                                                      & pr_dbDriver.SQLTextFormat(pProject) & "," _
+                                                      & pr_dbDriver.GetFunction("NOW") & ")", trans)
+                            End If
+                        Catch
+                            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+                            pr_dbDriver.RollbackTransaction(trans)
+                            Throw
+                        End Try
                     End Try
 
                     pr_dbDriver.SelectSql(pr_dbConn, "SELECT max(pro_id) FROM progetto", trans, dr)
@@ -318,17 +323,23 @@ Namespace Devices.Data
                                               & pr_dbDriver.GetFunction("NOW") _
                                               & ",1,240,14400)", trans)
                     Catch ex As Exception
-                        pr_dbDriver.SelectSql(pr_dbConn, "SELECT max(tip_id) FROM tipologiaCampione", trans, dr)
-                        If dr.Read Then
-                            tmpId = dr.GetInt32(0)
-                        End If
-                        dr.Close()
-                        pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaCampione (tip_id,tip_descrizione,tip_codice,tip_tempoInserimento,tip_sampletime,tip_samplememories,tip_samplemaxmcl) VALUES(" _
-                                              & tmpId + 1 & "," _
-                                              & pr_dbDriver.SQLTextFormat(pSampleType) & "," _
-                                              & pr_dbDriver.SQLTextFormat(pSampleType) & "," _
-                                              & pr_dbDriver.GetFunction("NOW") _
-                                              & ",1,240,14400)", trans)
+                        Try
+                            pr_dbDriver.SelectSql(pr_dbConn, "SELECT max(tip_id) FROM tipologiaCampione", trans, dr)
+                            If dr.Read Then
+                                tmpId = dr.GetInt32(0)
+                            End If
+                            dr.Close()
+                            pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaCampione (tip_id,tip_descrizione,tip_codice,tip_tempoInserimento,tip_sampletime,tip_samplememories,tip_samplemaxmcl) VALUES(" _
+                                                  & tmpId + 1 & "," _
+                                                  & pr_dbDriver.SQLTextFormat(pSampleType) & "," _
+                                                  & pr_dbDriver.SQLTextFormat(pSampleType) & "," _
+                                                  & pr_dbDriver.GetFunction("NOW") _
+                                                  & ",1,240,14400)", trans)
+                        Catch
+                            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+                            pr_dbDriver.RollbackTransaction(trans)
+                            Throw
+                        End Try
                     End Try
                     pr_dbDriver.SelectSql(pr_dbConn, "SELECT max(tip_id) FROM tipologiaCampione", trans, dr)
                     If dr.Read Then
