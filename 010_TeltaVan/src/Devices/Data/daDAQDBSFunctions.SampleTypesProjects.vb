@@ -85,6 +85,7 @@ Partial Public Class daDAQDBSFunctions
             If wID = 0 Then
                 pr_dbDriver.BeginTransaction(pr_dbConn, wTransaction)
                 Try
+                Try
                     ' If the plain insert throws, the catch reads the current highest tip_id and
                     ' inserts again with that value plus one as an explicit id.
                     pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaCampione (tip_descrizione,tip_codice,tip_tempoInserimento,tip_sampletime,tip_samplememories,tip_samplemaxmcl) VALUES(" & pr_dbDriver.SQLTextFormat(pSampleType) & "," & pr_dbDriver.SQLTextFormat(pSampleType) & "," & pr_dbDriver.GetFunction("NOW") & "," & CStr(wSampleTime) & "," & CStr(wSampleMemories) & "," & CStr(wMCLDuration) & ")", wTransaction)
@@ -112,6 +113,10 @@ Partial Public Class daDAQDBSFunctions
                     pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaAnalisiParametri SET tip_sampletime = " & CStr(wSampleTime) & ", tip_samplememories = " & CStr(wSampleMemories) & " WHERE tip_id = " & CStr(wID) & " and ana_tipo = " & pr_dbDriver.SQLTextFormat(pTipoAnalisi), wTransaction)
                 End If
                 pr_dbDriver.CommitTransaction(wTransaction)
+                Catch
+                    pr_dbDriver.RollbackTransaction(wTransaction)
+                    Throw
+                End Try
             End If
         End If
         Return wID
@@ -134,6 +139,7 @@ Partial Public Class daDAQDBSFunctions
             If wID = 0 Then
                 pr_dbDriver.BeginTransaction(pr_dbConn, wTransaction)
                 Try
+                Try
                     pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO progetto (pro_descrizione,pro_codice,pro_tempoInserimento) VALUES(" & pr_dbDriver.SQLTextFormat(pProjectCode) & "," & pr_dbDriver.SQLTextFormat(pProjectCode) & "," & pr_dbDriver.GetFunction("NOW") & ")", wTransaction)
                 Catch ex As Exception
                     pr_dbDriver.SelectSql(pr_dbConn, "SELECT max(pro_id) FROM progetto", wTransaction, wDataReader)
@@ -152,6 +158,10 @@ Partial Public Class daDAQDBSFunctions
                 End If
                 wDataReader.Close()
                 pr_dbDriver.CommitTransaction(wTransaction)
+                Catch
+                    pr_dbDriver.RollbackTransaction(wTransaction)
+                    Throw
+                End Try
             End If
         End If
         Return wID
@@ -174,6 +184,7 @@ Partial Public Class daDAQDBSFunctions
             wDataReader.Close()
             If wID = 0 Then
                 pr_dbDriver.BeginTransaction(pr_dbConn, wTransaction)
+                Try
                 ' This has no catch with a retry, unlike the project and sample-type inserts.
                 pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO sottoprogetto (pro_id,spr_descrizione,spr_tempoInserimento) VALUES(" & CStr(pProId) & "," & pr_dbDriver.SQLTextFormat(pSubProject) & "," & pr_dbDriver.GetFunction("NOW") & ")", wTransaction)
                 pr_dbDriver.SelectSql(pr_dbConn, "SELECT max(spr_id) FROM sottoprogetto", wTransaction, wDataReader)
@@ -182,6 +193,10 @@ Partial Public Class daDAQDBSFunctions
                 End If
                 wDataReader.Close()
                 pr_dbDriver.CommitTransaction(wTransaction)
+                Catch
+                    pr_dbDriver.RollbackTransaction(wTransaction)
+                    Throw
+                End Try
             End If
         End If
         Return wID
