@@ -69,6 +69,7 @@ Namespace Devices.Data
                     'scrive la tipologia di campione
                     pr_dbDriver.BeginTransaction(pr_dbConn, xTrans)
                     Try
+                    Try
                         Me.pr_dbDriver.ExecuteSql(pr_dbConn, _
                         "INSERT INTO tipologiaCampione (tip_descrizione,tip_codice,tip_tempoInserimento) " & _
                         "VALUES(" & Me.pr_dbDriver.SQLTextFormat(pSampleType) & "," & _
@@ -107,6 +108,10 @@ Namespace Devices.Data
                     ' This commit happens before the analysis insert, so the new sample type
                     ' remains even if the header insert later fails.
                     pr_dbDriver.CommitTransaction(xTrans)
+                    Catch
+                        pr_dbDriver.RollbackTransaction(xTrans)
+                        Throw
+                    End Try
                 End If
                 '->Continua con l'analisi
                 xSQL = "INSERT INTO analisi (ana_codiceCampione,ana_descrizione,ana_tipo,"
@@ -138,10 +143,11 @@ Namespace Devices.Data
                 If pAnalysisEndTime = Nothing Then
                     xSQL = xSQL & Me.pr_dbDriver.SQLDateTimeFormat(pAnalysisTime) & ","
                 Else
-                    ' The duration is in whole seconds from pAnalysisStartTime, even for MCL and
+                    ' The duration is in whole seconds from pAnalysisStartTime, or from the
+                    ' analysis time when no start time is given, even for MCL and
                     ' DIT. For example, 10:00:00 to 10:05:30 gives 330. If no end time is given,
                     ' the duration stays NULL.
-                    xDurataTotale = DateDiff(DateInterval.Second, pAnalysisStartTime, pAnalysisEndTime)
+                    xDurataTotale = DateDiff(DateInterval.Second, If(pAnalysisStartTime = Nothing, pAnalysisTime, pAnalysisStartTime), pAnalysisEndTime)
                     xSQL = xSQL & Me.pr_dbDriver.SQLDateTimeFormat(pAnalysisEndTime) & ","
                 End If
                 xSQL = xSQL & Me.pr_dbDriver.SQLDateTimeFormat(pAnalysisTime) & ","
@@ -228,7 +234,7 @@ Namespace Devices.Data
                         If pAnalysisEndTime = Nothing Then
                             xSQL = xSQL & Me.pr_dbDriver.SQLDateTimeFormat(pAnalysisTime) & ","
                         Else
-                            xDurataTotale = DateDiff(DateInterval.Second, pAnalysisStartTime, pAnalysisEndTime)
+                            xDurataTotale = DateDiff(DateInterval.Second, If(pAnalysisStartTime = Nothing, pAnalysisTime, pAnalysisStartTime), pAnalysisEndTime)
                             xSQL = xSQL & Me.pr_dbDriver.SQLDateTimeFormat(pAnalysisEndTime) & ","
                         End If
                         xSQL = xSQL & Me.pr_dbDriver.SQLDateTimeFormat(pAnalysisTime) & ","
