@@ -325,7 +325,6 @@ Namespace Devices.Data
                     pr_dbDriver.ExecuteSql(pr_dbConn, "alter table calibrazione add cal_conduttivitaSucc decimal(9,2) null", Nothing)
                     pr_dbDriver.SelectSql(pr_dbConn, wSQL, Nothing, wOleRead)
                 End Try
-                pr_dbDriver.SelectSql(pr_dbConn, wSQL, Nothing, wOleRead)
                 While wOleRead.Read()
                     wNewRow(0) = wOleRead.GetInt32(0)
                     If wOleRead.IsDBNull(1) Then
