@@ -42,6 +42,7 @@ Partial Public Class daDAQDBSFunctions
 			End If
 			pr_dbDriver.SelectSql(pr_dbConn, cmdText, Nothing, dr)
 
+			Try
 			Do While dr.Read()
 				row(0) = dr.GetString(0)
 				'crt_fornitore, crt_cliente, crt_indirizzo, crt_tecnico, Decimal, crt_data, crt_risultatovalido, crt_tipo, 
@@ -182,7 +183,9 @@ Partial Public Class daDAQDBSFunctions
 				' row with an existing key updates that row instead of adding a new one.
 				pDT.LoadDataRow(row, True)
 			Loop
+			Finally
 			dr.Close()
+			End Try
 		End If
 	End Sub
 	''' <summary>
@@ -550,8 +553,16 @@ Partial Public Class daDAQDBSFunctions
 				pr_dbDriver.SelectSql(pr_dbConn, cmdText, Nothing, dr)
 			Catch ex As Exception
 				' Prova ad aggiornare la struttura delle tabelle
-				pr_dbDriver.ExecuteSql(pr_dbConn, "alter table device add dev_top decimal(9,2) null")
-				pr_dbDriver.ExecuteSql(pr_dbConn, "alter table device add dev_left decimal(9,2) null")
+				Try
+					pr_dbDriver.ExecuteSql(pr_dbConn, "alter table device add dev_top decimal(9,2) null")
+				Catch ex3 As Exception
+
+				End Try
+				Try
+					pr_dbDriver.ExecuteSql(pr_dbConn, "alter table device add dev_left decimal(9,2) null")
+				Catch ex4 As Exception
+
+				End Try
 				' Errors from these four ALTERs are ignored, so a partially updated table still
 				' reaches the retry below.
 				Try
@@ -692,8 +703,8 @@ Partial Public Class daDAQDBSFunctions
 		If pr_dbEnabled = True Then
 			' TOP 10 limits the result to ten codes whatever the array length. The loop also stops
 			' when the array is full.
-			cmdText = "SELECT  TOP 10 distinct progetto.pro_codice FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id WHERE pro_nascosto = " & _
-								pr_dbDriver.SQLBoolFormat(False) & " ORDER BY analisi.ana_tempoInserimento DESC"
+			cmdText = "SELECT  TOP 10 progetto.pro_codice FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id WHERE pro_nascosto = " & _
+								pr_dbDriver.SQLBoolFormat(False) & " GROUP BY progetto.pro_codice ORDER BY MAX(analisi.ana_tempoInserimento) DESC"
 			Try
 				pr_dbDriver.SelectSql(pr_dbConn, cmdText, Nothing, dr)
 			Catch ex As Exception
