@@ -340,7 +340,7 @@ ExitProcedure:
 
         ' Versions below "1.7.4" get one line per sample type with its MCO settings only. Other
         ' versions get one line per sample type and analysis type.
-        If pData.GetParameter("ISERIESVER", False) < "1.7.4" Then
+        If Not daDAQConfiguration.VersionAtLeast(pData.GetParameter("ISERIESVER", False), "1.7.4") Then
             mK = 0
             ' At most 30 sample types are read. Any further rows are ignored.
             Do While (mIntObjSel.Read = True) And (mK < 30)
