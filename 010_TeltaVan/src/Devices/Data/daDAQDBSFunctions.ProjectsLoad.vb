@@ -134,14 +134,14 @@ Partial Public Class daDAQDBSFunctions
         If pSearchData Is Nothing OrElse pSearchData.IsSearchSet = False Then
             If pLastCount > 0 Then
                 If pVisibility = "H" Then
-                    _sql = "SELECT TOP " & pLastCount & " distinct progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
-                    " WHERE pro_nascosto = " & pr_dbDriver.SQLBoolFormat(True) & " ORDER BY analisi.ana_tempoInserimento DESC"
+                    _sql = "SELECT TOP " & pLastCount & " progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
+                    " WHERE pro_nascosto = " & pr_dbDriver.SQLBoolFormat(True) & " GROUP BY progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione ORDER BY MAX(analisi.ana_tempoInserimento) DESC"
                 ElseIf pVisibility = "V" Then
-                    _sql = "SELECT  TOP " & pLastCount & " distinct progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
-                    " WHERE pro_nascosto = " & pr_dbDriver.SQLBoolFormat(False) & " ORDER BY analisi.ana_tempoInserimento DESC"
+                    _sql = "SELECT  TOP " & pLastCount & " progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
+                    " WHERE pro_nascosto = " & pr_dbDriver.SQLBoolFormat(False) & " GROUP BY progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione ORDER BY MAX(analisi.ana_tempoInserimento) DESC"
                 Else
-                    _sql = "SELECT  TOP " & pLastCount & " distinct progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
-                    " ORDER BY analisi.ana_tempoInserimento DESC"
+                    _sql = "SELECT  TOP " & pLastCount & " progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
+                    " GROUP BY progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione ORDER BY MAX(analisi.ana_tempoInserimento) DESC"
                 End If
             Else
                 If pVisibility = "H" Then
@@ -156,14 +156,14 @@ Partial Public Class daDAQDBSFunctions
             Dim _sampleName As String = Replace(pSearchData.SampleName, "'", "''")
             If pLastCount > 0 Then
                 If pVisibility = "H" Then
-                    _sql = "SELECT TOP " & pLastCount & " distinct progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
-                    " WHERE pro_nascosto = " & pr_dbDriver.SQLBoolFormat(True) & " and analisi.ana_descrizione like '%" & _sampleName & "%' ORDER BY analisi.ana_tempoInserimento DESC"
+                    _sql = "SELECT TOP " & pLastCount & " progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
+                    " WHERE pro_nascosto = " & pr_dbDriver.SQLBoolFormat(True) & " and analisi.ana_descrizione like '%" & _sampleName & "%' GROUP BY progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione ORDER BY MAX(analisi.ana_tempoInserimento) DESC"
                 ElseIf pVisibility = "V" Then
-                    _sql = "SELECT  TOP " & pLastCount & " distinct progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
-                    " WHERE pro_nascosto = " & pr_dbDriver.SQLBoolFormat(False) & " and analisi.ana_descrizione like '%" & _sampleName & "%' ORDER BY analisi.ana_tempoInserimento DESC"
+                    _sql = "SELECT  TOP " & pLastCount & " progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
+                    " WHERE pro_nascosto = " & pr_dbDriver.SQLBoolFormat(False) & " and analisi.ana_descrizione like '%" & _sampleName & "%' GROUP BY progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione ORDER BY MAX(analisi.ana_tempoInserimento) DESC"
                 Else
-                    _sql = "SELECT  TOP " & pLastCount & " distinct progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
-                    " WHERE analisi.ana_descrizione like '%" & _sampleName & "%' ORDER BY analisi.ana_tempoInserimento DESC"
+                    _sql = "SELECT  TOP " & pLastCount & " progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione FROM progetto inner join analisi ON analisi.pro_id = progetto.pro_id" & _
+                    " WHERE analisi.ana_descrizione like '%" & _sampleName & "%' GROUP BY progetto.pro_id, progetto.pro_codice, progetto.pro_descrizione ORDER BY MAX(analisi.ana_tempoInserimento) DESC"
                 End If
             Else
                 If pVisibility = "H" Then
