@@ -83,6 +83,7 @@ Partial Public Class daDAQDBSFunctions
                 End Try
             End Try
             If Not mDR Is Nothing Then
+                Try
                 Do While mDR.Read
                     If Not mDR.IsDBNull(0) Then
                         mDRec(0) = mDR.GetInt32(0) 'ANA_ID
@@ -138,7 +139,7 @@ Partial Public Class daDAQDBSFunctions
                         Else
                             mDRec(12) = mDR.GetDecimal(12)
                         End If
-                        If mDRec(9) = "SAT" Or mDRec(9) = "FST" Or mDRec(9) = "MCC" Then
+                        If mDRec(9).ToString = "SAT" Or mDRec(9).ToString = "FST" Or mDRec(9).ToString = "MCC" Then
                             If mDR.IsDBNull(13) Then 'TEMP_SAT
                                 mDRec(13) = DBNull.Value
                             Else
@@ -147,7 +148,7 @@ Partial Public Class daDAQDBSFunctions
                         Else
                             mDRec(13) = DBNull.Value
                         End If
-                        If mDRec(9) = "SAT" Then
+                        If mDRec(9).ToString = "SAT" Then
                             If mDR.IsDBNull(14) Then 'IPT
                                 mDRec(14) = DBNull.Value
                                 mDRec(26) = DBNull.Value 'SAT
@@ -207,7 +208,7 @@ Partial Public Class daDAQDBSFunctions
                                 mDRec(23) = 1
                             End If
                         End If
-                        If mDRec(9) = "MCC" OrElse mDRec(9) = "FST" Then
+                        If mDRec(9).ToString = "MCC" OrElse mDRec(9).ToString = "FST" Then
                             mDRec(24) = 0
                         Else
                             If mDR.IsDBNull(25) Then 'FATTORE CORREZIONE
@@ -282,7 +283,7 @@ Partial Public Class daDAQDBSFunctions
                         End If
                         If Not IsDBNull(mDRec(31)) Then
                             If mDRec(31) = "iLIFE" OrElse mDRec(31) = "iDRY" Then
-                                If mDRec(9) <> "MCL" AndAlso mDRec(9) <> "DIT" Then
+                                If mDRec(9).ToString <> "MCL" AndAlso mDRec(9).ToString <> "DIT" Then
                                     If mDR.IsDBNull(40) Then 'start tempo
                                         mDRec(38) = DBNull.Value
                                     Else
@@ -335,11 +336,13 @@ skOldStart:
                         pDT.LoadDataRow(mDRec, True)
                     End If
                 Loop
-                mDR.Close()
+                Finally
+                    mDR.Close()
+                End Try
             End If
             If pr_areaEnabled Then
                 For mI = 0 To pDT.Rows.Count - 1
-                    If pDT.Rows(mI).Item(9) = "SAT" Then
+                    If pDT.Rows(mI).Item(9).ToString = "SAT" Then
                         If IsDBNull(pDT.Rows(mI).Item(27)) Then
                             pDT.Rows(mI).Item(27) = prf_getAreaDif(pDT.Rows(mI).Item(0))
                             Call pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE analisi SET ana_areadif = " & Str(pDT.Rows(mI).Item(27)) & " WHERE ana_id = " & pDT.Rows(mI).Item(0))
