@@ -35,6 +35,7 @@ Partial Public Class daDAQDBSFunctions
         tempoPrec = Now
         If pr_dbEnabled Then
             Me.pr_dbDriver.SelectSql(Me.pr_dbConn, sql,, reader)
+            Try
             Do While reader.Read
                 If Not reader.IsDBNull(0) Then
                     ' A null or non-positive frequency counts as 1, so row(1) is the plain
@@ -68,22 +69,22 @@ Partial Public Class daDAQDBSFunctions
                             ' A null mass sits in row(2) as Nothing, which becomes 0 when assigned
                             ' here and when compared, so a null mass matches a previous mass of 0.
                             tempMassPrec = row(2)
-                            tempoPrec = reader.GetDateTime(7)
-                            tempo = reader.GetDateTime(7)
+                            If Not reader.IsDBNull(7) Then tempoPrec = reader.GetDateTime(7)
+                            If Not reader.IsDBNull(7) Then tempo = reader.GetDateTime(7)
                             condizioneLoading = True
-                        ElseIf DateDiff(DateInterval.Second, tempo, reader.GetDateTime(7)) >= 600 AndAlso row(2) = tempMassPrec AndAlso DateDiff(DateInterval.Second, tempoPrec, reader.GetDateTime(7)) <= 10 Then
+                        ElseIf Not reader.IsDBNull(7) AndAlso DateDiff(DateInterval.Second, tempo, reader.GetDateTime(7)) >= 600 AndAlso row(2) = tempMassPrec AndAlso DateDiff(DateInterval.Second, tempoPrec, reader.GetDateTime(7)) <= 10 Then
                             ' tempMassPrec and tempoPrec are not moved here, so a run of equal
                             ' readings is measured against the last kept one, not against the
                             ' previous dropped one.
                             condizioneLoading = False
                         Else
                             tempMassPrec = row(2)
-                            tempoPrec = reader.GetDateTime(7)
+                            If Not reader.IsDBNull(7) Then tempoPrec = reader.GetDateTime(7)
                             condizioneLoading = True
                         End If
                     Else
                         tempMassPrec = row(2)
-                        tempoPrec = reader.GetDateTime(7)
+                        If Not reader.IsDBNull(7) Then tempoPrec = reader.GetDateTime(7)
                         condizioneLoading = True
                     End If
 
@@ -130,7 +131,9 @@ Partial Public Class daDAQDBSFunctions
 
                 End If
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
             pDT.AcceptChanges()
             pDTAll.AcceptChanges()
         End If
@@ -167,6 +170,7 @@ Partial Public Class daDAQDBSFunctions
                 Me.pr_dbDriver.SelectSql(Me.pr_dbConn, sqlString,, reader)
             End Try
 
+            Try
             Do While reader.Read
                 If Not reader.IsDBNull(0) Then
                     row(0) = reader.GetInt32(0)
@@ -266,7 +270,9 @@ Partial Public Class daDAQDBSFunctions
                     pDT.LoadDataRow(row, True)
                 End If
             Loop
-            reader.Close()
+            Finally
+                reader.Close()
+            End Try
         End If
     End Sub
 
@@ -331,6 +337,7 @@ Partial Public Class daDAQDBSFunctions
                 Me.pr_dbDriver.CommitTransaction(result)
             Catch ex As Exception
                 Me.pr_dbDriver.RollbackTransaction(result)
+                Throw
             End Try
         End If
     End Sub
