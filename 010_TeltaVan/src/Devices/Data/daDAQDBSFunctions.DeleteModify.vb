@@ -232,6 +232,7 @@ Namespace Devices.Data
                     pr_dbDriver.BeginTransaction(pr_dbConn, Transaction)
 
                     Try
+                    Try
                         pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO progetto (pro_descrizione,pro_codice,pro_tempoInserimento) VALUES(" & _
                                                          pr_dbDriver.SQLTextFormat(pProjectCode) & "," & _
                                                          pr_dbDriver.SQLTextFormat(pProjectCode) & "," & _
@@ -260,6 +261,10 @@ Namespace Devices.Data
                     If (rs.Read()) Then Proid = rs.GetInt32(0)
                     rs.Close()
                     pr_dbDriver.CommitTransaction(Transaction)
+                    Catch ex As Exception
+                        pr_dbDriver.RollbackTransaction(Transaction)
+                        Return False
+                    End Try
                 End If
 
                 ' This update runs after the commit and outside any transaction, so a failure here
