@@ -286,10 +286,9 @@ Partial Public Class RfPanel
                                 pr_adminUser = RabInfo.GetAdminUser(pr_password)
 
                                 If pr_adminUser IsNot Nothing AndAlso pr_adminUser.Superuser Then
-                                    ' The dots are removed and the string "400" is converted to a
-                                    ' number, so "4.1.2" gives 412 and passes. Below 400 rbUpgrade
+                                    ' From version 4.0.0 up rbUpgrade follows the upgrade file; below it rbUpgrade
                                     ' keeps its current state.
-                                    If CInt(iSeriesVer.Replace(".", "")) >= "400" Then
+                                    If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(iSeriesVer, "4.0.0") Then
                                         If IO.File.Exists(dbPath & "\checkstabupgrade4.tar.gz") Then
                                             rbUpgrade.Enabled = True
                                         Else
@@ -298,8 +297,8 @@ Partial Public Class RfPanel
                                     End If
                                 Else
                                     ' A non superuser gets the upgrade only when the version is at
-                                    ' least 400 and below the last version RabInfo reports.
-                                    If CInt(iSeriesVer.Replace(".", "")) >= "400" AndAlso CInt(iSeriesVer.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
+                                    ' least 4.0.0 and below the last version RabInfo reports.
+                                    If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(iSeriesVer, "4.0.0") AndAlso CInt(iSeriesVer.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
                                         If IO.File.Exists(dbPath & "\checkstabupgrade4.tar.gz") Then
                                             rbUpgrade.Enabled = True
                                         Else
@@ -399,7 +398,7 @@ Partial Public Class RfPanel
 
                                 If iSeriesVer > "" Then
                                     If pr_adminUser.Superuser Then
-                                        If CInt(iSeriesVer.Replace(".", "")) >= "400" Then
+                                        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(iSeriesVer, "4.0.0") Then
                                             If IO.File.Exists(dbPath & "\checkstabupgrade4.tar.gz") Then
                                                 rbUpgrade.Enabled = True
                                             Else
@@ -407,7 +406,7 @@ Partial Public Class RfPanel
                                             End If
                                         End If
                                     Else
-                                        If CInt(iSeriesVer.Replace(".", "")) >= "400" AndAlso CInt(iSeriesVer.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
+                                        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(iSeriesVer, "4.0.0") AndAlso CInt(iSeriesVer.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then
                                             ' Here either upgrade archive name enables the button,
                                             ' while the generic password path accepts only the
                                             ' version 4 archive.

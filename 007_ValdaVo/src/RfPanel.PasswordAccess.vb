@@ -287,10 +287,10 @@ Partial Public Class RfPanel
                 Dim vStr_version As String
                 vStr_version = pr_daqDevice.GetParameter("ISERIESVER", False)
                 If vStr_version > "" Then
-                    ' Dots are removed before the number is compared, for example "4.0.1" becomes
-                    ' 401. An upgrade is offered only from 400 up to, but not including, the last
-                    ' i-series version.
-                    If ((CInt(vStr_version.Replace(".", "")) >= "400") AndAlso (CInt(vStr_version.Replace(".", "")) < RabInfo.GetISeries4LastVersion)) Then
+                    ' An upgrade is offered only from version 4.0.0 up to, but not including, the
+                    ' last i-series version, which is compared with the digits once the dots are
+                    ' removed (for example "4.0.1" becomes 401).
+                    If ((TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(vStr_version, "4.0.0")) AndAlso (CInt(vStr_version.Replace(".", "")) < RabInfo.GetISeries4LastVersion)) Then
                         Dim vExistFile As Boolean = IO.File.Exists(vStr_path & "\checkstabupgrade4.tar.gz")
                         If vExistFile Then
                             rbUpgrade.Enabled = True
@@ -388,10 +388,10 @@ Partial Public Class RfPanel
                 vStr_version = pr_daqDevice.GetParameter("ISERIESVER", False)
                 If vStr_version > "" Then
 
-                    ' A superuser may upgrade any version of 400 or more, including the last one,
+                    ' A superuser may upgrade any version of 4.0.0 or more, including the last one,
                     ' as long as the package file exists.
                     If pr_adminUser.Superuser Then
-                        If CInt(vStr_version.Replace(".", "")) >= "400" Then
+                        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(vStr_version, "4.0.0") Then
                             Dim vExistFile As Boolean = IO.File.Exists(vStr_path & "\checkstabupgrade4.tar.gz")
                             If vExistFile Then
                                 rbUpgrade.Enabled = True
@@ -400,7 +400,7 @@ Partial Public Class RfPanel
                             End If
                         End If
                     Else
-                        If ((CInt(vStr_version.Replace(".", "")) >= "400") AndAlso (CInt(vStr_version.Replace(".", "")) < RabInfo.GetISeries4LastVersion)) Then
+                        If ((TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(vStr_version, "4.0.0")) AndAlso (CInt(vStr_version.Replace(".", "")) < RabInfo.GetISeries4LastVersion)) Then
                             Dim vExistFile As Boolean = IO.File.Exists(vStr_path & "\checkstabupgrade4.tar.gz")
                             If vExistFile Then
                                 rbUpgrade.Enabled = True

@@ -304,18 +304,16 @@ Partial Public Class RfPanel2
                             If vParVersion > "" Then
                                 pr_adminUser = RabInfo.GetAdminUser(pr_password)
                                 If Not pr_adminUser Is Nothing AndAlso pr_adminUser.Superuser Then
-                                    ' The dots are removed and the digits are read as one number,
-                                    ' and the string "400" is compared to it numerically. For
-                                    ' example, "4.0.5" becomes 405, which passes. Below 400, this
-                                    ' branch leaves rbUpgrade as it was.
-                                    If CInt(vParVersion.Replace(".", "")) >= "400" Then
+                                    ' From version 4.0.0 up, rbUpgrade follows the upgrade file.
+                                    ' Below it, this branch leaves rbUpgrade as it was.
+                                    If daDAQConfiguration.VersionAtLeast(vParVersion, "4.0.0") Then
                                         If File.Exists(vDBPath & "\checkstabupgrade4.tar.gz") Then
                                             rbUpgrade.Enabled = True
                                         Else
                                             rbUpgrade.Enabled = False
                                         End If
                                     End If
-                                ElseIf CInt(vParVersion.Replace(".", "")) >= "400" AndAlso CInt(vParVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion Then
+                                ElseIf daDAQConfiguration.VersionAtLeast(vParVersion, "4.0.0") AndAlso CInt(vParVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion Then
                                     If File.Exists(vDBPath & "\checkstabupgrade4.tar.gz") Then
                                         rbUpgrade.Enabled = True
                                     Else
@@ -423,7 +421,7 @@ Partial Public Class RfPanel2
 
                                 If vParVersion > "" Then
                                     If pr_adminUser.Superuser Then
-                                        If CInt(vParVersion.Replace(".", "")) >= "400" Then
+                                        If daDAQConfiguration.VersionAtLeast(vParVersion, "4.0.0") Then
                                             If File.Exists(vDBPath & "\checkstabupgrade4.tar.gz") Then
                                                 rbUpgrade.Enabled = True
                                             Else
@@ -431,7 +429,7 @@ Partial Public Class RfPanel2
                                             End If
                                         End If
 
-                                    ElseIf CInt(vParVersion.Replace(".", "")) >= "400" AndAlso CInt(vParVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion Then
+                                    ElseIf daDAQConfiguration.VersionAtLeast(vParVersion, "4.0.0") AndAlso CInt(vParVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion Then
                                         ' Unlike the service-password branch, which accepts only
                                         ' checkstabupgrade4.tar.gz, this branch also accepts
                                         ' checkstabupgrade.tar.gz.

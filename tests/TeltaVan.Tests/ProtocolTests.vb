@@ -257,6 +257,34 @@ Public Class ProtocolTests
         End Try
     End Sub
 
+    ' A version with a two-digit part picks its package and block size by its version, not by its text.
+    <Theory>
+    <InlineData("2.10.0", 1, 7501)>
+    <InlineData("10.0.0", 4, 10001)>
+    Public Sub UpgradePackageAndBlockSizeFollowTheVersion(ByVal pVersion As String, ByVal pPackage As Byte, ByVal pBlockLength As Integer)
+        Dim dir As String = IO.Path.Combine(IO.Path.GetTempPath(), "h010upg" & Guid.NewGuid.ToString("N"))
+        IO.Directory.CreateDirectory(dir)
+        Try
+            IO.File.WriteAllBytes(IO.Path.Combine(dir, "checkstabupgrade.tar.gz"), Enumerable.Repeat(CByte(1), 10000).ToArray())
+            IO.File.WriteAllBytes(IO.Path.Combine(dir, "checkstabupgrade4.tar.gz"), Enumerable.Repeat(CByte(4), 10000).ToArray())
+            Dim p As New daDAQLife
+            Dim data As daStdDataCommInterface = p.ProtocolData
+            data.SetParameter("APPPATH", dir, False)
+            data.SetParameter("ISERIESVER", pVersion, False)
+            Dim tx As String = ""
+            Dim rxStatus As String = ""
+
+            Assert.Equal("UPGRSW", p.GetTxMsg("UPGRSW", data, tx, ""))
+            Parse(p, "UPGRSW", "UPGRSW", "UPGRSW*WAITING*")
+            p.GetTxMsg("TRANSFER", data, tx, "")
+            Dim block = p.GetTxBinary(tx, data, rxStatus)
+            Assert.Equal(pBlockLength, block.Length)
+            Assert.Equal(pPackage, block(0))
+        Finally
+            IO.Directory.Delete(dir, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AnalysisReadGathersItsDataLines()
         Dim p As New daDAQLife

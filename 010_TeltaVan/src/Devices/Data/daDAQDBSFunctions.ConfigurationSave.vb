@@ -377,7 +377,7 @@ Namespace Devices.Data
                 ' iDRY and iLIFE from version 4.3.5 take ist_usuraSonda from ISERIESLIFE; every
                 ' other case uses CELLLIFEPERC. When the parameter holds a string, the test is a
                 ' text comparison: "4.4.0" passes and "4.3.4" does not.
-                If (lgsDeviceModel = "iDRY" Or lgsDeviceModel = "iLIFE") AndAlso pData.GetParameter("ISERIESVER", False) >= "4.3.5" Then
+                If (lgsDeviceModel = "iDRY" Or lgsDeviceModel = "iLIFE") AndAlso daDAQConfiguration.VersionAtLeast(pData.GetParameter("ISERIESVER", False), "4.3.5") Then
                     lgsSQL = lgsSQL & prf_getNumberField(pData, "ISERIESLIFE") & ","
                 Else
                     lgsSQL = lgsSQL & prf_getNumberField(pData, "CELLLIFEPERC") & ","
@@ -528,7 +528,7 @@ Namespace Devices.Data
                                 lgsSQL = lgsSQL & "null,"
                         End Select
                         lgsSQL = lgsSQL & pr_dbDriver.SQLTextFormat(pDeviceType) & "," & prf_getTextField(pData, "CELLSERIAL") & ","
-                        If (lgsDeviceModel = "iDRY" Or lgsDeviceModel = "iLIFE") AndAlso pData.GetParameter("ISERIESVER", False) >= "4.3.5" Then
+                        If (lgsDeviceModel = "iDRY" Or lgsDeviceModel = "iLIFE") AndAlso daDAQConfiguration.VersionAtLeast(pData.GetParameter("ISERIESVER", False), "4.3.5") Then
                             lgsSQL = lgsSQL & prf_getNumberField(pData, "ISERIESLIFE") & ","
                         Else
                             lgsSQL = lgsSQL & prf_getNumberField(pData, "CELLLIFEPERC") & ","

@@ -208,9 +208,7 @@ Namespace Devices.Protocols
                 If (pr_data.GetParameter("SIMSTABILAB", False)) AndAlso (poutAnalysisType = "IST") Then
                     If (pr_data.GetParameter("DEVICEMODEL", False) = "iDRY") Or _
                        (pr_data.GetParameter("DEVICEMODEL", False) = "iLIFE") Then
-                        ' When the parameter holds text it is compared character by character, so
-                        ' "4.10.0" sorts before "4.7.7" and does not trigger the halving.
-                        If pr_data.GetParameter("ISERIESVER", False) >= "4.7.7" Then
+                        If daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.7.7") Then
                             poutMCMeasure *= CDec(0.5)
                             poutSATMeasureWithKHT *= CDec(0.5)
                             poutSATMeasureWithoutKHT *= CDec(0.5)
@@ -337,7 +335,7 @@ Namespace Devices.Protocols
                         If pr_data.GetParameter("DEVICEMODEL", False) = "iDRY" Or _
                            pr_data.GetParameter("DEVICEMODEL", False) = "iLIFE" Then
 
-                            If pr_data.GetParameter("ISERIESVER", False) >= "4.7.7" Then
+                            If daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.7.7") Then
                                 poutStartMeasure *= CDec(0.5)
                                 poutEndMeasure *= CDec(0.5)
                                 poutPrecipitation *= CDec(0.5)

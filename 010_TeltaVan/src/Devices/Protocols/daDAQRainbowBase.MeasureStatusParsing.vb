@@ -212,7 +212,7 @@ Partial Public MustInherit Class daDAQRainbowBase
 
                 ' The life value at positions 8-9 is used only for iDRY/iLIFE from I-series 4.3.5.
                 ' Otherwise -1 marks it as absent.
-                If (deviceModel = "iDRY" Or deviceModel = "iLIFE") AndAlso pr_data.GetParameter("ISERIESVER", False) >= "4.3.5" Then
+                If (deviceModel = "iDRY" Or deviceModel = "iLIFE") AndAlso TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.3.5") Then
                     pr_data.SetParameter("ISERIESLIFE", Convert.ToInt16(pMsg.Substring(8, 2), 16), False)
                 Else
                     pr_data.SetParameter("ISERIESLIFE", -1, False)
@@ -513,7 +513,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                        analysisCurrentType = "IST" Then
 
                         If deviceModel = "iDRY" Or deviceModel = "iLIFE" Then
-                            If pr_data.GetParameter("ISERIESVER", False) >= "4.7.7" Then
+                            If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.7.7") Then
                                 poutMeasure = poutMeasure * torvaNiaRainbowBaseConstants.CO_FCSTABILAB
                             End If
                         Else

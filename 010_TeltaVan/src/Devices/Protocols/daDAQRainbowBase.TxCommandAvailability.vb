@@ -116,9 +116,7 @@ Namespace Devices.Protocols
                                             Case "iDRY", "Alfa 2012 WIS", "DRY"
                                                 ' non fa niente... 
                                             Case "iLIFE", "iBATH"
-                                                ' ISERIESVER is compared as text, character by
-                                                ' character, not as a number.
-                                                If pr_data.GetParameter("ISERIESVER", False) >= "1.5.3" Then
+                                                If daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.5.3") Then
                                                     Return True
                                                 End If
                                             Case Else
@@ -167,8 +165,7 @@ Namespace Devices.Protocols
                             Case "PAIST1", "PAIST2"
                                 Select Case DeviceModel
                                     Case "iLIFE", "iDRY"
-                                        ' Compared as text, the same way as ISERIESVER above.
-                                        If pr_data.GetParameter("ISERIESVER", False) >= "1.8.2" Then ' versione libreria INFO - dati disponibili!
+                                        If daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.8.2") Then ' versione libreria INFO - dati disponibili!
                                             Return True
                                         End If
                                 End Select
@@ -197,7 +194,7 @@ Namespace Devices.Protocols
                                             Case "iDRY", "Alfa 2012 WIS", "DRY"
                                                 ' non fa niente... 
                                             Case "iLIFE", "iBATH"
-                                                If pr_data.GetParameter("ISERIESVER", False) >= "1.5.3" Then
+                                                If daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.5.3") Then
                                                     Return True
                                                 End If
                                             Case Else

@@ -128,15 +128,13 @@ Partial Public MustInherit Class daDAQRainbowBase
                     If pr_upgradePath > "" Then
                         ISVER = pr_data.GetParameter("ISERIESVER", False)
                         If ISVER > "" Then
-                            ' The series version is read as a number with the dots removed:
-                            ' "2.9.9" gives 299 and "4.6.6" gives 466. Below 300 only the generic
-                            ' package is used. From 400 the "4" package is preferred, and from 300
-                            ' to 399 the "small" one. Each falls back to the generic package when
-                            ' the preferred file is missing. Text with anything other than digits
-                            ' and dots makes CInt throw.
-                            If CInt(ISVER.Replace(".", "")) < 300 Then
+                            ' Below series version 3.0.0 only the generic package is used. From
+                            ' 4.0.0 the "4" package is preferred, and from 3.0.0 to below 4.0.0 the
+                            ' "small" one. Each falls back to the generic package when the
+                            ' preferred file is missing.
+                            If Not TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(ISVER, "3.0.0") Then
                                 pr_upgradePath = Path.Combine(pr_upgradePath, "checkstabupgrade.tar.gz")
-                            ElseIf CInt(ISVER.Replace(".", "")) >= 400 Then
+                            ElseIf TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(ISVER, "4.0.0") Then
                                 If File.Exists(Path.Combine(pr_upgradePath, "checkstabupgrade4.tar.gz")) Then
                                     pr_upgradePath = Path.Combine(pr_upgradePath, "checkstabupgrade4.tar.gz")
                                 Else
@@ -482,9 +480,9 @@ Partial Public MustInherit Class daDAQRainbowBase
                 Case "GETCOL"
                     ISVER = pr_data.GetParameter("ISERIESVER", False)
                     If ISVER > "" Then
-                        ' The colour query needs series 4.6.6 or later, 466 once the dots are
-                        ' removed. Older or unknown versions send nothing.
-                        If CInt(ISVER.Replace(".", "")) >= 466 Then
+                        ' The colour query needs series 4.6.6 or later. Older or unknown versions
+                        ' send nothing.
+                        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(ISVER, "4.6.6") Then
                             poutTxMsg = "GETCOLR" & SID & vbCr
                             CMD = "GETCOL"
                         End If
@@ -638,10 +636,8 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 ' give "0211", which is 211. From 2.11 the chain reads SCA, from
                                 ' 1.41 it starts at CMC. Older firmware jumps to TSB and skips
                                 ' SCA, CMC, CML, CST and CEL. REVISION must stay below 100 for the
-                                ' joined number to order correctly. ISERIESVER is compared as
-                                ' text, character by character, which orders versions correctly
-                                ' only while each part is a single digit.
-                                If (pMod = "iLIFE" OrElse pMod = "iDRY") AndAlso pr_data.GetParameter("ISERIESVER", False) >= "4.6.6" Then
+                                ' joined number to order correctly.
+                                If (pMod = "iLIFE" OrElse pMod = "iDRY") AndAlso TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.6.6") Then
                                     poutTxMsg = "GETCOLR" & SID & vbCr
                                     CMD = "GETCOL"
                                 ElseIf CInt(Format(VER, "00") & (Format(REV, "00"))) >= 211 OrElse pMod = "Alfa 2012 WIS" OrElse pMod = "Life 2012" Then
@@ -712,7 +708,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 ' Bath speed is read only on firmware 4.30 and up. Three models
                                 ' are excluded outright, and the two others named here only from
                                 ' series 1.5.3. Otherwise the chain skips to TMC.
-                                If CInt(Format(VER, "00") & (Format(REV, "00"))) >= 430 AndAlso pMod <> "iDRY" AndAlso pMod <> "Alfa 2012 WIS" AndAlso pMod <> "DRY" AndAlso (Not (pMod = "iLIFE" OrElse pMod = "iBATH") OrElse pr_data.GetParameter("ISERIESVER", False) >= "1.5.3") Then
+                                If CInt(Format(VER, "00") & (Format(REV, "00"))) >= 430 AndAlso pMod <> "iDRY" AndAlso pMod <> "Alfa 2012 WIS" AndAlso pMod <> "DRY" AndAlso (Not (pMod = "iLIFE" OrElse pMod = "iBATH") OrElse TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.5.3")) Then
                                     poutTxMsg = "SETVLX00000000R" & SID & vbCr
                                     CMD = "VLX"
                                 Else
@@ -751,7 +747,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 ' skips to PADMCL.
                                 If pMod = "iLIFE" OrElse pMod = "iDRY" Then
                                     pTxData.SetParameter("UTF8", True, True)
-                                    If pr_data.GetParameter("ISERIESVER", False) >= "1.4.0" Then
+                                    If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.4.0") Then
                                         poutTxMsg = "SETTIME " & Format(Now(), "yyyy-MM-dd HH:mm:ss") & SID & vbCr
                                         CMD = "SETTIME"
                                     Else
@@ -764,7 +760,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 End If
                             Case "SETTIME"
                                 If pMod = "iLIFE" OrElse pMod = "iDRY" Then
-                                    If pr_data.GetParameter("ISERIESVER", False) >= "4.6.1" Then
+                                    If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.6.1") Then
                                         poutTxMsg = "SETDEV " + pr_data.GetParameter("DEVICENAME", False) + ControlChars.Cr
                                         CMD = "SETDEV"
                                     Else
@@ -777,7 +773,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 End If
                             Case "SETDEV"
                                 If pMod = "iLIFE" OrElse pMod = "iDRY" Then
-                                    If pr_data.GetParameter("ISERIESVER", False) >= "4.6.2" Then
+                                    If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.6.2") Then
                                         poutTxMsg = "SETNET " + pr_data.GetParameter("NETINFO", False) + ControlChars.Cr
                                         CMD = "SETNET"
                                     Else
@@ -808,7 +804,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 If pMod = "iLIFE" OrElse pMod = "iDRY" Then
                                     ' Series 1.8.2 and later also read the two IST parameter
                                     ' frames before PAFLAG.
-                                    If pr_data.GetParameter("ISERIESVER", False) >= "1.8.2" Then
+                                    If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.8.2") Then
                                         poutTxMsg = "PAIST100000000R" & SID & vbCr
                                         CMD = "PAIST1"
                                     Else
@@ -932,7 +928,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 If pMod = "iLIFE" OrElse pMod = "iDRY" Then
                                     ' Sample-type settings are synced only on series above 1.3.4.
                                     ' Older series go straight to the first history window.
-                                    If pr_data.GetParameter("ISERIESVER", False) > "1.3.4" Then
+                                    If Not TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast("1.3.4", pr_data.GetParameter("ISERIESVER", False)) Then
                                         Dim pArr As String = ""
                                         If Me.prf_getSyncSampleTypeSettings(True, pArr) Then
                                             If pArr > "" Then
@@ -1172,7 +1168,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 Dim REV As Int16
                                 VER = pr_data.GetParameter("VERSION", False)
                                 REV = pr_data.GetParameter("REVISION", False)
-                                If (pMod = "iLIFE" OrElse pMod = "iDRY") AndAlso pr_data.GetParameter("ISERIESVER", False) >= "4.6.6" Then
+                                If (pMod = "iLIFE" OrElse pMod = "iDRY") AndAlso TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.6.6") Then
                                     poutTxMsg = "GETCOLR" & SID & vbCr
                                     CMD = "GETCOL"
                                 ElseIf CInt(Format(VER, "00") & (Format(REV, "00"))) >= 211 OrElse pMod = "Alfa 2012 WIS" OrElse pMod = "Life 2012" Then
@@ -1235,7 +1231,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 Dim REV As Int16
                                 VER = pr_data.GetParameter("VERSION", False)
                                 REV = pr_data.GetParameter("REVISION", False)
-                                If CInt(Format(VER, "00") & (Format(REV, "00"))) >= 430 AndAlso pMod <> "iDRY" AndAlso pMod <> "Alfa 2012 WIS" AndAlso pMod <> "DRY" AndAlso (Not (pMod = "iLIFE" OrElse pMod = "iBATH") OrElse pr_data.GetParameter("ISERIESVER", False) >= "1.5.3") Then
+                                If CInt(Format(VER, "00") & (Format(REV, "00"))) >= 430 AndAlso pMod <> "iDRY" AndAlso pMod <> "Alfa 2012 WIS" AndAlso pMod <> "DRY" AndAlso (Not (pMod = "iLIFE" OrElse pMod = "iBATH") OrElse TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.5.3")) Then
                                     poutTxMsg = "SETVLX00000000R" & SID & vbCr
                                     CMD = "VLX"
                                 Else
@@ -1286,7 +1282,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                                 End If
                             Case "PADCEL"
                                 If pMod = "iLIFE" OrElse pMod = "iDRY" Then
-                                    If pr_data.GetParameter("ISERIESVER", False) >= "1.8.2" Then
+                                    If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.8.2") Then
                                         poutTxMsg = "PAIST100000000R" & SID & vbCr
                                         CMD = "PAIST1"
                                     Else
@@ -1903,7 +1899,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                             REV = pr_data.GetParameter("REVISION", False)
                             ' Bath speed has no device-state check, but it has the same firmware
                             ' gate as the power-on chain; only 0 to 10 is accepted.
-                            If CInt(Format(VER, "00") & (Format(REV, "00"))) >= 430 AndAlso pMod <> "iDRY" AndAlso pMod <> "Alfa 2012 WIS" AndAlso pMod <> "DRY" AndAlso (Not (pMod = "iLIFE" OrElse pMod = "iBATH") OrElse pr_data.GetParameter("ISERIESVER", False) >= "1.5.3") Then
+                            If CInt(Format(VER, "00") & (Format(REV, "00"))) >= 430 AndAlso pMod <> "iDRY" AndAlso pMod <> "Alfa 2012 WIS" AndAlso pMod <> "DRY" AndAlso (Not (pMod = "iLIFE" OrElse pMod = "iBATH") OrElse TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "1.5.3")) Then
                                 pVLX = prf_getTxParameter("BATHSPEED", STR, pTxData, "S")
                                 If pVLX >= 0 And pVLX <= 10 Then
 

@@ -379,9 +379,9 @@ Namespace Devices.Protocols
             Dim vVer As String
 
             vVer = pr_data.GetParameter("ISERIESVER", False)
-            ' ISERIESVER is compared as text, not as a number: any value sorting at or after
-            ' "3.0.0" selects 29999-byte blocks, anything else 7500.
-            If vVer >= "3.0.0" Then
+            ' An ISERIESVER of version "3.0.0" or later selects 29999-byte blocks, anything
+            ' else 7500.
+            If daDAQConfiguration.VersionAtLeast(vVer, "3.0.0") Then
                 iMaxLen = 29999
             Else
                 iMaxLen = 7500
