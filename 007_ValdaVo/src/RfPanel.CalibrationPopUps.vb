@@ -287,13 +287,15 @@ Partial Public Class RfPanel
 
                                 If pr_adminUser IsNot Nothing AndAlso pr_adminUser.Superuser Then
                                     ' From version 4.0.0 up rbUpgrade follows the upgrade file; below it rbUpgrade
-                                    ' keeps its current state.
+                                    ' is disabled.
                                     If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(iSeriesVer, "4.0.0") Then
                                         If IO.File.Exists(dbPath & "\checkstabupgrade4.tar.gz") Then
                                             rbUpgrade.Enabled = True
                                         Else
                                             rbUpgrade.Enabled = False
                                         End If
+                                    Else
+                                        rbUpgrade.Enabled = False
                                     End If
                                 Else
                                     ' A non superuser gets the upgrade only when the version is at
@@ -404,6 +406,8 @@ Partial Public Class RfPanel
                                             Else
                                                 rbUpgrade.Enabled = False
                                             End If
+                                        Else
+                                            rbUpgrade.Enabled = False
                                         End If
                                     Else
                                         If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(iSeriesVer, "4.0.0") AndAlso CInt(iSeriesVer.Replace(".", "")) < RabInfo.GetISeries4LastVersion() Then

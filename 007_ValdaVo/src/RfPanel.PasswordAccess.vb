@@ -398,6 +398,8 @@ Partial Public Class RfPanel
                             Else
                                 rbUpgrade.Enabled = False
                             End If
+                        Else
+                            rbUpgrade.Enabled = False
                         End If
                     Else
                         If ((TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(vStr_version, "4.0.0")) AndAlso (CInt(vStr_version.Replace(".", "")) < RabInfo.GetISeries4LastVersion)) Then

@@ -305,13 +305,15 @@ Partial Public Class RfPanel2
                                 pr_adminUser = RabInfo.GetAdminUser(pr_password)
                                 If Not pr_adminUser Is Nothing AndAlso pr_adminUser.Superuser Then
                                     ' From version 4.0.0 up, rbUpgrade follows the upgrade file.
-                                    ' Below it, this branch leaves rbUpgrade as it was.
+                                    ' Below it, rbUpgrade is disabled.
                                     If daDAQConfiguration.VersionAtLeast(vParVersion, "4.0.0") Then
                                         If File.Exists(vDBPath & "\checkstabupgrade4.tar.gz") Then
                                             rbUpgrade.Enabled = True
                                         Else
                                             rbUpgrade.Enabled = False
                                         End If
+                                    Else
+                                        rbUpgrade.Enabled = False
                                     End If
                                 ElseIf daDAQConfiguration.VersionAtLeast(vParVersion, "4.0.0") AndAlso CInt(vParVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion Then
                                     If File.Exists(vDBPath & "\checkstabupgrade4.tar.gz") Then
@@ -427,6 +429,8 @@ Partial Public Class RfPanel2
                                             Else
                                                 rbUpgrade.Enabled = False
                                             End If
+                                        Else
+                                            rbUpgrade.Enabled = False
                                         End If
 
                                     ElseIf daDAQConfiguration.VersionAtLeast(vParVersion, "4.0.0") AndAlso CInt(vParVersion.Replace(".", "")) < RabInfo.GetISeries4LastVersion Then
