@@ -371,14 +371,14 @@ Partial Public Class RfPanel : Inherits Telerik.WinControls.UI.RadForm
                             ' Each pass lowers the working temperature by one degree and sends it
                             ' to the device, stopping at the first lower value ticked as a
                             ' certification point. Intermediate values are sent as well. Any value
-                            ' with no case, including 5 and 0, or a value with a fraction, also
-                            ' ends the loop. For example, from 10 with only CertPoint8 and
+                            ' with no case, including 5 and 0, also ends the loop; a value with a
+                            ' fraction is rounded first. For example, from 10 with only CertPoint8 and
                             ' CertPoint3 ticked, this sends 9, then stops at 8. The next point
                             ' from 8 sends 7 and 6, then stops at 5.
                             If tTemperature > 0 Then
                                 Dim intercept As Boolean = True
                                 Do While intercept
-                                    tTemperature -= 1 'Can not be less than -1 (inf 0)
+                                    tTemperature = Math.Round(tTemperature) - 1 'Can not be less than -1 (inf 0)
                                     pr_daqDevice.SetParameter("WORKINGTEMPERATURE", tTemperature, True)
                                     pr_daqDevice.Write("SET&TMP")
                                     Select Case tTemperature

@@ -378,14 +378,14 @@ Partial Public Class RfPanel2
                             ' and each step is sent to the device. It stops at a ticked CertPoint
                             ' value or at any value not listed in the Select. Because 5 is not
                             ' listed, 5 and 0 are always check points. A non-integer setpoint such
-                            ' as 10.3 stops after one step, at 9.3. Starting from 10 with only
+                            ' as 10.3 is rounded first and steps to 9. Starting from 10 with only
                             ' CertPoint7 and CertPoint3 ticked, the later points are 7, 5, 3 and
                             ' 0.
                             If decWork > 0.0 Then
                                 blnDone = True
                                 Do While blnDone
 
-                                    decWork = decWork - 1
+                                    decWork = Math.Round(decWork) - 1
                                     pr_daqDevice.SetParameter("WORKINGTEMPERATURE", decWork, True)
                                     pr_daqDevice.Write("SET&TMP")
 

@@ -342,13 +342,12 @@ Partial Public Class RfPanel2
                             ' skipping every point whose CertPoint box is unchecked. Example: from
                             ' 9, with 8 and 7 unchecked and 6 checked, it writes 8, 7 and 6 and
                             ' stops at 6. There is no Case 5, so stepping always stops at 5. A
-                            ' non-integer temperature such as 8.5 steps to 7.5, which matches no
-                            ' case and stops.
+                            ' non-integer temperature such as 8.4 is rounded first and steps to 7.
                             If lTempJoin > 0 Then
                                 lIsUp = True
                                 While lIsUp
                                     lIsUp = False
-                                    lTempJoin -= 1
+                                    lTempJoin = Math.Round(lTempJoin) - 1
                                     pr_daqDevice.SetParameter("WORKINGTEMPERATURE", lTempJoin, True)
                                     pr_daqDevice.Write("SET&TMP")
                                     lCurrentUp = lTempJoin
