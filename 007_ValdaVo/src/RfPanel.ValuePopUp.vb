@@ -28,7 +28,7 @@ Partial Public Class RfPanel
                 End If
                 Exit Sub
             ElseIf pAction = "repeatpresetilifeanalysis" Then
-                If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso CInt(daqPopUpValue.Value) > 1 Then
+                If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso Math.Round(CDbl(daqPopUpValue.Value)) > 1 AndAlso Math.Round(CDbl(daqPopUpValue.Value)) <= Integer.MaxValue Then
                     pr_repeatAnalysis = daqPopUpValue.Value
                 Else
                     pr_repeatAnalysis = 1
@@ -50,7 +50,7 @@ Partial Public Class RfPanel
                 End If
                 Exit Sub
             ElseIf pAction = "repeatstartilifeanalysis" Then
-                If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso CInt(daqPopUpValue.Value) > 1 Then
+                If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso Math.Round(CDbl(daqPopUpValue.Value)) > 1 AndAlso Math.Round(CDbl(daqPopUpValue.Value)) <= Integer.MaxValue Then
                     pr_repeatAnalysis = daqPopUpValue.Value
                 Else
                     pr_repeatAnalysis = 1
@@ -64,7 +64,7 @@ Partial Public Class RfPanel
                 End If
                 Exit Sub
             ElseIf pAction = "repeatpresetanalysis" Then
-                If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso CInt(daqPopUpValue.Value) > 1 Then
+                If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso Math.Round(CDbl(daqPopUpValue.Value)) > 1 AndAlso Math.Round(CDbl(daqPopUpValue.Value)) <= Integer.MaxValue Then
                     pr_repeatAnalysis = daqPopUpValue.Value
                     pr_presetSample = pr_presetSample & "N" & pr_repeatAnalysis
                 Else
@@ -87,7 +87,7 @@ Partial Public Class RfPanel
                 End If
                 Exit Sub
             ElseIf pAction = "repeatstartanalysis" Then
-                If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso CInt(daqPopUpValue.Value) > 1 Then
+                If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso Math.Round(CDbl(daqPopUpValue.Value)) > 1 AndAlso Math.Round(CDbl(daqPopUpValue.Value)) <= Integer.MaxValue Then
                     pr_repeatAnalysis = daqPopUpValue.Value
                 Else
                     pr_repeatAnalysis = 1

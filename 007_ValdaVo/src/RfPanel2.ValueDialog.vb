@@ -85,7 +85,7 @@ Partial Public Class RfPanel2
                     Exit Sub
                 Case "repeatpresetilifeanalysis"
                     'azione con numero ripetizioni analisi preset liquido + vita
-                    If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso CInt(daqPopUpValue.Value) > 1 Then
+                    If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso Math.Round(CDbl(daqPopUpValue.Value)) > 1 AndAlso Math.Round(CDbl(daqPopUpValue.Value)) <= Integer.MaxValue Then
                         pr_repeatAnalysis = CInt(daqPopUpValue.Value)
                     Else
                         pr_repeatAnalysis = 1
@@ -113,7 +113,7 @@ Partial Public Class RfPanel2
                     End If
                     Exit Sub
                 Case "repeatstartilifeanalysis"
-                    If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso CInt(daqPopUpValue.Value) > 1 Then
+                    If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso Math.Round(CDbl(daqPopUpValue.Value)) > 1 AndAlso Math.Round(CDbl(daqPopUpValue.Value)) <= Integer.MaxValue Then
                         pr_repeatAnalysis = CInt(daqPopUpValue.Value)
                     Else
                         pr_repeatAnalysis = 1
@@ -127,7 +127,7 @@ Partial Public Class RfPanel2
                     End If
                     Exit Sub
                 Case "repeatpresetanalysis" 'azione con numero ripetizioni preset liquido
-                    If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso CInt(daqPopUpValue.Value) > 1 Then
+                    If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso Math.Round(CDbl(daqPopUpValue.Value)) > 1 AndAlso Math.Round(CDbl(daqPopUpValue.Value)) <= Integer.MaxValue Then
                         pr_repeatAnalysis = CInt(daqPopUpValue.Value)
                         ' The "N" suffix is appended to the current pr_presetSample, not put in
                         ' place of an earlier one. With a count of 1 the sample is left as is.
@@ -158,7 +158,7 @@ Partial Public Class RfPanel2
                         Exit Sub
                     End If
                 Case "repeatstartanalysis" 'azione con numero ripetizioni partenza analisi
-                    If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso CInt(daqPopUpValue.Value) > 1 Then
+                    If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) AndAlso Math.Round(CDbl(daqPopUpValue.Value)) > 1 AndAlso Math.Round(CDbl(daqPopUpValue.Value)) <= Integer.MaxValue Then
                         pr_repeatAnalysis = CInt(daqPopUpValue.Value)
                     Else
                         pr_repeatAnalysis = 1

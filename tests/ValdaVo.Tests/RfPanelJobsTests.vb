@@ -182,6 +182,28 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
+    ' A repeat count beyond any number's size, typed for a preset, runs the preset once, like any
+    ' other count that is not a number above 1.
+    <Fact>
+    Public Sub TooLargeRepeatCountRunsOnce()
+        TestDatabase.CreateDatabase()
+        Dim lIp As String = ""
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp)
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+            Dim lValue As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqPopUpValue")
+            lValue.Action = "repeatpresetanalysis"
+            lValue.Value = "99999999999"
+            RfPanelAnalysisTests.prs_invoke(lValue, "pbAccept_Click")
+            Assert.Equal(1, CInt(RfPanelAnalysisTests.prf_get(lPanel, "pr_repeatAnalysis")))
+            Assert.Equal("PRESET", CStr(RfPanelAnalysisTests.prf_get(lPanel, "daqAlertMessage").Action))
+        Finally
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' STOP, pressed on the panel while a Life measures an MCO, reaches the device between the
     ' analysis' steps: the device stops its job, the panel can start again and the device is
     ' still read.
