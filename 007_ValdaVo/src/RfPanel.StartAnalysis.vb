@@ -217,6 +217,7 @@ Partial Public Class RfPanel
 
         If check_dbConnection Then
             pr_dbFunc.LoadSMTP(SMTP_SendAddress, SMTP_FromAddress, SMTP_ReplyToAddress, SMTP_Host, SMTP_Port, SMTP_SSLEnabled, SMTP_Password)
+            pr_dbFunc.CloseDB()
             ' Every field must be non-empty and the port above zero. In VB a Nothing string
             ' compares equal to "", so an unset field also blocks sending.
             If SMTP_SendAddress > "" AndAlso SMTP_FromAddress > "" AndAlso SMTP_ReplyToAddress > "" AndAlso SMTP_Host > "" AndAlso SMTP_Port > 0 AndAlso SMTP_Password > "" Then
