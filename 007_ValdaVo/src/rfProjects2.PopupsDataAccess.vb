@@ -162,12 +162,12 @@ Partial Public Class rfProjects2
         If rgvAnalysis.SelectedRows IsNot Nothing AndAlso rgvAnalysis.SelectedRows.Count > 0 Then
             If pr_dbEnabled Then
                 Try
-                    ' The view is refreshed only when the database reports success; any exception
-                    ' is swallowed.
+                    ' The view is refreshed only when the database reports success.
                     If pr_dbFunctions.HideAnalysis(CInt(rgvAnalysis.SelectedRows(0).Cells("anaId").Value)) Then
                         prs_viewProjects()
                     End If
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message)
 
                 End Try
             End If
@@ -198,6 +198,7 @@ Partial Public Class rfProjects2
                     Try
                         prs_refreshProjects()
                     Catch ex As Exception
+                        MessageBox.Show(ex.Message)
 
                     End Try
                 End If
@@ -214,6 +215,7 @@ Partial Public Class rfProjects2
                         prs_viewProjects()
                     End If
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message)
 
                 End Try
             End If
@@ -240,6 +242,7 @@ Partial Public Class rfProjects2
                     Try
                         prs_refreshProjects()
                     Catch ex As Exception
+                        MessageBox.Show(ex.Message)
 
                     End Try
                 End If
