@@ -276,20 +276,19 @@ Partial Public Class rfProjects
                             bodyS = bodyS & "Précipitation finale (µS): " + CType(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")), String) & "<br>" & vbCrLf
                             ' This is a percentage of the start value with two decimals. For 37
                             ' and 1200: 37 * 100 / 1200 = 3.0833, times 100 is 308.33, CInt rounds
-                            ' to 308, and dividing by 100 gives 3.08. StartMeasure must be present
-                            ' and non-zero here, or the arithmetic throws and the send stops.
-                            bodyS = bodyS & "Précipitation finale (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            ' to 308, and dividing by 100 gives 3.08. The line is left out when
+                            ' StartMeasure is null or zero.
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Précipitation finale (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If aType = "MCL" OrElse aType = "DIT" Then
                             ' Precipitation4, Precipitation24 and PrecipitationINF are read
-                            ' without a null check. MCL and DIT rows need all three, plus
-                            ' StartMeasure.
+                            ' without a null check. MCL and DIT rows need all three.
                             bodyS = bodyS & "Précipitation à 4h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Précipitation à 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Précipitation à 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Précipitation à 24h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Précipitation à 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Précipitation à 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Précipitation à INF(µS): " + CType(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Précipitation à INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Précipitation à INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
 
                         ' The value is converted with the current culture, so the decimal
@@ -344,15 +343,15 @@ Partial Public Class rfProjects
                         End If
                         If Not dettReport.Rows(0).IsNull("Precipitation") Then
                             bodyS = bodyS & "Gesamte Abnahme (µS): " + CType(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Gesamte Abnahme (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Gesamte Abnahme (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If aType = "MCL" OrElse aType = "DIT" Then
                             bodyS = bodyS & "Abnahme nach 4h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Abnahme nach 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Abnahme nach 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Abnahme nach 24h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Abnahme nach 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Abnahme nach 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Abnahme Maximal (µS): " + CType(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Abnahme Maximal (%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Abnahme Maximal (%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
 
                         If fin_value <> -100 Then
@@ -398,15 +397,15 @@ Partial Public Class rfProjects
                         End If
                         If Not dettReport.Rows(0).IsNull("Precipitation") Then
                             bodyS = bodyS & "Precipitación Final (µS): " + CType(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitación Final (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitación Final (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If aType = "MCL" OrElse aType = "DIT" Then
                             bodyS = bodyS & "Precipitación a las 4h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitación a las 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitación a las 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Precipitación a las 24h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitación a las 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitación a las 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Precipitación al INF(µS): " + CType(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitación al INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitación al INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If fin_value <> -100 Then
                             bodyS = bodyS & "Temperatura de Saturación (°C): " + CType(fin_value, String) & "<br>" & vbCrLf
@@ -451,15 +450,15 @@ Partial Public Class rfProjects
                         End If
                         If Not dettReport.Rows(0).IsNull("Precipitation") Then
                             bodyS = bodyS & "Precipitação Final (µS): " + CType(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitação Final (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitação Final (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If aType = "MCL" OrElse aType = "DIT" Then
                             bodyS = bodyS & "Precipitação ao fim de 4h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitação ao fim de 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitação ao fim de 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Precipitação ao fim de 24h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitação ao fim de 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitação ao fim de 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Precipitação em INF(µS): " + CType(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitação em INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitação em INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If fin_value <> -100 Then
                             bodyS = bodyS & "Temperatura de Saturação (°C): " + CType(fin_value, String) & "<br>" & vbCrLf
@@ -504,15 +503,15 @@ Partial Public Class rfProjects
                         End If
                         If Not dettReport.Rows(0).IsNull("Precipitation") Then
                             bodyS = bodyS & "Precipitazione finale  (µS): " + CType(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitazione finale (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitazione finale (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If aType = "MCL" OrElse aType = "DIT" Then
                             bodyS = bodyS & "Precipitazione a 4h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitazione a 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitazione a 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Precipitazione a 24h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitazione a 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitazione a 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Precipitazione a INF(µS): " + CType(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitazione a INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitazione a INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If fin_value <> -100 Then
                             bodyS = bodyS & "Temperatura di saturazione (°C): " + CType(fin_value, String) & "<br>" & vbCrLf
@@ -557,15 +556,15 @@ Partial Public Class rfProjects
                         End If
                         If Not dettReport.Rows(0).IsNull("Precipitation") Then
                             bodyS = bodyS & "Final precipitation (µS): " + CType(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Final precipitation (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Final precipitation (%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation") < 0, -dettReport.Rows(0)("Precipitation"), dettReport.Rows(0)("Precipitation")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If aType = "MCL" OrElse aType = "DIT" Then
                             bodyS = bodyS & "Precipitation at 4h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitation at 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitation at 4h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation4") < 0, -dettReport.Rows(0)("Precipitation4"), dettReport.Rows(0)("Precipitation4")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Precipitation at 24h(µS): " + CType(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitation at 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitation at 24h(%): " + CType(CInt(IIf(dettReport.Rows(0)("Precipitation24") < 0, -dettReport.Rows(0)("Precipitation24"), dettReport.Rows(0)("Precipitation24")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                             bodyS = bodyS & "Precipitation at INF(µS): " + CType(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")), String) & "<br>" & vbCrLf
-                            bodyS = bodyS & "Precipitation at INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
+                            If Not dettReport.Rows(0).IsNull("StartMeasure") AndAlso dettReport.Rows(0)("StartMeasure") <> 0 Then bodyS = bodyS & "Precipitation at INF(%): " + CType(CInt(IIf(dettReport.Rows(0)("PrecipitationINF") < 0, -dettReport.Rows(0)("PrecipitationINF"), dettReport.Rows(0)("PrecipitationINF")) * 100 / dettReport.Rows(0)("StartMeasure") * 100) / 100, String) & "<br>" & vbCrLf
                         End If
                         If fin_value <> -100 Then
                             bodyS = bodyS & "Saturation Temperature (°C): " + CType(fin_value, String) & "<br>" & vbCrLf

@@ -151,4 +151,28 @@ Public Class rfProjectsTests
         lForm.Close()
     End Sub
 
+    ' An analysis saved without a start conductivity is still mailed, without its percentage lines.
+    <Fact>
+    Public Sub EmailIsSentForAnAnalysisWithoutStartConductivity()
+        Dim lDB As String = Nothing, lId As Integer
+        Dim lForm = prf_open(lDB, lId)
+        Dim lBody As String = Nothing
+        AddHandler lForm.OnEmail, Sub(ByRef pSource As Object, pSubject As String, pBody As String, pAttach() As String, pFrom As String, pFromDisplay As String, pTo As String, pToDisplay As String, pServer As String, pLogin As String, pPwd As String, pPort As String, pSSL As Boolean, pNotify As Boolean)
+                                      lBody = pBody
+                                  End Sub
+        prf_grid(lForm, "rgvAnalysis").Rows(0).Cells("graphic").Value = True
+        prs_invoke(lForm, "prs_graphicRefresh")
+        Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)
+            conn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand("UPDATE analisi SET ana_conduttivitaInizio = NULL WHERE ana_id = @id", conn)
+                cmd.Parameters.AddWithValue("@id", lId)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+        prs_invoke(lForm, "prs_sendEmail", "boss@example.org", False)
+        Assert.Contains("WINE 12", lBody)
+        Assert.DoesNotContain("(%)", lBody)
+        lForm.Close()
+    End Sub
+
 End Class
