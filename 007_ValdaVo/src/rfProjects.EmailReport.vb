@@ -170,7 +170,7 @@ Partial Public Class rfProjects
                     Dim note As String = ""
                     Dim versSis As String = ""
                     Dim correctionFactor As Decimal
-                    Dim areadif As Decimal
+                    Dim areadif As Decimal = 0
                     ' When the configuration is not found, note stays empty and its line prints as
                     ' a bare <br>. The sample time lines appear only when tSamp or tMaxSamp ends
                     ' above 0.
