@@ -591,10 +591,9 @@ Partial Public Class rfProjects
                     End If
                     ' The first analysis found names the subject after its Description, with \ and
                     ' / turned into _. Any later analysis replaces that with the generic subject.
-                    ' Description must be non-null on that first row, because CType to String is
-                    ' applied directly.
+                    ' A null Description gives an empty name after "Report ".
                     If indEmail = "" Then
-                        indEmail = "Report " & Replace(Replace(CType(dettReport.Rows(0)("Description"), String), "\", "_"), "/", "_")
+                        indEmail = "Report " & Replace(Replace(dettReport.Rows(0)("Description").ToString(), "\", "_"), "/", "_")
                     Else
                         indEmail = "CheckStab Report"
                     End If
