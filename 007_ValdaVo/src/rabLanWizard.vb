@@ -250,6 +250,7 @@ Public Class rabLanWizard
 
                 For i = 0 To pr_deviceCount - 1
 
+                    Try
                     WriteLog("prs_checkDevices", "Device index", i)
                     pos = pr_deviceList(i).IndexOf("<")
                     deviceIP = pr_deviceList(i).Substring(0, pos)
@@ -273,7 +274,7 @@ Public Class rabLanWizard
                         deviceSI = pr_deviceList(i).Substring(pos + 1, pos3 - pos - 1)
                     Else
                         ' An entry with no separator has no MAC and no SI. It needs a space after
-                        ' the name, or Substring throws.
+                        ' the name, or Substring throws and the device is skipped.
                         deviceName = pr_deviceList(i).Substring(pos + 1, pr_deviceList(i).IndexOf(" ", pos) - pos - 1)
                         deviceSI = ""
                     End If
@@ -303,6 +304,12 @@ Public Class rabLanWizard
                     Else
                         prs_display(My.Resources.LAN_Reconfiguring & ": " & deviceName & " " & deviceSI & " " & My.Resources.LAN_with & " mac " & deviceMAC)
                     End If
+                    Catch ex As Exception
+                        WriteLog("prs_checkDevices", "exception", ex.Message)
+                        ' A reply that cannot be read is skipped: an address outside the subnet is
+                        ' neither reconfigured nor registered below, so no stale entry is used.
+                        pr_deviceIPs(i) = "-"
+                    End Try
 
                 Next
 
