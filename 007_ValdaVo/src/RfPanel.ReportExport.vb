@@ -351,8 +351,9 @@ Partial Public Class RfPanel
                                     ' 493.6, then CInt 494, so 4.94 is shown. CInt rounds halves
                                     ' to the even neighbour, so 12.5 becomes 12 and 0.125 % shows
                                     ' as 0.12. Every "%" line in every language uses this same
-                                    ' formula, only on a different column.
-                                    _report = _report & "Précipitation finale (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    ' formula, only on a different column, and is left out when
+                                    ' StartMeasure is null or zero.
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Précipitation finale (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If (_analysisType = "MCL" OrElse _analysisType = "DIT") Then
@@ -360,11 +361,11 @@ Partial Public Class RfPanel
                                     ' IsNull check. These rows must hold values in Precipitation4,
                                     ' Precipitation24 and PrecipitationINF.
                                     _report = _report & "Précipitation à 4h(µS): " & IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) & "<br>" & vbCrLf
-                                    _report = _report & "Précipitation à 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Précipitation à 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Précipitation à 24h(µS): " & IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) & "<br>" & vbCrLf
-                                    _report = _report & "Précipitation à 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Précipitation à 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Précipitation à INF(µS): " & IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) & "<br>" & vbCrLf
-                                    _report = _report & "Précipitation à INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Précipitation à INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 ' _areaDif is only read from the row for SAT, so other types print
@@ -420,16 +421,16 @@ Partial Public Class RfPanel
 
                                 If Not _tempDT.Rows(0).IsNull("Precipitation") Then
                                     _report = _report & "Gesamte Abnahme (µS): " & IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) & "<br>" & vbCrLf
-                                    _report = _report & "Gesamte Abnahme (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Gesamte Abnahme (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If (_analysisType = "MCL" OrElse _analysisType = "DIT") Then
                                     _report = _report & "Abnahme nach 4h(µS): " & IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) & "<br>" & vbCrLf
-                                    _report = _report & "Abnahme nach 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Abnahme nach 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Abnahme nach 24h(µS): " & IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) & "<br>" & vbCrLf
-                                    _report = _report & "Abnahme nach 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Abnahme nach 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Abnahme Maximal (µS): " & IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) & "<br>" & vbCrLf
-                                    _report = _report & "Abnahme Maximal (%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Abnahme Maximal (%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
 
@@ -480,16 +481,16 @@ Partial Public Class RfPanel
                                 End If
                                 If Not _tempDT.Rows(0).IsNull("Precipitation") Then
                                     _report = _report & "Precipitación Final (µS): " & IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitación Final (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitación Final (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If (_analysisType = "MCL" OrElse _analysisType = "DIT") Then
                                     _report = _report & "Precipitación a las 4h(µS): " & IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitación a las 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitación a las 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Precipitación a las 24h(µS): " & IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitación a las 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitación a las 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Precipitación al INF(µS): " & IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitación al INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitación al INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If _saturationTemperature <> -100 Then
@@ -538,16 +539,16 @@ Partial Public Class RfPanel
                                 End If
                                 If Not _tempDT.Rows(0).IsNull("Precipitation") Then
                                     _report = _report & "Precipitação Final (µS): " & IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitação Final (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitação Final (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If (_analysisType = "MCL" OrElse _analysisType = "DIT") Then
                                     _report = _report & "Precipitação ao fim de 4h(µS): " & IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitação ao fim de 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitação ao fim de 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Precipitação ao fim de 24h(µS): " & IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitação ao fim de 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitação ao fim de 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Precipitação em INF(µS): " & IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitação em INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitação em INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If _saturationTemperature <> -100 Then
@@ -597,16 +598,16 @@ Partial Public Class RfPanel
                                 End If
                                 If Not _tempDT.Rows(0).IsNull("Precipitation") Then
                                     _report = _report & "Precipitazione finale  (µS): " & IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitazione finale (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitazione finale (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If (_analysisType = "MCL" OrElse _analysisType = "DIT") Then
                                     _report = _report & "Precipitazione a 4h(µS): " & IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitazione a 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitazione a 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Precipitazione a 24h(µS): " & IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitazione a 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitazione a 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Precipitazione a INF(µS): " & IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitazione a INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitazione a INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If _saturationTemperature <> -100 Then
@@ -656,16 +657,16 @@ Partial Public Class RfPanel
                                 End If
                                 If Not _tempDT.Rows(0).IsNull("Precipitation") Then
                                     _report = _report & "Final precipitation (µS): " & IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) & "<br>" & vbCrLf
-                                    _report = _report & "Final precipitation (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Final precipitation (%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation") < 0, -_tempDT.Rows(0)("Precipitation"), _tempDT.Rows(0)("Precipitation")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If (_analysisType = "MCL" OrElse _analysisType = "DIT") Then
                                     _report = _report & "Precipitation at 4h(µS): " & IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitation at 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitation at 4h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation4") < 0, -_tempDT.Rows(0)("Precipitation4"), _tempDT.Rows(0)("Precipitation4")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Precipitation at 24h(µS): " & IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitation at 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitation at 24h(%): " & CInt((IIf(_tempDT.Rows(0)("Precipitation24") < 0, -_tempDT.Rows(0)("Precipitation24"), _tempDT.Rows(0)("Precipitation24")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                     _report = _report & "Precipitation at INF(µS): " & IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) & "<br>" & vbCrLf
-                                    _report = _report & "Precipitation at INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
+                                    If Not _tempDT.Rows(0).IsNull("StartMeasure") AndAlso _tempDT.Rows(0)("StartMeasure") <> 0 Then _report = _report & "Precipitation at INF(%): " & CInt((IIf(_tempDT.Rows(0)("PrecipitationINF") < 0, -_tempDT.Rows(0)("PrecipitationINF"), _tempDT.Rows(0)("PrecipitationINF")) * 100) / _tempDT.Rows(0)("StartMeasure") * 100) / 100 & "<br>" & vbCrLf
                                 End If
 
                                 If _saturationTemperature <> -100 Then

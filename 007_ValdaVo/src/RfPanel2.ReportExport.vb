@@ -275,21 +275,20 @@ Partial Public Class RfPanel2
                                 ' The percentage is the absolute precipitation times 100 divided
                                 ' by StartMeasure, rounded by CInt. CInt rounds halves to the even
                                 ' integer: 45 µS on a 600 µS start gives 7.5, shown as 8, while 39
-                                ' µS gives 6.5, shown as 6. StartMeasure must be present and
-                                ' non-zero whenever Precipitation is present, because this line
-                                ' does not check it.
-                                vStr = vStr & "Précipitation finale (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                ' µS gives 6.5, shown as 6. The line is left out when
+                                ' StartMeasure is null or zero.
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Précipitation finale (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             ' For MCL the Precipitation4, Precipitation24 and PrecipitationINF
                             ' columns are read with no null check, and each is divided by
                             ' StartMeasure. MCL rows must carry all four values.
                             If vType = "MCL" Then
                                 vStr = vStr & "Précipitation à 4h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) & "<br>" & vbLf
-                                vStr = vStr & "Précipitation à 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Précipitation à 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Précipitation à 24h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) & "<br>" & vbLf
-                                vStr = vStr & "Précipitation à 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Précipitation à 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Précipitation à INF(µS): " & IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) & "<br>" & vbLf
-                                vStr = vStr & "Précipitation à INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Précipitation à INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             ' -100 means that no saturation temperature was loaded. Only SAT, MCC
                             ' and FST replace it, and only from a non-null column, so the
@@ -343,15 +342,15 @@ Partial Public Class RfPanel2
                             End If
                             If Not vAnalysisList.Rows(0).IsNull("Precipitation") Then
                                 vStr = vStr & "Gesamte Abnahme (µS): " & IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) & "<br>" & vbLf
-                                vStr = vStr & "Gesamte Abnahme (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Gesamte Abnahme (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vType = "MCL" Then
                                 vStr = vStr & "Abnahme nach 4h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) & "<br>" & vbLf
-                                vStr = vStr & "Abnahme nach 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Abnahme nach 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Abnahme nach 24h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) & "<br>" & vbLf
-                                vStr = vStr & "Abnahme nach 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Abnahme nach 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Abnahme Maximal (µS): " & IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) & "<br>" & vbLf
-                                vStr = vStr & "Abnahme Maximal (%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Abnahme Maximal (%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vForecast <> -100 Then
                                 vStr = vStr & "Sättigungstemperatur (°C): " & vForecast & "<br>" & vbLf
@@ -398,15 +397,15 @@ Partial Public Class RfPanel2
                             End If
                             If Not vAnalysisList.Rows(0).IsNull("Precipitation") Then
                                 vStr = vStr & "Precipitación Final (µS): " & IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitación Final (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitación Final (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vType = "MCL" Then
                                 vStr = vStr & "Precipitación a las 4h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitación a las 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitación a las 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Precipitación a las 24h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitación a las 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitación a las 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Precipitación al INF(µS): " & IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitación al INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitación al INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vForecast <> -100 Then
                                 vStr = vStr & "Temperatura de Saturación (°C): " & vForecast & "<br>" & vbLf
@@ -453,15 +452,15 @@ Partial Public Class RfPanel2
                             End If
                             If Not vAnalysisList.Rows(0).IsNull("Precipitation") Then
                                 vStr = vStr & "Precipitação Final (µS): " & IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitação Final (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitação Final (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vType = "MCL" Then
                                 vStr = vStr & "Precipitação ao fim de 4h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitação ao fim de 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitação ao fim de 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Precipitação ao fim de 24h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitação ao fim de 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitação ao fim de 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Precipitação em INF(µS): " & IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitação em INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitação em INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vForecast <> -100 Then
                                 vStr = vStr & "Temperatura de Saturação (°C): " & vForecast & "<br>" & vbLf
@@ -508,15 +507,15 @@ Partial Public Class RfPanel2
                             End If
                             If Not vAnalysisList.Rows(0).IsNull("Precipitation") Then
                                 vStr = vStr & "Precipitazione finale  (µS): " & IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitazione finale (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitazione finale (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vType = "MCL" Then
                                 vStr = vStr & "Precipitazione a 4h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitazione a 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitazione a 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Precipitazione a 24h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitazione a 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitazione a 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Precipitazione a INF(µS): " & IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitazione a INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitazione a INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vForecast <> -100 Then
                                 vStr = vStr & "Temperatura di saturazione (°C): " & vForecast & "<br>" & vbLf
@@ -565,15 +564,15 @@ Partial Public Class RfPanel2
                             End If
                             If Not vAnalysisList.Rows(0).IsNull("Precipitation") Then
                                 vStr = vStr & "Final precipitation (µS): " & IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) & "<br>" & vbLf
-                                vStr = vStr & "Final precipitation (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Final precipitation (%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation") < 0, -vAnalysisList.Rows(0)("Precipitation"), vAnalysisList.Rows(0)("Precipitation")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vType = "MCL" Then
                                 vStr = vStr & "Precipitation at 4h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitation at 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitation at 4h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation4") < 0, -vAnalysisList.Rows(0)("Precipitation4"), vAnalysisList.Rows(0)("Precipitation4")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Precipitation at 24h(µS): " & IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitation at 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitation at 24h(%): " & CInt((IIf(vAnalysisList.Rows(0)("Precipitation24") < 0, -vAnalysisList.Rows(0)("Precipitation24"), vAnalysisList.Rows(0)("Precipitation24")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                                 vStr = vStr & "Precipitation at INF(µS): " & IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) & "<br>" & vbLf
-                                vStr = vStr & "Precipitation at INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
+                                If Not vAnalysisList.Rows(0).IsNull("StartMeasure") AndAlso vAnalysisList.Rows(0)("StartMeasure") <> 0 Then vStr = vStr & "Precipitation at INF(%): " & CInt((IIf(vAnalysisList.Rows(0)("PrecipitationINF") < 0, -vAnalysisList.Rows(0)("PrecipitationINF"), vAnalysisList.Rows(0)("PrecipitationINF")) * 100) / vAnalysisList.Rows(0)("StartMeasure")) & "<br>" & vbLf
                             End If
                             If vForecast <> -100 Then
                                 vStr = vStr & "Saturation Temperature (°C): " & vForecast & "<br>" & vbLf
