@@ -185,8 +185,10 @@ Public Class DatabaseTests
     Assert.Equal(0, lAll.Rows.Count)
   End Sub
 
-  <Fact>
-  Public Sub Project_IsMovedToAnArchive()
+  <Theory>
+  <InlineData(False)>
+  <InlineData(True)>
+  Public Sub Project_IsMovedToAnArchive(ByVal pOlderArchive As Boolean)
     Dim lAnaId As Integer = pr_db.SaveAnalysis(prf_analysis("P1", "T1"), 0)
     Dim lProId As Integer = pr_db.SaveProject("P1")
     Dim lArchive As String = Path.Combine(pr_folder, "daq20240506.mdb")
@@ -194,6 +196,11 @@ Public Class DatabaseTests
     Dim lDriver As New daAccessOle
     Dim lConn As Object = lDriver.NewConnection()
     lDriver.OpenConnection(lConn, lArchive, "", "", "", "")
+    If pOlderArchive Then
+      ' An archive made before the flag columns: the move adds them to it.
+      lDriver.ExecuteSql(lConn, "ALTER TABLE device DROP COLUMN dev_simstabilab", Nothing)
+      lDriver.ExecuteSql(lConn, "ALTER TABLE analisi DROP COLUMN ana_simstabilab", Nothing)
+    End If
 
     Assert.True(pr_db.MoveProject(lProId, lDriver, lConn))
     lDriver.CloseConnection(lConn)

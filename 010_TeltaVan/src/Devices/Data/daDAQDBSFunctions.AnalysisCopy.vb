@@ -45,35 +45,35 @@ Partial Public Class daDAQDBSFunctions
         ' both name dev_simstabilab and ana_simstabilab, which is why both drivers are probed.
         mSql = "SELECT dev_simstabilab FROM device WHERE 1=2"
         Try
-            pToDriver.SelectSql(pr_dbConn, mSql, Nothing, mReader)
+            pToDriver.SelectSql(pToConn, mSql, Nothing, mReader)
 
             mReader.Close()
         Catch ex As Exception
             ' The bit column gets default 0, which applies to rows inserted without a value for
             ' it.
-            pToDriver.ExecuteSql(pr_dbConn, "ALTER TABLE device ADD dev_simstabilab bit default 0", Nothing)
+            pToDriver.ExecuteSql(pToConn, "ALTER TABLE device ADD dev_simstabilab bit default 0", Nothing)
         End Try
         Try
-            pFromDriver.SelectSql(pr_dbConn, mSql, Nothing, mReader)
+            pFromDriver.SelectSql(pFromConn, mSql, Nothing, mReader)
 
             mReader.Close()
         Catch ex As Exception
-            pFromDriver.ExecuteSql(pr_dbConn, "ALTER TABLE device ADD dev_simstabilab bit default 0", Nothing)
+            pFromDriver.ExecuteSql(pFromConn, "ALTER TABLE device ADD dev_simstabilab bit default 0", Nothing)
         End Try
         mSql = "SELECT ana_simstabilab FROM analisi WHERE 1=2"
         Try
-            pToDriver.SelectSql(pr_dbConn, mSql, Nothing, mReader)
+            pToDriver.SelectSql(pToConn, mSql, Nothing, mReader)
 
             mReader.Close()
         Catch ex As Exception
-            pToDriver.ExecuteSql(pr_dbConn, "ALTER TABLE analisi ADD ana_simstabilab bit default 0", Nothing)
+            pToDriver.ExecuteSql(pToConn, "ALTER TABLE analisi ADD ana_simstabilab bit default 0", Nothing)
         End Try
         Try
-            pFromDriver.SelectSql(pr_dbConn, mSql, Nothing, mReader)
+            pFromDriver.SelectSql(pFromConn, mSql, Nothing, mReader)
 
             mReader.Close()
         Catch ex As Exception
-            pFromDriver.ExecuteSql(pr_dbConn, "ALTER TABLE analisi ADD ana_simstabilab bit default 0", Nothing)
+            pFromDriver.ExecuteSql(pFromConn, "ALTER TABLE analisi ADD ana_simstabilab bit default 0", Nothing)
         End Try
 
         ' pExist is reset here so the caller sees True only when the analysis id already exists in
@@ -653,7 +653,7 @@ Partial Public Class daDAQDBSFunctions
                         pToDriver.SelectSql(pToConn, mSql, mTrans, mReader)
                         If mReader.Read Then
                             'se esiste verifico che abbia gli stessi dati
-                            If lDate <> mReader.GetDateTime(0) And mDevice <> mReader.GetString(1) And mCampioneId <> mReader.GetString(2) Then
+                            If lDate <> mReader.GetDateTime(0) Or mDevice <> mReader.GetString(1) Or mCampioneId <> mReader.GetString(2) Then
                                 mReader.Close()
                                 pToDriver.RollbackTransaction(mTrans)
                                 WriteLog("EXCEPTION", "prf_copyAnalysis", "Timed data with id " & mIstId & " for analysis with id " & pAnaId & " already exist in the destination db with a different datas")
@@ -1309,6 +1309,9 @@ Partial Public Class daDAQDBSFunctions
                     ' Any exception thrown before the source transaction starts lands here. That
                     ' includes a GetString or GetDateTime call on a null column. The destination
                     ' is rolled back, and no source row has been deleted at this point.
+                    If mReader IsNot Nothing AndAlso Not mReader.IsClosed Then
+                        mReader.Close()
+                    End If
                     pToDriver.RollbackTransaction(mTrans)
                     WriteLog("EXCEPTION", "prf_copyAnalysis", "Analysis with id " & pAnaId & ": " & ex.Message)
                     Return False
