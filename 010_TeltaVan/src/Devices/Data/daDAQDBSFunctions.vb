@@ -163,6 +163,10 @@ Namespace Devices.Data
                 lDriver.ExecuteSql(lConn, "create table test(idt int)", Nothing)
             Catch ex As Exception
                 WriteLog("EXCEPTION", "IsWritableDB", lFunctions.GetErrorMessage(ex))
+                Try
+                    lDriver.CloseConnection(lConn)
+                Catch
+                End Try
                 Return False
             End Try
             Try
@@ -171,6 +175,10 @@ Namespace Devices.Data
                 lDriver.ExecuteSql(lConn, "drop table test", Nothing)
             Catch ex As Exception
                 WriteLog("EXCEPTION", "IsWritableDB", lFunctions.GetErrorMessage(ex))
+                Try
+                    lDriver.CloseConnection(lConn)
+                Catch
+                End Try
                 Return False
             End Try
 
@@ -226,6 +234,10 @@ Namespace Devices.Data
                 prs_checkDB()
             Catch ex As Exception
                 WriteLog("EXCEPTION", "OpenDB", lFunctions.GetErrorMessage(ex))
+                Try
+                    CloseDB()
+                Catch
+                End Try
                 ' MsgBox shows a modal dialog, so a failed open waits for the user after logging.
                 MsgBox(lFunctions.GetErrorMessage(ex))
                 pr_dbEnabled = False
