@@ -101,6 +101,7 @@ Namespace Devices.Data
                 If pStdDataComm.IsParameter("DEVICESTATUSSTEP") Then pr_deviceStatusStep = pStdDataComm.GetParameter("DEVICESTATUSSTEP", False)
                 If pStdDataComm.IsParameter("PROCEDURESTATUS") Then pr_procedureStatus = pStdDataComm.GetParameter("PROCEDURESTATUS", False)
                 If pStdDataComm.IsParameter("PROCEDURENAME") Then pr_procedureName = pStdDataComm.GetParameter("PROCEDURENAME", False)
+                If pStdDataComm.IsParameter("PROCEDURE") Then pr_procedure = pStdDataComm.GetParameter("PROCEDURE", False)
                 If pStdDataComm.IsParameter("SAMPLETEMPERATURESTABILITY") Then pr_stabilitaCampione = pStdDataComm.GetParameter("SAMPLETEMPERATURESTABILITY", False)
 
             Catch ex As Exception
