@@ -514,10 +514,10 @@ Public Class daInstrument
             Case "CHKTAR"
                 Return "CHKTAR" & prf_hex4(CInt(pr_measure * 10D)) & prf_hex4(CInt(pr_measure * 10D)) & "A0" & vbCr
             Case "CLOSEW"
-                If pMode = "" Then
-                    ' The confirmation window closed: the analysis waiting for it goes on.
+                If pMode = "W" AndAlso Convert.ToInt32(pField1, 16) = 8 Then
+                    ' Window 8 is the confirmation window: closed from the program, the analysis
+                    ' waiting for it goes on.
                     If pr_job = 0 Then prs_startJob("MCO", JOB_MCORUNNING)
-                    Return prf_statusFrame("CLOSEW") & vbCr
                 End If
                 If pMode = "W" AndAlso Convert.ToInt32(pField1, 16) = 0 Then
                     ' Window 0 is the i-series' switch-off screen: closed from the program, the

@@ -185,6 +185,19 @@ Public Class ProtocolTests
     End Sub
 
     <Fact>
+    Public Sub ISeriesAcceptClosesTheConfirmationWindow()
+        Dim p As New daDAQLife
+        Dim data As daStdDataCommInterface = p.ProtocolData
+        Dim tx As String = ""
+        Dim more As String = ""
+        data.SetParameter("DEVICEMODEL", "iLIFE", False)
+        data.SetParameter("DEVICESTATUS", "WAITING", False)
+        data.SetParameter("PROCEDURESTATUS", "MCOCONFIRM", False)
+        p.GetTxMsg("ACCEPT", data, tx, more)
+        Assert.Equal("CLOSEW00080000W0" & vbCr, tx)
+    End Sub
+
+    <Fact>
     Public Sub HistoryReplyWaitsForRecordsUntilTheEndKey()
         Dim p As New daDAQLife
         Dim r = Parse(p, "ON", "HISTRY", "HISTRY00040000A0")

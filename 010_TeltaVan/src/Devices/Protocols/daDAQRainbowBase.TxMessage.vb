@@ -1771,16 +1771,16 @@ Partial Public MustInherit Class daDAQRainbowBase
                             poutTxMsg = "ACTFCOW" & SID & vbCr
                             CMD = "FCO"
                         ElseIf DEV = "WAITING" And PRC = "MCOCONFIRM" Then
-                            poutTxMsg = "CLOSEW00080000" & SID & vbCr
+                            poutTxMsg = "CLOSEW00080000W" & SID & vbCr
                             CMD = "READMS"
                         ElseIf DEV = "WAITING" And PRC = "ISTCONFIRM" Then
-                            poutTxMsg = "CLOSEW00080000" & SID & vbCr
+                            poutTxMsg = "CLOSEW00080000W" & SID & vbCr
                             CMD = "READMS"
                         ElseIf DEV = "WAITING" And PRC = "MCCCONFIRM" Then
-                            poutTxMsg = "CLOSEW00080000" & SID & vbCr
+                            poutTxMsg = "CLOSEW00080000W" & SID & vbCr
                             CMD = "READMS"
                         ElseIf DEV = "WAITING" And PRC = "FSTCONFIRM" Then
-                            poutTxMsg = "CLOSEW00080000" & SID & vbCr
+                            poutTxMsg = "CLOSEW00080000W" & SID & vbCr
                             CMD = "READMS"
                         ElseIf DEV = "WAITING" And PRC = "MCLCONFIRM" Then
                             poutTxMsg = "CLOSEW00080000" & SID & vbCr
@@ -1789,7 +1789,7 @@ Partial Public MustInherit Class daDAQRainbowBase
                             poutTxMsg = "CLOSEW00080000" & SID & vbCr
                             CMD = "READMS"
                         ElseIf DEV = "WAITING" And PRC = "SATCONFIRM" Then
-                            poutTxMsg = "CLOSEW00080000" & SID & vbCr
+                            poutTxMsg = "CLOSEW00080000W" & SID & vbCr
                             CMD = "READMS"
                         End If
                     Else
