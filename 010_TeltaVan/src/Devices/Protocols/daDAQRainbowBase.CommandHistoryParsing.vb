@@ -202,10 +202,9 @@ Namespace Devices.Protocols
                         ' The reply needs at least one asterisk; without it the index throws and
                         ' the reply ends invalid.
                         poutData1 = pMsg.Split("*")(1) 'Running/Error
-                        ' Unlike STSANA and READAN, this takes everything from character 11 on,
-                        ' later asterisks included. It starts at the right place only when the
-                        ' text before it is 11 characters long.
-                        poutData2 = pMsg.Substring(11) 'T1,T2,Flu1,Flu2,dTemp,ExAICT
+                        ' Unlike STSANA and READAN, this takes everything after the second
+                        ' asterisk, later asterisks included, whatever the length of the status field.
+                        poutData2 = pMsg.Substring(pMsg.IndexOf("*", pMsg.IndexOf("*") + 1) + 1) 'T1,T2,Flu1,Flu2,dTemp,ExAICT
                         poutValid = True
                         poutError = "" 'error
                     Case "STSANA" 'analysis status response
