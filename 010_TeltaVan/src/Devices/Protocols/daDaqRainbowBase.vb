@@ -279,9 +279,9 @@ Namespace Devices.Protocols
                 If vStartIndex > 0 Then
                     Dim vEndIndex As Int16 = InStr(vStartIndex, pParameters, "&")
                     If vEndIndex > 0 Then
-                        b = prf_getData(pParameters.Substring(vStartIndex + Len(pCode & "?"), vEndIndex - (vStartIndex + Len(pCode & "?"))), pType)
+                        b = prf_getData(pParameters.Substring(vStartIndex - 1 + Len(pCode & "?"), vEndIndex - (vStartIndex + Len(pCode & "?"))), pType)
                     Else
-                        b = prf_getData(pParameters.Substring(vStartIndex + Len(pCode & "?")), pType)
+                        b = prf_getData(pParameters.Substring(vStartIndex - 1 + Len(pCode & "?")), pType)
                     End If
                 Else
                     ' When the code is absent, or there are no parameters, the value comes from
@@ -300,10 +300,11 @@ Namespace Devices.Protocols
             Dim vCmd As String
             Dim vType As String
 
-            ' Any message not starting with READMS needs at least six characters, otherwise
-            ' Substring throws.
+            ' Any message not starting with READMS is matched on its first six characters (or
+            ' fewer when shorter), and SETTIME on its seven.
             If pRxMsg > "" AndAlso pRxMsg.StartsWith("READMS") = False Then
-                vCmd = pRxMsg.Substring(0, 6)
+                vCmd = pRxMsg.Substring(0, Math.Min(6, pRxMsg.Length))
+                If pRxMsg.StartsWith("SETTIME") Then vCmd = "SETTIME"
                 Select Case vCmd
                     Case "LOCKWD", "UNLOCK", "CLOSEW", "CHKWND", "PADMCC", _
                          "PADMCL", "PADCEL", "PAIST1", "PAIST2", "PAFLAG", _
