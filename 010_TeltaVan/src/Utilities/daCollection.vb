@@ -127,7 +127,7 @@ Namespace Utilities
         Public Property FieldValue As Object()
             Get
                 ' Same length rule as FieldKey: one trailing empty element.
-                Dim tValue(pr_fieldCount) As String
+                Dim tValue(pr_fieldCount) As Object
                 Dim i As Int16
 
                 For i = 0 To pr_fieldCount - 1
@@ -154,7 +154,7 @@ Namespace Utilities
 
         Public Property RequestFieldValue As Object()
             Get
-                Dim tValue(pr_fieldCount) As String
+                Dim tValue(pr_fieldCount) As Object
                 Dim i As Int16
 
                 For i = 0 To pr_fieldCount - 1
