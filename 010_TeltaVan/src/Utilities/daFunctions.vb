@@ -63,9 +63,9 @@ Namespace Utilities
                 If IsNothing(pDate) Then
                     TextDateFormat = ""
                 Else
-                    ' The "/" in a .NET format pattern stands for the current culture's date
-                    ' separator, so the separator in the result follows the culture.
-                    TextDateFormat = pDate.ToString("yyyy/MM/dd")
+                    ' The invariant culture keeps "/" as the date separator in the result,
+                    ' whatever the current culture.
+                    TextDateFormat = pDate.ToString("yyyy/MM/dd", CultureInfo.InvariantCulture)
                 End If
             Catch ex As Exception
                 Throw New System.ApplicationException("TextDateFormat :: Catched Error :: pDate: " + pDate, ex)
@@ -78,7 +78,7 @@ Namespace Utilities
                 If IsNothing(pDate) Then
                     TextDateTimeFormat = ""
                 Else
-                    TextDateTimeFormat = pDate.ToString("yyyy/MM/dd HH:mm:ss")
+                    TextDateTimeFormat = pDate.ToString("yyyy/MM/dd HH:mm:ss", CultureInfo.InvariantCulture)
                 End If
             Catch ex As Exception
                 Throw New System.ApplicationException("TextDateTimeFormat :: Catched Error :: pDate: " + pDate, ex)
@@ -190,15 +190,23 @@ Namespace Utilities
                 ' formatting.
                 Case "D"
                     'Date
-                    TextValueFormat = TextDateFormat(pValue)
+                    If pValue = "" Then
+                        TextValueFormat = ""
+                    Else
+                        TextValueFormat = TextDateFormat(pValue)
+                    End If
 
                 Case "H"
                     'Date and time
-                    TextValueFormat = TextDateTimeFormat(pValue)
+                    If pValue = "" Then
+                        TextValueFormat = ""
+                    Else
+                        TextValueFormat = TextDateTimeFormat(pValue)
+                    End If
 
                 Case "B"
                     'Boolean
-                    If pValue = "" Or pValue = "0" Or pValue.ToLower = "false" Then
+                    If pValue = "" OrElse pValue = "0" OrElse pValue.ToLower = "false" Then
                         ' Empty text, "0" and "false" in any letter case give "False". Any other
                         ' text, including "no", gives "True".
                         TextValueFormat = TextBoolFormat(False)
