@@ -235,7 +235,7 @@ Public Class repAnalysisGraphic2
 
                                 ' The forecast is built only when the absolute precipitation is at
                                 ' least 5. Each stage (4h, 24h, INF) must be no lower than the
-                                ' previous value and below the scaled start measure. Any failing
+                                ' previous value and, scaled, below the scaled start measure. Any failing
                                 ' stage replaces the whole text, earlier stages included, with
                                 ' "INVALID FORECASTING". For example, with precipitation -10,
                                 ' start 100 and stages 12, 15, 18, all three are shown.
@@ -249,23 +249,23 @@ Public Class repAnalysisGraphic2
 
                                     Dim vPrecip As Decimal = vSampleRow("precipitation4")
 
-                                    If vMin <= vPrecip And vStartMeasure > vPrecip Then
+                                    If vMin <= vPrecip And vStartMeasure > vPrecip / 1.92 Then
 
-                                        vPerc = Math.Abs(vPrecip * 100 / vStartMeasure)
+                                        vPerc = Math.Abs(vPrecip / 1.92 * 100 / vStartMeasure)
                                         vForecast = vForecast & " At 4h: " & Format(vPrecip, "###0.0") & " µS" & Format(vPerc, "#0.0") & "%"
                                         vMin = vPrecip
                                         vPrecip = vSampleRow("precipitation24")
 
-                                        If vMin <= vPrecip And vStartMeasure > vPrecip Then
+                                        If vMin <= vPrecip And vStartMeasure > vPrecip / 1.92 Then
 
-                                            vPerc = Math.Abs(vPrecip * 100 / vStartMeasure)
+                                            vPerc = Math.Abs(vPrecip / 1.92 * 100 / vStartMeasure)
                                             vForecast = vForecast & " At 24h: " & Format(vPrecip, "###0.0") & " µS" & Format(vPerc, "#0.0") & "%"
                                             vMin = vPrecip
                                             vPrecip = vSampleRow("precipitationINF")
 
-                                            If vMin <= vPrecip And vStartMeasure > vPrecip Then
+                                            If vMin <= vPrecip And vStartMeasure > vPrecip / 1.92 Then
 
-                                                vPerc = Math.Abs(vPrecip * 100 / vStartMeasure)
+                                                vPerc = Math.Abs(vPrecip / 1.92 * 100 / vStartMeasure)
                                                 vForecast = vForecast & " At INF: " & Format(vPrecip, "###0.0") & " µS" & Format(vPerc, "#0.0") & "%"
 
                                             Else
@@ -289,9 +289,9 @@ Public Class repAnalysisGraphic2
 
                                 End If
 
-                                ' This percentage uses the unscaled precipitation over the scaled
-                                ' start measure, so it is 1.92 times the one computed above.
-                                vPrecipitation = vSampleRow("precipitation")
+                                ' This percentage uses the scaled precipitation over the scaled
+                                ' start measure, so it matches the one computed above.
+                                vPrecipitation = vSampleRow("precipitation") / 1.92
                                 vPerc = Math.Abs(vPrecipitation * 100 / vStartMeasure)
                                 If CBool(rpt.Parameters("DisplayForecast").Value) = True Then
                                     pr_graphic.AnalysisAdd(vSampleRow("Description"), vSampleRow("Type") + " " + Format(Math.Abs(vSampleRow("Precipitation")), "###0.0") + " µS " + Format(vPerc, "#0.0") + "% " + vForecast, vSampleRow("typId"), vSampleRow("Type"), vAnalysisSamplesDT, vFilterPointsCount)
