@@ -340,24 +340,7 @@ Namespace Controllers
                 ' The peer closed the link; receive is not re-armed on this socket.
                 If lpeerClosed Then
                     WriteLog("DEBUG", "daClientSocket.Received remote close", "")
-
-                    If Not pr_closing Then
-                        If pr_resetcount < CO_RESETMAX Then
-                            CommReset()
-
-                        Else
-                            RaiseEvent OnCommRemoteClose(lexit, ltryReset, ltryClose)
-
-                            If ltryReset Then
-                                CommReset()
-
-                            ElseIf ltryClose Then
-                                Close()
-
-                            End If
-                        End If
-                    End If
-
+                    prs_linkDown()
                     Exit Sub
                 End If
 
@@ -413,24 +396,36 @@ Namespace Controllers
                 ' EndReceive is not called for this completion.
                 WriteLog("DEBUG", "daClientSocket.Received NOT READY", "")
 
-                If Not pr_closing Then
-                    If pr_resetcount < CO_RESETMAX Then
+                prs_linkDown()
+            End If
+
+        End Sub
+
+        ''' <summary>
+        ''' The link is down (the socket is not ready, or the peer closed it): unless it is being
+        ''' closed, it is reset, or past CO_RESETMAX the OnCommRemoteClose handler decides.
+        ''' </summary>
+        Private Sub prs_linkDown()
+            Dim lexit As Boolean = True
+            Dim ltryReset As Boolean = False
+            Dim ltryClose As Boolean = False
+
+            If Not pr_closing Then
+                If pr_resetcount < CO_RESETMAX Then
+                    CommReset()
+
+                Else
+                    RaiseEvent OnCommRemoteClose(lexit, ltryReset, ltryClose)
+
+                    If ltryReset Then
                         CommReset()
 
-                    Else
-                        RaiseEvent OnCommRemoteClose(lexit, ltryReset, ltryClose)
+                    ElseIf ltryClose Then
+                        Close()
 
-                        If ltryReset Then
-                            CommReset()
-
-                        ElseIf ltryClose Then
-                            Close()
-
-                        End If
                     End If
                 End If
             End If
-
         End Sub
 
         ''' <summary>
