@@ -24,7 +24,7 @@ Public Class daAGBaseControl
 
 #Region "resize"
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
     ''' <summary>
     ''' The first call only records each control's current size, position and font size, keyed by
     ''' Name, against pSender's current size. It must therefore run while the controls still have
@@ -113,7 +113,7 @@ Public Class daAGBaseControl
         Else
             ' Baseline snapshot. A control added to the rescaling block also needs a matching
             ' AddControlDefaults call here, under the same Name.
-            pr_resize = New TeltaVan.Utilities.talveNo(pSender.Width, pSender.Height)
+            pr_resize = New TeltaVan.Utilities.daResize(pSender.Width, pSender.Height)
             Call pr_resize.AddControlDefaults(Me.cbSampleTypes.Name, Me.cbSampleTypes.Font.Size, Me.cbSampleTypes.Width, Me.cbSampleTypes.Height, Me.cbSampleTypes.Top, Me.cbSampleTypes.Left)
             Call pr_resize.AddControlDefaults(Me.cbISTC4.Name, Me.cbISTC4.Font.Size, Me.cbISTC4.Width, Me.cbISTC4.Height, Me.cbISTC4.Top, Me.cbISTC4.Left)
             Call pr_resize.AddControlDefaults(Me.cbISTC20.Name, Me.cbISTC20.Font.Size, Me.cbISTC20.Width, Me.cbISTC20.Height, Me.cbISTC20.Top, Me.cbISTC20.Left)

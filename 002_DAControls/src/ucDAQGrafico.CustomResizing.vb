@@ -68,7 +68,7 @@ Partial Public Class ucDAQGrafico
             ' position, build a second bottom-bar layout from them, record that too, then
             ' switch to the side layout. After this, Resize only picks one of the two saved
             ' layouts.
-            pr_resize = New talveNo(Me.Width, Me.Height)
+            pr_resize = New daResize(Me.Width, Me.Height)
 
             ' Only the header width is recorded, with no font size. Its other dimensions are
             ' left to its docking.
@@ -122,7 +122,7 @@ Partial Public Class ucDAQGrafico
                                          rrbMinicontact.Width, rrbMinicontact.Height,
                                          rrbMinicontact.Top, rrbMinicontact.Left)
 
-            pr_resize2 = New talveNo(Me.Width, Me.Height)
+            pr_resize2 = New daResize(Me.Width, Me.Height)
 
             ' These moves must stay in this order. rcbScaleX takes rrbRelative's old place,
             ' and rddlSampleType takes rrbSaturation's old place, before those radios move

@@ -91,8 +91,8 @@ Partial Public Class ucDAQGrafico
     Public Event OnResizeRefresh As OnResizeRefreshEventHandler
 
     Private pr_toggle As Boolean
-    Private pr_resize As talveNo
-    Private pr_resize2 As talveNo
+    Private pr_resize As daResize
+    Private pr_resize2 As daResize
 
 #End Region
 

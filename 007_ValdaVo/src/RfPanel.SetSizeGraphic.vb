@@ -52,10 +52,10 @@ Partial Class RfPanel
     ''' </summary>
     Private Sub prs_setSizeGraphic()
 
-        ' A new talveNo replaces any earlier instance on each call, so defaults recorded by a
+        ' A new daResize replaces any earlier instance on each call, so defaults recorded by a
         ' previous call are not kept. The first argument is fixed and the second is the form's
         ' height at this moment, so the form's current height becomes part of the reference.
-        pr_resizeGraphic = New talveNo(960, Me.Height)
+        pr_resizeGraphic = New daResize(960, Me.Height)
 
 
         ' Every call passes, in order: the control's Name, a font size, Width, Height, Top, Left.
@@ -147,7 +147,7 @@ Partial Class RfPanel
 
         ' The precipitation value and caption labels are not listed in a consistent order; each
         ' caption comes before or after its value. Order within this method only matters if
-        ' talveNo depends on it, so keep the pairs together when adding new ones.
+        ' daResize depends on it, so keep the pairs together when adding new ones.
         pr_resizeGraphic.AddControlDefaults(Me.rlPrecipitationL.Name, Convert.ToDecimal(Me.rlPrecipitationL.Font.Size), Me.rlPrecipitationL.Width(), Me.rlPrecipitationL.Height(), Me.rlPrecipitationL.Top(), Me.rlPrecipitationL.Left())
         pr_resizeGraphic.AddControlDefaults(Me.rlPrecipitation.Name, Convert.ToDecimal(Me.rlPrecipitation.Font.Size), Me.rlPrecipitation.Width(), Me.rlPrecipitation.Height(), Me.rlPrecipitation.Top(), Me.rlPrecipitation.Left())
         pr_resizeGraphic.AddControlDefaults(Me.rlPrecipitation4L.Name, Convert.ToDecimal(Me.rlPrecipitation4L.Font.Size), Me.rlPrecipitation4L.Width(), Me.rlPrecipitation4L.Height(), Me.rlPrecipitation4L.Top(), Me.rlPrecipitation4L.Left())

@@ -26,7 +26,7 @@ Partial Public Class RfPanel
         ' recorded before and starts over from the current sizes. Me.Width and Me.Height are the
         ' outer size of the form, borders and title bar included, not ClientSize. They are the
         ' only form-level values the helper is given.
-        pr_resize = New TeltaVan.Utilities.talveNo(Me.Width, Me.Height)
+        pr_resize = New TeltaVan.Utilities.daResize(Me.Width, Me.Height)
 
         ' Arguments go name, font size, width, height, top, left. Width comes before Height, and
         ' Top comes before Left. All four are plain numbers, so swapping two of them still

@@ -21,7 +21,7 @@ Partial Public Class RfPanel
         ' whatever Me.Height is at this moment. A window that opens 1280 wide and 720 high is
         ' recorded as 960 by 720. Assigning a new object here drops every control registered by an
         ' earlier call.
-        pr_resizeParameters = New TeltaVan.Utilities.talveNo(960, Me.Height)
+        pr_resizeParameters = New TeltaVan.Utilities.daResize(960, Me.Height)
 
         ' Argument order is Name, font size, Width, Height, Top, Left. The four geometry arguments
         ' are all plain numbers, so swapping Width with Height or Top with Left still compiles and

@@ -13,9 +13,9 @@ Partial Class RfPanel
         ' this runs. Every entry below also reads its control's size and position at that same
         ' moment. Call this only while the form and its controls still have their designer layout.
         ' If it runs after a resize, the stored defaults become the already-changed values rather
-        ' than the designer ones. Creating a new talveNo here also drops every entry recorded by
+        ' than the designer ones. Creating a new daResize here also drops every entry recorded by
         ' any earlier call.
-        pr_resizeSettings = New TeltaVan.Utilities.talveNo(960, Me.Height)
+        pr_resizeSettings = New TeltaVan.Utilities.daResize(960, Me.Height)
         ' The key is each control's Name, read at runtime rather than typed as a string literal. A
         ' control renamed in the designer therefore keeps a matching entry. The container panels
         ' come first, and each passes 0 in place of a font size.

@@ -254,10 +254,10 @@ Partial Public Class RfPanel
     Private pr_lastclickitem As ListViewItem
     Private pr_lastclickservice As Boolean
 
-    Private pr_resize As talveNo
-    Private pr_resizeGraphic As talveNo
-    Private pr_resizeParameters As talveNo
-    Private pr_resizeSettings As talveNo
+    Private pr_resize As daResize
+    Private pr_resizeGraphic As daResize
+    Private pr_resizeParameters As daResize
+    Private pr_resizeSettings As daResize
 
     Private pr_certificati As DataTable
 

@@ -17,7 +17,7 @@ Partial Public Class RfPanel2
 
 #Region "Private Methods"
     ''' <summary>
-    ''' Records the starting bounds of the bath controls in all four talveNo sets, so each layout
+    ''' Records the starting bounds of the bath controls in all four daResize sets, so each layout
     ''' scales the bath panel from the same baseline. Picture boxes show no text, so they pass 0 as
     ''' the font size.
     ''' </summary>

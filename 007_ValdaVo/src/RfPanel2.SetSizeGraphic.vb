@@ -25,7 +25,7 @@ Partial Public Class RfPanel2
         ' while the reference height is the form's current height: a form measuring 1200 x 700
         ' here is recorded against a 960 x 700 base, not 1200 x 700. Assigning a new object drops
         ' every entry added by an earlier call.
-        pr_resizeGraphic = New TeltaVan.Utilities.talveNo(CShort(960), CShort(Me.Height))
+        pr_resizeGraphic = New TeltaVan.Utilities.daResize(CShort(960), CShort(Me.Height))
 
         '' Finestre Base
 

@@ -29,7 +29,7 @@ Partial Public Class RfPanel2
     ' A new instance is created on every call, so defaults recorded by an earlier call are dropped
     ' and only the controls listed below are registered. Me.Width and Me.Height are the outer size
     ' of the form, including borders and title bar, not ClientSize.
-    pr_resize = New TeltaVan.Utilities.talveNo(Me.Width, Me.Height)
+    pr_resize = New TeltaVan.Utilities.daResize(Me.Width, Me.Height)
     ' Arguments are name, font size, width, height, top, left. Top comes before Left here, unlike
     ' the Left, Top, Width, Height order of a Rectangle, so a new line must keep this order or
     ' position values end up swapped.

@@ -21,12 +21,12 @@ Partial Public Class RfPanel2
     ''' in this list is not registered at all.
     ''' </summary>
     Private Sub prs_setSizeParameters()
-        ' A new talveNo is created on every call, so any defaults registered by an earlier call
+        ' A new daResize is created on every call, so any defaults registered by an earlier call
         ' are dropped and only the entries below remain. The first argument is the fixed value
         ' 960, while the second is read from Me.Height at the moment this runs. If the form has
         ' already been resized or rescaled when this is called, that height becomes the recorded
         ' baseline instead of the designer height.
-        pr_resizeParameters = New TeltaVan.Utilities.talveNo(960, Me.Height)
+        pr_resizeParameters = New TeltaVan.Utilities.daResize(960, Me.Height)
         ' Names are read from the controls at run time rather than written as literals, so a
         ' control renamed in the designer still registers under its new name.
         pr_resizeParameters.AddControlDefaults(rpPanels.Name, 0, rpPanels.Width, rpPanels.Height, rpPanels.Top, rpPanels.Left)

@@ -30,7 +30,7 @@ Partial Public Class RfPanel2
         ' The reference width is the constant 960, not Me.Width, while the reference height is
         ' whatever Me.Height is when this runs. A form 1280 wide at this point is still recorded
         ' as 960 wide, but a form 700 high is recorded as 700 high.
-        pr_resizeSettings = New TeltaVan.Utilities.talveNo(960, Me.Height)
+        pr_resizeSettings = New TeltaVan.Utilities.daResize(960, Me.Height)
 
         ' Argument order is name, font size, width, height, top, left. Top comes before Left, and
         ' swapping them still compiles because both are Integer values, so keep this order in

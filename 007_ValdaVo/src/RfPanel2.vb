@@ -302,10 +302,10 @@ Partial Public Class RfPanel2
 
 
 
-    Private pr_resize As talveNo
-    Private pr_resizeGraphic As talveNo
-    Private pr_resizeParameters As talveNo
-    Private pr_resizeSettings As talveNo
+    Private pr_resize As daResize
+    Private pr_resizeGraphic As daResize
+    Private pr_resizeParameters As daResize
+    Private pr_resizeSettings As daResize
 
     ''' <summary>
     ''' Both FormWindowState fields start as Normal, the enum's zero value, until they are set.

@@ -127,7 +127,7 @@ Partial Public Class rfProjects
     Private Sub prs_setSizeNormal()
         ' The form size and each baseline are converted with CShort, so any value above 32767
         ' raises an OverflowException.
-        pr_resize = New talveNo(CShort(Me.Width), CShort(Me.Height))
+        pr_resize = New daResize(CShort(Me.Width), CShort(Me.Height))
         pr_resize.AddControlDefaults(labHelpAnalysis.Name, 0, -1, -1, -1, CShort(labHelpAnalysis.Left))
         pr_resize.AddControlDefaults(rgvProjects.Name, 0, CShort(rgvProjects.Width), CShort(rgvProjects.Height), -1, -1)
         pr_resize.AddControlDefaults(rgvAnalysis.Name, 0, CShort(rgvAnalysis.Width), CShort(rgvAnalysis.Height), -1, CShort(rgvAnalysis.Left))
@@ -144,7 +144,7 @@ Partial Public Class rfProjects
     ''' Called after the chart has been stretched, so its baseline is the enlarged one.
     ''' </summary>
     Private Sub prs_setSizeGraphic()
-        pr_resizeGraphic = New talveNo(CShort(Me.Width), CShort(Me.Height))
+        pr_resizeGraphic = New daResize(CShort(Me.Width), CShort(Me.Height))
         pr_resizeGraphic.AddControlDefaults(labHelpAnalysis.Name, 0, -1, -1, -1, CShort(labHelpAnalysis.Left))
         pr_resizeGraphic.AddControlDefaults(rgvProjects.Name, 0, CShort(rgvProjects.Width), CShort(rgvProjects.Height), -1, -1)
         pr_resizeGraphic.AddControlDefaults(rgvAnalysis.Name, 0, CShort(rgvAnalysis.Width), CShort(rgvAnalysis.Height), -1, CShort(rgvAnalysis.Left))

@@ -58,8 +58,8 @@ Partial Public Class rfProjects
     'var that memorize the aktive project
     'var used for memorize if the size of samples grid is modifed by user
     'var used for memorize the dimension and position data
-    Private pr_resize As TeltaVan.Utilities.talveNo
-    Private pr_resizeGraphic As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
+    Private pr_resizeGraphic As TeltaVan.Utilities.daResize
     Private pr_lastWindowsState As FormWindowState
     Private pr_smtpemail As String
     Private pr_smtpserver As String

@@ -129,7 +129,7 @@ Partial Public Class rfProjects2
     End Sub
 
     Private Sub prs_setSizeNormal()
-        pr_resize = New TeltaVan.Utilities.talveNo(Width, Height)
+        pr_resize = New TeltaVan.Utilities.daResize(Width, Height)
 
 
         ' A -1 appears wherever the resize methods never request that value. Names must match the
@@ -155,7 +155,7 @@ Partial Public Class rfProjects2
         pr_resize.AddControlDefaults(uctDescription.Name, 0, uctDescription.Width, uctDescription.Height, -1, -1)
     End Sub
     Private Sub prs_setSizeGraphic()
-        pr_resizeGraphic = New TeltaVan.Utilities.talveNo(Width, Height)
+        pr_resizeGraphic = New TeltaVan.Utilities.daResize(Width, Height)
 
 
         ' Same registrations as the normal set, taken from the enlarged layout. Names must match

@@ -53,8 +53,8 @@ Partial Public Class rfProjects2
     Private pr_checkDBThread As Thread  'thread per check delle analisi in db
     Private pr_searchdata As daDAQDBSFunctions.SearchData
 #Region " ************* PRIVATE DA BACK UP *************** "
-    Private pr_resize As talveNo
-    Private pr_resizeGraphic As talveNo
+    Private pr_resize As daResize
+    Private pr_resizeGraphic As daResize
     Private pr_lastWindowsState As FormWindowState
 #End Region
 #Region " EMAIL "

@@ -514,10 +514,10 @@ Partial Public MustInherit Class daDAQRainbowBase
 
                         If deviceModel = "iDRY" Or deviceModel = "iLIFE" Then
                             If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.7.7") Then
-                                poutMeasure = poutMeasure * torvaNiaRainbowBaseConstants.CO_FCSTABILAB
+                                poutMeasure = poutMeasure * daDAQRainbowBaseConstants.CO_FCSTABILAB
                             End If
                         Else
-                            poutMeasure = poutMeasure * torvaNiaRainbowBaseConstants.CO_FCSTABILAB
+                            poutMeasure = poutMeasure * daDAQRainbowBaseConstants.CO_FCSTABILAB
                         End If
                     End If
                 End If

@@ -248,7 +248,7 @@ Namespace Devices.Protocols
                                 ) As Boolean Implements Interfaces.daStdProtocolInterface.IsTxCmdEnabled
 
             ' The result depends only on the command and flags, never on model or version.
-            Return torvaNiaRainbowBaseConstants.IsEnabled(pTxCommand, pFlags)
+            Return daDAQRainbowBaseConstants.IsEnabled(pTxCommand, pFlags)
 
         End Function
 

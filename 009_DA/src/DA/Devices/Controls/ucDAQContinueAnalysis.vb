@@ -5,7 +5,7 @@ Namespace DA.Devices.Controls
 Public Class ucDAQContinueAnalysis
     Public Event OnAccept()
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
     Protected WithEvents pr_timer As System.Timers.Timer
     Protected pr_alert As Boolean
     Protected pr_beepCount As Integer
@@ -156,7 +156,7 @@ Public Class ucDAQContinueAnalysis
             Me.pbAccept.Width = Me.pr_resize.GetWidth(Me.pbAccept.Name, Me.Width, Me.pbAccept.Width)
 
         Else
-            pr_resize = New talveNo(Me.Width, Me.Height)
+            pr_resize = New daResize(Me.Width, Me.Height)
             With Me
                 Call pr_resize.AddControlDefaults(Me.picAlert.Name, 0, Me.picAlert.Width, Me.picAlert.Height, Me.picAlert.Top, Me.picAlert.Left)
                 ' Only the label's font size is scaled, so width and height are passed as 0. The

@@ -2,7 +2,7 @@ Namespace DA.Devices.Controls
 Public Class ucDAQEmails
 
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
 
     Public Event OnSelect(ByVal pEmail() As String, pName() As String)
     Public Event OnCancel()
@@ -181,7 +181,7 @@ Public Class ucDAQEmails
             ' The first Resize only records the starting size and control geometry as the
             ' baseline; later resizes scale from it. CShort throws if width or height exceeds
             ' 32767.
-            pr_resize = New TeltaVan.Utilities.talveNo(CShort(Me.Width), CShort(Me.Height))
+            pr_resize = New TeltaVan.Utilities.daResize(CShort(Me.Width), CShort(Me.Height))
             pr_resize.AddControlDefaults(rgvEmails.Name, rgvEmails.Font.Size, rgvEmails.Width, rgvEmails.Height, rgvEmails.Top, rgvEmails.Left)
             ' The picture box shows no text, so its font size is passed as 0.
             pr_resize.AddControlDefaults(pbAccept.Name, 0, pbAccept.Width, pbAccept.Height, pbAccept.Top, pbAccept.Left)

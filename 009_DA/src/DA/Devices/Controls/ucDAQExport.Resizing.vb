@@ -249,10 +249,10 @@ Partial Class ucDAQExport
             Me.pbAccept.Height = pr_resize.GetHeight(Me.pbAccept.Name, Me.Height, Me.pbAccept.Height)
             Me.pbAccept.Width = pr_resize.GetWidth(Me.pbAccept.Name, Me.Width, Me.pbAccept.Width)
         Else
-            ' This branch runs only while pr_resizeSet is False. The talveNo created here
+            ' This branch runs only while pr_resizeSet is False. The daResize created here
             ' therefore keeps the current Width and Height as its reference for every later
             ' resize.
-            pr_resize = New TeltaVan.Utilities.talveNo(Me.Width, Me.Height)
+            pr_resize = New TeltaVan.Utilities.daResize(Me.Width, Me.Height)
             ' Each control is registered with its font size, width, height, top and left exactly
             ' as they are now, before any scaling. These stored values are the reference that all
             ' later positions, sizes and font sizes derive from.
@@ -305,7 +305,7 @@ Partial Class ucDAQExport
             ' branch never rescaling its font.
             pr_resize.AddControlDefaults(Me.pbAccept.Name, Nothing, Me.pbAccept.Width, Me.pbAccept.Height, Me.pbAccept.Top, Me.pbAccept.Left)
             ' The flag is set only after every control is registered. If a registration throws,
-            ' the next Resize event starts over with a new talveNo and a new baseline taken at
+            ' the next Resize event starts over with a new daResize and a new baseline taken at
             ' that later size.
             pr_resizeSet = True
         End If

@@ -11,7 +11,7 @@ Partial Public Class ucDAQExport
     Public Event OnEmailFind As OnEmailFindEventHandler
     Public Event OnSelect As OnSelectEventHandler
 
-    Dim pr_resize As talveNo
+    Dim pr_resize As daResize
 #End Region
 
     'UserControl overrides dispose to clean up the component list.

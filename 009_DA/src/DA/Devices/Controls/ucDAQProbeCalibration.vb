@@ -49,7 +49,7 @@ Public Class ucDAQProbeCalibration
     ''' Stays False until the first Resize has recorded the layout baseline in pr_resize.
     ''' </summary>
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
 #End Region
 
 #Region "Public properties------------------------------------------------------------------------------------------"
@@ -631,7 +631,7 @@ Public Class ucDAQProbeCalibration
         Else
             ' The baseline is whatever size the panel has at its first Resize, so all later
             ' scaling is relative to that size.
-            pr_resize = New talveNo(CShort(Me.Width), CShort(Me.Height))
+            pr_resize = New daResize(CShort(Me.Width), CShort(Me.Height))
             pr_resize.AddControlDefaults(rlLastCalibrationDate.Name, CDec(rlLastCalibrationDate.Font.Size), CShort(rlLastCalibrationDate.Width), CShort(rlLastCalibrationDate.Height), CShort(rlLastCalibrationDate.Top), CShort(rlLastCalibrationDate.Left))
             pr_resize.AddControlDefaults(rlWorkingTemperature.Name, CDec(rlWorkingTemperature.Font.Size), CShort(rlWorkingTemperature.Width), CShort(rlWorkingTemperature.Height), CShort(rlWorkingTemperature.Top), CShort(rlWorkingTemperature.Left))
             pr_resize.AddControlDefaults(rlSampleTemperature.Name, CDec(rlSampleTemperature.Font.Size), CShort(rlSampleTemperature.Width), CShort(rlSampleTemperature.Height), CShort(rlSampleTemperature.Top), CShort(rlSampleTemperature.Left))

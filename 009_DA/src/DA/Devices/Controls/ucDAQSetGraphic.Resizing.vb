@@ -243,7 +243,7 @@ Partial Public Class ucDAQSetGraphic
             ' The baseline size goes through CShort, which throws OverflowException outside
             ' -32768..32767. For example, a width of 32767 converts but 32768 throws. pr_resize is
             ' only ever created here, so the baseline is the panel size at this first Resize.
-            pr_resize = New talveNo(CShort(Me.Width), CShort(Me.Height))
+            pr_resize = New daResize(CShort(Me.Width), CShort(Me.Height))
             ' Registration order does not follow the order of the adjusting branch above. Each
             ' entry is keyed by the control's Name, which both branches read from the same
             ' property.
@@ -304,7 +304,7 @@ Partial Public Class ucDAQSetGraphic
 
             ' The flag is set only after every registration has succeeded. If any
             ' AddControlDefaults or CShort call throws, pr_resizeSet stays False. The next Resize
-            ' then builds a new talveNo and records the baseline again from the current layout
+            ' then builds a new daResize and records the baseline again from the current layout
             ' instead of using a half-filled one.
             pr_resizeSet = True
         End If

@@ -91,7 +91,7 @@ Partial Public Class ucDAQSetGraphic
     Public Event OnConfigure As OnConfigureEventHandler
     Private pr_analysisType As String
     Private pr_resizeSet As Boolean
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
 #End Region
 
 End Class

@@ -18,7 +18,7 @@ Partial Public Class ucDAQSetGraphic2
         ' pr_resizeSet stays False until the Else branch has recorded every control. The two
         ' branches must list the same controls.
         If pr_resizeSet Then
-            ' Sizes are handed to talveNo as Short, so Width and Height must stay within -32768
+            ' Sizes are handed to daResize as Short, so Width and Height must stay within -32768
             ' to 32767. With Visual Basic's default overflow checking, a width of 40000 would
             ' throw here instead of rescaling.
             rlP5.Top = pr_resize.GetTop(rlP5.Name, CType(Me.Height, Short), rlP5.Top)
@@ -222,10 +222,10 @@ Partial Public Class ucDAQSetGraphic2
         Else
 
             ' The reference is the control's size at its first Resize, not its designer size, and
-            ' every later resize is scaled against this snapshot. A new talveNo replaces any
+            ' every later resize is scaled against this snapshot. A new daResize replaces any
             ' earlier one, so if this branch throws before the flag is set, the next Resize starts
             ' the registration over.
-            pr_resize = New talveNo(Me.Width, Me.Height)
+            pr_resize = New daResize(Me.Width, Me.Height)
 
             ' The arguments are name, font size, width, height, top, left. Width comes before
             ' height and top before left, unlike the order the branch above assigns them in. Name

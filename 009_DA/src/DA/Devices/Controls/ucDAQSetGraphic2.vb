@@ -56,7 +56,7 @@ Partial Public Class ucDAQSetGraphic2
     Public Event OnConfigure As OnConfigureEventHandler
     Private pr_analysisType As String
 
-    Private pr_resize As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
 
 #End Region
 

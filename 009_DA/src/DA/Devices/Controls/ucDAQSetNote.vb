@@ -58,7 +58,7 @@ Public Class ucDAQSetNote
 
 #Region "Constructor"
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
 
     Public Sub New()
         InitializeComponent()
@@ -109,7 +109,7 @@ Public Class ucDAQSetNote
         Else
             ' The first Resize only records the current size and each control's layout as the
             ' baseline. Nothing is moved on this call.
-            pr_resize = New talveNo(Me.Width, Me.Height)
+            pr_resize = New daResize(Me.Width, Me.Height)
             Call pr_resize.AddControlDefaults(rlNote.Name, rlNote.Font.Size, rlNote.Width, rlNote.Height, rlNote.Top, rlNote.Left)
             Call pr_resize.AddControlDefaults(rlSampleName.Name, rlSampleName.Font.Size, rlSampleName.Width, rlSampleName.Height, rlSampleName.Top, rlSampleName.Left)
             Call pr_resize.AddControlDefaults(rtbNote.Name, rtbNote.Font.Size, rtbNote.Width, rtbNote.Height, rtbNote.Top, rtbNote.Left)

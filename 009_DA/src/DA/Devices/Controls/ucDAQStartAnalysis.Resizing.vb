@@ -173,9 +173,9 @@ Partial Public Class ucDAQStartAnalysis
                 pbFreccia.Width = .GetWidth(pbFreccia.Name, Width, pbFreccia.Width)
             End With
         Else
-            ' A new talveNo is built with the current Width and Height. These serve as the
+            ' A new daResize is built with the current Width and Height. These serve as the
             ' reference size that later resizes are measured against.
-            pr_resize = New TeltaVan.Utilities.talveNo(Width, Height)
+            pr_resize = New TeltaVan.Utilities.daResize(Width, Height)
             With pr_resize
                 ' The font is recorded with Font.Size, while the scaling branch passes
                 ' Font.SizeInPoints. The two agree only while a font's unit is points.
@@ -218,7 +218,7 @@ Partial Public Class ucDAQStartAnalysis
 
             End With
             ' The flag is set only after all registrations have run. If a registration call
-            ' throws, the flag stays False, and the next Resize builds a new talveNo and
+            ' throws, the flag stays False, and the next Resize builds a new daResize and
             ' registers every control again.
             pr_resizeSet = True
         End If

@@ -106,7 +106,7 @@ Partial Public Class ucDAQStartAnalysis
     Private pr_mclEnabled As Boolean
     Private pr_iptEnabled As Boolean
 
-    Private pr_resize As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
 
     Private pr_mcoduration As String
     Private pr_mclduration As String

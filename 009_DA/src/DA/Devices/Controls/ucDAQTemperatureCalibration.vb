@@ -475,7 +475,7 @@ Public Class ucDAQTemperatureCalibration
 
 
     Dim pr_super As Boolean
-    Dim pr_resize As Utilities.talveNo
+    Dim pr_resize As Utilities.daResize
     ''' <summary>
     ''' Supervisors start with every certification point unchecked, plus a toggle that reveals the
     ''' choices. Other users get all points checked and no way to change them.
@@ -1181,7 +1181,7 @@ Public Class ucDAQTemperatureCalibration
             rcbPuntiCert.Width = Convert.ToInt32(pr_resize.GetWidth(rcbPuntiCert.Name, Me.Width, rcbPuntiCert.Width))
 
         Else
-            pr_resize = New Utilities.talveNo(Me.Width, Me.Height)
+            pr_resize = New Utilities.daResize(Me.Width, Me.Height)
             pr_resize.AddControlDefaults(rlWorkingTemperature.Name, rlWorkingTemperature.Font.Size, rlWorkingTemperature.Width, rlWorkingTemperature.Height, rlWorkingTemperature.Top, rlWorkingTemperature.Left)
             pr_resize.AddControlDefaults(rlSampleTemperature.Name, rlSampleTemperature.Font.Size, rlSampleTemperature.Width, rlSampleTemperature.Height, rlSampleTemperature.Top, rlSampleTemperature.Left)
             pr_resize.AddControlDefaults(rbSetTmp.Name, rbSetTmp.Font.Size, rbSetTmp.Width, rbSetTmp.Height, rbSetTmp.Top, rbSetTmp.Left)

@@ -2,7 +2,7 @@ Imports TeltaVan.Utilities
 
 Namespace DA.Devices.Controls
 Public Class ucDAQWTC1_CheckISOKey
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
     Private pr_resizeSet As Boolean = False
     Delegate Sub ClearCallback()
     Sub Clear()
@@ -173,7 +173,7 @@ Public Class ucDAQWTC1_CheckISOKey
             ' The first Resize only records the current size and every control's layout as the
             ' baseline, and moves nothing. Later resizes scale from that baseline, so it must be
             ' taken once the designer layout is in place.
-            pr_resize = New talveNo(Me.Width, Me.Height)
+            pr_resize = New daResize(Me.Width, Me.Height)
             pr_resize.AddControlDefaults(rlTitle.Name, rlTitle.Font.Size, rlTitle.Width, rlTitle.Height, rlTitle.Top, rlTitle.Left)
             pr_resize.AddControlDefaults(labInfo.Name, labInfo.Font.Size, labInfo.Width, labInfo.Height, labInfo.Top, labInfo.Left)
             ' Picture controls pass Nothing for the font size because no font is scaled for them.

@@ -19,7 +19,7 @@ Public Class ucDAQWTC3_CheckService
     Public Event OnCheckService()
 
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
     Private pr_titleFont As Font = Nothing
     Private pr_infoFont As Font = Nothing
 
@@ -86,7 +86,7 @@ Public Class ucDAQWTC3_CheckService
             ' The first Resize only records the current size and each control's geometry as the
             ' baseline, and rescales nothing. Every later Resize computes positions and sizes from
             ' that baseline, not from the previous layout.
-            pr_resize = New talveNo(Me.Width, Me.Height)
+            pr_resize = New daResize(Me.Width, Me.Height)
 
             pr_resize.AddControlDefaults(Me.rlTitle.Name, Me.rlTitle.Font.Size, Me.rlTitle.Width, Me.rlTitle.Height, Me.rlTitle.Top, Me.rlTitle.Left)
             pr_resize.AddControlDefaults(Me.labInfo.Name, Me.labInfo.Font.Size, Me.labInfo.Width, Me.labInfo.Height, Me.labInfo.Top, Me.labInfo.Left)

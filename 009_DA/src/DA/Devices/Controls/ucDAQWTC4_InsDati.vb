@@ -205,7 +205,7 @@ Public Class ucDAQWTC4_InsDati
     ''' baseline is taken only once per instance.
     ''' </summary>
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
 
     ''' <summary>
     ''' The first Resize event does no scaling. It records the current size and layout as the
@@ -295,7 +295,7 @@ Public Class ucDAQWTC4_InsDati
             ' The size the control has when the first Resize fires becomes the reference for all
             ' later scaling. A control that is resized before it is shown takes its baseline from
             ' that first size, not from the designer size.
-            pr_resize = New talveNo(Me.Width, Me.Height)
+            pr_resize = New daResize(Me.Width, Me.Height)
 
             ' Controls are registered by their Name, and the Get calls below look them up by the
             ' same Name. A new control needs both an entry here and a block in the branch above,

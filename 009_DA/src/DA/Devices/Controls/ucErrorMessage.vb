@@ -20,7 +20,7 @@ Public Class ucErrorMessage
 
 #Region "Variables"
   Private pr_resizeSet As Boolean = False
-  Private pr_resize As TeltaVan.Utilities.talveNo
+  Private pr_resize As TeltaVan.Utilities.daResize
   Private pr_answered As Boolean = False
   Private ReadOnly pr_lock As New Object
 #End Region
@@ -195,7 +195,7 @@ Public Class ucErrorMessage
       Me.pbAccept.Width = CType(pr_resize.GetWidth(Me.pbAccept.Name, Me.Width, Me.pbAccept.Width), Integer)
     Else
       ' Sizes and positions are cast to Short, so values above 32767 throw OverflowException.
-      pr_resize = New TeltaVan.Utilities.talveNo(CType(Me.Width, Short), CType(Me.Height, Short))
+      pr_resize = New TeltaVan.Utilities.daResize(CType(Me.Width, Short), CType(Me.Height, Short))
       pr_resize.AddControlDefaults(Me.rlMessage.Name, CType(Me.rlMessage.Font.Size, Decimal), CType(Me.rlMessage.Width, Short), CType(Me.rlMessage.Height, Short), CType(Me.rlMessage.Top, Short), CType(Me.rlMessage.Left, Short))
       pr_resize.AddControlDefaults(Me.rtbMsg.Name, CType(Me.rtbMsg.Font.Size, Decimal), CType(Me.rtbMsg.Width, Short), CType(Me.rtbMsg.Height, Short), CType(Me.rtbMsg.Top, Short), CType(Me.rtbMsg.Left, Short))
       ' Picture boxes have no text, so no font size is recorded.

@@ -190,7 +190,7 @@ Namespace DA.Devices.Controls
         End Property
 
         Private pr_resizeSet As Boolean
-        Private pr_resize As talveNo
+        Private pr_resize As daResize
         Private pr_msgFont, pr_waitFont As Font
         ''' <summary>
         ''' The first Resize only records the current size and child layout as the baseline. Every
@@ -228,7 +228,7 @@ Namespace DA.Devices.Controls
                 pbAccept.Height = pr_resize.GetHeight(pbAccept.Name, Me.Height, pbAccept.Height)
                 pbAccept.Width = pr_resize.GetWidth(pbAccept.Name, Me.Width, pbAccept.Width)
             Else
-                pr_resize = New talveNo(Me.Width, Me.Height)
+                pr_resize = New daResize(Me.Width, Me.Height)
                 pr_resize.AddControlDefaults(rlMessage.Name, rlMessage.Font.Size, rlMessage.Width, rlMessage.Height, rlMessage.Top, rlMessage.Left)
                 pr_resize.AddControlDefaults(rwbWait.Name, rwbWait.Font.Size, rwbWait.Width, rwbWait.Height, rwbWait.Top, rwbWait.Left)
                 ' Picture boxes pass 0 as font size because only their bounds are scaled.

@@ -7,7 +7,7 @@ Public Class ucText
     Public Event OnOK(ByVal pAction As String)
 
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
 
 #Region "Properties"
     Public Property FilterKeys() As String
@@ -127,7 +127,7 @@ Public Class ucText
             pbAccept.Height = pr_resize.GetHeight(pbAccept.Name, Me.Height, pbAccept.Height)
             pbAccept.Width = pr_resize.GetWidth(pbAccept.Name, Me.Width, pbAccept.Width)
         Else
-            pr_resize = New talveNo(CShort(Me.Width), CShort(Me.Height))
+            pr_resize = New daResize(CShort(Me.Width), CShort(Me.Height))
             ' The title is registered with zero width and height because only its position and
             ' font are rescaled. The OK button gets font size zero because it has no text.
             pr_resize.AddControlDefaults(labTitle.Name, labTitle.Font.Size, 0, 0, labTitle.Top, labTitle.Left)

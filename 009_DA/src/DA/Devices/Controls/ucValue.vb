@@ -7,7 +7,7 @@ Public Class ucValue
     Private pr_filterKeys As String = ""
 
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
 
     Public Sub New()
 
@@ -237,7 +237,7 @@ Public Class ucValue
 
         Else
             'setup
-            pr_resize = New TeltaVan.Utilities.talveNo(Me.Width, Me.Height)
+            pr_resize = New TeltaVan.Utilities.daResize(Me.Width, Me.Height)
 
             ' The first Resize only records the current size and each part's font, size and
             ' position, keyed by control Name, so the names must stay distinct. Parts are not

@@ -8,7 +8,7 @@ Public Class ucCleanMessage
     Public Event OnOK()
 
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As talveNo
+    Private pr_resize As daResize
 #End Region
 
 #Region " Constructors "
@@ -56,7 +56,7 @@ Public Class ucCleanMessage
             pbAccept.Width = pr_resize.GetWidth(pbAccept.Name, Me.Width, pbAccept.Width)
         Else
             'set all the defaults for resize
-            pr_resize = New talveNo(CShort(Me.Width), CShort(Me.Height))
+            pr_resize = New daResize(CShort(Me.Width), CShort(Me.Height))
             pr_resize.AddControlDefaults(picAlert.Name, 0, CShort(picAlert.Width), CShort(picAlert.Height), CShort(picAlert.Top), CShort(picAlert.Left))
             pr_resize.AddControlDefaults(rlMsg.Name, rlMsg.Font.Size, CShort(rlMsg.Width), CShort(rlMsg.Height), CShort(rlMsg.Top), CShort(rlMsg.Left))
             ' Top and left are passed as -1 because only the text box's size and font are

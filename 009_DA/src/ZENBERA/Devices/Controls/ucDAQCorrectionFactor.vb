@@ -24,7 +24,7 @@ Public Class ucDAQCorrectionFactor
     ' Variabili private
     '
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
 #End Region
 
 #Region " Proprieta "
@@ -109,7 +109,7 @@ Public Class ucDAQCorrectionFactor
 
         Else
             'inizializza il ridimensiona
-            pr_resize = New TeltaVan.Utilities.talveNo(CShort(Me.Width), CShort(Me.Height))
+            pr_resize = New TeltaVan.Utilities.daResize(CShort(Me.Width), CShort(Me.Height))
             'memorizza le dimensioni e la posizione di default
             pr_resize.AddControlDefaults(Me.picAlert.Name, 0, CShort(Me.picAlert.Width), CShort(Me.picAlert.Height), CShort(Me.picAlert.Top), CShort(Me.picAlert.Left))
 

@@ -66,7 +66,7 @@ Public Class ucDAQSelectProject
     ''' Stays False until the first Resize has captured the baseline.
     ''' </summary>
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
 
 #End Region
 
@@ -183,7 +183,7 @@ Public Class ucDAQSelectProject
             pbAccept.Height = pr_resize.GetHeight(pbAccept.Name, Me.Height, pbAccept.Height)
             pbAccept.Width = pr_resize.GetWidth(pbAccept.Name, Me.Width, pbAccept.Width)
         Else
-            pr_resize = New TeltaVan.Utilities.talveNo(Me.Width, Me.Height)
+            pr_resize = New TeltaVan.Utilities.daResize(Me.Width, Me.Height)
             pr_resize.AddControlDefaults(rcbProject.Name, rcbProject.Font.Size, rcbProject.Width, rcbProject.Height, rcbProject.Top, rcbProject.Left)
             pr_resize.AddControlDefaults(rlProjectL.Name, rlProjectL.Font.Size, rlProjectL.Width, rlProjectL.Height, rlProjectL.Top, rlProjectL.Left)
             pr_resize.AddControlDefaults(rlMessage.Name, rlMessage.Font.Size, rlMessage.Width, rlMessage.Height, rlMessage.Top, rlMessage.Left)

@@ -217,7 +217,7 @@ Public Class ucDAQWTC2_CheckTermometer
     ''' Stays False until the first Resize has recorded the baseline.
     ''' </summary>
     Private pr_resizeSet As Boolean = False
-    Dim pr_resize As talveNo
+    Dim pr_resize As daResize
 
     Private Sub pbCancel_Click(sender As Object, e As EventArgs) Handles pbCancel.Click
         RaiseEvent OnCancel()
@@ -292,7 +292,7 @@ Public Class ucDAQWTC2_CheckTermometer
             ' The first Resize only records the current size and each control's layout as the
             ' baseline. Later resizes scale from that baseline, so the first event itself moves
             ' nothing.
-            pr_resize = New talveNo(Me.Width, Me.Height)
+            pr_resize = New daResize(Me.Width, Me.Height)
 
             pr_resize.AddControlDefaults(Me.rlTitle.Name, Me.rlTitle.Font.Size, Me.rlTitle.Width, Me.rlTitle.Height, Me.rlTitle.Top, Me.rlTitle.Left)
             pr_resize.AddControlDefaults(Me.rcbShared.Name, Me.rcbShared.Font.Size, Me.rcbShared.Width, Me.rcbShared.Height, Me.rcbShared.Top, Me.rcbShared.Left)

@@ -323,7 +323,7 @@ Public Class ucDAQWTC6_Complete
     ''' False until the first Resize has recorded the baseline geometry.
     ''' </summary>
     Private pr_resizeSet As Boolean = False
-    Private pr_resize As TeltaVan.Utilities.talveNo
+    Private pr_resize As TeltaVan.Utilities.daResize
 
     ''' <summary>
     ''' The first Resize only records baselines. Every later one scales each registered control from
@@ -423,7 +423,7 @@ Public Class ucDAQWTC6_Complete
 
             ' Records this control's current size as the reference against which later sizes are
             ' compared.
-            pr_resize = New TeltaVan.Utilities.talveNo(Me.Width, Me.Height)
+            pr_resize = New TeltaVan.Utilities.daResize(Me.Width, Me.Height)
 
             ' RadGroupBox1 is not registered, so its own bounds are not changed by this handler.
             ' Only the controls inside it are moved.

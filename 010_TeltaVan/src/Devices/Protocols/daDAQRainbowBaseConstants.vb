@@ -8,7 +8,7 @@ Namespace Devices.Protocols
     ' *****************************************************************************************
     ' Class implementing methods to work with a Rainbow - Device Server (for DotNet COM)
     ' *****************************************************************************************
-    Public Class torvaNiaRainbowBaseConstants
+    Public Class daDAQRainbowBaseConstants
 
         ' command flags CMD1
         Public Const CO_CMD1_ON As Integer = 1

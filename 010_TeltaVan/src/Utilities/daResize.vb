@@ -4,7 +4,7 @@ Namespace Utilities
     ''' constructor. Design values per control are kept in Microsoft.VisualBasic Collections keyed
     ''' by control id, whose keys are case-insensitive.
     ''' </summary>
-    Public Class talveNo
+    Public Class daResize
 
 #Region "Class Variables"
         Private pr_formHeight As Int16
