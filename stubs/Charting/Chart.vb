@@ -1,7 +1,7 @@
 ' Stand-in for the framework chart (namespace System.Windows.Forms.DataVisualization.Charting): the Chart
 ' control. It raises Customize, then draws the title, the first area's strip lines, grids, axes with their
 ' labels, the line series, the legend and the text annotations; a click with the user cursor on moves the
-' cursor and raises CursorPositionChanged. Own code written from the callers in 001_DAGraphicControls.
+' cursor and raises CursorPositionChanged. Own code written from the callers in DAGraphicControls.
 Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
 

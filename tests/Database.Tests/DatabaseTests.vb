@@ -6,7 +6,7 @@ Imports Xunit
 
 ''' <summary>
 ''' Round trips through daDAQDBSFunctions, as the program calls it, on a copy of the daq.mdb that
-''' the build makes from the shipped schema (007_ValdaVo/src/Database/daq.sql).
+''' the build makes from the shipped schema (ValdaVo/Database/daq.sql).
 ''' </summary>
 Public Class DatabaseTests
   Implements IDisposable
