@@ -164,7 +164,7 @@ Public Class ucErrorMessage
 
     End Set
   End Property
-  Private Sub ucMessage_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
+  Private Sub ucErrorMessage_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
     ' The first Resize records the current layout as the reference; later ones scale from it.
     If Me.pr_resizeSet Then
       Me.rlMessage.Top = CType(pr_resize.GetTop(Me.rlMessage.Name, Me.Height, Me.rlMessage.Top), Integer)
