@@ -13,7 +13,7 @@ Partial Public Class ucDAQSetGraphic2
     ''' moves nothing. Each later call recomputes position and font, and for most controls size,
     ''' from that recorded layout.
     ''' </summary>
-    Private Sub ucDAQSetGraphic_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub ucDAQSetGraphic2_Resize(sender As Object, e As EventArgs) Handles Me.Resize
 
         ' pr_resizeSet stays False until the Else branch has recorded every control. The two
         ' branches must list the same controls.
