@@ -3,7 +3,7 @@ Imports System.Timers
 Namespace DA.Controls
 Public Class ucTouchLed
     Private WithEvents pr_timer As Timer
-    Private Sub ucLed_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ucTouchLed_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         rwbWait.Top = 0
         rwbWait.Left = 0
         rwbWait.Width = Width
@@ -38,7 +38,7 @@ Public Class ucTouchLed
     End Sub
 
 
-    Private Sub ucLed_Resize(sender As Object, e As EventArgs) Handles Me.Resize
+    Private Sub ucTouchLed_Resize(sender As Object, e As EventArgs) Handles Me.Resize
         rwbWait.Width = Width
         rwbWait.Height = Width
     End Sub
