@@ -293,7 +293,6 @@ Public Class ucDAQProbeCalibration
     ''' </summary>
     Private Sub rbSpeed_Click(sender As Object, e As EventArgs) Handles rbSpeed.Click
 
-        Dim Fun As New daFunctions
         daqValue.Type = "I"
         daqValue.Title = My.Resources.PC_rbSetSpeedClick
         daqValue.Value = rlSpeed.Text

@@ -652,7 +652,6 @@ Public Class ucDAQTemperatureCalibration
     ''' Opening the pad disables every button, so the pad's OK or Cancel is the only way out.
     ''' </summary>
     Private Sub rbSpeed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbSpeed.Click
-        Dim fn As New Utilities.daFunctions
 
         daqValue.Type = "I"
         daqValue.Title = My.Resources.PC_rbSetSpeedClick
