@@ -48,7 +48,7 @@ Partial Public Class RfPanel2
         Dim dtSamples As DataTable
         Dim dt As DataTable
         Dim error2 As String = ""
-        Dim scorridor As Boolean
+        Dim keepSample As Boolean
         Dim sat As Integer
         Dim mcMeasure As Decimal
         Dim mcTimeMeasure As Date
@@ -128,12 +128,12 @@ Partial Public Class RfPanel2
                         ' identical samples are still compared against the rejected one.
                         mcMeasure = analysisSamples(i).MCMeasure
                         mcTimeMeasure = analysisSamples(i).SampleDateTime
-                        scorridor = True
+                        keepSample = True
                     Else
-                        scorridor = False
+                        keepSample = False
                     End If
 
-                    If scorridor Then
+                    If keepSample Then
 
                         ' The order must match the columns of NewAnalysisSampleDT, because
                         ' LoadDataRow fills columns by position.
@@ -153,7 +153,7 @@ Partial Public Class RfPanel2
                         If analysisSamples(i).MCTemperature < 100 AndAlso Not analysisSamples(i).MCMeasure = 8888 Then
                             dtSamples.LoadDataRow(paramArr, True)
                         Else
-                            scorridor = False
+                            keepSample = False
                         End If
 
                     End If
