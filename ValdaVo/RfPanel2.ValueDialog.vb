@@ -172,9 +172,9 @@ Partial Public Class RfPanel2
                     End If
                     Exit Sub
                 Case "tempcalambiente"
-                    Dim lTempFactory As New TeltaVan.Utilities.daFunctions
+                    Dim lTempFunc As New TeltaVan.Utilities.daFunctions
                     If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) Then
-                        pr_dataTempCalRoomTemperature = lTempFactory.GetCDec(daqPopUpValue.Value)
+                        pr_dataTempCalRoomTemperature = lTempFunc.GetCDec(daqPopUpValue.Value)
                         prs_showDialog(daqPopUpTemperatureCalibration)
                     Else
                         ' An empty or non-numeric room temperature cancels the license, and the
@@ -183,9 +183,9 @@ Partial Public Class RfPanel2
                     End If
                     Exit Sub
                 Case "tempfirst"
-                    Dim lTempFactory As New TeltaVan.Utilities.daFunctions
+                    Dim lTempFunc As New TeltaVan.Utilities.daFunctions
                     If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) Then
-                        pr_primaryFirstPointRead = lTempFactory.GetCDec(daqPopUpValue.Value)
+                        pr_primaryFirstPointRead = lTempFunc.GetCDec(daqPopUpValue.Value)
                         ' The first reference is expected near 0, with a tolerance of 4. Outside
                         ' it, the working temperature is shifted by the reading and the point is
                         ' measured again. Example: working 0, reading 5.2, so the new working
@@ -211,9 +211,9 @@ Partial Public Class RfPanel2
                     End If
                     Exit Sub
                 Case "tempsecond"
-                    Dim lTempFactory As New TeltaVan.Utilities.daFunctions
+                    Dim lTempFunc As New TeltaVan.Utilities.daFunctions
                     If daqPopUpValue.Value > "" AndAlso IsNumeric(daqPopUpValue.Value) Then
-                        pr_primarySecondPointRead = lTempFactory.GetCDec(daqPopUpValue.Value)
+                        pr_primarySecondPointRead = lTempFunc.GetCDec(daqPopUpValue.Value)
                         ' The second reference is expected near 10, with a tolerance of 4.
                         ' Example: working 10, reading 15.0, so the new working temperature is 10
                         ' - (15.0 - 10) = 5.0 and the point is measured again.
