@@ -226,7 +226,7 @@ Partial Public Class RfPanel
                 pr_endAnalysisSentEmails = False
                 pr_sentEmails += 1
                 ' For example, a port of 587 is passed as the text "587".
-                SendEmail(pSubject, pMessage, Nothing, SMTP_SendAddress, SMTP_SendAddress, SMTP_Password, SMTP_Password, SMTP_FromAddress, SMTP_ReplyToAddress, SMTP_Host, CStr(CInt(SMTP_Port)), SMTP_SSLEnabled)
+                SendEmail(pSubject, pMessage, Nothing, SMTP_SendAddress, SMTP_SendAddress, SMTP_Password, SMTP_Password, SMTP_FromAddress, SMTP_ReplyToAddress, SMTP_Host, CStr(SMTP_Port), SMTP_SSLEnabled)
             End If
         End If
     End Sub
