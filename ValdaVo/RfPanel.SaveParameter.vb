@@ -152,7 +152,7 @@ Partial Public Class RfPanel
                         Me.pr_daqDevice.SetParameter("CELLSERIAL", rValue.Substring(rValue.Length - 4), False)
 
                         ' A new serial also restarts the probe start time at the current moment.
-                        Me.pr_daqDevice.SetParameter("CELLSTARTDATETIME", CType(Now(), Object), False)
+                        Me.pr_daqDevice.SetParameter("CELLSTARTDATETIME", Now(), False)
 
                         ' The serial and start time are set before SaveConfiguration, which
                         ' receives the device object itself.
