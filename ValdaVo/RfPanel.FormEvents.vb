@@ -130,8 +130,8 @@ Partial Public Class RfPanel
         Dim mText2 As String
         Dim mText3 As String
         Dim mText4 As String
-        Dim vc As Integer
-        Dim vu As Integer
+        Dim vRed As Integer
+        Dim vMask As Integer
         Dim mVerMax As Decimal
         Dim mVerMin As Decimal
         Dim mMeasure1 As Decimal
@@ -210,10 +210,10 @@ Partial Public Class RfPanel
             ' The colour is stored as an integer in 0x00BBGGRR order. Red is the low byte, green
             ' the next and blue the third, and alpha is fixed at mContrast. For example &H336699
             ' gives red 153, green 102, blue 51.
-            vu = 255
-            vc = mR1.Item("color1") And vu
-            vu = 65280
-            mBackColor1 = Color.FromArgb(mContrast, vc, ((mR1.Item("color1") And vu) \ 256&), ((mR1.Item("color1") And &HFF0000) \ 65536))
+            vMask = 255
+            vRed = mR1.Item("color1") And vMask
+            vMask = 65280
+            mBackColor1 = Color.FromArgb(mContrast, vRed, ((mR1.Item("color1") And vMask) \ 256&), ((mR1.Item("color1") And &HFF0000) \ 65536))
 
             If IsDBNull(mR1.Item("Text1")) Then
                 mText1 = ""
@@ -221,10 +221,10 @@ Partial Public Class RfPanel
                 mText1 = mR1.Item("Text1")
             End If
 
-            vu = 255
-            vc = mR1.Item("color2") And vu
-            vu = 65280
-            mBackColor2 = Color.FromArgb(mContrast, vc, ((mR1.Item("color2") And vu) \ 256&), ((mR1.Item("color2") And &HFF0000) \ 65536))
+            vMask = 255
+            vRed = mR1.Item("color2") And vMask
+            vMask = 65280
+            mBackColor2 = Color.FromArgb(mContrast, vRed, ((mR1.Item("color2") And vMask) \ 256&), ((mR1.Item("color2") And &HFF0000) \ 65536))
 
             If IsDBNull(mR1.Item("Text2")) Then
                 mText2 = ""
@@ -232,10 +232,10 @@ Partial Public Class RfPanel
                 mText2 = mR1.Item("Text2")
             End If
 
-            vu = 255
-            vc = mR1.Item("color3") And vu
-            vu = 65280
-            mBackColor3 = Color.FromArgb(mContrast, vc, ((mR1.Item("color3") And vu) \ 256&), ((mR1.Item("color3") And &HFF0000) \ 65536))
+            vMask = 255
+            vRed = mR1.Item("color3") And vMask
+            vMask = 65280
+            mBackColor3 = Color.FromArgb(mContrast, vRed, ((mR1.Item("color3") And vMask) \ 256&), ((mR1.Item("color3") And &HFF0000) \ 65536))
 
             If IsDBNull(mR1.Item("Text3")) Then
                 mText3 = ""
@@ -243,10 +243,10 @@ Partial Public Class RfPanel
                 mText3 = mR1.Item("Text3")
             End If
 
-            vu = 255
-            vc = mR1.Item("color4") And vu
-            vu = 65280
-            mBackColor4 = Color.FromArgb(mContrast, vc, ((mR1.Item("color4") And vu) \ 256&), ((mR1.Item("color4") And &HFF0000) \ 65536))
+            vMask = 255
+            vRed = mR1.Item("color4") And vMask
+            vMask = 65280
+            mBackColor4 = Color.FromArgb(mContrast, vRed, ((mR1.Item("color4") And vMask) \ 256&), ((mR1.Item("color4") And &HFF0000) \ 65536))
 
             If IsDBNull(mR1.Item("Text4")) Then
                 mText4 = ""
