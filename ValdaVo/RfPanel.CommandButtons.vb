@@ -66,13 +66,13 @@ Partial Public Class RfPanel
     ''' </summary>
     Private Sub rbGraphicSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbGraphicSet.Click
 
-        Dim threshold As Integer
-        Dim R1Set As Integer
+        Dim alpha As Integer
+        Dim red As Integer
         Dim Color1, Color2, Color3, Color4 As Color
 
         Dim displayMode As String
 
-        Dim Y, Xs, Ys As Integer
+        Dim blue, mask, green As Integer
 
         Dim measure1, measure5 As Decimal
         Dim measure1s, measure2s, measure3s, measure4s As Decimal
@@ -121,7 +121,7 @@ Partial Public Class RfPanel
 
         ' Used as the alpha of every decoded band colour, so each band is drawn at 90 of 255,
         ' about 35% opacity.
-        threshold = 90
+        alpha = 90
 
         ' key2 fills a three-part key (sample type, display mode, analysis type) and key1 a
         ' one-part key. Rows.Find throws if the array length differs from the table's primary key
@@ -254,57 +254,57 @@ Partial Public Class RfPanel
                     ' bits 16-23, as 0x00BBGGRR. For example, 255 gives Color.FromArgb(90, 255, 0,
                     ' 0) and 16711680 gives Color.FromArgb(90, 0, 0, 255). The masked value is a
                     ' whole multiple of 256 or 65536, so the division leaves no fraction.
-                    Xs = 255
-                    R1Set = (rowParameter("color1") And Xs)
-                    Xs = 65280
-                    Ys = (rowParameter("color1") And Xs) / 256
-                    Xs = 16711680
-                    Y = (rowParameter("color1") And Xs) / 65536
+                    mask = 255
+                    red = (rowParameter("color1") And mask)
+                    mask = 65280
+                    green = (rowParameter("color1") And mask) / 256
+                    mask = 16711680
+                    blue = (rowParameter("color1") And mask) / 65536
                     If IsDBNull(rowParameter("Text1")) Then
                         Text1 = ""
                     Else
                         Text1 = rowParameter("Text1")
                     End If
-                    Color1 = Color.FromArgb(threshold, R1Set, Ys, Y)
+                    Color1 = Color.FromArgb(alpha, red, green, blue)
 
-                    Xs = 255
-                    R1Set = (rowParameter("color2") And Xs)
-                    Xs = 65280
-                    Ys = (rowParameter("color2") And Xs) / 256
-                    Xs = 16711680
-                    Y = (rowParameter("color2") And Xs) / 65536
+                    mask = 255
+                    red = (rowParameter("color2") And mask)
+                    mask = 65280
+                    green = (rowParameter("color2") And mask) / 256
+                    mask = 16711680
+                    blue = (rowParameter("color2") And mask) / 65536
                     If IsDBNull(rowParameter("Text2")) Then
                         Text2 = ""
                     Else
                         Text2 = rowParameter("Text2")
                     End If
-                    Color2 = Color.FromArgb(threshold, R1Set, Ys, Y)
+                    Color2 = Color.FromArgb(alpha, red, green, blue)
 
-                    Xs = 255
-                    R1Set = (rowParameter("color3") And Xs)
-                    Xs = 65280
-                    Ys = (rowParameter("color3") And Xs) / 256
-                    Xs = 16711680
-                    Y = (rowParameter("color3") And Xs) / 65536
+                    mask = 255
+                    red = (rowParameter("color3") And mask)
+                    mask = 65280
+                    green = (rowParameter("color3") And mask) / 256
+                    mask = 16711680
+                    blue = (rowParameter("color3") And mask) / 65536
                     If IsDBNull(rowParameter("Text3")) Then
                         Text3 = ""
                     Else
                         Text3 = rowParameter("Text3")
                     End If
-                    Color3 = Color.FromArgb(threshold, R1Set, Ys, Y)
+                    Color3 = Color.FromArgb(alpha, red, green, blue)
 
-                    Xs = 255
-                    R1Set = (rowParameter("color4") And Xs)
-                    Xs = 65280
-                    Ys = (rowParameter("color4") And Xs) / 256
-                    Xs = 16711680
-                    Y = (rowParameter("color4") And Xs) / 65536
+                    mask = 255
+                    red = (rowParameter("color4") And mask)
+                    mask = 65280
+                    green = (rowParameter("color4") And mask) / 256
+                    mask = 16711680
+                    blue = (rowParameter("color4") And mask) / 65536
                     If IsDBNull(rowParameter("Text4")) Then
                         Text4 = ""
                     Else
                         Text4 = rowParameter("Text4")
                     End If
-                    Color4 = Color.FromArgb(threshold, R1Set, Ys, Y)
+                    Color4 = Color.FromArgb(alpha, red, green, blue)
 
                     pr_setGraphic = True
                     ' The same cascade decides how many thresholds and labels reach the dialog. A
@@ -351,31 +351,31 @@ Partial Public Class RfPanel
                     measure1 = rowParameter("Measure1")
                     measure5 = rowParameter("Measure5")
 
-                    Xs = 255
-                    R1Set = (rowParameter("color1") And Xs)
-                    Xs = 65280
-                    Ys = (rowParameter("color1") And Xs) / 256
-                    Xs = 16711680
-                    Y = (rowParameter("color1") And Xs) / 65536
+                    mask = 255
+                    red = (rowParameter("color1") And mask)
+                    mask = 65280
+                    green = (rowParameter("color1") And mask) / 256
+                    mask = 16711680
+                    blue = (rowParameter("color1") And mask) / 65536
                     If IsDBNull(rowParameter("Text1")) Then
                         Text1 = ""
                     Else
                         Text1 = rowParameter("Text1")
                     End If
-                    Color1 = Color.FromArgb(threshold, R1Set, Ys, Y)
+                    Color1 = Color.FromArgb(alpha, red, green, blue)
 
-                    Xs = 255
-                    R1Set = (rowParameter("color2") And Xs)
-                    Xs = 65280
-                    Ys = (rowParameter("color2") And Xs) / 256
-                    Xs = 16711680
-                    Y = (rowParameter("color2") And Xs) / 65536
+                    mask = 255
+                    red = (rowParameter("color2") And mask)
+                    mask = 65280
+                    green = (rowParameter("color2") And mask) / 256
+                    mask = 16711680
+                    blue = (rowParameter("color2") And mask) / 65536
                     If IsDBNull(rowParameter("Text2")) Then
                         Text2 = ""
                     Else
                         Text2 = rowParameter("Text2")
                     End If
-                    Color2 = Color.FromArgb(threshold, R1Set, Ys, Y)
+                    Color2 = Color.FromArgb(alpha, red, green, blue)
 
                     pr_setGraphic = True
                     daqPopUpSetGraphic.SetParameter(Title, Scale2, "", "", "", "", "DIF", rowParameter("StartX"), rowParameter("EndX"), _
