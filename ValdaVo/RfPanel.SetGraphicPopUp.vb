@@ -195,28 +195,28 @@ Partial Class RfPanel
                         vRowPrb("Text3") = pYText3
                         vRowPrb("Text4") = pYText4
                     End If
-                    Dim vR1, vG1, vB1 As Integer
+                    Dim vGreen, vRed, vBlue As Integer
 
-                    vR1 = pYColor1.G
-                    vG1 = pYColor1.R
-                    vB1 = pYColor1.B
+                    vGreen = pYColor1.G
+                    vRed = pYColor1.R
+                    vBlue = pYColor1.B
                     ' The packed value keeps red in the low byte, green in the middle byte and
                     ' blue in the high byte. For example, R=255, G=128, B=0 gives 0*65536 +
                     ' 128*256 + 255 = 33023. The L suffix makes the sum a Long. The same packing
                     ' is used for every colour column below.
-                    vRowPrb("color1") = vB1 * 65536L + vR1 * 256L + vG1
-                    vR1 = pYColor2.G
-                    vG1 = pYColor2.R
-                    vB1 = pYColor2.B
-                    vRowPrb("color2") = vB1 * 65536L + vR1 * 256L + vG1
-                    vR1 = pYColor3.G
-                    vG1 = pYColor3.R
-                    vB1 = pYColor3.B
-                    vRowPrb("color3") = vB1 * 65536L + vR1 * 256L + vG1
-                    vR1 = pYColor4.G
-                    vG1 = pYColor4.R
-                    vB1 = pYColor4.B
-                    vRowPrb("color4") = vB1 * 65536L + vR1 * 256L + vG1
+                    vRowPrb("color1") = vBlue * 65536L + vGreen * 256L + vRed
+                    vGreen = pYColor2.G
+                    vRed = pYColor2.R
+                    vBlue = pYColor2.B
+                    vRowPrb("color2") = vBlue * 65536L + vGreen * 256L + vRed
+                    vGreen = pYColor3.G
+                    vRed = pYColor3.R
+                    vBlue = pYColor3.B
+                    vRowPrb("color3") = vBlue * 65536L + vGreen * 256L + vRed
+                    vGreen = pYColor4.G
+                    vRed = pYColor4.R
+                    vBlue = pYColor4.B
+                    vRowPrb("color4") = vBlue * 65536L + vGreen * 256L + vRed
                     vRowPrb("StartX") = pXMin
                     vRowPrb("EndX") = pXMax
                     vRowPrb.EndEdit()
@@ -284,24 +284,24 @@ Partial Class RfPanel
                     End If
 
 
-                    Dim vR1, vG1, vB1 As Integer
+                    Dim vGreen, vRed, vBlue As Integer
 
-                    vR1 = pYColor1.G
-                    vG1 = pYColor1.R
-                    vB1 = pYColor1.B
-                    vSelTableRow("color1") = vB1 * 65536L + vR1 * 256L + vG1
-                    vR1 = pYColor2.G
-                    vG1 = pYColor2.R
-                    vB1 = pYColor2.B
-                    vSelTableRow("color2") = vB1 * 65536L + vR1 * 256L + vG1
-                    vR1 = pYColor3.G
-                    vG1 = pYColor3.R
-                    vB1 = pYColor3.B
-                    vSelTableRow("color3") = vB1 * 65536L + vR1 * 256L + vG1
-                    vR1 = pYColor4.G
-                    vG1 = pYColor4.R
-                    vB1 = pYColor4.B
-                    vSelTableRow("color4") = vB1 * 65536L + vR1 * 256L + vG1
+                    vGreen = pYColor1.G
+                    vRed = pYColor1.R
+                    vBlue = pYColor1.B
+                    vSelTableRow("color1") = vBlue * 65536L + vGreen * 256L + vRed
+                    vGreen = pYColor2.G
+                    vRed = pYColor2.R
+                    vBlue = pYColor2.B
+                    vSelTableRow("color2") = vBlue * 65536L + vGreen * 256L + vRed
+                    vGreen = pYColor3.G
+                    vRed = pYColor3.R
+                    vBlue = pYColor3.B
+                    vSelTableRow("color3") = vBlue * 65536L + vGreen * 256L + vRed
+                    vGreen = pYColor4.G
+                    vRed = pYColor4.R
+                    vBlue = pYColor4.B
+                    vSelTableRow("color4") = vBlue * 65536L + vGreen * 256L + vRed
                     vSelTableRow("StartX") = pXMin
                     vSelTableRow("EndX") = pXMax
                     vSelTableRow.EndEdit()
@@ -340,18 +340,18 @@ Partial Class RfPanel
                     vSelTableRow("Text1") = pYText1
                     vSelTableRow("Text2") = pYText2
 
-                    Dim vR1, vG1, vB1 As Integer
+                    Dim vGreen, vRed, vBlue As Integer
 
 
-                    vR1 = pYColor1.G
-                    vG1 = pYColor1.R
-                    vB1 = pYColor1.B
-                    vSelTableRow("color1") = vB1 * 65536L + vR1 * 256L + vG1
+                    vGreen = pYColor1.G
+                    vRed = pYColor1.R
+                    vBlue = pYColor1.B
+                    vSelTableRow("color1") = vBlue * 65536L + vGreen * 256L + vRed
 
-                    vR1 = pYColor2.G
-                    vG1 = pYColor2.R
-                    vB1 = pYColor2.B
-                    vSelTableRow("color2") = vB1 * 65536L + vR1 * 256L + vG1
+                    vGreen = pYColor2.G
+                    vRed = pYColor2.R
+                    vBlue = pYColor2.B
+                    vSelTableRow("color2") = vBlue * 65536L + vGreen * 256L + vRed
 
                     vSelTableRow("StartX") = pXMin
                     vSelTableRow("EndX") = pXMax
