@@ -51,6 +51,6 @@ Public Class rfDeviceGraphicsHistory
         ' Landscape is set on the chart's own print document before printing so the print call
         ' below uses it.
         Me.ugTemperatureData.rchGraphic.Printing.PrintDocument.DefaultPageSettings.Landscape = True
-        Me.ugTemperatureData.rchGraphic.Printing.PrintChart(CType(2, Telerik.WinControls.UI.ChartPrintOptions))
+        Me.ugTemperatureData.rchGraphic.Printing.PrintChart(Telerik.WinControls.UI.ChartPrintOptions.ShowPrintPreviewDialog)
     End Sub
 End Class

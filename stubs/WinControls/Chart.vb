@@ -302,11 +302,10 @@ End Namespace
 
 Namespace Telerik.WinControls.UI
 
-    <Flags>
     Public Enum ChartPrintOptions
-        None = 0
-        Preview = 1
-        PrintDialog = 2
+        NoDialogs = 0
+        ShowPrinterSelectDialog = 1
+        ShowPrintPreviewDialog = 2
     End Enum
 
     ''' <summary>Prints the chart as it shows on screen, fitted to the page.</summary>
@@ -321,13 +320,13 @@ Namespace Telerik.WinControls.UI
         Public ReadOnly Property PrintDocument As New PrintDocument()
 
         Public Sub PrintChart(pOptions As ChartPrintOptions)
-            If (pOptions And ChartPrintOptions.PrintDialog) <> 0 Then
+            If pOptions = ChartPrintOptions.ShowPrinterSelectDialog Then
                 Using w_dialog As New PrintDialog()
                     w_dialog.Document = PrintDocument
                     If w_dialog.ShowDialog() <> DialogResult.OK Then Return
                 End Using
             End If
-            If (pOptions And ChartPrintOptions.Preview) <> 0 Then
+            If pOptions = ChartPrintOptions.ShowPrintPreviewDialog Then
                 Using w_preview As New PrintPreviewDialog()
                     w_preview.Document = PrintDocument
                     w_preview.ShowDialog()
