@@ -1091,7 +1091,7 @@ Public Class SharedFunctions
   ''' Otherwise it is split into two lines at that space, e.g. "Hello big world" with 5 and 10 gives
   ''' "Hello" and "big world".
   ''' </summary>
-  Public Shared Function prf_adjustText(ByVal pText As String, ByVal pMinChars As Int16, ByVal pMaxChars As Int16) As String
+  Public Shared Function AdjustText(ByVal pText As String, ByVal pMinChars As Int16, ByVal pMaxChars As Int16) As String
     If pText.Length > pMaxChars Then
       Dim lAdjust As Int16 = pText.IndexOf(" ", pMinChars)
       If lAdjust > pMaxChars OrElse lAdjust < pMinChars Then
