@@ -31,7 +31,7 @@ Public Class daDeviceGraphic
         Return New DateTime(pStartTime.Year, pStartTime.Month, pStartTime.Day, pStartTime.Hour, (pStartTime.Minute \ CO_SCROLL_STEP) * CO_SCROLL_STEP, 0)
     End Function
     Private pr_startTimeScroll As Integer
-    Public Sub prs_addGraphicPoint(ByVal pDevice As String, ByRef pData As SharedFunctions.TestData)
+    Public Sub AddGraphicPoint(ByVal pDevice As String, ByRef pData As SharedFunctions.TestData)
         Dim xBath As Object
         Dim xSample As Object
         Dim xMeasure As Object
@@ -150,7 +150,7 @@ Public Class daDeviceGraphic
             xErr = ex
         End Try
     End Sub
-    Public Sub prs_refreshGraphic()
+    Public Sub RefreshGraphic()
         Dim xDeviceName As String
         Dim xDeviceDatas() As SharedFunctions.TestData
         Dim xNote As SharedFunctions.TestNote
@@ -210,7 +210,7 @@ Public Class daDeviceGraphic
                         If xSeconds > CO_MAX_SEC Then
                             Exit For
                         End If
-                        prs_addGraphicPoint(xDeviceName, xDeviceDatas(xPointIndex))
+                        AddGraphicPoint(xDeviceName, xDeviceDatas(xPointIndex))
                     End If
                 Next
             Next
@@ -308,7 +308,7 @@ Public Class daDeviceGraphic
         Dim xData As SharedFunctions.TestData
         ' The record returned by the history is the one plotted, not the one passed in.
         xData = pr_devicesHistory.AddData(pDevice, pData, "TROVASTATO")
-        prs_addGraphicPoint(pDevice, xData)
+        AddGraphicPoint(pDevice, xData)
     End Sub
     Public Sub AddNewNote(ByVal pDevice As String, ByRef pNote As SharedFunctions.TestNote)
         Dim xIndexNote As Integer
@@ -368,7 +368,7 @@ Public Class daDeviceGraphic
         Else
             ' The redraw runs while the mutex is held, so it cannot interleave with AddNewData
             ' calls bracketed by StartNewData and EndNewData.
-            prs_refreshGraphic()
+            RefreshGraphic()
             pr_graphicsMutex.ReleaseMutex()
         End If
     End Sub
