@@ -514,8 +514,8 @@ Public Class daAnalysisGraphic
     ''' </summary>
     Private Sub prs_addAnalysisSeries(ByVal pAnalysisID As Integer, ByVal pAnalysisTitle As String, ByVal pAnalysisType As AnalysisType, ByRef pAnalysisSamples As System.Data.DataTable)
         Dim mSeries As System.Windows.Forms.DataVisualization.Charting.Series
-        Dim mSeriesKHTUp As System.Windows.Forms.DataVisualization.Charting.Series = Nothing
-        Dim mSeriesKHTDown As System.Windows.Forms.DataVisualization.Charting.Series = Nothing
+        Dim mSeriesKHTOut As System.Windows.Forms.DataVisualization.Charting.Series = Nothing
+        Dim mSeriesMCO As System.Windows.Forms.DataVisualization.Charting.Series = Nothing
         Dim iCount As Integer
         Dim dblFirstMeasure As Decimal
         Dim start As Date
@@ -527,8 +527,8 @@ Public Class daAnalysisGraphic
             divider = 2
         End If
         ' In Saturation each analysis gets three series. Title + " +KHT" plots InKHTMeasure
-        ' against temperature. Title + " -KHT", held in mSeriesKHTUp, plots OutKHTMeasure against
-        ' temperature. Title + " MCO", held in mSeriesKHTDown, plots MCMeasure against time on the
+        ' against temperature. Title + " -KHT", held in mSeriesKHTOut, plots OutKHTMeasure against
+        ' temperature. Title + " MCO", held in mSeriesMCO, plots MCMeasure against time on the
         ' secondary X axis.
         Select Case pr_graphicMode
             Case GraphicType.Saturation
@@ -538,23 +538,23 @@ Public Class daAnalysisGraphic
                     mSeries.Color = clrGraphic
                 End If
                 mSeries.ChartType = System.Windows.Forms.DataVisualization.Charting.SeriesChartType.Line
-                mSeriesKHTUp = New System.Windows.Forms.DataVisualization.Charting.Series(pAnalysisTitle & " -KHT")
-                mSeriesKHTUp.BorderWidth = 2
+                mSeriesKHTOut = New System.Windows.Forms.DataVisualization.Charting.Series(pAnalysisTitle & " -KHT")
+                mSeriesKHTOut.BorderWidth = 2
                 If prf_getColor(clrGraphic) Then
-                    mSeriesKHTUp.Color = clrGraphic
+                    mSeriesKHTOut.Color = clrGraphic
                 End If
-                mSeriesKHTUp.ChartType = System.Windows.Forms.DataVisualization.Charting.SeriesChartType.Line
-                mSeriesKHTDown = New System.Windows.Forms.DataVisualization.Charting.Series(pAnalysisTitle & " MCO")
-                mSeriesKHTDown.BorderWidth = 2
-                mSeriesKHTDown.XAxisType = DataVisualization.Charting.AxisType.Secondary
+                mSeriesKHTOut.ChartType = System.Windows.Forms.DataVisualization.Charting.SeriesChartType.Line
+                mSeriesMCO = New System.Windows.Forms.DataVisualization.Charting.Series(pAnalysisTitle & " MCO")
+                mSeriesMCO.BorderWidth = 2
+                mSeriesMCO.XAxisType = DataVisualization.Charting.AxisType.Secondary
                 If prf_getColor(clrGraphic) Then
-                    mSeriesKHTDown.Color = clrGraphic
+                    mSeriesMCO.Color = clrGraphic
                 End If
-                mSeriesKHTDown.ChartType = System.Windows.Forms.DataVisualization.Charting.SeriesChartType.Line
+                mSeriesMCO.ChartType = System.Windows.Forms.DataVisualization.Charting.SeriesChartType.Line
                 ' The MCO series is visible only while the secondary axis is on. The flag is
                 ' copied here, so a later ScaleX2Enabled change reaches this series only when the
                 ' series are rebuilt.
-                mSeriesKHTDown.Enabled = pr_scaleX2Enabled
+                mSeriesMCO.Enabled = pr_scaleX2Enabled
             Case Else
                 mSeries = New System.Windows.Forms.DataVisualization.Charting.Series(pAnalysisTitle)
                 mSeries.BorderWidth = 2
@@ -595,8 +595,8 @@ Public Class daAnalysisGraphic
                             ' In Saturation the main X is temperature; only the MCO series keeps
                             ' time on X.
                             mSeries.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("temperature"), pAnalysisSamples.Rows(iCount).Item("InKHTMeasure") / divider)
-                            mSeriesKHTUp.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("temperature"), pAnalysisSamples.Rows(iCount).Item("OutKHTMeasure") / divider)
-                            mSeriesKHTDown.Points.AddXY(DateDiff(DateInterval.Second, start, CDate(pAnalysisSamples.Rows(iCount).Item("SampleTime"))), pAnalysisSamples.Rows(iCount).Item("MCMeasure") / divider)
+                            mSeriesKHTOut.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("temperature"), pAnalysisSamples.Rows(iCount).Item("OutKHTMeasure") / divider)
+                            mSeriesMCO.Points.AddXY(DateDiff(DateInterval.Second, start, CDate(pAnalysisSamples.Rows(iCount).Item("SampleTime"))), pAnalysisSamples.Rows(iCount).Item("MCMeasure") / divider)
                         Case GraphicType.Differential
                             ' Differential is InKHTMeasure minus OutKHTMeasure at each
                             ' temperature. Example: 3200 - 3150 = 50, which lies in the band above
@@ -619,8 +619,8 @@ Public Class daAnalysisGraphic
                             mSeries.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("sequence"), (pAnalysisSamples.Rows(iCount).Item("MCMeasure") / divider * 100) / (dblFirstMeasure / divider) - 100)
                         Case GraphicType.Saturation
                             mSeries.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("temperature"), pAnalysisSamples.Rows(iCount).Item("InKHTMeasure") / divider)
-                            mSeriesKHTUp.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("temperature"), pAnalysisSamples.Rows(iCount).Item("OutKHTMeasure") / divider)
-                            mSeriesKHTDown.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("sequence"), pAnalysisSamples.Rows(iCount).Item("MCMeasure") / divider)
+                            mSeriesKHTOut.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("temperature"), pAnalysisSamples.Rows(iCount).Item("OutKHTMeasure") / divider)
+                            mSeriesMCO.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("sequence"), pAnalysisSamples.Rows(iCount).Item("MCMeasure") / divider)
                         Case GraphicType.Differential
                             mSeries.Points.AddXY(pAnalysisSamples.Rows(iCount).Item("temperature"), (pAnalysisSamples.Rows(iCount).Item("InKHTMeasure") / divider) - (pAnalysisSamples.Rows(iCount).Item("OutKHTMeasure") / divider))
                         Case GraphicType.Calcium
@@ -640,8 +640,8 @@ Public Class daAnalysisGraphic
         ' -KHT, MCO.
         Me.crtGraphic.Series.Add(mSeries)
         If pr_graphicMode = GraphicType.Saturation Then
-            Me.crtGraphic.Series.Add(mSeriesKHTUp)
-            Me.crtGraphic.Series.Add(mSeriesKHTDown)
+            Me.crtGraphic.Series.Add(mSeriesKHTOut)
+            Me.crtGraphic.Series.Add(mSeriesMCO)
         End If
     End Sub
     ''' <summary>
