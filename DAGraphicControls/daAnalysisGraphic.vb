@@ -404,17 +404,17 @@ Public Class daAnalysisGraphic
         pr_analysisCount = 0
         GraphicRefresh()
     End Sub
-    Public Sub RemoveAnalysisByID(ByVal pAnalyisisID As Integer)
+    Public Sub RemoveAnalysisByID(ByVal pAnalysisID As Integer)
         Dim iCount As Integer
 
         For iCount = 0 To pr_analysisCount - 1
-            If pr_analysisID(iCount) = pAnalyisisID Then
+            If pr_analysisID(iCount) = pAnalysisID Then
                 RemoveAnalysis(iCount)
                 Exit For
             End If
         Next
         For iCount = 0 To pr_analysisCount - 1
-            If pr_analysisID(iCount) = pAnalyisisID Then
+            If pr_analysisID(iCount) = pAnalysisID Then
                 RemoveAnalysis(iCount)
                 Exit For
             End If
