@@ -1932,31 +1932,31 @@ Public Class daAnalysisGraphic
         ' to the mode's own step, not to the label interval that the last Customize pass left on
         ' the axis.
         If pr_autoXEnabled Then
-            Dim TotInt, TotInit As Decimal
+            Dim viewEnd, viewStart As Decimal
             ' The requested window is widened to whole axis intervals. The start rounds down, and
             ' the end goes one interval past the rounded-down maximum. Example: interval 10,
             ' AutoMinX 37 and AutoMaxX 152 give position 30 and end (15 + 1) * 10 = 160, so the
             ' size is 130.
-            TotInit = Int(pr_minAutoX \ Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval)
-            TotInit = TotInit * Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval
-            TotInt = Int(pr_maxAutoX \ Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval)
-            TotInt = (TotInt + 1) * Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval
-            Me.crtGraphic.ChartAreas.Item(0).AxisX.ScaleView.Size = TotInt - TotInit
-            Me.crtGraphic.ChartAreas.Item(0).AxisX.ScaleView.Position = TotInit
+            viewStart = Int(pr_minAutoX \ Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval)
+            viewStart = viewStart * Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval
+            viewEnd = Int(pr_maxAutoX \ Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval)
+            viewEnd = (viewEnd + 1) * Me.crtGraphic.ChartAreas.Item(0).AxisX.Interval
+            Me.crtGraphic.ChartAreas.Item(0).AxisX.ScaleView.Size = viewEnd - viewStart
+            Me.crtGraphic.ChartAreas.Item(0).AxisX.ScaleView.Position = viewStart
         Else
             ' Without the auto view, zoom returns to the full axis.
             Me.crtGraphic.ChartAreas.Item(0).AxisX.ScaleView.ZoomReset()
         End If
         If pr_autoYEnabled Then
-            Dim TotInt, TotInit As Decimal
+            Dim viewEnd, viewStart As Decimal
             ' Same widening on Y. Example in Minicontact mode: step 1000, AutoMinY 0 and AutoMaxY
             ' 12000 give position 0 and end (12 + 1) * 1000 = 13000, so the size is 13000.
-            TotInit = Int(pr_minAutoY \ Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval)
-            TotInit = TotInit * Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval
-            TotInt = Int(pr_maxAutoY \ Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval)
-            TotInt = (TotInt + 1) * Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval
-            Me.crtGraphic.ChartAreas.Item(0).AxisY.ScaleView.Size = TotInt - TotInit
-            Me.crtGraphic.ChartAreas.Item(0).AxisY.ScaleView.Position = TotInit
+            viewStart = Int(pr_minAutoY \ Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval)
+            viewStart = viewStart * Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval
+            viewEnd = Int(pr_maxAutoY \ Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval)
+            viewEnd = (viewEnd + 1) * Me.crtGraphic.ChartAreas.Item(0).AxisY.Interval
+            Me.crtGraphic.ChartAreas.Item(0).AxisY.ScaleView.Size = viewEnd - viewStart
+            Me.crtGraphic.ChartAreas.Item(0).AxisY.ScaleView.Position = viewStart
         Else
             Me.crtGraphic.ChartAreas.Item(0).AxisY.ScaleView.ZoomReset()
         End If
