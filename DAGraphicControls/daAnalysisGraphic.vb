@@ -325,10 +325,10 @@ Public Class daAnalysisGraphic
         pr_stable = "Stabile"
         pr_risk = "A Rischio"
         pr_notStable = "Non stabile"
-        pr_ColorVeryStable = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        pr_ColorStable = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        pr_ColorRisk = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
-        pr_ColorNotStable = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        pr_ColorVeryStable = System.Drawing.Color.FromArgb(192, 255, 192)
+        pr_ColorStable = System.Drawing.Color.FromArgb(255, 255, 192)
+        pr_ColorRisk = System.Drawing.Color.FromArgb(255, 224, 192)
+        pr_ColorNotStable = System.Drawing.Color.FromArgb(255, 192, 192)
 
         pr_XSATMax = 24
         pr_XSATMin = 0
@@ -369,8 +369,8 @@ Public Class daAnalysisGraphic
 
         pr_YDIFDissolution = "Zona di dissoluzione"
         pr_YDIFPrecipitation = "Zona di precipitazione"
-        pr_ColorDissolution = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
-        pr_ColorPrecipitation = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(192, Byte), Integer))
+        pr_ColorDissolution = System.Drawing.Color.FromArgb(192, 255, 255)
+        pr_ColorPrecipitation = System.Drawing.Color.FromArgb(255, 192, 192)
 
         pr_YMCCMax = 100
         pr_YMCCMin = -100
@@ -383,8 +383,8 @@ Public Class daAnalysisGraphic
         pr_YMCCMinMarkEnabled = False
         pr_YMCCUp = ""
         pr_YMCCDown = ""
-        pr_ColorMCCUp = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer))
-        pr_ColorMCCDown = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
+        pr_ColorMCCUp = System.Drawing.Color.FromArgb(255, 255, 192)
+        pr_ColorMCCDown = System.Drawing.Color.FromArgb(255, 224, 192)
 
         ' Drops the designer's sample series so prs_display finds an empty chart and adds only the
         ' placeholder. It also replaces the designer's strip lines with bands built from the
@@ -1469,7 +1469,7 @@ Public Class daAnalysisGraphic
         If prf_isAvailableColor(poutColor) Then Return True
         poutColor = System.Drawing.Color.Gray
         If prf_isAvailableColor(poutColor) Then Return True
-        poutColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(128, Byte), Integer), CType(CType(0, Byte), Integer))
+        poutColor = System.Drawing.Color.FromArgb(255, 128, 0)
         If prf_isAvailableColor(poutColor) Then Return True
         poutColor = System.Drawing.Color.Beige
         If prf_isAvailableColor(poutColor) Then Return True
