@@ -813,26 +813,26 @@ Public Class daDAQGraphics
                 Else
                     pr_udmY = "µS"
                 End If
-                Dim bi As Integer
-                Dim gi As Integer
                 Dim ri As Integer
+                Dim gi As Integer
+                Dim bi As Integer
                 Dim ti As Integer
                 ti = 255
                 ' The low byte is passed to FromArgb as red and the high byte as blue, so the
                 ' stored colour is laid out as &HBBGGRR. For example, &H0000FF draws red. The
                 ' masks leave exact multiples of 256 and 65536, so "/" yields whole numbers.
-                bi = (x.Item("color1") And ti)
+                ri = (x.Item("color1") And ti)
                 ti = &HFF00
                 gi = (x.Item("color1") And ti) / 256L
                 ti = &HFF0000
-                ri = (x.Item("color1") And ti) / 65536L
+                bi = (x.Item("color1") And ti) / 65536L
                 If IsDBNull(x.Item("Text1")) Then
                     t = ""
                 Else
                     t = CType(x.Item("Text1"), String)
                 End If
                 Me.pr_zoneMinY(0) = x.Item("measure1")
-                Me.pr_zoneColor(0) = System.Drawing.Color.FromArgb(alpha, bi, gi, ri)
+                Me.pr_zoneColor(0) = System.Drawing.Color.FromArgb(alpha, ri, gi, bi)
                 Me.pr_zoneText(0) = t
                 Me.pr_zonesCount = 1
                 ' Each null measureN closes the bands, and the last band runs up to measure5. With
@@ -845,11 +845,11 @@ Public Class daDAQGraphics
                     Me.pr_zoneMaxY(0) = x.Item("measure2")
 
                     ti = 255
-                    bi = (x.Item("color2") And ti)
+                    ri = (x.Item("color2") And ti)
                     ti = &HFF00
                     gi = (x.Item("color2") And ti) / 256L
                     ti = &HFF0000
-                    ri = (x.Item("color2") And ti) / 65536L
+                    bi = (x.Item("color2") And ti) / 65536L
                     If IsDBNull(x.Item("Text2")) Then
                         t = ""
                     Else
@@ -857,7 +857,7 @@ Public Class daDAQGraphics
                     End If
 
                     Me.pr_zoneMinY(1) = x.Item("measure2")
-                    Me.pr_zoneColor(1) = System.Drawing.Color.FromArgb(alpha, bi, gi, ri)
+                    Me.pr_zoneColor(1) = System.Drawing.Color.FromArgb(alpha, ri, gi, bi)
                     Me.pr_zoneText(1) = t
                     Me.pr_zonesCount += 1
 
@@ -868,11 +868,11 @@ Public Class daDAQGraphics
                         Me.pr_zoneMaxY(1) = x.Item("measure3")
 
                         ti = 255
-                        bi = (x.Item("color3") And ti)
+                        ri = (x.Item("color3") And ti)
                         ti = &HFF00
                         gi = (x.Item("color3") And ti) / 256L
                         ti = &HFF0000
-                        ri = (x.Item("color3") And ti) / 65536L
+                        bi = (x.Item("color3") And ti) / 65536L
                         If IsDBNull(x.Item("Text3")) Then
                             t = ""
                         Else
@@ -880,7 +880,7 @@ Public Class daDAQGraphics
                         End If
 
                         Me.pr_zoneMinY(2) = x.Item("measure3")
-                        Me.pr_zoneColor(2) = System.Drawing.Color.FromArgb(alpha, bi, gi, ri)
+                        Me.pr_zoneColor(2) = System.Drawing.Color.FromArgb(alpha, ri, gi, bi)
                         Me.pr_zoneText(2) = t
                         Me.pr_zonesCount += 1
 
@@ -891,11 +891,11 @@ Public Class daDAQGraphics
                             Me.pr_zoneMaxY(2) = x.Item("measure4")
 
                             ti = 255
-                            bi = (x.Item("color4") And ti)
+                            ri = (x.Item("color4") And ti)
                             ti = &HFF00
                             gi = (x.Item("color4") And ti) / 256L
                             ti = &HFF0000
-                            ri = (x.Item("color4") And ti) / 65536L
+                            bi = (x.Item("color4") And ti) / 65536L
                             If IsDBNull(x.Item("Text4")) Then
                                 t = ""
                             Else
@@ -904,7 +904,7 @@ Public Class daDAQGraphics
 
                             Me.pr_zoneMinY(3) = x.Item("measure4")
                             Me.pr_zoneMaxY(3) = x.Item("measure5")
-                            Me.pr_zoneColor(3) = System.Drawing.Color.FromArgb(alpha, bi, gi, ri)
+                            Me.pr_zoneColor(3) = System.Drawing.Color.FromArgb(alpha, ri, gi, bi)
                             Me.pr_zoneText(3) = t
                             Me.pr_zonesCount += 1
 
@@ -940,16 +940,16 @@ Public Class daDAQGraphics
                 pr_udmX = "°C"
                 pr_stepY = (pr_maxY - pr_minY) / pr_numStepsY
                 pr_udmY = "µS"
-                Dim bi As Integer
-                Dim gi As Integer
                 Dim ri As Integer
+                Dim gi As Integer
+                Dim bi As Integer
                 Dim ti As Integer
                 ti = 255
-                bi = (x.Item("color1") And ti)
+                ri = (x.Item("color1") And ti)
                 ti = &HFF00
                 gi = (x.Item("color1") And ti) / 256L
                 ti = &HFF0000
-                ri = (x.Item("color1") And ti) / 65536L
+                bi = (x.Item("color1") And ti) / 65536L
                 Dim t1 As String
                 If IsDBNull(x.Item("Text1")) Then
                     t1 = ""
@@ -961,14 +961,14 @@ Public Class daDAQGraphics
                 ' measure2-measure5. A null measure2 cannot be assigned to the Decimal zone bound
                 ' and throws.
                 Me.pr_zoneMaxY(0) = x.Item("measure2")
-                Me.pr_zoneColor(0) = System.Drawing.Color.FromArgb(alpha, bi, gi, ri)
+                Me.pr_zoneColor(0) = System.Drawing.Color.FromArgb(alpha, ri, gi, bi)
                 Me.pr_zoneText(0) = t1
                 ti = 255
-                bi = (x.Item("color2") And ti)
+                ri = (x.Item("color2") And ti)
                 ti = &HFF00
                 gi = (x.Item("color2") And ti) / 256L
                 ti = &HFF0000
-                ri = (x.Item("color2") And ti) / 65536L
+                bi = (x.Item("color2") And ti) / 65536L
 
                 If IsDBNull(x.Item("Text2")) Then
                     t = ""
@@ -978,7 +978,7 @@ Public Class daDAQGraphics
 
                 Me.pr_zoneMinY(1) = x.Item("measure2")
                 Me.pr_zoneMaxY(1) = x.Item("measure5")
-                Me.pr_zoneColor(1) = System.Drawing.Color.FromArgb(alpha, bi, gi, ri)
+                Me.pr_zoneColor(1) = System.Drawing.Color.FromArgb(alpha, ri, gi, bi)
                 Me.pr_zoneText(1) = t
                 Me.pr_zonesCount = 2
 
