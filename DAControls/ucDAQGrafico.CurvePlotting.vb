@@ -403,12 +403,12 @@ Partial Public Class ucDAQGrafico
                         Select Case w_displayMode
                             Case "MCO", "REL", "MCP", "REP"
                                 ' CInt on a DBNull "sequence" value throws InvalidCastException.
-                                Dim ww As Integer = CInt(pSamplesDT.Rows(w_rowIndex).Item("sequence"))
-                                If pr_minX > ww Then
-                                    pr_minX = ww
+                                Dim w_sequence As Integer = CInt(pSamplesDT.Rows(w_rowIndex).Item("sequence"))
+                                If pr_minX > w_sequence Then
+                                    pr_minX = w_sequence
                                 End If
-                                If pr_maxX < ww Then
-                                    pr_maxX = ww
+                                If pr_maxX < w_sequence Then
+                                    pr_maxX = w_sequence
                                 End If
                             Case "SAT", "DIF"
                                 If pr_minX > pSamplesDT.Rows(w_rowIndex).Item("temperature") Then

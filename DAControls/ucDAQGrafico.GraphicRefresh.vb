@@ -28,7 +28,7 @@ Partial Public Class ucDAQGrafico
         Dim _B As Integer
         Dim _string As String
         Dim _INT As Integer
-        Dim _Zones() As Object
+        Dim _Key() As Object
         Dim sampleTypeParameter As DataRow
         Dim labelXAxis As String
         Dim labelYAxis As String
@@ -49,21 +49,21 @@ Partial Public Class ucDAQGrafico
         _alfa = 90
         ' Key for Rows.Find: the parameters table needs a three-column primary key in this order
         ' (type id, display mode, analysis type), or Find throws.
-        ReDim _Zones(2)
-        _Zones(0) = pr_typId
-        _Zones(1) = displayMode
+        ReDim _Key(2)
+        _Key(0) = pr_typId
+        _Key(1) = displayMode
         ' A Nothing string compares equal to "" in VB, so an unset value also falls through to the
         ' defaults.
         If pr_analysisTypeDisplay > "" Then
-            _Zones(2) = pr_analysisTypeDisplay
+            _Key(2) = pr_analysisTypeDisplay
         Else
             ' Conductivity modes look up their row under MCO; every other mode, unknown ones
             ' included, uses SAT.
             Select Case displayMode
                 Case "MCO", "REL", "MCP", "REP"
-                    _Zones(2) = "MCO"
+                    _Key(2) = "MCO"
                 Case Else
-                    _Zones(2) = "SAT"
+                    _Key(2) = "SAT"
             End Select
         End If
 
@@ -74,7 +74,7 @@ Partial Public Class ucDAQGrafico
         If pr_sampleTypesDT Is Nothing Then Exit Sub
         If pr_sampleTypesParametersDT Is Nothing Then Exit Sub
 
-        sampleTypeParameter = pr_sampleTypesParametersDT.Rows.Find(_Zones)
+        sampleTypeParameter = pr_sampleTypesParametersDT.Rows.Find(_Key)
 
         ' If no parameter row matches, the axes are left as they were but the chart is still
         ' redrawn.

@@ -138,15 +138,15 @@ Partial Public Class ucDAQGrafico
 
     Public ReadOnly Property AnalysisIds() As ArrayList
         Get
-            Dim _k As New ArrayList
+            Dim _ids As New ArrayList
             ' pr_numAnalysis is an Object, so the loop bound is resolved at run time.
             ' pr_analysisId needs at least that many entries. Ids of zero or less are skipped.
             For i = 0 To pr_numAnalysis - 1
                 If pr_analysisId(i) > 0 Then
-                    _k.Add(pr_analysisId(i))
+                    _ids.Add(pr_analysisId(i))
                 End If
             Next
-            Return _k
+            Return _ids
         End Get
     End Property
 
