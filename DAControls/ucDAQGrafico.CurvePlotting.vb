@@ -317,15 +317,15 @@ Partial Public Class ucDAQGrafico
             ' limits. It is reached even when no scan ran.
             prs_scaleXY(pDirect)
 
-            Dim w_Number As Decimal = 1
+            Dim w_divisor As Decimal = 1
             Dim w_cntMovement As Integer
             Dim w_MCMeasure_filtered As Decimal
             Dim w_InKHTMeasure_filtered As Decimal
             Dim w_OutKHTMeasure_filtered As Decimal
-            ' w_Number goes to the filter and also divides the base in REL, MCP and REP. With
+            ' w_divisor goes to the filter and also divides the base in REL, MCP and REP. With
             ' ISTC4 shown and checked, the base is therefore halved.
             If rcbISTC4.Visible AndAlso rcbISTC4.IsChecked Then
-                w_Number = 2
+                w_divisor = 2
             End If
             For w_rowIndex = 0 To pSamplesDT.Rows.Count - 1
                 'Del seguent IF se'n pot desumir quina la seva finalitat es
@@ -356,27 +356,27 @@ Partial Public Class ucDAQGrafico
                 ' FilterPoints reads w_array and w_cntMovement as they were left by the call just
                 ' before it. SAT and DIF reuse the same buffer for the KHT columns, so the MC
                 ' value must be taken first.
-                daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "MCMeasure", w_Number)
+                daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "MCMeasure", w_divisor)
                 w_MCMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
 
                 Select Case w_displayMode
                     Case "MCO"
                         ugGraphic.AddPoint(DateDiff(DateInterval.Second, w_StartDate, pSamplesDT.Rows(w_rowIndex).Item("SampleTime")), w_MCMeasure_filtered, w_seriesMCO)
                     Case "REL"
-                        ' REL plots the filtered value minus the base over w_Number. A value of
-                        ' 520 against a base of 500 gives 20, or 270 when w_Number is 2.
-                        ugGraphic.AddPoint(DateDiff(DateInterval.Second, w_StartDate, pSamplesDT.Rows(w_rowIndex).Item("SampleTime")), (w_MCMeasure_filtered - (w_MCBase20 / w_Number)), w_seriesMCO)
+                        ' REL plots the filtered value minus the base over w_divisor. A value of
+                        ' 520 against a base of 500 gives 20, or 270 when w_divisor is 2.
+                        ugGraphic.AddPoint(DateDiff(DateInterval.Second, w_StartDate, pSamplesDT.Rows(w_rowIndex).Item("SampleTime")), (w_MCMeasure_filtered - (w_MCBase20 / w_divisor)), w_seriesMCO)
                     Case "MCP"
                         ' This is a Decimal division, so a zero base throws DivideByZeroException.
                         ' For example, 520 * 100 / 500 = 104.
-                        ugGraphic.AddPoint(DateDiff(DateInterval.Second, w_StartDate, pSamplesDT.Rows(w_rowIndex).Item("SampleTime")), (w_MCMeasure_filtered * 100 / (w_MCBase20 / w_Number)), w_seriesMCO)
+                        ugGraphic.AddPoint(DateDiff(DateInterval.Second, w_StartDate, pSamplesDT.Rows(w_rowIndex).Item("SampleTime")), (w_MCMeasure_filtered * 100 / (w_MCBase20 / w_divisor)), w_seriesMCO)
                     Case "REP"
                         ' REP is the MCP value less 100, so 104 becomes 4.
-                        ugGraphic.AddPoint(DateDiff(DateInterval.Second, w_StartDate, pSamplesDT.Rows(w_rowIndex).Item("SampleTime")), (((w_MCMeasure_filtered * 100) / (w_MCBase20 / w_Number)) - 100), w_seriesMCO)
+                        ugGraphic.AddPoint(DateDiff(DateInterval.Second, w_StartDate, pSamplesDT.Rows(w_rowIndex).Item("SampleTime")), (((w_MCMeasure_filtered * 100) / (w_MCBase20 / w_divisor)) - 100), w_seriesMCO)
                     Case "SAT"
-                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "InKHTMeasure", w_Number)
+                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "InKHTMeasure", w_divisor)
                         w_InKHTMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
-                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "OutKHTMeasure", w_Number)
+                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "OutKHTMeasure", w_divisor)
                         w_OutKHTMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
 
                         ' In SAT and DIF, X is the raw temperature column, not time.
@@ -385,9 +385,9 @@ Partial Public Class ucDAQGrafico
                         ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("temperature"), w_OutKHTMeasure_filtered, w_seriesKHTOut)
 
                     Case "DIF"
-                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "InKHTMeasure", w_Number)
+                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "InKHTMeasure", w_divisor)
                         w_InKHTMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
-                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "OutKHTMeasure", w_Number)
+                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "OutKHTMeasure", w_divisor)
                         w_OutKHTMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
                         ' DIF draws one curve: filtered In KHT minus filtered Out KHT.
                         ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("temperature"), w_InKHTMeasure_filtered - w_OutKHTMeasure_filtered, w_seriesMCO)
@@ -505,13 +505,13 @@ Partial Public Class ucDAQGrafico
 
             prs_scaleXY(pDirect)
 
-            Dim w_Number As Decimal = 1
+            Dim w_divisor As Decimal = 1
             Dim w_cntMovement As Integer
             Dim w_MCMeasure_filtered As Decimal
             Dim w_InKHTMeasure_filtered As Decimal
             Dim w_OutKHTMeasure_filtered As Decimal
             If rcbISTC4.Visible AndAlso rcbISTC4.IsChecked Then
-                w_Number = 2
+                w_divisor = 2
             End If
             For w_rowIndex = 0 To pSamplesDT.Rows.Count - 1
                 ' Both branches thin the rows in the same way, so a change to the steps belongs in
@@ -539,30 +539,30 @@ Partial Public Class ucDAQGrafico
                         End If
                     End If
                 End If
-                daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "MCMeasure", w_Number)
+                daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "MCMeasure", w_divisor)
                 w_MCMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
 
                 Select Case w_displayMode
                     Case "MCO"
                         ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("sequence"), w_MCMeasure_filtered, w_seriesMCO)
                     Case "REL"
-                        ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("sequence"), (w_MCMeasure_filtered - (w_MCBase20 / w_Number)), w_seriesMCO)
+                        ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("sequence"), (w_MCMeasure_filtered - (w_MCBase20 / w_divisor)), w_seriesMCO)
                     Case "MCP"
-                        ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("sequence"), ((w_MCMeasure_filtered * 100) / (w_MCBase20 / w_Number)), w_seriesMCO)
+                        ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("sequence"), ((w_MCMeasure_filtered * 100) / (w_MCBase20 / w_divisor)), w_seriesMCO)
                     Case "REP"
-                        ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("sequence"), ((((w_MCMeasure_filtered * 100) / (w_MCBase20 / w_Number)) - 100)), w_seriesMCO)
+                        ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("sequence"), ((((w_MCMeasure_filtered * 100) / (w_MCBase20 / w_divisor)) - 100)), w_seriesMCO)
                     Case "SAT"
-                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "InKHTMeasure", w_Number)
+                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "InKHTMeasure", w_divisor)
                         w_InKHTMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
-                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "OutKHTMeasure", w_Number)
+                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "OutKHTMeasure", w_divisor)
                         w_OutKHTMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
                         ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("temperature"), w_MCMeasure_filtered, w_seriesMCO)
                         ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("temperature"), w_InKHTMeasure_filtered, w_seriesKHTIn)
                         ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("temperature"), w_OutKHTMeasure_filtered, w_seriesKHTOut)
                     Case "DIF"
-                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "InKHTMeasure", w_Number)
+                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "InKHTMeasure", w_divisor)
                         w_InKHTMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
-                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "OutKHTMeasure", w_Number)
+                        daDAQGraphics.GetFilteringPoints(pSamplesDT, w_cntMovement, w_array, w_rowIndex, "OutKHTMeasure", w_divisor)
                         w_OutKHTMeasure_filtered = daDAQGraphics.FilterPoints(w_array, w_cntMovement)
                         ugGraphic.AddPoint(pSamplesDT.Rows(w_rowIndex).Item("temperature"), w_InKHTMeasure_filtered - w_OutKHTMeasure_filtered, w_seriesMCO)
                 End Select
