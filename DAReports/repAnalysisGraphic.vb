@@ -121,19 +121,19 @@ Partial Public Class repAnalysisGraphic
                         End If
                     Next
                     If Not anaRow Is Nothing Then
-                        Dim precentageMCO, precentageSAT, startMeasure As Decimal
+                        Dim percentageMCO, measuredPrecipitation, startMeasure As Decimal
                         Dim saturationStability As String
                         sampleDT = Nothing
                         anaSamplesDT = pr_dbFunctions.GetAnalysisSamples(CInt(anaRow("anaId")), sampleDT)
                         startMeasure = anaRow("StartMeasure")
-                        precentageSAT = anaRow("precipitation")
+                        measuredPrecipitation = anaRow("precipitation")
                         ' This is the percentage shown in every label. Example: precipitation -12
                         ' and startMeasure 240 give 5.0%. A zero startMeasure makes the Decimal
                         ' division throw.
-                        precentageMCO = Math.Abs(precentageSAT * 100 / startMeasure)
+                        percentageMCO = Math.Abs(measuredPrecipitation * 100 / startMeasure)
                         Select Case anaRow("Type")
                             Case "FST"
-                                pr_graphic.AnalysisAdd(anaRow("Description"), "W. SAT / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C", anaRow("typId"), "FST", anaSamplesDT, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "W. SAT / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(percentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C", anaRow("typId"), "FST", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "MCC"
@@ -141,7 +141,7 @@ Partial Public Class repAnalysisGraphic
                                 ' analysis turns it off it stays off for every analysis added
                                 ' after it.
                                 pr_graphic.PercentageMode = False
-                                pr_graphic.AnalysisAdd(anaRow("Description"), "MCC / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C", anaRow("typId"), "MCC", anaSamplesDT, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "MCC / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(percentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C", anaRow("typId"), "MCC", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "SAT"
@@ -153,15 +153,15 @@ Partial Public Class repAnalysisGraphic
                                     saturationStability = ""
                                     ipt = " / IPT SAT:" & Format(pr_dbFunctions.GetIPTSaturation(anaRow("Ipt")), "###0.0") & " °C / " & pr_dbFunctions.GetSaturationStability(anaRow("SaturationTemperature"), anaRow("Ipt"), saturationStability)
                                 End If
-                                pr_graphic.AnalysisAdd(anaRow("Description"), "SAT / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C" & ipt, anaRow("typId"), "SAT", anaSamplesDT, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "SAT / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(percentageMCO, "#0.0") & "% / T.:" & Format(anaRow("SaturationTemperature"), "###0.00") & " °C" & ipt, anaRow("typId"), "SAT", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "IST"
-                                pr_graphic.AnalysisAdd(anaRow("Description"), "IST / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "%", anaRow("typId"), "IST", anaSamplesDT, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "IST / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(percentageMCO, "#0.0") & "%", anaRow("typId"), "IST", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "MCO"
-                                pr_graphic.AnalysisAdd(anaRow("Description"), "MCO / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(precentageMCO, "#0.0") & "%", anaRow("typId"), "MCO", anaSamplesDT, filterPointsCount)
+                                pr_graphic.AnalysisAdd(anaRow("Description"), "MCO / " & Format(anaRow("Precipitation"), "###0.0") & " µS " & Format(percentageMCO, "#0.0") & "%", anaRow("typId"), "MCO", anaSamplesDT, filterPointsCount)
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
                             Case "MCL", "DIT"
@@ -182,18 +182,18 @@ Partial Public Class repAnalysisGraphic
                                     ' 15, INF 18 and startMeasure 240 add all three stages (5.0%,
                                     ' 6.3%, 7.5%).
                                     If precipitation <= precipitation4 And startMeasure > precipitation4 Then
-                                        precentageMCO = Math.Abs(precipitation4 * 100 / startMeasure)
-                                        forecastingString = forecastingString & " At 4h: " & Format(precipitation4, "###0.0") & " µS" & Format(precentageMCO, "#0.0") & "%"
+                                        percentageMCO = Math.Abs(precipitation4 * 100 / startMeasure)
+                                        forecastingString = forecastingString & " At 4h: " & Format(precipitation4, "###0.0") & " µS" & Format(percentageMCO, "#0.0") & "%"
                                         precipitation = precipitation4
                                         precipitation24 = anaRow("precipitation24")
                                         If precipitation <= precipitation24 And startMeasure > precipitation24 Then
-                                            precentageMCO = Math.Abs(precipitation24 * 100 / startMeasure)
-                                            forecastingString = forecastingString & " At 24h: " & Format(precipitation24, "###0.0") & " µS" & Format(precentageMCO, "#0.0") & "%"
+                                            percentageMCO = Math.Abs(precipitation24 * 100 / startMeasure)
+                                            forecastingString = forecastingString & " At 24h: " & Format(precipitation24, "###0.0") & " µS" & Format(percentageMCO, "#0.0") & "%"
                                             precipitation = precipitation24
                                             precipitationINF = anaRow("precipitationINF")
                                             If precipitation <= precipitationINF And startMeasure > precipitationINF Then
-                                                precentageMCO = Math.Abs(precipitationINF * 100 / startMeasure)
-                                                forecastingString = forecastingString & " At INF: " & Format(precipitationINF, "###0.0") & " µS" & Format(precentageMCO, "#0.0") & "%"
+                                                percentageMCO = Math.Abs(precipitationINF * 100 / startMeasure)
+                                                forecastingString = forecastingString & " At INF: " & Format(precipitationINF, "###0.0") & " µS" & Format(percentageMCO, "#0.0") & "%"
                                             Else
                                                 forecastingString = "INVALID FORECASTING"
                                             End If
@@ -204,20 +204,20 @@ Partial Public Class repAnalysisGraphic
                                         forecastingString = "INVALID FORECASTING"
                                     End If
                                 End If
-                                ' The forecast steps overwrote precentageMCO, so it is recomputed
+                                ' The forecast steps overwrote percentageMCO, so it is recomputed
                                 ' here from the measured precipitation before the label is built.
-                                precentageSAT = anaRow("precipitation")
-                                precentageMCO = Math.Abs(precentageSAT * 100 / startMeasure)
+                                measuredPrecipitation = anaRow("precipitation")
+                                percentageMCO = Math.Abs(measuredPrecipitation * 100 / startMeasure)
                                 ' DisplayForecast is a string parameter ("true"). With Option
                                 ' Strict Off, VB converts it to Boolean here.
                                 If TryCast(sender, Telerik.Reporting.Processing.Report).Parameters("DisplayForecast").Value Then
-                                    pr_graphic.AnalysisAdd(anaRow("Description"), anaRow("Type") + " " + Format(Math.Abs(anaRow("Precipitation")), "###0.0") + " µS " + Format(precentageMCO, "#0.0") + "% " + forecastingString, anaRow("typId"), CStr(anaRow("Type")), anaSamplesDT, filterPointsCount)
+                                    pr_graphic.AnalysisAdd(anaRow("Description"), anaRow("Type") + " " + Format(Math.Abs(anaRow("Precipitation")), "###0.0") + " µS " + Format(percentageMCO, "#0.0") + "% " + forecastingString, anaRow("typId"), CStr(anaRow("Type")), anaSamplesDT, filterPointsCount)
                                     ' The forecast curve is built from sampleDT, which
                                     ' GetAnalysisSamples filled above, and it is passed a filter
                                     ' count of 1.
                                     pr_graphic.AnalysisAdd("Forecast " + anaRow("Description"), anaRow("Type") + " " + Format(Math.Abs(anaRow("Precipitation")), "###0.0") + " µS " + forecastingString, anaRow("typId"), CStr(anaRow("Type")), DA.Devices.Controls.daDAQExtrapolation.Extrapolation(pr_dbFunctions, sampleDT, 14400), 1)
                                 Else
-                                    pr_graphic.AnalysisAdd(anaRow("Description"), anaRow("Type") + " " + Format(Math.Abs(anaRow("Precipitation")), "###0.0") + " µS " + Format(precentageMCO, "#0.0") + "% ", anaRow("typId"), CStr(anaRow("Type")), anaSamplesDT, filterPointsCount)
+                                    pr_graphic.AnalysisAdd(anaRow("Description"), anaRow("Type") + " " + Format(Math.Abs(anaRow("Precipitation")), "###0.0") + " µS " + Format(percentageMCO, "#0.0") + "% ", anaRow("typId"), CStr(anaRow("Type")), anaSamplesDT, filterPointsCount)
                                 End If
                                 pr_graphic.GraphicSampleTypeId = displayModeTypId
                                 pr_graphic.GraphicType = displayType
