@@ -750,16 +750,16 @@ Public Class daDAQGraphics
 
     End Function
     Protected Sub prs_setGraphicParameters()
-        Dim pFT(2) As Object
+        Dim findKey(2) As Object
         ' Alpha 120 of 255 makes the bands translucent, so curves stay visible through them.
         Dim alpha As Integer = 120
-        pFT(0) = Me.pr_displaySampleTypeId
-        pFT(1) = Me.pr_displayMode
-        pFT(2) = prf_getAnalysisType()
+        findKey(0) = Me.pr_displaySampleTypeId
+        findKey(1) = Me.pr_displayMode
+        findKey(2) = prf_getAnalysisType()
 
         ' This is stored before the checks below, so SetGraphic and GraphicType compare against
         ' the type last requested, even when no parameter row is found and nothing is reloaded.
-        Me.pr_analysisTypeDisplay = pFT(2)
+        Me.pr_analysisTypeDisplay = findKey(2)
         If Me.pr_sampleTypesDT Is Nothing Then
             Exit Sub
         End If
@@ -770,7 +770,7 @@ Public Class daDAQGraphics
         ' Find with three values needs the table's PrimaryKey to be sample type id, display mode
         ' and analysis type, in that order. When no row matches, the previous axes, zones and
         ' title stay in place.
-        x = pr_sampleTypesParametersDT.Rows.Find(pFT)
+        x = pr_sampleTypesParametersDT.Rows.Find(findKey)
         If x Is Nothing Then
             Exit Sub
         End If
@@ -793,7 +793,7 @@ Public Class daDAQGraphics
 
                 pr_zonesCount = 0
 
-                If pFT(2) = "MCC" Then
+                If findKey(2) = "MCC" Then
                     pr_graphicFunctions.Title = "Calcium"
                 Else
                     pr_graphicFunctions.Title = "Minicontact"
@@ -912,7 +912,7 @@ Public Class daDAQGraphics
                     End If
                 End If
 
-                If pFT(2) = "MCC" Then
+                If findKey(2) = "MCC" Then
                     Me.pr_graphicFunctions.Title = "Calcium Relative"
                 Else
                     Me.pr_graphicFunctions.Title = "Minicontact Relative"
