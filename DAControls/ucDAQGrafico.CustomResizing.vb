@@ -46,8 +46,7 @@ Partial Public Class ucDAQGrafico
         ugGraphic.EmptyMessage = My.Resources.G_ugGraphicEmptyMessage
         ' The chart title is made bold by building a new Font from the current one with Bold
         ' style. Size and family are kept.
-        Dim titleFont As New System.Drawing.Font(ugGraphic.rchGraphic.ChartTitle.TextBlock.Appearance.TextProperties.Font, System.Drawing.FontStyle.Bold)
-        ugGraphic.rchGraphic.ChartTitle.TextBlock.Appearance.TextProperties.Font = titleFont
+        ugGraphic.rchGraphic.ChartTitle.TextBlock.Appearance.TextProperties.Font = New System.Drawing.Font(ugGraphic.rchGraphic.ChartTitle.TextBlock.Appearance.TextProperties.Font, System.Drawing.FontStyle.Bold)
     End Sub
 
 #Region "Custom Resizing"
