@@ -256,18 +256,18 @@ Public Class daAGBaseControl
             ' already return the new value.
             Dim wChanged As Boolean = (value <> Me.GraphicMode)
             Me.pr_changinglayout = True
-            Select Case CInt(value)
-                Case CInt(daAnalysisGraphic.GraphicType.Calcium)
+            Select Case value
+                Case daAnalysisGraphic.GraphicType.Calcium
                     Me.rbCalcium.Checked = True
-                Case CInt(daAnalysisGraphic.GraphicType.Differential)
+                Case daAnalysisGraphic.GraphicType.Differential
                     Me.rbDifferential.Checked = True
-                Case CInt(daAnalysisGraphic.GraphicType.Minicontact)
+                Case daAnalysisGraphic.GraphicType.Minicontact
                     Me.rbAbsolute.Checked = True
-                Case CInt(daAnalysisGraphic.GraphicType.PercentageRelative)
+                Case daAnalysisGraphic.GraphicType.PercentageRelative
                     Me.rbPercentageRelative.Checked = True
-                Case CInt(daAnalysisGraphic.GraphicType.Relative)
+                Case daAnalysisGraphic.GraphicType.Relative
                     Me.rbRelative.Checked = True
-                Case CInt(daAnalysisGraphic.GraphicType.Saturation)
+                Case daAnalysisGraphic.GraphicType.Saturation
                     Me.rbSaturation.Checked = True
             End Select
             Me.pr_changinglayout = False
