@@ -31,7 +31,7 @@ Partial Public Class repTempCertValues
         Dim dbFun As TeltaVan.Devices.Data.daDAQDBSFunctions
         Dim dtValues As DataTable
         Dim dtCert As DataTable
-        Dim strTemp As String
+        Dim strCertNumber As String
 
         ' Reset on each run so a type from an earlier certificate never carries over. An empty
         ' value leads to the all-columns branch.
@@ -40,9 +40,9 @@ Partial Public Class repTempCertValues
         If Me.pr_enabled Then
             dbFun = Me.pr_dbFunctions
 
-            strTemp = CStr(TryCast(sender, Telerik.Reporting.Processing.Report).Parameters("CertNumber").Value)
+            strCertNumber = CStr(TryCast(sender, Telerik.Reporting.Processing.Report).Parameters("CertNumber").Value)
 
-            dtCert = dbFun.GetCertification(strTemp)
+            dtCert = dbFun.GetCertification(strCertNumber)
 
             If dtCert IsNot Nothing Then
 
@@ -88,7 +88,7 @@ Partial Public Class repTempCertValues
             End If
 
             ' The same CertNumber value selects both the certificate and its points.
-            dtValues = dbFun.GetCertificationPoints(strTemp)
+            dtValues = dbFun.GetCertificationPoints(strCertNumber)
             TryCast(sender, Telerik.Reporting.Processing.Report).DataSource = dtValues
         End If
 
