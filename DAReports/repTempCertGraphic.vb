@@ -194,7 +194,7 @@ Public Class repTempCertGraphic
 
             Dim pointsDB As DataTable = pr_dbFunctions.GetCertificationPoints(mycertNumber)
 
-            Dim temp1, temp2 As Decimal
+            Dim pointX, pointTemperature As Decimal
 
             ' With no points, the chart is left untouched.
             If Not pointsDB Is Nothing AndAlso pointsDB.Rows.Count > 0 Then
@@ -220,18 +220,18 @@ Public Class repTempCertGraphic
 
                     ' X is the 1-based point position. For example, 3 rows plot at x = 1, 2, 3,
                     ' and the X scale of 0 to 4 leaves one step free on each side.
-                    temp1 = index + 1
-                    temp2 = pointsDB.Rows(index)("pcr_tempprimario")
-                    pr_baseGraphic.AddPoint(temp1, temp2, primarySeries)
+                    pointX = index + 1
+                    pointTemperature = pointsDB.Rows(index)("pcr_tempprimario")
+                    pr_baseGraphic.AddPoint(pointX, pointTemperature, primarySeries)
 
                     If Not sampleSeries Is Nothing Then
-                        temp2 = pointsDB.Rows(index)("pcr_tempcampione")
-                        pr_baseGraphic.AddPoint(temp1, temp2, sampleSeries)
+                        pointTemperature = pointsDB.Rows(index)("pcr_tempcampione")
+                        pr_baseGraphic.AddPoint(pointX, pointTemperature, sampleSeries)
                     End If
 
                     If Not bathSeries Is Nothing Then
-                        temp2 = pointsDB.Rows(index)("pcr_tempbagno")
-                        pr_baseGraphic.AddPoint(temp1, temp2, bathSeries)
+                        pointTemperature = pointsDB.Rows(index)("pcr_tempbagno")
+                        pr_baseGraphic.AddPoint(pointX, pointTemperature, bathSeries)
                     End If
 
                 Next
