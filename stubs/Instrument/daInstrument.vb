@@ -1,5 +1,5 @@
 ' Stand-in for the laboratory instrument (not the maker's firmware): the device state and the
-' replies to the requests that 010's daDAQRainbowBase.GetTxMsg builds, in the frames its
+' replies to the requests that TeltaVan's daDAQRainbowBase.GetTxMsg builds, in the frames its
 ' parsers read. Written from those callers only. The links (TCP, serial, UDP) are in
 ' daInstrumentLinks.vb.
 
@@ -530,7 +530,7 @@ Public Class daInstrument
                 If pMode = "W" Then Return prf_statusFrame("READMS") & vbCr
                 Return "CLOSEW" & pField1 & pField2 & "A0" & vbCr
             Case "LOCKWD", "UNLOCK", "CHKWND"
-                ' The program's window commands are answered with the status (010 frames them as READMS).
+                ' The program's window commands are answered with the status (TeltaVan frames them as READMS).
                 If pMode = "W" Then Return prf_statusFrame("READMS") & vbCr
                 Return pCode & pField1 & pField2 & "A0" & vbCr
             Case "GETINF"
@@ -546,7 +546,7 @@ Public Class daInstrument
             Dim vValue As String = pr_settings(pCode)
             If pMode = "R" AndAlso (pCode = "SETCMC" OrElse pCode = "SETCST" OrElse pCode = "SETCML") Then vValue = prf_counterFields(pCode)
             ' A user-page parameter written from the program is answered with the status, as the
-            ' window commands (010 frames them as READMS); read in the power-on chain, it is echoed.
+            ' window commands (TeltaVan frames them as READMS); read in the power-on chain, it is echoed.
             If pMode = "W" AndAlso pCode.StartsWith("PA") Then Return prf_statusFrame("READMS") & vbCr
             Return pCode & vValue & "A0" & vbCr
         End If

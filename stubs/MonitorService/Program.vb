@@ -1,9 +1,9 @@
 ' Stand-in for the maker's monitor and licence service (not its server): the console host.
 '   mono MonitorService.exe [net.tcp://HOST:PORT/daCheckStabMonitorService] [--mode SERIAL=MODE]...
 ' Default address net.tcp://127.0.0.1:80/daCheckStabMonitorService, where mdiCheckstab sends
-' (RabInfo.GetIPServer, port 80). The binding is the program's own (005's daChannels): net.tcp
-' with Message security and Windows credentials. --mode makes GetDeviceMode ask a device for a
-' mode (TOTESTMODE or TONORMAL).
+' (RabInfo.GetIPServer, port 80). The binding is the program's own (DAServicesInterfaces.Monitor's
+' daChannels): net.tcp with Message security and Windows credentials. --mode makes GetDeviceMode
+' ask a device for a mode (TOTESTMODE or TONORMAL).
 
 Module Program
 

@@ -1,7 +1,7 @@
-' Stand-in for the maker's monitor and licence service (not its server): the operations of 005's
-' ICheckStabMonitorService that the program calls (through 006's daCheckStabMonitorClient from
-' mdiCheckstab) kept in memory on this machine. Licence operations always refuse. Operations the
-' program never calls answer with a fault.
+' Stand-in for the maker's monitor and licence service (not its server): the operations of
+' DAServicesInterfaces.Monitor's ICheckStabMonitorService that the program calls (through
+' DAServices' daCheckStabMonitorClient from mdiCheckstab) kept in memory on this machine. Licence
+' operations always refuse. Operations the program never calls answer with a fault.
 
 <ServiceBehavior(InstanceContextMode:=InstanceContextMode.PerSession, ConcurrencyMode:=ConcurrencyMode.Multiple)>
 Public Class daMonitorService

@@ -1,6 +1,6 @@
 ' Stand-in for System.Data.OleDb with the Access (Jet/ACE) provider, which Mono does not implement
 ' ("OleDb is not implemented") and whose engine is a Windows DLL. Written from its only caller,
-' daAccessOle (010): a connection, command, transaction and data reader that hand the work on to
+' daAccessOle (TeltaVan): a connection, command, transaction and data reader that hand the work on to
 ' SQLite through Mono.Data.Sqlite. The database file keeps its name (daq.mdb...) but is an SQLite
 ' file; the Jet SQL the program issues is translated by JetSql, and values are read back with the
 ' .NET types Access gives for the declared column types (Long, Integer, Yes/No, Currency...).

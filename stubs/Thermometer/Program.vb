@@ -1,4 +1,4 @@
-' Stand-in for the reference thermometer (not the maker's device), written from 007's
+' Stand-in for the reference thermometer (not the maker's device), written from ValdaVo's
 ' daTemp70ServiceWcf: it answers on its end of a socat pseudo-terminal pair.
 '   mono Thermometer.exe PTY-PATH [--type 1|2] [--temperature 20.00]
 ' Type 1 answers "&A#" with text frames: "<P...>" (the probe, which the program takes as its

@@ -2,7 +2,7 @@ Imports System.Windows.Forms.DataVisualization.Charting
 Imports DA.GraphicControls
 Imports Xunit
 
-' daAnalysisGraphic (001) on the framework chart, shown in a form under the test display.
+' daAnalysisGraphic (DAGraphicControls) on the framework chart, shown in a form under the test display.
 Public Class AnalysisGraphicTests
 
     ' Two readings 150 s apart, as the device panel stores them.

@@ -4,7 +4,7 @@ Imports Xunit
 ' 002: the analysis graph ucDAQGrafico and the report plotter's filter.
 Public Class DAQGraficoTests
 
-    ' The parameters table as 010 builds it: key type id, display mode, analysis type.
+    ' The parameters table as TeltaVan builds it: key type id, display mode, analysis type.
     Private Shared Function prf_parameters() As DataTable
         Dim dt As New DataTable("sampleTypeParametersTable")
         Dim k1 = dt.Columns.Add("typId", GetType(Integer))
