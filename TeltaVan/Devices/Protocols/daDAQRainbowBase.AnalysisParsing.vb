@@ -209,15 +209,15 @@ Namespace Devices.Protocols
                     If (pr_data.GetParameter("DEVICEMODEL", False) = "iDRY") Or _
                        (pr_data.GetParameter("DEVICEMODEL", False) = "iLIFE") Then
                         If daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.7.7") Then
-                            poutMCMeasure *= CDec(0.5)
-                            poutSATMeasureWithKHT *= CDec(0.5)
-                            poutSATMeasureWithoutKHT *= CDec(0.5)
+                            poutMCMeasure *= daDAQRainbowBaseConstants.CO_FCSTABILAB
+                            poutSATMeasureWithKHT *= daDAQRainbowBaseConstants.CO_FCSTABILAB
+                            poutSATMeasureWithoutKHT *= daDAQRainbowBaseConstants.CO_FCSTABILAB
                         End If
 
                     Else
-                        poutMCMeasure *= CDec(0.5)
-                        poutSATMeasureWithKHT *= CDec(0.5)
-                        poutSATMeasureWithoutKHT *= CDec(0.5)
+                        poutMCMeasure *= daDAQRainbowBaseConstants.CO_FCSTABILAB
+                        poutSATMeasureWithKHT *= daDAQRainbowBaseConstants.CO_FCSTABILAB
+                        poutSATMeasureWithoutKHT *= daDAQRainbowBaseConstants.CO_FCSTABILAB
                     End If
                 End If
                 '--------------------------------------------------------------------
@@ -336,16 +336,16 @@ Namespace Devices.Protocols
                            pr_data.GetParameter("DEVICEMODEL", False) = "iLIFE" Then
 
                             If daDAQConfiguration.VersionAtLeast(pr_data.GetParameter("ISERIESVER", False), "4.7.7") Then
-                                poutStartMeasure *= CDec(0.5)
-                                poutEndMeasure *= CDec(0.5)
-                                poutPrecipitation *= CDec(0.5)
+                                poutStartMeasure *= daDAQRainbowBaseConstants.CO_FCSTABILAB
+                                poutEndMeasure *= daDAQRainbowBaseConstants.CO_FCSTABILAB
+                                poutPrecipitation *= daDAQRainbowBaseConstants.CO_FCSTABILAB
                             End If
 
                         Else
 
-                            poutStartMeasure *= CDec(0.5)
-                            poutEndMeasure *= CDec(0.5)
-                            poutPrecipitation *= CDec(0.5)
+                            poutStartMeasure *= daDAQRainbowBaseConstants.CO_FCSTABILAB
+                            poutEndMeasure *= daDAQRainbowBaseConstants.CO_FCSTABILAB
+                            poutPrecipitation *= daDAQRainbowBaseConstants.CO_FCSTABILAB
                         End If
                     End If
                     '--------------------------------------------------------------------------
