@@ -482,9 +482,9 @@ Namespace Devices.Controllers
 							' and version 2 revision 3 gives "0203", which is 203. With revisions
 							' below 100, the threshold of 141 means version 1 revision 41 or
 							' later.
-							Dim _centralState As Integer = Format(_version, "00") + Format(_revision, "00")
+							Dim _versionNumber As Integer = Format(_version, "00") + Format(_revision, "00")
 
-							If _centralState >= 141 Then
+							If _versionNumber >= 141 Then
 								Write("SET&CEL")
 								Write("SET&CST")
 								Write("SET&CMC")
