@@ -25,7 +25,7 @@ Namespace Devices.Data
             Dim tmpValue As Object
             Dim trans As Object = Nothing
 
-            Dim deviceName As String = pData.GetParameter("DEVICEMODEL", False)
+            Dim deviceModel As String = pData.GetParameter("DEVICEMODEL", False)
             newid = 0
 
             WriteLog("DEBUG", "SaveProbeCalibration", pDate.ToString)
@@ -56,7 +56,7 @@ Namespace Devices.Data
             sql += prf_getNumberField(pData, "CELLCONSTANT") & ","
 
             'usura della cella = friabilita' 100-X
-            If deviceName = "iDRY" Or deviceName = "iLIFE" AndAlso daDAQConfiguration.VersionAtLeast(pData.GetParameter("ISERIESVER", False), "4.3.5") Then
+            If deviceModel = "iDRY" Or deviceModel = "iLIFE" AndAlso daDAQConfiguration.VersionAtLeast(pData.GetParameter("ISERIESVER", False), "4.3.5") Then
                 sql += prf_getNumberField(pData, "ISERIESLIFE") & ","
             Else
                 sql += prf_getNumberField(pData, "CELLLIFEPERC") & ","
