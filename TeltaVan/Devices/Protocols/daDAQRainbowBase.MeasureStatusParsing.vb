@@ -45,8 +45,8 @@ Partial Public MustInherit Class daDAQRainbowBase
                                                     ByRef pout230AC As Boolean) As Boolean
 
 
-        Dim DeviceInsertedCode As Integer
-        Dim DeviceInsertedIndex As Integer
+        Dim rawValue As Integer
+        Dim rawCorrectionFactor As Integer
         Dim statusByte1 As Integer
         Dim mask As Integer
         Dim tmp As Integer
@@ -489,18 +489,18 @@ Partial Public MustInherit Class daDAQRainbowBase
                 tmp = Convert.ToInt32(pMsg.Substring(16, 2), 16)
 
                 '   legge lo scale value 
-                DeviceInsertedCode = Convert.ToInt32(pMsg.Substring(18, 4), 16)
+                rawValue = Convert.ToInt32(pMsg.Substring(18, 4), 16)
                 ' Scale type 0 carries tenths, e.g. "7530" = 30000 gives 3000.0. From 3000 up the
                 ' value is shown as dashes.
                 If tmp = 0 Then
-                    poutMeasure = CDec(DeviceInsertedCode) / 10
+                    poutMeasure = CDec(rawValue) / 10
                     If poutMeasure >= 3000 Then
                         poutScaleFormat = "----,-"
                     Else
                         poutScaleFormat = "###000.0"
                     End If
                 Else
-                    poutMeasure = DeviceInsertedCode
+                    poutMeasure = rawValue
                     poutScaleFormat = "##0000"
                 End If
 
@@ -524,23 +524,23 @@ Partial Public MustInherit Class daDAQRainbowBase
 
 
                 '   read the sample Temperature
-                DeviceInsertedCode = Convert.ToInt16(pMsg.Substring(22, 4), 16)
-                poutSampleTemperature = CDec(DeviceInsertedCode) / 100
+                rawValue = Convert.ToInt16(pMsg.Substring(22, 4), 16)
+                poutSampleTemperature = CDec(rawValue) / 100
                 '   read the bath Temperature
-                DeviceInsertedCode = Convert.ToInt16(pMsg.Substring(26, 4), 16)
-                poutBathTemperature = CDec(DeviceInsertedCode) / 100
+                rawValue = Convert.ToInt16(pMsg.Substring(26, 4), 16)
+                poutBathTemperature = CDec(rawValue) / 100
                 '   Read the sample temperature setted 0 - 728
-                DeviceInsertedCode = Convert.ToInt16(pMsg.Substring(30, 4), 16)
-                poutSampleTemperatureSetted = CDec(DeviceInsertedCode) / 10
+                rawValue = Convert.ToInt16(pMsg.Substring(30, 4), 16)
+                poutSampleTemperatureSetted = CDec(rawValue) / 10
 
                 '   read the Actuator Correction Factor Legge solo i primi 10 bit.
-                DeviceInsertedIndex = Convert.ToInt32(pMsg.Substring(34, 4), 16)
-                poutCorrectionFactor = CDec(DeviceInsertedIndex) / 10
+                rawCorrectionFactor = Convert.ToInt32(pMsg.Substring(34, 4), 16)
+                poutCorrectionFactor = CDec(rawCorrectionFactor) / 10
                 '   Read sample (strip) Counter
                 poutSampleCounter = Convert.ToInt32(pMsg.Substring(38, 4), 16)
                 '   Read current Dewar sample Temperature
-                DeviceInsertedCode = Convert.ToInt16(pMsg.Substring(42, 4), 16)
-                poutRoomTemperature = CDec(DeviceInsertedCode) / 10
+                rawValue = Convert.ToInt16(pMsg.Substring(42, 4), 16)
+                poutRoomTemperature = CDec(rawValue) / 10
 
                 '   Imposta lo status = valid
                 retValue = True
