@@ -457,8 +457,8 @@ Partial Public Class daDAQDBSFunctions
 		Dim dt As DataTable
 		Dim keys(0) As DataColumn
 		Dim keysc(0) As DataColumn
-		Dim handlerKeys(1) As DataColumn
-		Dim handlerKeysc(1) As DataColumn
+		Dim projectKeys(1) As DataColumn
+		Dim projectKeysc(1) As DataColumn
 		Dim rel As DataRelation
 
 		ds = New DataSet("projectsDS")
@@ -480,14 +480,14 @@ Partial Public Class daDAQDBSFunctions
 		ds.Tables.Add(dt)
 
 		'projectsubproject_analysis
-		handlerKeys(0) = ds.Tables("projectSubProjectTable").Columns("proId")
-		handlerKeys(1) = ds.Tables("projectSubProjectTable").Columns("sprId")
-		handlerKeysc(0) = ds.Tables("analysisTable").Columns("proId")
-		handlerKeysc(1) = ds.Tables("analysisTable").Columns("sprId")
+		projectKeys(0) = ds.Tables("projectSubProjectTable").Columns("proId")
+		projectKeys(1) = ds.Tables("projectSubProjectTable").Columns("sprId")
+		projectKeysc(0) = ds.Tables("analysisTable").Columns("proId")
+		projectKeysc(1) = ds.Tables("analysisTable").Columns("sprId")
 
 		' Each relation creates a unique constraint on the parent columns and a foreign key on the
 		' child. Parent rows must be loaded before child rows, and each parent key must be unique.
-		rel = New DataRelation("projectsubproject_analysis", handlerKeys, handlerKeysc)
+		rel = New DataRelation("projectsubproject_analysis", projectKeys, projectKeysc)
 		ds.Relations.Add(rel)
 
 		'sampletype_analysis
