@@ -193,20 +193,20 @@ namespace DA.Devices.Controllers {
                 return e.Message;
             }
             udpc.Close();
-            string l;
+            string lErr;
             // A short send counts as a failure and returns text such as "Write: 3 sent on 5".
             if (sent != SendBytes.Length)
             {
                 addTrace(ICommTrace.TRC_ERROR_LEVEL_2, "prf_write", "not sent: "+SendBytes);
-                l = "Write: "+sent+" sent on "+SendBytes.Length;
+                lErr = "Write: "+sent+" sent on "+SendBytes.Length;
             }
             else
             {
-                l = null;
+                lErr = null;
                 addTrace(ICommTrace.TRC_WRITE_LEVEL_6, "prf_write", "sent: "+SendBytes);
             }
             addTrace(ICommTrace.TRC_DEBUG_LEVEL_7, "prf_write", "end");
-            return l;
+            return lErr;
         }
         
         protected override IComm prf_newComm() {
