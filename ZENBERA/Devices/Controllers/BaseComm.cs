@@ -130,8 +130,8 @@ namespace DA.Devices.Controllers
         /* Used as an entry point for the thread */
         protected static void EntryPoint(Object param)
         {
-            BaseComm pData = (BaseComm)param;
-            pData.ReceiveHandler();
+            BaseComm lComm = (BaseComm)param;
+            lComm.ReceiveHandler();
         }
 
         /// <summary>
