@@ -193,6 +193,7 @@ Public Class MainWindowTests
                 Assert.False(lDevice.IsOpened())
             End If
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
             If lSocat IsNot Nothing AndAlso Not lSocat.HasExited Then lSocat.Kill()

@@ -98,6 +98,7 @@ Public Class RfNewPanelTests
             End While
             Assert.Equal(1L, lCount)
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try

@@ -142,6 +142,7 @@ Public Class RfPanelAnalysisTests
             lInstrument.Device.Probe = "PAUSE"
             Assert.True(prf_wait(10, Function() lDevice.GetParameter("PROBEPOSITION", False) = "PAUSE"), "the device is no longer read")
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try

@@ -39,6 +39,7 @@ Public Class RfPanelJobsTests
             Assert.True(RfPanelAnalysisTests.prf_wait(15, Function() Not lInstrument.Device.IsOn), "the device is still on")
             If pModel = "1" Then Assert.True(RfPanelAnalysisTests.prf_wait(10, Function() Not lMain.MdiChildren.Contains(lPanel)), "the panel stays open")
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try
@@ -62,6 +63,7 @@ Public Class RfPanelJobsTests
             Assert.True(RfPanelAnalysisTests.prf_wait(15, Function() Not lMain.MdiChildren.Contains(lPanel)), "the panel stays open")
             Assert.Equal("OFF", lDevice.Read().GetParameter("DAQCOMMSTATUS", False))
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try
@@ -95,6 +97,7 @@ Public Class RfPanelJobsTests
                 End Using
             End Using
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try
@@ -122,6 +125,7 @@ Public Class RfPanelJobsTests
             Dim lGrid As Telerik.WinControls.UI.RadGridView = RfPanelAnalysisTests.prf_get(lEmails, "rgvEmails")
             Assert.Equal({"lab@example.org"}, lGrid.Rows.Select(Function(r) CStr(r.Cells("cEmail").Value)).ToArray())
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try
@@ -155,6 +159,7 @@ Public Class RfPanelJobsTests
                 End Using
             End Using
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try
@@ -177,6 +182,7 @@ Public Class RfPanelJobsTests
             RfPanelAnalysisTests.prs_invoke(lValue, "pbAccept_Click")
             Assert.EndsWith("(1 to 240)", CStr(RfPanelAnalysisTests.prf_get(lPanel, "rlParameters").Text))
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try
@@ -199,6 +205,7 @@ Public Class RfPanelJobsTests
             Assert.Equal(1, CInt(RfPanelAnalysisTests.prf_get(lPanel, "pr_repeatAnalysis")))
             Assert.Equal("PRESET", CStr(RfPanelAnalysisTests.prf_get(lPanel, "daqAlertMessage").Action))
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try
@@ -230,6 +237,7 @@ Public Class RfPanelJobsTests
             lInstrument.Device.Probe = "PAUSE"
             Assert.True(RfPanelAnalysisTests.prf_wait(10, Function() lDevice.GetParameter("PROBEPOSITION", False) = "PAUSE"), "the device is no longer read")
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try

@@ -51,6 +51,7 @@ Public Class ScheduleTests
             Assert.StartsWith("OVEN4 ON ", lPanel.Text)
         Finally
             lTimer.Dispose()
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
         End Try

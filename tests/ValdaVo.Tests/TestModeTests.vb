@@ -48,6 +48,7 @@ Public Class TestModeTests
             prs_wait(60, Function() prf_online(lMain) IsNot Nothing AndAlso IO.Directory.GetFiles(pr_folder, lDevice & " *.txt").Length > 0)
             pJob(lMain, lDevice)
         Finally
+            CloseDeviceLinks(lMain)
             lInstrument.Stop()
             lMain.Dispose()
             For Each f As Form In Application.OpenForms.OfType(Of Global.ValdaVo.rfDeviceGraphicsOnline)().ToList()

@@ -12,6 +12,20 @@ End Class
 
 Friend Module TestDatabase
 
+    ''' <summary>
+    ''' Closes the device link of each panel of pMain as the panel's own close does, and waits up
+    ''' to ten seconds for the links to go down: a panel left linked keeps reconnecting after its
+    ''' instrument stops, on into later tests and the unloading of the test assembly.
+    ''' </summary>
+    Friend Sub CloseDeviceLinks(ByVal pMain As Form)
+        Dim lDevices As New List(Of TeltaVan.Devices.Controllers.daDAQDevice)
+        For Each lPanel As Form In pMain.MdiChildren.Where(Function(f) TypeOf f Is Global.ValdaVo.RfPanel OrElse TypeOf f Is Global.ValdaVo.RfPanel2)
+            lDevices.Add(RfPanelAnalysisTests.prf_get(lPanel, "pr_daqDevice"))
+            CallByName(lPanel, "ClosePanel", CallType.Method)
+        Next
+        RfPanelAnalysisTests.prf_wait(10, Function() Not lDevices.Any(Function(d) d.IsOpened()))
+    End Sub
+
     Friend Function CreateDatabase() As String
         Dim lPath As String = IO.Path.Combine(IO.Path.GetTempPath(), "valdavo-tests-" & Guid.NewGuid().ToString("N") & ".mdb")
         Using conn As New SqliteConnection("Data Source=" & lPath)
