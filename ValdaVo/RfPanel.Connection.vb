@@ -377,10 +377,12 @@ Partial Public Class RfPanel
 
         Else
             Dim sharedF As New daFunctions
-            ' Set first so the OnClose raised by the device close is ignored by
-            ' pr_daqDevice_OnClose.
-            Me.pr_closeOnError = True
-            If Not pr_daqDevice.isOpened Then Me.pr_daqDevice.Close()
+            ' Set only with the close below, so pr_daqDevice_OnClose ignores the OnClose it
+            ' raises. An open link is kept for a reset, and its later close is handled as usual.
+            If Not pr_daqDevice.isOpened Then
+                Me.pr_closeOnError = True
+                Me.pr_daqDevice.Close()
+            End If
 
             If Me.pr_ip.StartsWith("COM") OrElse Me.pr_ip.StartsWith("/dev/") Then
                 If pr_panelAutomaticStart Then

@@ -243,4 +243,32 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
+    ' A communication error on an iLIFE's open link asks whether to try again; when the device
+    ' goes away meanwhile, the link's close is still shown as the device switched off.
+    <Fact>
+    Public Sub DeviceGoneAfterACommunicationErrorIsShown()
+        TestDatabase.CreateDatabase()
+        Dim lIp As String = ""
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("6", lIp)
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            Dim lPanel As Global.ValdaVo.RfPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+            Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = RfPanelAnalysisTests.prf_device(lPanel)
+            Dim lError As New TeltaVan.Devices.Data.daDAQCommStatus
+            lError.SetParameter("DAQCOMMSTATUS", "RESET ON ERROR", False)
+            GetType(Global.ValdaVo.RfPanel).GetMethod("prs_runDeviceComm", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(lPanel, New Object() {lError})
+            Dim lRetry As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqErrorMessage")
+            Assert.True(RfPanelAnalysisTests.prf_wait(5, Function() CType(lRetry, Control).Visible AndAlso lRetry.Action = "COMFATAL"), "no error shown")
+            Assert.True(lDevice.IsOpened())
+
+            lInstrument.Stop()
+            Dim lOff As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqAlertMessage")
+            Assert.True(RfPanelAnalysisTests.prf_wait(30, Function() CType(lOff, Control).Visible AndAlso lOff.Action = "PANELCLOSE"), "the device's close is not shown")
+        Finally
+            CloseDeviceLinks(lMain)
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
 End Class
