@@ -455,11 +455,11 @@ Public Class RfPanelList
                 End If
             End If
         End If
-        ' Versions are compared as text, one character at a time, so "1.10.0" ranks below "1.4.8".
+        ' Versions are compared part by part as numbers, so "1.10.0" ranks above "1.4.8".
         ' An empty version, as for a unit listed without a MAC, hides both buttons.
-        If Me.DeviceVersion >= "1.4.8" Then
+        If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(Me.DeviceVersion, "1.4.8") Then
             Me.rbIPSet.Visible = True
-            If Me.DeviceVersion >= "2.1.0" Then
+            If TeltaVan.Devices.Data.daDAQConfiguration.VersionAtLeast(Me.DeviceVersion, "2.1.0") Then
                 Me.rbService.Visible = True
             Else
                 Me.rbService.Visible = False

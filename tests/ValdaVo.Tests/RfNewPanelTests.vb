@@ -135,4 +135,21 @@ Public Class RfNewPanelTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The list dialog offers the LAN settings from firmware 1.4.8 on and the technician's service
+    ''' from 2.1.0 on, comparing versions part by part as numbers.
+    ''' </summary>
+    <Theory>
+    <InlineData("1.10.0", True, False)>
+    <InlineData("10.0.0", True, True)>
+    Public Sub ListDialogButtonsFollowTheFirmwareVersion(ByVal pVersion As String, ByVal pIPSet As Boolean, ByVal pService As Boolean)
+        Using lList As New Global.ValdaVo.RfPanelList
+            lList.Show()
+            lList.AddDevice("iLIFE", "0001", "127.0.0.5", CO_MAC, pVersion, False)
+            lList.SetFirstDevice()
+            Assert.Equal(pIPSet, CType(prf_get(lList, "rbIPSet"), Control).Visible)
+            Assert.Equal(pService, CType(prf_get(lList, "rbService"), Control).Visible)
+        End Using
+    End Sub
+
 End Class
