@@ -100,7 +100,6 @@ Partial Public Class RfPanel2
             End If
             Me.pr_daqDevice.Trace = pTraceLevel
 
-            Me.pr_daqDevice.SetParameter("SWVERSION", System.Windows.Forms.Application.ProductVersion, False)
             Me.pr_daqDevice.SetParameter("DBSERVER", dbpath, False)
             Me.pr_daqDevice.SetParameter("DEVICETYPE", "daDAQLife", False)
             mydev = "LIFE ON "
@@ -141,6 +140,7 @@ Partial Public Class RfPanel2
                     Return
             End Select
 
+            Me.pr_daqDevice.SetParameter("SWVERSION", System.Windows.Forms.Application.ProductVersion, False)
             Me.pr_daqDevice.SetParameter("MAGICENABLED", RabInfo.IsModuleEnabled("magic"), False)
             Me.pr_daqDevice.SetParameter("CLARISTARENABLED", RabInfo.IsModuleEnabled("claristar"), False)
 

@@ -165,6 +165,36 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
+    ' The second panel, connected as the main window connects a panel, opens its device: the
+    ' power-on chain reads the settings (the saturation factors 5 and 3 among them).
+    Private Shared Function prf_openPanel2(ByVal pMain As Global.ValdaVo.mdiCheckstab, ByVal pIp As String) As Global.ValdaVo.RfPanel2
+        IO.File.WriteAllText(IO.Path.Combine(IO.Path.GetDirectoryName(Application.CommonAppDataPath), "noshowinfo.txt"), "")
+        pMain.Show()
+        Dim lPanel As New Global.ValdaVo.RfPanel2 With {.MdiParent = pMain}
+        lPanel.Show()
+        lPanel.Connect(pIp, "LAB2", "", -1D, -1D)
+        Dim lDevice As TeltaVan.Devices.Controllers.daDAQDevice = RfPanelAnalysisTests.prf_get(lPanel, "pr_daqDevice")
+        Assert.True(RfPanelAnalysisTests.prf_wait(40, Function() lDevice.IsOpened() AndAlso CInt(lDevice.GetParameter("SATURATION0FACTOR", False)) = 5), "the device was not opened")
+        Return lPanel
+    End Function
+
+    <Fact>
+    Public Sub SecondPanelOpensItsDevice()
+        TestDatabase.CreateDatabase()
+        Dim lIp As String = ""
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp)
+        lInstrument.Device.Reply("SETPST00050003W0")
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            prf_openPanel2(lMain, lIp)
+            Assert.True(lInstrument.Device.IsOn)
+        Finally
+            CloseDeviceLinks(lMain)
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' A number beyond any field's size, typed in the value pop-up, gets the field's range message
     ' like any other value out of range, and nothing is sent.
     <Fact>
