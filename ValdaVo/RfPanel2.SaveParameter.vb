@@ -125,8 +125,11 @@ Partial Public Class RfPanel2
                 daqAlertMessage.Action = ""
                 prs_showDialog(daqAlertMessage)
             Case "SATURATION0FACTOR"
+                ' SET&PST carries both factors, so the other one goes out as the device has it.
+                pr_daqDevice.SetParameter("SATURATION4FACTOR", pr_daqDevice.GetParameter("SATURATION4FACTOR", False), True)
                 If prf_sendInt16Parameter(pName, pValue, "SET&PST", 0, 100, "0 to 100 %/C", rlParameters) = False Then Return False
             Case "SATURATION4FACTOR"
+                pr_daqDevice.SetParameter("SATURATION0FACTOR", pr_daqDevice.GetParameter("SATURATION0FACTOR", False), True)
                 If prf_sendInt16Parameter(pName, pValue, "SET&PST", 0, 100, "0 to 100 %/C", rlParameters) = False Then Return False
             Case "CORRECTIONFACTORMIN"
                 If prf_setDecParameter(pName, pValue, 0, 6, "0 to 6", rlParameters) = False Then Return False

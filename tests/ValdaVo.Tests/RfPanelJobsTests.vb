@@ -195,6 +195,31 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
+    ' A saturation factor typed in the second panel's value pop-up goes out with SET&PST, which
+    ' carries both factors: the device keeps the other one.
+    <Theory>
+    <InlineData("SATURATION0FACTOR", "6", "00060003")>
+    <InlineData("SATURATION4FACTOR", "7", "00050007")>
+    Public Sub SaturationFactorSetFromThePanelKeepsTheOther(ByVal pName As String, ByVal pValue As String, ByVal pFactors As String)
+        TestDatabase.CreateDatabase()
+        Dim lIp As String = ""
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp)
+        lInstrument.Device.Reply("SETPST00050003W0")
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            Dim lValue As Object = RfPanelAnalysisTests.prf_get(prf_openPanel2(lMain, lIp), "daqPopUpValue")
+            lValue.Action = "parameter"
+            lValue.DataName = pName
+            lValue.Value = pValue
+            RfPanelAnalysisTests.prs_invoke(lValue, "pbAccept_Click")
+            Assert.True(RfPanelAnalysisTests.prf_wait(10, Function() lInstrument.Device.Reply("SETPST00000000R0").StartsWith("SETPST" & pFactors)), lInstrument.Device.Reply("SETPST00000000R0"))
+        Finally
+            CloseDeviceLinks(lMain)
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' A number beyond any field's size, typed in the value pop-up, gets the field's range message
     ' like any other value out of range, and nothing is sent.
     <Fact>
