@@ -99,10 +99,10 @@ Public Class RfSMTP
         If pr_enabled = True Then
             Dim port As Short
 
-            ' A typed port is kept only when it is numeric and within the bounds checked here;
-            ' otherwise the default for the encryption choice is saved, 465 with SSL and 25
-            ' without.
-            If rtbPort.Text > "" AndAlso IsNumeric(rtbPort.Text) AndAlso CInt(rtbPort.Text) >= 25 AndAlso rtbPort.Text <= 65000 Then
+            ' A typed port is kept only when it is numeric, from 25 up to the 16-bit maximum the
+            ' settings are stored in (32767); otherwise the default for the encryption choice is
+            ' saved, 465 with SSL and 25 without.
+            If rtbPort.Text > "" AndAlso IsNumeric(rtbPort.Text) AndAlso rtbPort.Text >= 25 AndAlso rtbPort.Text <= Short.MaxValue Then
                 port = CInt(rtbPort.Text)
             Else
                 If rcbSSL.Checked = True Then

@@ -132,4 +132,26 @@ Public Class RfSMTPTests
         Assert.Contains("application/pdf", lSink.Received)
     End Sub
 
+    ' A port above the 16-bit range that the settings are stored in is not kept: the window saves
+    ' the other settings with the default port and closes.
+    <Theory>
+    <InlineData("40000")>
+    <InlineData("12345678901")>
+    Public Sub PortAboveStoredRangeIsSavedAsDefault(ByVal pPort As String)
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lSmtp As New Global.ValdaVo.RfSMTP()
+        lSmtp.Show()
+        CType(prf_member(lSmtp, "rtbServer"), Control).Text = "mail.example.org"
+        CType(prf_member(lSmtp, "rtbPort"), Control).Text = pPort
+        prs_invoke(lSmtp, "pbAccept_Click", Nothing, EventArgs.Empty)
+
+        Assert.True(lSmtp.IsDisposed)
+        Using conn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & lDB)
+            conn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand("SELECT cfg_smtpserver || ':' || cfg_smtpport FROM configurazione", conn)
+                Assert.Equal("mail.example.org:25", CStr(cmd.ExecuteScalar()))
+            End Using
+        End Using
+    End Sub
+
 End Class
