@@ -490,8 +490,8 @@ Partial Public Class mdiCheckstab
     End Sub
 
     ''' <summary>
-    ''' Returns "" on success or the exception message if the attachments or the SMTP send fail.
-    ''' Exceptions raised while building the addresses reach the caller.
+    ''' Returns "" on success or the exception message if the addresses, the attachments or the
+    ''' SMTP send fail.
     ''' </summary>
     Public Shared Function SendEmail(ByVal pSubject As String, ByVal pBody As String, ByVal pAttachFiles() As String,
                               ByVal pFromEmail As String, ByVal pFromDisplay As String,
@@ -499,17 +499,18 @@ Partial Public Class mdiCheckstab
                               ByVal pSmtpServer As String, ByVal pSmtpLogin As String, ByVal pSmtpPwd As String,
                               ByVal pSmtpPort As String, ByVal pSmtpSSL As Boolean) As String
 
+        Dim tempMessage As Mail.MailMessage = Nothing
+        Try
         Dim tempFrom As New MailAddress(pFromEmail, pFromDisplay, System.Text.Encoding.UTF8)
         Dim tempTo As New MailAddress(pToEmail, pToDisplay, System.Text.Encoding.UTF8)
 
-        Dim tempMessage As New Mail.MailMessage(tempFrom, tempTo)
+        tempMessage = New Mail.MailMessage(tempFrom, tempTo)
         tempMessage.IsBodyHtml = True
         tempMessage.Body = pBody
         tempMessage.Subject = pSubject
         tempMessage.BodyEncoding = System.Text.Encoding.UTF8
         tempMessage.SubjectEncoding = System.Text.Encoding.UTF8
 
-        Try
         If pAttachFiles IsNot Nothing Then
             For Each file As String In pAttachFiles
                 If file > "" Then
@@ -534,7 +535,7 @@ Partial Public Class mdiCheckstab
         Catch ex As Exception
             Return ex.Message
         Finally
-            tempMessage.Dispose()
+            If tempMessage IsNot Nothing Then tempMessage.Dispose()
         End Try
         Return ""
     End Function

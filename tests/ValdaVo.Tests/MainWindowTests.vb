@@ -125,17 +125,19 @@ Public Class MainWindowTests
         Next
     End Sub
 
-    ' A queued e-mail whose attachment file is gone comes back as an error, and the main timer
-    ' (blink, schedules, e-mails) keeps running.
-    <Fact>
-    Public Sub EmailWithMissingAttachmentKeepsMainTimerRunning()
+    ' A queued e-mail whose attachment file is gone, or whose recipient is no e-mail address, comes
+    ' back as an error, and the main timer (blink, schedules, e-mails) keeps running.
+    <Theory>
+    <InlineData(True, "boss@example.org")>
+    <InlineData(False, "boss")>
+    Public Sub UnsendableEmailKeepsMainTimerRunning(ByVal pMissingAttachment As Boolean, ByVal pTo As String)
         TestDatabase.CreateDatabase()
         IO.File.WriteAllText(prf_noShowInfo(), "")
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Try
             lMain.Show()
-            Dim lAttach As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pdf")
-            lMain.GetType().GetMethod("Device_OnEmail", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lMain, New Object() {Nothing, "Report", "Body", New String() {lAttach}, "lab@example.org", "Lab", "boss@example.org", "Boss", "127.0.0.1", "", "", "25", False, False})
+            Dim lAttach As String = If(pMissingAttachment, IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".pdf"), "")
+            lMain.GetType().GetMethod("Device_OnEmail", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lMain, New Object() {Nothing, "Report", "Body", New String() {lAttach}, "lab@example.org", "Lab", pTo, "Boss", "127.0.0.1", "", "", "25", False, False})
             lMain.GetType().GetMethod("timMain_Tick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(lMain, New Object() {Nothing, EventArgs.Empty})
             Assert.True(CType(prf_get(lMain, "timMain"), Timer).Enabled)
             Assert.Equal(0, CType(prf_get(lMain, "pr_emailsToSend"), Collection).Count)
