@@ -189,7 +189,7 @@ Partial Public Class daDAQDBSFunctions
                 pr_dbDriver.ExecuteSql(pr_dbConn, "INSERT INTO tipologiaAnalisiParametri (tip_id,tip_visualizzazione,ana_tipo,tip_coloreBanda1,tip_coloreBanda2,tip_coloreBanda3,tip_coloreBanda4,tip_YRif1,tip_YRif2,tip_YRif3,tip_YRif4,tip_YRif5,tip_testoBanda1,tip_testoBanda2,tip_testoBanda3,tip_testoBanda4,tip_minX,tip_maxX,tip_sampletime,tip_samplememories) SELECT " & mTipID & ",tip_visualizzazione,ana_tipo,tip_coloreBanda1,tip_coloreBanda2,tip_coloreBanda3,tip_coloreBanda4,tip_YRif1,tip_YRif2,tip_YRif3,tip_YRif4,tip_YRif5,tip_testoBanda1,tip_testoBanda2,tip_testoBanda3,tip_testoBanda4,tip_minX,tip_maxX,tip_sampletime,tip_samplememories FROM tipologiaAnalisiParametri WHERE tip_id = 1", mTran)
                 ' Only the row for the current analysis type gets this run's sample time and
                 ' memory count. The other copied rows keep the values from tip_id 1.
-                pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaAnalisiParametri SET tip_sampletime = " & mSampleTime & ", tip_samplememories = " & mMemories & " WHERE tip_id = " & mTipID & " and ana_tipo = " & pr_dbDriver.SQLTextFormat(CStr(mAnalysisType)), Nothing)
+                pr_dbDriver.ExecuteSql(pr_dbConn, "UPDATE tipologiaAnalisiParametri SET tip_sampletime = " & mSampleTime & ", tip_samplememories = " & mMemories & " WHERE tip_id = " & mTipID & " and ana_tipo = " & pr_dbDriver.SQLTextFormat(CStr(mAnalysisType)), mTran)
             Catch e As Exception
                 WriteLog("EXCEPTION", "SaveAnalysis q10", e.Message)
                 Try
