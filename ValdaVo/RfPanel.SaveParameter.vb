@@ -218,11 +218,14 @@ Partial Public Class RfPanel
                 Me.daqAlertMessage.Action = ""
                 Me.prs_showDialog(Me.daqAlertMessage)
             Case "SATURATION0FACTOR"
+                ' SET&PST carries both factors, so the other one goes out as the device has it.
+                Me.pr_daqDevice.SetParameter("SATURATION4FACTOR", Me.pr_daqDevice.GetParameter("SATURATION4FACTOR", False), True)
                 If Not Me.prf_sendInt16Parameter("SATURATION0FACTOR", pValue, "SET&PST", 0, 100, "0 to 100 %/C", Me.rlParameters) Then
                     prf_saveParameter = False
                     Exit Function
                 End If
             Case "SATURATION4FACTOR"
+                Me.pr_daqDevice.SetParameter("SATURATION0FACTOR", Me.pr_daqDevice.GetParameter("SATURATION0FACTOR", False), True)
                 If Not Me.prf_sendInt16Parameter("SATURATION4FACTOR", pValue, "SET&PST", 0, 100, "0 to 100 %/C", Me.rlParameters) Then
                     prf_saveParameter = False
                     Exit Function

@@ -195,19 +195,27 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
-    ' A saturation factor typed in the second panel's value pop-up goes out with SET&PST, which
-    ' carries both factors: the device keeps the other one.
+    ' A saturation factor typed in a panel's value pop-up goes out with SET&PST, which carries
+    ' both factors: the device keeps the other one.
     <Theory>
-    <InlineData("SATURATION0FACTOR", "6", "00060003")>
-    <InlineData("SATURATION4FACTOR", "7", "00050007")>
-    Public Sub SaturationFactorSetFromThePanelKeepsTheOther(ByVal pName As String, ByVal pValue As String, ByVal pFactors As String)
+    <InlineData(False, "SATURATION0FACTOR", "6", "00060003")>
+    <InlineData(False, "SATURATION4FACTOR", "7", "00050007")>
+    <InlineData(True, "SATURATION4FACTOR", "7", "00050007")>
+    Public Sub SaturationFactorSetFromThePanelKeepsTheOther(ByVal pMainPanel As Boolean, ByVal pName As String, ByVal pValue As String, ByVal pFactors As String)
         TestDatabase.CreateDatabase()
         Dim lIp As String = ""
         Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp)
         lInstrument.Device.Reply("SETPST00050003W0")
         Dim lMain As New Global.ValdaVo.mdiCheckstab
         Try
-            Dim lValue As Object = RfPanelAnalysisTests.prf_get(prf_openPanel2(lMain, lIp), "daqPopUpValue")
+            Dim lPanel As Form
+            If pMainPanel Then
+                lPanel = RfPanelAnalysisTests.prf_openPanel(lMain, lIp)
+                Assert.True(RfPanelAnalysisTests.prf_wait(10, Function() CInt(RfPanelAnalysisTests.prf_device(lPanel).GetParameter("SATURATION0FACTOR", False)) = 5))
+            Else
+                lPanel = prf_openPanel2(lMain, lIp)
+            End If
+            Dim lValue As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqPopUpValue")
             lValue.Action = "parameter"
             lValue.DataName = pName
             lValue.Value = pValue
