@@ -353,10 +353,11 @@ Partial Public Class RfPanel2
             End Try
         Else
             Dim func As New daFunctions
-            ' Set before any Close call, so the OnClose handler returns early instead of treating
-            ' this as a normal shutdown.
-            Me.pr_closeOnError = True
+            ' Set only with the close below, so the OnClose handler returns early instead of treating
+            ' it as a normal shutdown. An open link is kept for a reset, and its later close is
+            ' handled as usual.
             If Me.pr_daqDevice.IsOpened = False Then
+                Me.pr_closeOnError = True
                 Me.pr_daqDevice.Close()
             End If
             If Me.pr_ip.StartsWith("COM") OrElse Me.pr_ip.StartsWith("/dev/") Then
