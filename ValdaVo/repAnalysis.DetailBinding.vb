@@ -342,8 +342,8 @@ Partial Public Class repAnalysis
                 End If
 
                 ' The analysis time is hidden if either time is missing, if both are equal, if the
-                ' start is before a fixed cutoff, or if a SAT run lasted under 900 minutes.
-                If IsDBNull(data("StartTime")) OrElse IsDBNull(data("EndTime")) OrElse data("StartTime") = data("EndTime") OrElse data("starttime") < DateSerial(2016, 6, 1) OrElse (DateDiff(DateInterval.Minute, data("StartTime"), data("EndTime")) < 900 AndAlso Not TypeOf (tipo) Is DBNull AndAlso tipo = "SAT") Then
+                ' start is before a fixed cutoff, or if a SAT run lasted under 900 seconds (15 minutes).
+                If IsDBNull(data("StartTime")) OrElse IsDBNull(data("EndTime")) OrElse data("StartTime") = data("EndTime") OrElse data("starttime") < DateSerial(2016, 6, 1) OrElse (DateDiff(DateInterval.Second, data("StartTime"), data("EndTime")) < 900 AndAlso Not TypeOf (tipo) Is DBNull AndAlso tipo = "SAT") Then
                     txtAnalysisTime.Visible = False
                     txtAnalysisTimeCaption.Visible = False
                 Else

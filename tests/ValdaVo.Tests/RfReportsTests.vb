@@ -24,11 +24,14 @@ Public Class RfReportsTests
         Assert.Contains((120.5D).ToString("N1"), lText)
     End Sub
 
-    <Fact>
-    Public Sub AnalysisReportShowsTheAnalysisTimeInMinutes()
+    ' A SAT run is shown from 15 minutes on.
+    <Theory>
+    <InlineData("MCL")>
+    <InlineData("SAT")>
+    Public Sub AnalysisReportShowsTheAnalysisTimeInMinutes(ByVal pType As String)
         Dim lDB As String = TestDatabase.CreateDatabase()
         ' Saved from 10:00 to 10:30.
-        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 9", "WINE 13", "MCL", 1500D, 120.5D)
+        Dim lId As Integer = TestDatabase.AddAnalysis(lDB, "CELLAR 9", "WINE 13", pType, 1500D, 120.5D)
 
         Dim lSource As New Telerik.Reporting.InstanceReportSource()
         lSource.ReportDocument = New Global.ValdaVo.repAnalysis()
