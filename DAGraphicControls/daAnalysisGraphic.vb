@@ -656,8 +656,9 @@ Public Class daAnalysisGraphic
         ' into a Calcium chart. A non-empty Calcium chart refuses any other kind. In Saturation
         ' and Differential charts, anything but a Saturation analysis switches back to
         ' pr_defaultGraphicMode. A Saturation chart already holding an analysis also switches
-        ' back, since it shows only one. The switch comes before prs_addAnalysisSeries because
-        ' that method picks the series layout from pr_graphicMode.
+        ' back, since it shows only one. A switch with analyses loaded rebuilds their series in
+        ' the new mode. The switch comes before prs_addAnalysisSeries because that method picks
+        ' the series layout from pr_graphicMode.
         Select Case Me.GraphicMode
             Case GraphicType.Calcium
                 If pr_analysisCount > 0 Then
@@ -671,7 +672,7 @@ Public Class daAnalysisGraphic
                 If pr_analysisCount > 0 Then
                     If pAnalysisType = AnalysisType.Calcium Then Return -1
                     If pAnalysisType <> AnalysisType.Saturation Then
-                        prs_display(pr_defaultGraphicMode)
+                        Me.GraphicMode = pr_defaultGraphicMode
                     End If
                 Else
                     If pAnalysisType = AnalysisType.Calcium Then
@@ -687,7 +688,7 @@ Public Class daAnalysisGraphic
                     If pAnalysisType = AnalysisType.Calcium Then Return -1
                     ' A second analysis in Saturation mode always moves the chart to the default
                     ' mode, even when it is itself a Saturation analysis.
-                    prs_display(pr_defaultGraphicMode)
+                    Me.GraphicMode = pr_defaultGraphicMode
                 Else
                     If pAnalysisType = AnalysisType.Calcium Then
                         prs_display(GraphicType.Calcium)
@@ -1478,8 +1479,8 @@ Public Class daAnalysisGraphic
 
     ''' <summary>
     ''' Sets pr_graphicMode and redraws axes, bands and view without rebuilding analysis series.
-    ''' Series are cleared only when no analysis is loaded. If the chart then holds no series, a
-    ''' placeholder "Nessuna analisi" with one point at (0,0) is added.
+    ''' Series are cleared only when no analysis is loaded, and a placeholder "Nessuna analisi"
+    ''' with one point at (0,0) is then added, so series and analysis indexes match.
     ''' </summary>
     Protected Sub prs_display(ByVal pMode As GraphicType)
         If pr_analysisCount = 0 Then
@@ -1491,7 +1492,7 @@ Public Class daAnalysisGraphic
         Dim mSeries As System.Windows.Forms.DataVisualization.Charting.Series
         Dim clrGraphic As System.Drawing.Color
 
-        If crtGraphic.Series.Count = 0 Then
+        If pr_analysisCount = 0 Then
             mSeries = New System.Windows.Forms.DataVisualization.Charting.Series("Nessuna analisi")
             mSeries.BorderWidth = 2
             If prf_getColor(clrGraphic) Then

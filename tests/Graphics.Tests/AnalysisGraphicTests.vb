@@ -75,6 +75,9 @@ Public Class AnalysisGraphicTests
             g.GraphicMode = daAnalysisGraphic.GraphicType.Differential
             Assert.Equal("10:50 12:300", prf_points(crt.Series("S")))
             prs_draw(crt)
+            ' Another kind of analysis turns the chart back to the last time mode, the run with it.
+            g.AddAnalysis(6, "O", daAnalysisGraphic.AnalysisType.MCO, dt)
+            Assert.Equal("0:0 150:-4.17", prf_points(crt.Series("S")))
 
             ' A calcium analysis turns an empty chart to Calcium mode.
             g.AnalysisClear()
@@ -122,6 +125,14 @@ Public Class AnalysisGraphicTests
             g.AddAnalysis(5, "F", daAnalysisGraphic.AnalysisType.MCLFORECAST, dt)
             g.AddAnalysis(6, "O", daAnalysisGraphic.AnalysisType.MCO, dt)
             g.RemoveAnalysisByID(5)
+            Assert.Equal({"O"}, crt.Series.Select(Function(s) s.Name).ToArray())
+
+            ' A second analysis on a saturation chart: the run's three series become one.
+            g.AnalysisClear()
+            g.GraphicMode = daAnalysisGraphic.GraphicType.Curve
+            g.AddAnalysis(8, "S", daAnalysisGraphic.AnalysisType.SAT, dt)
+            g.AddAnalysis(6, "O", daAnalysisGraphic.AnalysisType.MCO, dt)
+            g.RemoveAnalysisByID(8)
             Assert.Equal({"O"}, crt.Series.Select(Function(s) s.Name).ToArray())
         End Using
     End Sub
