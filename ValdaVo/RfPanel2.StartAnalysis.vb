@@ -156,6 +156,8 @@ Partial Public Class RfPanel2
                 ' Same MCL setup as in prs_startAnalisi. For iLIFE/iDRY it also sends LOCKWD, and
                 ' it ends with MCLRES instead of START&MCL.
                 If mRet Then
+                    ' Progress is measured from the stored start time, not from now.
+                    pr_startProgress = CDate(pr_daqDevice.GetParameter("ANALYSISSTARTDATETIME", False))
                     pr_daqDevice.SetParameter("MCLDURATIONEND", False, False)
                     rpbProgress.Maximum = pr_daqDevice.GetParameter("MCLDURATION", False)
                     rpbProgress.Value1 = 0

@@ -195,6 +195,37 @@ Public Class RfPanelJobsTests
         End Try
     End Sub
 
+    ' An MCL cut short a minute ago, the probe still measuring: the second panel asks to continue
+    ' it and, on Yes, times it from its stored start, not from the panel's opening.
+    <Fact>
+    Public Sub SecondPanelContinuesAnInterruptedMCLFromItsStart()
+        Dim lDB As String = TestDatabase.CreateDatabase()
+        Dim lStart As Date = Now.AddHours(-3)
+        Using lConn As New SqliteConnection("Data Source=" & lDB)
+            lConn.Open()
+            Using lCmd As New SqliteCommand("INSERT INTO istantanea (dev_matricola) VALUES ('1A2B'); INSERT INTO analisi (ist_id, ana_tipo, ana_tempoInizio, ana_interrotta) VALUES (last_insert_rowid(), 'MCL', @s, 1); INSERT INTO analisi_campione (ana_id, ana_cam_consecutivo, ana_cam_tempo) VALUES (last_insert_rowid(), 1, @t)", lConn)
+                lCmd.Parameters.AddWithValue("@s", lStart)
+                lCmd.Parameters.AddWithValue("@t", Now.AddMinutes(-1))
+                lCmd.ExecuteNonQuery()
+            End Using
+        End Using
+        Dim lIp As String = ""
+        Dim lInstrument As Global.Instrument.daInstrumentServer = RfPanelAnalysisTests.prf_startInstrument("1", lIp)
+        lInstrument.Device.Reply("SETPST00050003W0")
+        Dim lMain As New Global.ValdaVo.mdiCheckstab
+        Try
+            Dim lPanel As Global.ValdaVo.RfPanel2 = prf_openPanel2(lMain, lIp)
+            Dim lAsk As Object = RfPanelAnalysisTests.prf_get(lPanel, "daqAlertMessage")
+            Assert.True(RfPanelAnalysisTests.prf_wait(10, Function() CType(lAsk, Control).Visible AndAlso CStr(lAsk.Action).StartsWith("MCLCONTINUE_")), "no continue asked")
+            RfPanelAnalysisTests.prs_invoke(lAsk, "pbAccept_Click")
+            Assert.Equal(lStart.ToString("s"), CDate(RfPanelAnalysisTests.prf_get(lPanel, "pr_startProgress")).ToString("s"))
+        Finally
+            CloseDeviceLinks(lMain)
+            lInstrument.Stop()
+            lMain.Dispose()
+        End Try
+    End Sub
+
     ' A saturation factor typed in a panel's value pop-up goes out with SET&PST, which carries
     ' both factors: the device keeps the other one.
     <Theory>
