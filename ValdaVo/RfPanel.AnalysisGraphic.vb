@@ -276,7 +276,7 @@ Partial Public Class RfPanel
                                                 My.Resources.PI_Current & Format(lANALYSISPRECIPITATION, lScala) & " µS " & Format(lStab, "#0.0") & "% " & lStabParam, "", pr_dbFunc.GetSampleTypeId(lSampleType), _
                                                 lAnalysisType, lAnalysisSampleDT, pr_filterPointsCount, False, 0)
 
-                            If lStabParam <> "INVALID FORECASTING" Then
+                            If lStabParam <> My.Resources.PP_SystemMathAbsLowInvaFore Then
                                 lAnalysisForeCastSampleDT = pr_daqDevice.GetParameter("ANALYSISFORECASTSAMPLES", False)
                                 ' The forecast curve uses id 0 and a filter count of 1, with its
                                 ' samples read straight from the device as a table.

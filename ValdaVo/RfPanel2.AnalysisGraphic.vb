@@ -270,9 +270,8 @@ Partial Public Class RfPanel2
                         dagGraphic.AddAnalysis(intAnalysisID, sampleDescription, daAnalysisGraphic.AnalysisType.MCL, dtSamples)
                         If dagGraphic.ForecastEnabled Then
                             dagGraphic.GraphicTitle = My.Resources.PI_Current & Format(precipitation, strMeasureFormat) & " µS " & Format(precPerc4, "#0.0") & "% " & strInvaFore
-                            ' The forecast curve is drawn unless the text equals this exact
-                            ' literal.
-                            If strInvaFore <> "INVALID FORECASTING" Then
+                            ' The forecast curve is drawn unless the forecast is invalid.
+                            If strInvaFore <> My.Resources.PP_SystemMathAbsLowInvaFore Then
                                 dt = pr_daqDevice.GetParameter("ANALYSISFORECASTSAMPLES", False)
                                 dagGraphic.AddAnalysis(intAnalysisID, sampleDescription, daAnalysisGraphic.AnalysisType.MCLFORECAST, dt)
                             End If

@@ -242,11 +242,9 @@ Partial Public Class rfProjects
                                 rgvAnalysisSamples.DataSource,
                                 PR_filterPointsCount,
                                 False)
-                            ' Only this exact literal stops the forecast curve. The invalid
-                            ' branches set loc_descr from PP_SystemMathAbsLowInvaFore, so this
-                            ' skip depends on that resource holding the same text. The
+                            ' Only the invalid-forecast text stops the forecast curve. The
                             ' PP_SystemMathAbsLowPrec text never matches it.
-                            If loc_descr <> "INVALID FORECASTING" Then
+                            If loc_descr <> My.Resources.PP_SystemMathAbsLowInvaFore Then
                                 ' Built from loc_sampleDT, the table handed to GetAnalysisSamples
                                 ' above, not from the grid's data source.
                                 Dim loc_currentMeasuresExtrapolatedDT As DataTable = prf_newExtrapolation(loc_sampleDT, 14400)

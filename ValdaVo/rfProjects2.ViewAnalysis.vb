@@ -214,10 +214,8 @@ Partial Public Class rfProjects2
                                                       + forecastEvaluation, _
                                                       "", CInt(rgvAnalysis.SelectedRows(0).Cells("typId").Value), CStr(rgvAnalysis.SelectedRows(0).Cells("Type").Value), _
                                                          CType(rgvAnalysisSamples.DataSource, DataTable), pr_filterPointsCount, False, 0)
-                                ' This compares against a fixed literal rather than the resource
-                                ' assigned above. The forecast curve is skipped only when the two
-                                ' strings match.
-                                If forecastEvaluation <> "INVALID FORECASTING" Then
+                                ' The forecast curve is skipped only when the forecast is invalid.
+                                If forecastEvaluation <> My.Resources.PP_SystemMathAbsLowInvaFore Then
                                     ' The product is 14400. forecastDT is the table
                                     ' GetAnalysisSamples received above.
                                     Dim forecastDT_Ext As DataTable = prf_newExtrapolation(forecastDT, 4 * 60 * 60)

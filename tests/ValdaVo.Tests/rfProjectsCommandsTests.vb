@@ -151,6 +151,10 @@ Public Class rfProjectsCommandsTests
         Assert.True(lGraph.DisplayForecast)
         Assert.Equal(2, CInt(prf_get(lGraph, "pr_numAnalysis")))
         Assert.Equal({lId, -lId}, CType(prf_get(lGraph, "pr_analysisId"), IEnumerable).Cast(Of Object)().Take(2).Select(Function(i) CInt(i)).ToArray())
+        ' A 4 h forecast below the drop measured is invalid: no forecast series.
+        prf_row(lForm, lId).Cells("precipitation4").Value = 100D
+        prs_invoke(lForm, "prs_graphicRefresh")
+        Assert.Equal(1, CInt(prf_get(lGraph, "pr_numAnalysis")))
         lForm.Close()
     End Sub
 
